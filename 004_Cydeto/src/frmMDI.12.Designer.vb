@@ -1,0 +1,51 @@
+Partial Class frmMDI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuNoteTaker As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWrite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOutliner As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDrafter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProofreader As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNoteSnippet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFloatingWordlist As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBrainstorm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFieldText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tlbWriteView As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbBrainStorm As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbOutline As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbDraft As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSplit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbWriteView2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbBrainstorm2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbOutline2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbDraft2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSplit2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuAddEditHyperlink As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSplitScreen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbReview As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbReview2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbFloatingWordlist2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbFloatingWordlist As System.Windows.Forms.ToolStripButton
+    Friend WithEvents progressBar As ToolStripProgressBar
+    Friend WithEvents tsbCancelResume As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents mnuNewColumnNotesFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNewColumnNotes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenColumnNotes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCloseColumnNotes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuColumnNotesSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuColumnNotesSaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuJoinColumnNotes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWritingNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWritingNewBrainstorm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWritingBrainstormBlank As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWritingBrainstormTemplate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWritingNewDraft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWritingDraftBlank As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWritingDraftTemplate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileNewBrainstorm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileBrainstormBlank As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileBrainstormTemplate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileDraftBlank As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileDraftTemplate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbWritingNew As ToolStripButton
+End Class

@@ -1,0 +1,4 @@
+Partial Friend Class frmMDI
+    Inherits Form
+
+End Class

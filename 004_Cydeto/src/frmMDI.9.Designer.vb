@@ -1,0 +1,51 @@
+Partial Class frmMDI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuReadByHighlight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewFitTo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZoom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRotate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnails As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPageView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowAnnotations As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuViewFitToTextWidth As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewFitToTextHeight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewFitToWidth As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewFitToHeight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFormatFitToPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewMagnifySpokenWord As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZoomIn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZoomOut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZoom100 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuZoomToMyZoom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRotateRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRotateLeft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRotate180 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFirstPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLastPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNextPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPreviousPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGoToPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSetNumber As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPageThumbnail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnailView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnailSize As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnailSize6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnailSize5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnailSize4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnailSize3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnailSize2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuThumbnailSize1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSavePageSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuForgetPageView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowAnnotationsNotes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowAnnotationsSounds As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowAnnotationsHighlighting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowAnnotationsCircles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowAnnotationsBookmarks As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHighlight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHighlightRemove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHighlightYellow As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmOptions
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents lblSelection As System.Windows.Forms.Label
+    Public WithEvents fraImage As System.Windows.Forms.Panel
+    Public WithEvents tvCategories As System.Windows.Forms.TreeView
+    Public WithEvents CategoryImages As System.Windows.Forms.ImageList
+    Public WithEvents cmdOptionsHelp As System.Windows.Forms.Button
+    Public WithEvents OrientationImages As System.Windows.Forms.ImageList
+    Public WithEvents ImageColors As System.Windows.Forms.ImageList
+    Public WithEvents ColorImages As System.Windows.Forms.ImageList
+    Public WithEvents cmdOptionsApply As System.Windows.Forms.Button
+    Public WithEvents cmdOptionsCancel As System.Windows.Forms.Button
+    Public WithEvents cmdOptionsOK As System.Windows.Forms.Button
+    Public WithEvents BackgroundImages As System.Windows.Forms.ImageList
+    Public WithEvents txtAutoBackupTextInterval As System.Windows.Forms.TextBox
+    Public WithEvents chkAutoBackupText As System.Windows.Forms.CheckBox
+    Public WithEvents chkUnderline As System.Windows.Forms.CheckBox
+    Public WithEvents cmdFontsDefault As System.Windows.Forms.Button
+    Public WithEvents comboFont As System.Windows.Forms.ComboBox
+    Public WithEvents chkItalic As System.Windows.Forms.CheckBox
+    Public WithEvents chkBold As System.Windows.Forms.CheckBox
+    Public WithEvents comboFontSize As System.Windows.Forms.ComboBox
+    Public WithEvents cmdInverseColors As System.Windows.Forms.Button
+    Public WithEvents cmdMask1Colors As System.Windows.Forms.Button
+    Public WithEvents cmdMask2Colors As System.Windows.Forms.Button
+    Public WithEvents cmdDefaultColors As System.Windows.Forms.Button
+    Public WithEvents comboTextHighlight As System.Windows.Forms.ComboBox
+    Public WithEvents spnWordSpacing As System.Windows.Forms.NumericUpDown
+    Public WithEvents ATXPreviewColors As AxATX45Lib.AxATX45
+    Public WithEvents lblAutoBackupTextInterval2 As System.Windows.Forms.Label
+    Public WithEvents lblAutoBackupTextInterval1 As System.Windows.Forms.Label
+    Public WithEvents Line19 As System.Windows.Forms.Label
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents Line18 As System.Windows.Forms.Label
+    Public WithEvents Label12 As System.Windows.Forms.Label
+    Public WithEvents Line17 As System.Windows.Forms.Label
+    Public WithEvents Label11 As System.Windows.Forms.Label
+    Public WithEvents lblPoint As System.Windows.Forms.Label
+    Public WithEvents Line16 As System.Windows.Forms.Label
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents Line15 As System.Windows.Forms.Label
+    Public WithEvents Label9 As System.Windows.Forms.Label
+    Public WithEvents lblUnit As System.Windows.Forms.Label
+    Public WithEvents lblTextHighlightMode As System.Windows.Forms.Label
+    Public WithEvents lblText As System.Windows.Forms.Label
+    Public WithEvents lblBkgrnd As System.Windows.Forms.Label
+    Public WithEvents lblWord As System.Windows.Forms.Label
+    Public WithEvents lblWordSpacing As System.Windows.Forms.Label
+    Public WithEvents fraText As System.Windows.Forms.Panel
+    Public WithEvents chkSkipHF As System.Windows.Forms.CheckBox
+    Public WithEvents _optBrowser_1 As System.Windows.Forms.RadioButton
+    Public WithEvents _optBrowser_0 As System.Windows.Forms.RadioButton
+    Public WithEvents chkReadAltText As System.Windows.Forms.CheckBox
+    Public WithEvents chkReadDoubleClick As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,3 @@
+Partial Module modContextMenus
+
+End Module

@@ -1,0 +1,7 @@
+Option Explicit On
+Option Strict On
+
+Imports System.Windows.Forms
+Partial Module modContextMenus
+
+End Module
