@@ -64,6 +64,9 @@ namespace DwsbcLib {
 		[DispId(-552)]
 		[MethodImpl(MethodImplOptions.InternalCall | MethodImplOptions.PreserveSig)]
 		public virtual extern void AboutBox();
+		public virtual extern event _DDwsbcEvents_DelayedEventEventHandler DelayedEvent;
+		public virtual extern event _DDwsbcEvents_WndMessageXEventHandler WndMessageX;
+		public virtual extern event _DDwsbcEvents_WndMessageEventHandler WndMessage;
 	}
 
 	/// <summary>

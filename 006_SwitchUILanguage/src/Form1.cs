@@ -175,9 +175,8 @@ namespace SwitchUILanguage
 			System.Collections.Generic.IEnumerable<string> lstFolders = System.IO.Directory.EnumerateDirectories(m_sK3000Path, "*", System.IO.SearchOption.TopDirectoryOnly);
 			foreach (string sFolder in lstFolders)
 			{
-				// The text after the last backslash is the folder's own name.
-				int iPos = sFolder.LastIndexOf(@"\");
-				string sLanguage = sFolder.Substring(iPos + 1);
+				// The folder's own name, whichever separator the system uses.
+				string sLanguage = System.IO.Path.GetFileName(sFolder);
 				
 				switch (sLanguage)
 				{
@@ -634,13 +633,13 @@ namespace SwitchUILanguage
 		private void LogMessage(string sMessage, string sFunction, string sRemark = "")
 		{
 		    string sFileName = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData);
-		    sFileName += @"\Brivodor";
+		    sFileName = System.IO.Path.Combine(sFileName, "Brivodor");
 		
 		    if (!System.IO.Directory.Exists(sFileName)) 
 		    {
 		        System.IO.Directory.CreateDirectory(sFileName);
 		    }
-		    sFileName += @"\K3000SwitchUILanguage.log";
+		    sFileName = System.IO.Path.Combine(sFileName, "K3000SwitchUILanguage.log");
 		
 		    System.IO.File.AppendAllText(sFileName, sFunction + " - " + sMessage + " - " + sRemark + "\r\n");
 		}

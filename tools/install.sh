@@ -1,0 +1,12 @@
+#!/usr/bin/env bash
+# Installs what building, running and testing need on a new Debian machine that has only the .NET SDK.
+set -euo pipefail
+pkgs=(mono-runtime mono-devel libmono-system-windows-forms4.0-cil
+      xvfb xauth gcc make)
+missing=()
+for p in "${pkgs[@]}"; do dpkg -s "$p" >/dev/null 2>&1 || missing+=("$p"); done
+if [ ${#missing[@]} -gt 0 ]; then
+  export DEBIAN_FRONTEND=noninteractive
+  apt-get update -qq
+  apt-get install -y -qq --no-install-recommends "${missing[@]}" >/dev/null
+fi
