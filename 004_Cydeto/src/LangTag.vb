@@ -118,7 +118,7 @@ Public Class LangTag
 	''' For tag "a=b;c=d": with isGender the result is {"d"}; otherwise ";c=d" is removed and the
 	''' result is {"a","b"}. A tag without ';' gives {"", ""}.
 	''' </summary>
-	Public Shared Function GetSpeaker(ByVal hLight As HIGHLIGHT, ByVal isGender As Boolean) As String()
+	Public Shared Function GetSpeaker(ByVal hLight As FILESYSTEMLib.HIGHLIGHT, ByVal isGender As Boolean) As String()
 		Dim nameGenderStartIndex As String
 		nameGenderStartIndex = hLight.Tag.IndexOf(";")
 		If nameGenderStartIndex < 0 Then

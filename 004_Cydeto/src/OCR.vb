@@ -33,26 +33,6 @@ Partial Module OCR
 	Private Const ColorRotateTask As Short = 2
 	Private Const RecognizeTask As Short = 3
 	Private Const ColorCompTask As Short = 4
-	Private Structure OCRQueueItem
-		Dim RdgPageNum As Short 'The page.number of the page being read
-		Dim Index As Short 'The document.index of the page being read
-		Dim AllowRotate As Boolean
-		Dim RedoOCR As Boolean
-		Dim ColorFileName As String
-		Dim nClockwiseDegrees As Integer
-		Dim TaskEnables() As Boolean
-        Dim bUseHalfSizeJPEG As Boolean
-		Dim bRemoveCrease As Boolean
-		Dim bSolidBackground As Boolean
-		Dim nJPEGQuality As Integer
-		Dim NoLocate As Boolean
-        ''' <summary>
-        ''' TaskEnables is indexed 1 to nTasks, matching the task constants.
-        ''' </summary>
-        Sub Initialize()
-			ReDim TaskEnables(nTasks)
-		End Sub
-	End Structure
 	
 	
 	Private ocrQueue() As OCRQueueItem
@@ -109,13 +89,6 @@ Partial Module OCR
 	Public nFirstSecondaryNote As Integer
 	Public vLines() As VLine
 	Public vWords() As VWord
-    Structure ocrPageQueue
-        Dim DocumentNumber As Short
-        Dim PageNumber As Short
-        Dim PageFileName As String
-        Dim queuedTime As Date
-        Dim culture As Globalization.CultureInfo
-    End Structure
     Private AsyncTIFFFileQueue() As ocrPageQueue
     Private AsyncTIFFFileQueueLocked As Boolean
     Private AsyncTIFFFileQueueUsed As Boolean
@@ -128,7 +101,7 @@ Partial Module OCR
     ''' </summary>
     Friend Function FileIsQueuedForOcrProcessing(ByVal fileName As String) As Boolean
         If AsyncTIFFFileQueueUsed Then
-            FileIsQueuedForOcrProcessing = AsyncTIFFFileQueue.Any(Function(el) el.PageFileName = fileName)
+            FileIsQueuedForOcrProcessing = AsyncTIFFFileQueue.Any(Function(el) el.strFileName = fileName)
         End If
     End Function
 

@@ -164,10 +164,12 @@ Public Class clsImgCapTIO
     End Property
 
     ''' <summary>
-    ''' Write-only because the control's value is set and never read back through this interface.
-    ''' Callers must track the pixel type they chose.
+    ''' The pixel type of the scanner control.
     ''' </summary>
-    Public WriteOnly Property PixelType() As Short Implements IImgCapture.PixelType
+    Public Property PixelType() As Short Implements IImgCapture.PixelType
+        Get
+            Return ti.PixelType
+        End Get
         Set(Value As Short)
             ti.PixelType = Value
         End Set

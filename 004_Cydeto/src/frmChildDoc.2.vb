@@ -17,7 +17,6 @@ Partial Friend Class frmChildDoc
     Implements Cydeto.ModernUI.IChildDocument
 
 #Region "Event"
-    Public Property CurrentMode() As ModernUI.MainForm.UiMode Implements ModernUI.IChildDocument.CurrentMode
 
 #End Region
 

@@ -12,13 +12,12 @@ Imports Cydeto.Spelling
 Imports Cydeto.WPModule
 
 
-Partial Public Class frmChildDoc
+Partial Friend Class frmChildDoc
     Inherits System.Windows.Forms.Form
     Implements ModernUI.IChildDocument
 
     'When a subdocument opens an editor associated with the parent doc, the parameter is the way in which the parent doc is "notified"
 
-    Private Declare Ansi Function Rectangle Lib "gdi32" (ByVal hdc As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As Integer
 
     Public Enum DOCFOCUS
         maindoc = 1

@@ -19,7 +19,6 @@ Partial Friend Class frmChildDoc
 	' Noteboard data struct
 	
 	' Flag for initial display of noteboard
-    Private Declare Function Rectangle Lib "gdi32" (ByVal hdc As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As Integer
 	
     Sub FullWindowImage()
         ' The image already fills the window, so there is nothing to relayout.

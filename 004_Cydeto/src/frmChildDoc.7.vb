@@ -35,8 +35,6 @@ Partial Friend Class frmChildDoc
     'MZ865 get rid of explicit declaration of bytes
     ' End of MZ#865
 
-    Private Declare Function SetCapture Lib "User32" (ByVal hWnd As Integer) As Integer
-    Private Declare Function Rectangle Lib "gdi32" (ByVal hdc As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As Integer
 
     'image scroll in response to mouse near border when left button held down
 

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports System.Drawing.Printing
-Imports Interop.FILECONVERSIONLib
+Imports FILECONVERSIONLib
 Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms
 

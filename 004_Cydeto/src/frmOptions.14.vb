@@ -7,7 +7,6 @@ Imports vb = Microsoft.VisualBasic
 Partial Friend Class frmOptions
     Inherits System.Windows.Forms.Form
 
-    Private Property ScanningTabChanged As Boolean
 
 #Region "Code for tab control"
 

@@ -28,26 +28,6 @@ Partial Friend Class frmOptions
 #End Region
 
 #Region "Members"
-    ''' <summary>
-    ''' Values run without gaps from 0 to 13. Inserting a pane in the middle shifts every later
-    ''' number, which matters wherever a pane is stored or compared as a number.
-    ''' </summary>
-    Enum OptionSettingPaneId
-        General = 0
-        Reading = 1
-        ReadSpeaker = 2
-        Text = 3
-        ReviewChart = 4
-        Magnifier = 5
-        Image = 6
-        Highlighters = 7
-        Scanning = 8
-        SpellCheck = 9
-        WordPrediction = 10
-        WritingTools = 11
-        LanguageTagging = 12
-        KeyMapping = 13
-    End Enum
 
     Private SkipClick As Boolean
     Private bSelectedNewLanguage As Boolean

@@ -11,8 +11,6 @@ Imports System.ComponentModel
 
 Partial Module varModule
 
-    Public Declare Function GetUserName Lib "advapi32.dll" Alias "GetUserNameA" (ByVal lpBuffer As String, ByRef nSize As Integer) As Integer
-    Public Declare Sub OutputDebugString Lib "kernel32" Alias "OutputDebugStringA" (ByVal lpOutputString As String)
 
     'command line variables
 

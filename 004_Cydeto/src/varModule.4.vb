@@ -16,7 +16,6 @@ Partial Module varModule
     'Zoom bar thumbnail variable (can handle up to 2 pages deleted (due to OCR))
 	
 	'Focus Blinking
-	Public Declare Function GetCaretBlinkTime Lib "User32"() As Short
 	
     ''' <summary>
     ''' Resets shared state to start-up defaults. The dictionary check and the English spelling

@@ -246,20 +246,6 @@ Partial Public Class MainMenuStrip
     Public Property Copy As ToolStripMenuItem
     Public Property Paste As ToolStripMenuItem
     Public Property SelectAll As ToolStripMenuItem
-    Public Property ImageSelector As ToolStripMenuItem
-    Public Property Separator2 As ToolStripSeparator
-    Public Property InsertPageBreak As ToolStripMenuItem
-    Public Property LineSpacingDropDown As LineSpacingMenu
-    Public Property LineSpacing As ToolStripMenuItem
-    Public Property TextAlignment As TextAlignmentMenu
-    Public Property InsertPicture As ToolStripMenuItem
-    Public Property PictureProperties As ToolStripMenuItem
-    Public Property FieldText As ToolStripMenuItem
-    Public Property Separator3 As ToolStripSeparator
-    Public Property EnableEditing As ToolStripMenuItem
-    Public Property MoveExistingPage As ToolStripMenuItem
-    Public Property CorrectRecognition As CorrectRecognitionMenu
-    Public Property Find As FindMenu
 
   End Class
 

@@ -213,11 +213,6 @@ Namespace ModernUI
             ''' <summary>
             ''' Reading controls in menu order: back, start, pause, forward, then a separator.
             ''' </summary>
-            Public Property Back As ToolStripMenuItem
-            Public Property StartReading As ToolStripMenuItem
-            Public Property PauseReading As ToolStripMenuItem
-            Public Property Forward As ToolStripMenuItem
-            Public Property Separator1 As ToolStripSeparator
         End Class
 
     End Class

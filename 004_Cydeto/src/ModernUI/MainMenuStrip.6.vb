@@ -427,8 +427,6 @@ Partial Public Class MainMenuStrip
         Public Property Brainstorm As ToolStripMenuItem
         Public Property Outline As ToolStripMenuItem
         Public Property Draft As ToolStripMenuItem
-        Public Property SplitScreen As ToolStripMenuItem
-        Public Property Review As ToolStripMenuItem
     End Class
 
 

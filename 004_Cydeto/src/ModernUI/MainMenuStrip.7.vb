@@ -57,17 +57,6 @@ Partial Public Class MainMenuStrip
 
             End Sub 'Initialize
 
-            Public Property [Erase] As ToolStripMenuItem
-            Public Property YellowHighlight As ToolStripMenuItem
-            Public Property GreenHighlight As ToolStripMenuItem
-            Public Property BlueHighlight As ToolStripMenuItem
-            Public Property PinkHighlight As ToolStripMenuItem
-            Public Property OrangeHighlight As ToolStripMenuItem
-            Public Property GrayHighlight As ToolStripMenuItem
-            Public Property RedCircle As ToolStripMenuItem
-            Public Property BlueCircle As ToolStripMenuItem
-            Public Property CrossOut As ToolStripMenuItem
-            Public Property Separator1 As ToolStripSeparator
 
         End Class 'HighlightMenu
 

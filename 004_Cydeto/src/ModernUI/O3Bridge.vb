@@ -417,7 +417,7 @@ Public Class O3Bridge
     Sub ToggleTopRibbon() Implements IO3Bridge.ToggleTopRibbon
         DoToggleTopRibbon()
     End Sub
-    Sub HighlightCommonCode(bChecked As Boolean, strText As String, color As Short, type As Highlight.HighlightType, Optional ByRef strSpeak As String = "") Implements IO3Bridge.HighlightCommonCode
+    Friend Sub HighlightCommonCode(bChecked As Boolean, strText As String, color As Short, type As Highlight.HighlightType, Optional ByRef strSpeak As String = "") Implements IO3Bridge.HighlightCommonCode
         modTopLevel.HighlightCommonCode(bChecked, strText, color, type, strSpeak)
     End Sub
     Function GetMessage(msgID As Short) As String Implements IO3Bridge.GetMessage
