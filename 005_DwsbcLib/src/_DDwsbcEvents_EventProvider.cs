@@ -118,7 +118,7 @@ namespace DwsbcLib
 						// so the next add runs Init again.
 						if (count <= 1)
 						{
-							Marshal.ReleaseComObject(m_ConnectionPoint);
+							if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
 							m_ConnectionPoint = null;
 							m_aEventSinkHelpers = null;
 						}
@@ -146,7 +146,7 @@ namespace DwsbcLib
 						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 						if (count <= 1)
 						{
-							Marshal.ReleaseComObject(m_ConnectionPoint);
+							if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
 							m_ConnectionPoint = null;
 							m_aEventSinkHelpers = null;
 						}
@@ -174,7 +174,7 @@ namespace DwsbcLib
 						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
 						if (count <= 1)
 						{
-							Marshal.ReleaseComObject(m_ConnectionPoint);
+							if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
 							m_ConnectionPoint = null;
 							m_aEventSinkHelpers = null;
 						}
