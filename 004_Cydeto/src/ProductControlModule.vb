@@ -152,7 +152,7 @@ Module ProductControlModule
 
             'we don't want a permission denied message but we can live without the uninstall
             On Error Resume Next
-            ShellExecute(0, Nothing, strDemoRemover, parameters, Nothing, AppWinStyle.NormalFocus)
+            ShellExecute(0, "", strDemoRemover, parameters, "", AppWinStyle.NormalFocus)
             ' A launch failure is only logged. The message box has already been shown and the
             ' application carries on.
             If Err.Number <> 0 Then

@@ -663,7 +663,7 @@ ErrHandler:
         On Error GoTo Ignore
         Dim hwnd As Integer
 
-        hwnd = FindWindowA("#32770", vbNullString)
+        hwnd = FindWindowA("#32770", "")
 
         If hwnd > 0 Then
             PostMessageA(hwnd, WM_CLOSE, 0, 0)

@@ -309,7 +309,7 @@ ErrHnd:
                         Dim shellReturn As Int32
                         ' A value of 1 asks Windows to show the opened target normally. History is
                         ' added and the page is read only after the launch succeeds.
-                        shellReturn = ShellExecute(0, Nothing, OnlineRefLink(OnlineLinkNum), Nothing, Nothing, 1)
+                        shellReturn = ShellExecute(0, "", OnlineRefLink(OnlineLinkNum), "", "", 1)
                         If shellReturn <= 32 Then '32 or less indicates an error.
                             Dim strMsg As String
                             strMsg = GetMsg(1249)

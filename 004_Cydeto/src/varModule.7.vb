@@ -250,12 +250,12 @@ ErrorHandler:
         Dim hwnd As Int32
 
         ' look for window
-        hwnd = FindWindowA(GetMsg(9277), Nothing)
+        hwnd = FindWindowA(GetMsg(9277), "")
         If (hwnd <= 0) Then
             ' if window isn't running, start it running
             If bForceStart Then
                 Shell(gStartPath & "\Apps\DALNELIOTaskbar.exe", AppWinStyle.NormalFocus)
-                hwnd = FindWindowA(GetMsg(9277), Nothing)
+                hwnd = FindWindowA(GetMsg(9277), "")
             End If
         End If
 
@@ -278,11 +278,11 @@ ErrorHandler:
         Dim hwndReBar As IntPtr
         Dim hwndDALNELIO As IntPtr
 
-        hwndsysTray = FindWindowExA(temp1, temp2, "Shell_TrayWnd", Nothing)
+        hwndsysTray = FindWindowExA(temp1, temp2, "Shell_TrayWnd", "")
         If (Not (hwndsysTray.Equals(IntPtr.Zero))) Then
-            hwndReBar = FindWindowExA(hwndsysTray, IntPtr.Zero, "ReBarWindow32", Nothing)
+            hwndReBar = FindWindowExA(hwndsysTray, IntPtr.Zero, "ReBarWindow32", "")
             If (Not (hwndReBar.Equals(IntPtr.Zero))) Then
-                hwndDALNELIO = FindWindowExA(hwndReBar, IntPtr.Zero, "DALNELIODeskBand", Nothing)
+                hwndDALNELIO = FindWindowExA(hwndReBar, IntPtr.Zero, "DALNELIODeskBand", "")
                 If (Not (hwndDALNELIO.Equals(IntPtr.Zero))) Then
                     SendMessageA(hwndDALNELIO, msg, wParam, lParam)
                 End If
