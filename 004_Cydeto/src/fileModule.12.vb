@@ -746,7 +746,7 @@ LaunchCatch:
         Return True
     End Function
 
-    Public Function GetPDFBookmarks() As DALNELIO.PDFBookMarks.BookMarkInfo()
+    Public Function GetPDFBookmarks() As Global.DALNELIO.PDFBookMarks.BookMarkInfo()
         Return arrCachedMarks
     End Function
     Public Function PDFHasBookmarks(strFileName As String) As Boolean
@@ -756,7 +756,7 @@ LaunchCatch:
         ' Bookmarks are read again only when the file name changes. The comparison ignores case
         ' under Option Compare Text. GetPDFBookmarks returns whatever this cache last holds.
         If strFileName <> strCachedFileName Then
-            With New DALNELIO.PDFBookMarks.PDFBookMarks
+            With New Global.DALNELIO.PDFBookMarks.PDFBookMarks
                 arrCachedMarks = .GetBookMarkInfo(strFileName)
             End With
             strCachedFileName = strFileName

@@ -40,7 +40,7 @@ Partial Module fileModule
 
     Const MAX_PATH As Short = 260
     Dim strCachedFileName As String = ""
-    Dim arrCachedMarks() As DALNELIO.PDFBookMarks.BookMarkInfo
+    Dim arrCachedMarks() As Global.DALNELIO.PDFBookMarks.BookMarkInfo
 
 
     ''' <summary>

@@ -5,7 +5,7 @@ Imports Xunit
 
 ' Conversions as fileModule.4 ConvertToRTF (open) and frmExport call them, and the PDF outline
 ' that fileModule.12/13 read.
-Public Class ConversionTests
+Public Class FileConversionTests
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "conv" & Guid.NewGuid().ToString("N"))
 
     Private Function Temp(name As String) As String
@@ -76,6 +76,17 @@ Public Class ConversionTests
         Assert.Equal("First page" & ChrW(12) & "Second page", ToRtfText(conv, pdf, id))
         Assert.Equal(KCFileConversion.FormatPDF, id)
         Assert.Equal({1, 2}, printed)
+        ' fileModule.4 ConvertToTIFF: 0 and a two-page TIFF with poppler-utils and libtiff-tools, else -1
+        Dim tif = Temp("e.tif")
+        If File.Exists("/usr/bin/pdftoppm") AndAlso File.Exists("/usr/bin/tiffcp") Then
+            Assert.Equal(0, conv.ConvertFileToTIFF(pdf, tif, 100000))
+            Using img = Image.FromFile(tif)
+                Assert.Equal(2, img.GetFrameCount(Drawing.Imaging.FrameDimension.Page))
+            End Using
+        Else
+            Assert.Equal(-1, conv.ConvertFileToTIFF(pdf, tif, 100000))
+        End If
+        Assert.Equal(-1, conv.ConvertFileToTIFF(Temp("a.txt"), tif, 100000))
         Directory.Delete(dir, True)
     End Sub
 End Class
