@@ -2,7 +2,8 @@
 # Installs what building, running and testing need on a new Debian machine that has only the .NET SDK.
 set -euo pipefail
 pkgs=(mono-runtime mono-devel libmono-system-windows-forms4.0-cil
-      xvfb xauth gcc make poppler-utils libtiff-tools antiword)
+      libmono-system-web-extensions4.0-cil xvfb xauth gcc make poppler-utils libtiff-tools antiword
+      apertium apertium-en-es)
 missing=()
 for p in "${pkgs[@]}"; do dpkg -s "$p" >/dev/null 2>&1 || missing+=("$p"); done
 if [ ${#missing[@]} -gt 0 ]; then

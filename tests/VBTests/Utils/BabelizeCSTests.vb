@@ -2,42 +2,46 @@ Imports System.IO
 Imports System.Text
 Imports Xunit
 
-Public Class BabelizeCSTests
-    <Fact>
-    Public Sub MessageIsLookedUpByNumber()
-        Dim file As String = Path.GetTempFileName()
-        System.IO.File.WriteAllText(file, "# sample" & vbLf & "2200" & vbTab & "Cannot start.\nPlease reinstall." & vbCrLf &
-                                    "9002" & vbTab & " days left: {0} " & vbLf & "10777" & vbTab & "C:\\Temp", Encoding.UTF8)
-        Dim babel As New BabelizeCS.BabelizeCS()
-        Dim err As String = Nothing
-        Assert.Equal(0, babel.loadMessages(file, err))
-        Assert.Equal("Cannot start." & vbCrLf & "Please reinstall.", babel.getMessage(2200))
-        Assert.Equal(" days left: {0} ", babel.getMessage(9002))
-        Assert.Equal("C:\Temp", babel.getMessage(10777))
-        Assert.Null(babel.getMessage(1234))
-        Assert.Equal(10777, babel.maxMessageID)
+Namespace Utils
 
-        System.IO.File.WriteAllText(file, "2200 no tab here" & vbLf & "8000" & vbTab & "ok")
-        Assert.Equal(2, New BabelizeCS.BabelizeCS().loadMessages(file, err))
-        Assert.NotEqual("", err)
-        System.IO.File.Delete(file)
-        Assert.Equal(1, New BabelizeCS.BabelizeCS().loadMessages(file, err))
-    End Sub
+    Public Class BabelizeCSTests
+        <Fact>
+        Public Sub MessageIsLookedUpByNumber()
+            Dim file As String = Path.GetTempFileName()
+            System.IO.File.WriteAllText(file, "# sample" & vbLf & "2200" & vbTab & "Cannot start.\nPlease reinstall." & vbCrLf &
+                                        "9002" & vbTab & " days left: {0} " & vbLf & "10777" & vbTab & "C:\\Temp", Encoding.UTF8)
+            Dim babel As New BabelizeCS.BabelizeCS()
+            Dim err As String = Nothing
+            Assert.Equal(0, babel.loadMessages(file, err))
+            Assert.Equal("Cannot start." & vbCrLf & "Please reinstall.", babel.getMessage(2200))
+            Assert.Equal(" days left: {0} ", babel.getMessage(9002))
+            Assert.Equal("C:\Temp", babel.getMessage(10777))
+            Assert.Null(babel.getMessage(1234))
+            Assert.Equal(10777, babel.maxMessageID)
 
-    <Fact>
-    Public Sub UIBoundsAreAppliedToTheNamedFormAndControls()
-        Dim file As String = Path.GetTempFileName()
-        System.IO.File.WriteAllText(file, "<UIBounds><FORM Name=""frmX"" Width=""400"" Height=""300"">" &
-                                    "<CONTROL Name=""cmdOK"" X=""12"" Y=""34"" Width=""90"" /></FORM></UIBounds>")
-        Dim babel As New BabelizeCS.BabelizeCS()
-        Assert.Equal(0, babel.loadUIBounds(file))
-        Dim frm As New System.Windows.Forms.Form With {.Name = "frmX"}
-        Dim panel As New System.Windows.Forms.Panel()
-        Dim ok As New System.Windows.Forms.Button With {.Name = "cmdOK", .Height = 25}
-        panel.Controls.Add(ok) : frm.Controls.Add(panel)
-        babel.InjectBoundsIntoWinForm(frm)
-        Assert.Equal(New System.Drawing.Size(400, 300), frm.Size)
-        Assert.Equal(New System.Drawing.Rectangle(12, 34, 90, 25), ok.Bounds)
-        System.IO.File.Delete(file)
-    End Sub
-End Class
+            System.IO.File.WriteAllText(file, "2200 no tab here" & vbLf & "8000" & vbTab & "ok")
+            Assert.Equal(2, New BabelizeCS.BabelizeCS().loadMessages(file, err))
+            Assert.NotEqual("", err)
+            System.IO.File.Delete(file)
+            Assert.Equal(1, New BabelizeCS.BabelizeCS().loadMessages(file, err))
+        End Sub
+
+        <Fact>
+        Public Sub UIBoundsAreAppliedToTheNamedFormAndControls()
+            Dim file As String = Path.GetTempFileName()
+            System.IO.File.WriteAllText(file, "<UIBounds><FORM Name=""frmX"" Width=""400"" Height=""300"">" &
+                                        "<CONTROL Name=""cmdOK"" X=""12"" Y=""34"" Width=""90"" /></FORM></UIBounds>")
+            Dim babel As New BabelizeCS.BabelizeCS()
+            Assert.Equal(0, babel.loadUIBounds(file))
+            Dim frm As New System.Windows.Forms.Form With {.Name = "frmX"}
+            Dim panel As New System.Windows.Forms.Panel()
+            Dim ok As New System.Windows.Forms.Button With {.Name = "cmdOK", .Height = 25}
+            panel.Controls.Add(ok) : frm.Controls.Add(panel)
+            babel.InjectBoundsIntoWinForm(frm)
+            Assert.Equal(New System.Drawing.Size(400, 300), frm.Size)
+            Assert.Equal(New System.Drawing.Rectangle(12, 34, 90, 25), ok.Bounds)
+            System.IO.File.Delete(file)
+        End Sub
+    End Class
+
+End Namespace
