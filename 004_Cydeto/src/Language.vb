@@ -53,7 +53,7 @@ Module Language
     Private Const LANG_BENGALI As Short = &H45
     Private Const LANG_BULGARIAN As Short = &H2
     Private Const LANG_CATALAN As Short = &H3
-    Private Const LANG_CHINESE As Short = &H4
+    Friend Const LANG_CHINESE As Short = &H4
     Private Const LANG_CROATIAN As Short = &H1A
     Private Const LANG_CZECH As Short = &H5
     Private Const LANG_DANISH As Short = &H6
@@ -68,12 +68,12 @@ Module Language
     Private Const LANG_HUNGARIAN As Short = &HE
     Private Const LANG_ICELANDIC As Short = &HF
     Private Const LANG_INDONESIAN As Short = &H21
-    Private Const LANG_JAPANESE As Short = &H11
+    Friend Const LANG_JAPANESE As Short = &H11
     Private Const LANG_KANNADA As Short = &H4B
     Private Const LANG_KASHMIRI As Short = &H60
     Private Const LANG_KAZAK As Short = &H3F
     Private Const LANG_KONKANI As Short = &H57
-    Private Const LANG_KOREAN As Short = &H12
+    Friend Const LANG_KOREAN As Short = &H12
     Private Const LANG_LATVIAN As Short = &H26
     Private Const LANG_LITHUANIAN As Short = &H27
     Private Const LANG_MACEDONIAN As Short = &H2F

@@ -8,7 +8,7 @@ Partial Friend Class frmOptions
     ''' An upper bound of 9 gives ten slots, indices 0 to 9.
     ''' </summary>
     Private tempPrChkItems() As String = New String(9) {} ' place to save checkbox list before printing/PDF 
-    Private tempReviewItems() As reviewItem = New reviewItem(9) {} ' place to save item list before printing/PDF
+    Friend tempReviewItems() As reviewItem = New reviewItem(9) {} ' place to save item list before printing/PDF
 
     ''' <summary>
     ''' Read once when the dialog is created and fixed for its lifetime.
