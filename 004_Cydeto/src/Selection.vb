@@ -400,7 +400,7 @@ ErrorHandler:
     ''' </summary>
     Public Function WordNearXY(ByVal DocTag As Short, ByVal X As Integer, ByVal Y As Integer, ByRef nFootnoteIndex As Integer, ByRef nSoundID As Integer, ByRef nBookmarkID As Integer, ByRef nHyperLinkID As Integer, ByRef JustClose As Boolean) As Short
         Dim page As PAGE
-        Dim w As word
+        Dim w As OCRINTERFACELib.word
         Dim TempW As Short
         Dim bOnline, bBeforeWord As Boolean
         Dim WholePos As Integer
@@ -496,14 +496,14 @@ ErrorHandler:
     ''' by 10 on each side horizontally. Returns Nothing when no region matches, or when the point
     ''' lies below every line of that region.
     ''' </summary>
-    Public Function FindClosestOCRWord(ByVal DocTag As Short, ByRef Page As PAGE, ByVal X As Integer, ByVal Y As Integer, ByRef Online As Boolean, ByRef BeforeWord As Boolean) As word
+    Public Function FindClosestOCRWord(ByVal DocTag As Short, ByRef Page As PAGE, ByVal X As Integer, ByVal Y As Integer, ByRef Online As Boolean, ByRef BeforeWord As Boolean) As OCRINTERFACELib.word
         On Error GoTo ErrorHandler
 
         Dim j, I, Wcount, Rcount As Integer
         Dim Line As LINE
         Dim Region As REGION
         Dim Found As Boolean
-        Dim w As word = Nothing
+        Dim w As OCRINTERFACELib.word = Nothing
         Dim RegionCnt As Short
         Dim LineCnt As Short
         Dim Offset As Integer
@@ -592,9 +592,9 @@ ErrorHandler:
     ''' always beats one that does not. Returns Nothing when there is no line, or when the nearest
     ''' line has no words.
     ''' </summary>
-    Public Function FindClosestOCRLineWord(ByVal DocTag As Short, ByRef Page As PAGE, ByVal X As Integer, ByVal Y As Integer, ByRef Online As Boolean, ByRef BeforeWord As Boolean) As word
+    Public Function FindClosestOCRLineWord(ByVal DocTag As Short, ByRef Page As PAGE, ByVal X As Integer, ByVal Y As Integer, ByRef Online As Boolean, ByRef BeforeWord As Boolean) As OCRINTERFACELib.word
         Dim j, I, Wcount, Rcount, CurrentDelta As Integer
-        Dim NearWord As word = Nothing
+        Dim NearWord As OCRINTERFACELib.word = Nothing
         Dim Line As LINE
         Dim Region As REGION
         Dim NearLine As LINE
