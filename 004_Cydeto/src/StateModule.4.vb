@@ -135,7 +135,7 @@ Partial Module StateModule
         EnableFeature(ButtonFeature.SaveToLibrary, (tmpDocTag > 0) And Not ProductExpired)
         ' Saving to the library and copying to Google Drive need an open document as well as an
         ' unexpired product; opening, joining and new drafts only need the product.
-        Google.Drive.GoogleDriveClient.EnableGoogleDriveFeatures(tmpDocTag > 0 And Not ProductExpired, ButtonFeature.CopyToGoogleDrive)
+        GoogleDriveClient.EnableGoogleDriveFeatures(tmpDocTag > 0 And Not ProductExpired, ButtonFeature.CopyToGoogleDrive)
         EnableFeature(ButtonFeature.JoinFiles, Not ProductExpired)
         EnableFeature(ButtonFeature.HowToVideos, Not ProductExpired)
 
@@ -212,7 +212,7 @@ Partial Module StateModule
             EnableFeature(ButtonFeature.OpenFromComputer, True)
             EnableFeature(ButtonFeature.OpenFromLibrary, True)
             EnableFeature(ButtonFeature.SaveToLibrary, False)
-            Google.Drive.GoogleDriveClient.EnableGoogleDriveFeatures(False, ButtonFeature.CopyToGoogleDrive)
+            GoogleDriveClient.EnableGoogleDriveFeatures(False, ButtonFeature.CopyToGoogleDrive)
             EnableFeature(ButtonFeature.JoinFiles, True)
             EnableFeature(ButtonFeature.HowToVideos, True)
 
@@ -485,7 +485,7 @@ Partial Module StateModule
         EnableFeature(ButtonFeature.OpenFromComputer, False)
         EnableFeature(ButtonFeature.OpenFromLibrary, False)
         EnableFeature(ButtonFeature.SaveToLibrary, False)
-        Google.Drive.GoogleDriveClient.EnableGoogleDriveFeatures(False, ButtonFeature.CopyToGoogleDrive)
+        GoogleDriveClient.EnableGoogleDriveFeatures(False, ButtonFeature.CopyToGoogleDrive)
         EnableFeature(ButtonFeature.JoinFiles, False)
         EnableFeature(ButtonFeature.HowToVideos, False)
 
@@ -558,7 +558,7 @@ Partial Module StateModule
         EnableFeature(ButtonFeature.OpenFromComputer, False)
         EnableFeature(ButtonFeature.OpenFromLibrary, False)
         EnableFeature(ButtonFeature.SaveToLibrary, False)
-        Google.Drive.GoogleDriveClient.EnableGoogleDriveFeatures(False, ButtonFeature.CopyToGoogleDrive)
+        GoogleDriveClient.EnableGoogleDriveFeatures(False, ButtonFeature.CopyToGoogleDrive)
         EnableFeature(ButtonFeature.JoinFiles, False)
         EnableFeature(ButtonFeature.HowToVideos, False)
 
