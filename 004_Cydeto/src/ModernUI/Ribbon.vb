@@ -60,7 +60,7 @@ Public Class Ribbon
 
         Private Shared Sub LayoutLeftSection(ribbon As Ribbon, leftSectionWidth As Integer, centerSectionWidth As Integer, rightSectionWidth As Integer)
             Dim left As Integer = 0
-            For Each tab In ribbon.m_Tabs
+            For Each tab As Control In ribbon.m_Tabs
                 If tab.Visible Then
                     tab.Left = left
                     ' Hidden tabs take no slot and no spacing.

@@ -1,5 +1,5 @@
 Imports Cydeto.ModernUI
-Imports MainMenuStrip.ScanMenu
+Imports Cydeto.ModernUI.MainMenuStrip.ScanMenu
 Imports ModernControls
 Imports DictionaryDefinitions
 Imports System.Windows.Forms.Design.AxImporter
