@@ -73,10 +73,18 @@ Public Class AccessibleImageCtrlTests
     Public Sub RotateTurnsThePageClockwise()
         Using ctl = New AxAccessibleImageCtrl()
             ctl.ComPict = Page(40, 20, 96)
+            Dim box = ctl.CreateRectangleAnnotation()
+            box.Move(0, 0, 10, 5)
             ctl.Rotate(90)
             Assert.Equal(20, ctl.Ctlwidth)
             Assert.Equal(40, ctl.Ctlheight)
             Assert.Equal(RGB(255, 0, 0), ctl.GetPixelColor(19, 0))   ' top-left went to top-right
+            Dim l, t, r, b As Integer
+            box.GetImagePosition(l, t, r, b)
+            Assert.Equal({15, 0, 20, 10}, {l, t, r, b})               ' and the annotation with it
+            ctl.Rotate(-90)
+            box.GetImagePosition(l, t, r, b)
+            Assert.Equal({0, 0, 10, 5}, {l, t, r, b})
             Assert.Throws(Of ArgumentException)(Sub() ctl.Rotate(45))
         End Using
     End Sub

@@ -3,9 +3,20 @@ Imports AxTHUMBNAILMANAGERLib
 
 Public Class ThumbnailManagerTests
 
-    ''' <summary>A page as the document store hands it: no text picture to fall back on.</summary>
+    ''' <summary>A page as the document store hands it (late-bound): a temporary copy of its picture on request.</summary>
     Public Class FakePage
-        Public ReadOnly Property ContainsTextPicture As Boolean = False
+        Public Property Picture As Bitmap
+        Public ReadOnly Property ContainsTextPicture As Boolean
+            Get
+                Return Picture IsNot Nothing
+            End Get
+        End Property
+        Public LastCopy As String
+        Public Function CopyTextPictureFromPage() As String
+            LastCopy = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+            Picture.Save(LastCopy)
+            Return LastCopy
+        End Function
     End Class
 
     Public Class FakePages
@@ -39,9 +50,10 @@ Public Class ThumbnailManagerTests
             For i = 1 To 4
                 tm.CreateThumbnailFromBitmap(New Bitmap(85, 110), pages(i), False)
             Next
-            Assert.False(tm.DisplayThumbnails(pages, 2))          ' page 5 has no thumbnail
-            tm.CreateThumbnailFromComPic(New Bitmap(85, 110), pages(5), 0)
-            Assert.True(tm.DisplayThumbnails(pages, 2))
+            Assert.False(tm.DisplayThumbnails(pages, 2))          ' page 5 has no thumbnail and no picture
+            pages(5).Picture = New Bitmap(85, 110)
+            Assert.True(tm.DisplayThumbnails(pages, 2))           ' made from the page's picture copy
+            Assert.False(File.Exists(pages(5).LastCopy))          ' and the copy removed
             Assert.Equal(2, tm.CurrentPage)
 
             Dim changed, selected, deleted As New List(Of Integer)
