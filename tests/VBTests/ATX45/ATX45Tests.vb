@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports AxATX45Lib
@@ -6,15 +7,24 @@ Imports Xunit
 
 Namespace ATX45Tests
 
+    <Collection("WinForms")>
     Public Class AxATX45Tests
+        Implements IDisposable
 
-        Private Shared Function NewBox(Optional f As Form = Nothing) As AxATX45
-            If f Is Nothing Then f = New Form()
+        Private ReadOnly forms As New List(Of Form)
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            forms.ForEach(Sub(f) f.Dispose())
+        End Sub
+
+        Private Function NewBox() As AxATX45
+            Dim f As New Form()
+            forms.Add(f)
             Dim t As New AxATX45()
-            CType(t, ComponentModel.ISupportInitialize).BeginInit()
+            CType(t, System.ComponentModel.ISupportInitialize).BeginInit()
             t.OcxState = Nothing
             f.Controls.Add(t)
-            CType(t, ComponentModel.ISupportInitialize).EndInit()
+            CType(t, System.ComponentModel.ISupportInitialize).EndInit()
             f.Show()
             Return t
         End Function
@@ -95,6 +105,9 @@ Namespace ATX45Tests
             r.Select(0, 1) : r.SelectedText = ""
             Assert.Contains(19, masks)
             Assert.Equal("b" & vbCrLf & "Xcd", t.Text)
+            Assert.Equal(1, t.UnDoAction)
+            t.UnDoAction = 1
+            Assert.Equal("ab" & vbCrLf & "Xcd", t.Text)
         End Sub
 
         <Fact>
