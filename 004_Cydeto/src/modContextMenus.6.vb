@@ -137,7 +137,7 @@ Partial Module modContextMenus
 
         Dim DocTag As Int16 = ActiveDocumentTag()
         If DocTag >= 0 Then
-            If Document(DocTag).GetDocView() = DOCVIEW.brainstorm Then
+            If Document(DocTag).GetDocView() = frmChildDoc.DOCVIEW.brainstorm Then
                 With Document(DocTag)
                     ' Linking needs exactly one selected node and at least one other node to link
                     ' to. For example, one node selected out of three enables it, and a lone node
@@ -194,7 +194,7 @@ Partial Module modContextMenus
         ' A tag must be positive before it indexes Document, and the link state is toggled only in
         ' brainstorm view.
         If DocTag > 0 Then
-            If Document(DocTag).GetDocView() = DOCVIEW.brainstorm Then
+            If Document(DocTag).GetDocView() = frmChildDoc.DOCVIEW.brainstorm Then
                 Document(DocTag).Diagram.LinkState = Not (Document(DocTag).Diagram.LinkState)
             End If
         End If
