@@ -6,7 +6,7 @@ dotnet build Welnemex.sln -c Release -nologo -v:q || { echo "0 passed, 1 failed"
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 passed=0; failed=0
 for dll in tests/*/bin/Release/net48/*Tests.dll; do
-  out=$(cd "$(dirname "$dll")" && MONO_IOMAP=all xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
+  out=$(cd "$(dirname "$dll")" && MONO_IOMAP=all timeout 1500 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
   echo "$out"
   line=$(grep -E 'Total: [0-9]+' <<<"$out" | tail -1)
   if [ -z "$line" ]; then failed=$((failed + 1)); continue; fi

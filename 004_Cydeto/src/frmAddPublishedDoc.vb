@@ -144,7 +144,7 @@ Public Class frmAddPublishedDoc
         tvFolder.Nodes.Clear()
         tvFolder.PathSeparator = "\"
 
-        If (UniLibAccessor.GetDirectories("\", arrayNames) <> UniLibCtrlLib.ReturnType.Rc_OK) Then
+        If (UniLibAccessor.GetDirectories("\", arrayNames) <> 0) Then
             Exit Sub
         End If
 
@@ -224,7 +224,7 @@ Public Class frmAddPublishedDoc
         bNethsa = (pNode.Text = GetMsg(9358))
         Dim strFullPath As String = pNode.FullPath & "\"   ' "Nethsa"
 
-        If (UniLibAccessor.GetDirectories(strFullPath, arrayName) <> UniLibCtrlLib.ReturnType.Rc_OK) Then
+        If (UniLibAccessor.GetDirectories(strFullPath, arrayName) <> 0) Then
             Exit Sub
         End If
 

@@ -1,5 +1,4 @@
 Imports DALNELIO.CLTSAccessor
-Imports DALNELIO.CLTSAccessor.Helpers
 
 
 Module modUniLib
@@ -36,7 +35,7 @@ Module modUniLib
         UniLibAccessKey = gKWSUserId
         ' The user id serves both as the access key and as the identity recorded in
         ' UniLibAccessKey.
-        UniLibAccessor = New CLTSAccessor(gKWSUserId)
+        UniLibAccessor = New CLTSAccessor(False, gKWSUserId, Nothing, Nothing, KWSClasses.KWSUserDirectoryFormat.Username)
         ' Set accessor descriptions
         '  Make accessor button strings
         With UniLibAccessor

@@ -34,6 +34,7 @@ namespace DALNELIO.CLTSAccessor
             public string SourceName { get; set; }
             public string DestinationName { get; set; }
             public BWTASK Task { get; set; }
+            public string Password { get; set; }    // GetFile: a file's own zip password, null if none is asked
             public enum BWTASK
             {
                 BWTGET,
@@ -349,6 +350,47 @@ namespace DALNELIO.CLTSAccessor
             
             Logger.LogInfo("CLTSAccessor.GetDirectories end. Path: {0} Result: {1}", i_path, rc);
             return rc;
+        }
+
+        /// <summary>GetDirectories, reading the visible libraries (the root) again first when i_refresh is true.</summary>
+        public short GetDirectories(string i_path, bool i_refresh, out string[] o_subDirs)
+        {
+            if (i_refresh)
+                m_UniLib20VisibleLibraries = null;
+            return GetDirectories(i_path, out o_subDirs);
+        }
+
+        /// <summary>
+        /// The root folders of the accounts this member manages (a teacher's students), named as
+        /// GetDirectories names them; empty (never null) when there are none or on Uni-Lib 1.0.
+        /// </summary>
+        public short GetManagedDirectories(bool i_refresh, out string[] o_subDirs)
+        {
+            Logger.LogInfo("CLTSAccessor.GetManagedDirectories start. Refresh: {0}", i_refresh);
+
+            o_subDirs = new string[0];
+            ResetError();
+
+            if (m_UseUniLib10 == false)
+            {
+                try
+                {
+                    if (i_refresh || m_UniLib20VisibleLibraries == null)
+                        m_UniLib20VisibleLibraries = m_UniLib20Client.getVisibleLibraries(AccessKey);
+                }
+                catch (Exception ex)
+                {
+                    m_ErrorID = "CLTFSGTDRERR";
+                    m_ErrorMsg = ex.Message;
+                    LogException(ex, "GetManagedDirectories");
+                    return -1;
+                }
+                if (m_UniLib20VisibleLibraries != null && m_UniLib20VisibleLibraries.managedAccounts != null)
+                    o_subDirs = Array.ConvertAll(m_UniLib20VisibleLibraries.managedAccounts, FormatUserDirectory);
+            }
+
+            Logger.LogInfo("CLTSAccessor.GetManagedDirectories end. DirCount: {0}", o_subDirs.Length);
+            return 0;
         }
 
         public void GetErrorMsg(out string o_strErrID, out string o_strErrMsg)
@@ -840,11 +882,21 @@ namespace DALNELIO.CLTSAccessor
         }
         public bool GetFile(string i_ulSourcePath, string i_localDestPath, bool doAsync)
         {
+            return GetFile(i_ulSourcePath, i_localDestPath, doAsync, null);
+        }
+        /// <summary>
+        /// As GetFile, for a file that may be zipped with a password of its own: i_password opens
+        /// it. When it is needed, the error message is "NEED_PASSWORD" (i_password empty) or
+        /// "INCORRECT_DALNELIO_PASSWORD" (i_password wrong). i_password null: no such file expected.
+        /// </summary>
+        public bool GetFile(string i_ulSourcePath, string i_localDestPath, bool doAsync, string i_password)
+        {
             Logger.LogInfo("CLTSAccessor.GetFile start. ULFile: {0} LocalDest: {1} DoAsync: {2}", i_ulSourcePath, i_localDestPath, doAsync);
             
             bool result = true;
             ResetError();
             BgWorkerObj bwo = BgWorker_Initialize(i_ulSourcePath, i_localDestPath, BgWorkerObj.BWTASK.BWTGET, msgGetStatus);
+            bwo.Password = i_password;
 
             if (doAsync == true)
             {
@@ -900,6 +952,7 @@ namespace DALNELIO.CLTSAccessor
                 {
                     Application.DoEvents();
                 }
+                result = (m_ErrorID == null);
             }
 
             Logger.LogInfo("CLTSAccessor.PutFile end. Result: {0} LocalFile: {1} ULDest: {2}", result, i_localSourcePath, i_ulDestPath);
@@ -1371,6 +1424,7 @@ namespace DALNELIO.CLTSAccessor
                     {
                         m_ErrorID = "CLTFSGTFLERR";
                         m_ErrorMsg = string.Format("Not allowed to download file {0}", bwo.SourceName);
+                        i_eventArg.Result = -1;
                         return;
                     }
 
@@ -1404,9 +1458,26 @@ namespace DALNELIO.CLTSAccessor
                     using (FileStream fs = new FileStream(bwo.DestinationName, System.IO.FileMode.Create))
                     {
                         zip.ExtractProgress += new EventHandler<ExtractProgressEventArgs>(Zip_ExtractProgress);
-                        zip.Entries[0].ExtractWithPassword(fs, "ZIP_PASSWORD_PLACEHOLDER");
+                        try
+                        {
+                            zip[0].ExtractWithPassword(fs, "ZIP_PASSWORD_PLACEHOLDER");
+                        }
+                        catch (ZipException ex) when (IsWrongPassword(ex) && !string.IsNullOrEmpty(bwo.Password))
+                        {   // zipped with the file's own password
+                            fs.SetLength(0);
+                            fs.Position = 0;
+                            zip[0].ExtractWithPassword(fs, bwo.Password);
+                        }
                     }
                 }
+            }
+            catch (ZipException ex) when (IsWrongPassword(ex) && bwo.Password != null)
+            {
+                m_ErrorID = "CLTFSGTFLERR";
+                m_ErrorMsg = (bwo.Password.Length == 0) ? "NEED_PASSWORD" : "INCORRECT_DALNELIO_PASSWORD";
+                i_eventArg.Result = -1;
+                LogException(ex, "BgWorker_DoGet - Unzip");
+                File.Delete(bwo.DestinationName);
             }
             catch (Exception ex)
             {
@@ -1429,6 +1500,12 @@ namespace DALNELIO.CLTSAccessor
             i_eventArg.Result = 0;
 
             Logger.LogInfo("CLTSAccessor.BgWorker_DoGet end. {0}", bwo.ToString());
+        }
+
+        // A wrong ZipCrypto password passes the one-byte check 1 time in 256 and then fails the CRC.
+        private static bool IsWrongPassword(ZipException ex)
+        {
+            return ex is BadPasswordException || ex is BadCrcException;
         }
 
         private void BgWorker_RunWorkerCompleted(object i_sender, RunWorkerCompletedEventArgs i_eventArg)
