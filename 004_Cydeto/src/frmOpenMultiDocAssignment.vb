@@ -96,7 +96,7 @@ Public Class frmOpenMultiDocAssignment
 
             '-------------------------------------------------------------------------------------
             '   Check for a QuestionMap for the task
-            If KWSUtilities.IsValidId(AssignmentTask.QuestionMapID) Then
+            If KWSClasses.KWSUtilities.IsValidId(AssignmentTask.QuestionMapID) Then
                 ' A matching question map replaces any ResponseDocID set above. This runs
                 ' afterwards, so the bolded, starred row is the document the task's question map
                 ' names.
