@@ -769,6 +769,20 @@ Module BibliographyNoteModule
 
 #End Region
 
+    ''' <summary>
+    ''' Formats the entries with the format files under basePath and opens the bibliography as a
+    ''' new text document, which becomes the active one. Nothing opens when no entry is included.
+    ''' </summary>
+    Public Sub GenerateBibliography(ByVal data As BibliographyNoteWindowData, ByVal basePath As String)
+        Dim formatter As New BibliographyFormatter(System.IO.Path.Combine(basePath, BibliographyNoteWindowData.BIBLIOGRAPHY_FORMAT_FOLDER_NAME))
+        Dim rtf As String = formatter.FormatBibliography(data.Entries)
+        If rtf = String.Empty Then Exit Sub
+        Dim rtfFile As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Bibliography" & Guid.NewGuid().ToString("N") & ".rtf")
+        System.IO.File.WriteAllText(rtfFile, rtf)
+        Dim tag As Short = NewTextFile()
+        If tag > 0 Then DisplayRTFText(rtfFile, True, tag) Else SafeKill(rtfFile)
+    End Sub
+
     Public Sub CreateBibliographyNote(ByVal activeTag As Int16)
         Try
             If Document(activeTag).IsSubDocument Then

@@ -168,7 +168,7 @@ lblDefaultEditMode:
         IsCopyAllowed = True
         If DocIndex <= 0 Then DocIndex = ActiveDocumentTag2()
         If DocIndex > 0 Then
-            IsCopyAllowed = Not Document.Item(DocIndex).CopyProtected And Not Document.Item(DocIndex).eContentFile
+            IsCopyAllowed = Not Document(DocIndex).CopyProtected And Not Document(DocIndex).eContentFile
         End If
     End Function
 
@@ -179,7 +179,7 @@ lblDefaultEditMode:
         IsPrintAllowed = True
         If DocIndex <= 0 Then DocIndex = ActiveDocumentTag2()
         If DocIndex > 0 Then
-            IsPrintAllowed = Not Document.Item(DocIndex).NoPrinting
+            IsPrintAllowed = Not Document(DocIndex).NoPrinting
         End If
     End Function
 

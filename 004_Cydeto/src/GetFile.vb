@@ -157,6 +157,12 @@ ExitPoint:
     End Function
 
 
+    ''' <summary>DialogType of FileDialog: 0 opens a file, 1 saves one.</summary>
+    Public Enum eDIALOG_TYPES As Short
+        kOPEN_DLG = 0
+        kSAVE_DLG = 1
+    End Enum
+
     Function FileDialog(ByVal DialogType As Short, Optional ByVal strFilter As String = "", Optional ByVal FilterIndex As Short = 0, Optional ByVal FileName As String = "", Optional ByVal StartPath As String = "") As String
         On Error GoTo ErrHandler
         FileDialog = ""

@@ -196,7 +196,7 @@ Public Module GoogleDriveClient
         ' Zero or a negative index means no document, so nothing happens.
         If index <= 0 Then Return
         Dim killFile As Boolean = False
-        Dim doc As frmChildDoc = Document.Item(index)
+        Dim doc As frmChildDoc = Document(index)
         If doc Is Nothing Then Throw New ArgumentException("Document can not be found using index.", "index")
 
         Dim sourceFilename As String = DetermineCorrectFileNameAndOperations(index, doc, killFile)

@@ -804,7 +804,7 @@ ErrHandler:
             ' IDs are compared as text and every copy is removed. Example: removing 3 from "3,5,3"
             ' leaves "5".
             Dim ids As New List(Of String)(Split(myStr, ","))
-            ids.RemoveAll(Function(s) s = CStr(uid))
+            Do While ids.Remove(CStr(uid)) : Loop
             myStr = Join(ids.ToArray(), ",")
             SetPageTagValue(pg, "HFGroupID", myStr)
         Next

@@ -749,9 +749,9 @@ endOfFunction:
         bPreventGUIUpdates = False
 
         If Document(ActiveTag).IsDisplayingText Then
-            ChangeGUIFileType(ActiveTag, frmChildDoc.ftFileType.ftWordProcessing, False)
+            ChangeGUIFileType(ActiveTag, TextFileType, False)
         Else
-            ChangeGUIFileType(ActiveTag, frmChildDoc.ftFileType.ftPaged, False)
+            ChangeGUIFileType(ActiveTag, ImageFileType, False)
         End If
         EnableStudySkills(False)
         With Document(ActiveTag)

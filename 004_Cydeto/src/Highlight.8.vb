@@ -17,7 +17,7 @@ Partial Module Highlight
         Dim imageindex As Short
 
 
-        TargetDoc = Document.Item(ActiveTag)
+        TargetDoc = Document(ActiveTag)
 
         If TargetDoc.CurrentPage Is Nothing Then Exit Sub
 
@@ -44,7 +44,7 @@ SkipMark:
         TargetDoc = Nothing
         Exit Sub
 ErrHandler:
-        Assert()
+        Assert(False, "AnnotateHyperlinks")
         ' Errors go to Assert and then resume at the next statement, so one bad mark does not stop
         ' the rest of the page from being drawn.
         Resume Next
@@ -55,7 +55,7 @@ ErrHandler:
         Dim SelectingText As Boolean
         Dim targetDoc As frmChildDoc
 
-        targetDoc = Document.Item(DocTag)
+        targetDoc = Document(DocTag)
 
         ' Text is selected for the annotation only while the image control is hidden.
         If Not Imaging.GetImageControlVisible(targetDoc.ImageControl) Then
@@ -85,7 +85,7 @@ ErrHandler:
         Dim imageindex As Short
 
         HyperlinkAtXY = -1
-        TargetDoc = Document.Item(ActiveTag)
+        TargetDoc = Document(ActiveTag)
 
         If TargetDoc.CurrentPage Is Nothing Then Exit Function
 
@@ -123,7 +123,7 @@ SkipMark:
         Exit Function
 
 ErrHandler:
-        Assert()
+        Assert(False, "HyperlinkAtXY")
         ' Errors go to Assert and then resume at the next statement, so the scan continues past
         ' the failing step.
         Resume Next
@@ -153,11 +153,11 @@ ErrHandler:
             arrHighlightRects = getImageHighlightRects(DocTag, Position, length)
         End If
 
-        Document.Item(DocTag).ImageControlAddHyperlink(Document.Item(DocTag).ImageControl, arrHighlightRects)
+        Document(DocTag).ImageControlAddHyperlink(Document(DocTag).ImageControl, arrHighlightRects)
         Exit Sub
 
 ErrHandler:
-        Assert()
+        Assert(False, "DrawHyperlinkAnchor")
         Resume Next
 
     End Sub
@@ -177,7 +177,7 @@ ErrHandler:
     Private Sub setVocabularyColNotesHeader(ByVal SourceTag As Short)
         Dim targetDoc As frmChildDoc
 
-        targetDoc = Document.Item(SourceTag)
+        targetDoc = Document(SourceTag)
         targetDoc.notedata.headerName0 = GetMsg(10464)
         ' The message format from 10465 is filled with the column number, which is 1 here and 2 on
         ' the next line.
@@ -191,6 +191,22 @@ ErrHandler:
         Highlight = 0
         Ellipse = 1
         CrossOut = 2
+    End Enum
+
+    ''' <summary>
+    ''' Highlighter colour codes, the same numbers as the colour table of BackgroundColorFeature.
+    ''' ReverseColors erases.
+    ''' </summary>
+    Public Enum Colors As Short
+        Blue = 9
+        Green = 10
+        Cyan = 11
+        Red = 12
+        Magenta = 13
+        Yellow = 14
+        ReverseColors = 15
+        Peach = 17
+        Gray = 19
     End Enum
 
     Private Structure tDecimalToRoman

@@ -1955,7 +1955,7 @@ ErrorHandler:
     ' Description:  Displays a dialog window for the user to type in a word to be looked up.
     '                 Function returns the word entered.
     '
-    Private Function GetWordDialog(ByRef Caption As String) As String
+    Friend Function GetWordDialog(ByRef Caption As String) As String
         On Error GoTo ErrorHandler
 
         GetWordDialog = ""

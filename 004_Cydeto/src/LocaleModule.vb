@@ -64,7 +64,7 @@ ErrorHandler:
         UseAmericanDateFormats = False
 
         'Test if we're user is in America
-        If DateDiff(DateInterval.Day, "01/01/01", "02/01/01") <> 1 Then
+        If DateDiff(DateInterval.Day, CDate("01/01/01"), CDate("02/01/01")) <> 1 Then
             UseAmericanDateFormats = True
         End If
 

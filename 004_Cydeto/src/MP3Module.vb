@@ -923,7 +923,7 @@ ErrorExit:
 
 		intFreeFile = FreeFile()
 
-		lCurrentTime = CInt(Timer)
+		lCurrentTime = CInt(DateAndTime.Timer)
 		bFileOpen = False
 		iQueueTime = 0
 
@@ -949,7 +949,7 @@ ErrorExit:
 			' To exit loop after approx. 10 seconds of not being able to get
 			'  at the Queue file (which is real bad...)
 			If bFileOpen = False Then
-				If CInt(Timer) - lCurrentTime > 10 Then
+				If CInt(DateAndTime.Timer) - lCurrentTime > 10 Then
 					iQueueTime = 1
 				End If
 			End If

@@ -819,7 +819,7 @@ ErrorHandler:
             sTimeString = CDate(Piece(DateAndTime.Now, " ", 2))
         End If
 
-        SendString = CStr(LOGONRESPONSE_MESS) & "§" & sMyNetworkName & "§" & sUserName & "§" & CStr(Month(sDateString)) & "°" & CStr(Day(sDateString)) & "°" & CStr(Year(sDateString)) & "°" & CStr(Hour(sTimeString)) & "°" & CStr(Minute(sTimeString)) & "°" & CStr(Second(sTimeString)) & "¦" & CStr(CurrentLicType) & "¦" & NET_CLIENT_VERSION & "¦" & clientTcpSocket.LocalIpAddress
+        SendString = CStr(LOGONRESPONSE_MESS) & "§" & sMyNetworkName & "§" & sUserName & "§" & CStr(Month(sDateString)) & "°" & CStr(DateAndTime.Day(sDateString)) & "°" & CStr(Year(sDateString)) & "°" & CStr(Hour(sTimeString)) & "°" & CStr(Minute(sTimeString)) & "°" & CStr(Second(sTimeString)) & "¦" & CStr(CurrentLicType) & "¦" & NET_CLIENT_VERSION & "¦" & clientTcpSocket.LocalIpAddress
 
 
         Send(SendString, True)

@@ -204,7 +204,7 @@ PROC_ERR:
                     iIndex = GetOCRPageIndex(.NumOcrPage)
                     'Then release the page, remove it from our page pool
                     'and remove it from the OCR pages control.
-                    System.Runtime.InteropServices.Marshal.FinalReleaseComObject(OcrPage(.NumOcrPage))
+                    ForcedComRelease(OcrPage(.NumOcrPage))
                     OcrPage(.NumOcrPage) = Nothing
                     .NumOcrPage = 0
                     If iIndex > 0 Then
@@ -256,7 +256,7 @@ PROC_ERR:
             iIndex = GetOCRPageIndex(BkgdNumOcrPage)
             'Then release the page, remove it from our page pool
             'and remove it from the OCR pages control.
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(OcrPage(BkgdNumOcrPage))
+            ForcedComRelease(OcrPage(BkgdNumOcrPage))
             OcrPage(BkgdNumOcrPage) = Nothing
             BkgdNumOcrPage = Nothing
             If iIndex > 0 Then

@@ -1008,7 +1008,7 @@ Module PersistentNotes
         ' getBubbleNoteOpenOptions gives -1 for a note that does not decode, and the result is
         ' False then.
         If options > -1 Then
-            ans = (options And BubbleNote.Options.InitContext) <> 0
+            ans = (options And gBubbleNoteOpenBeforeUnit) <> 0
         End If
         Return ans
     End Function
@@ -1018,7 +1018,7 @@ Module PersistentNotes
         Dim ans As Boolean = False
         Dim options As Short = getBubbleNoteOpenOptions(DocTag, noteIndex)
         If options > -1 Then
-            ans = (options And BubbleNote.Options.SessionClose) <> 0
+            ans = (options And gTeacherNoteOpenAfterUnit) <> 0
         End If
         Return ans
     End Function

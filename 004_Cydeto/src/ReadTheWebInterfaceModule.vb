@@ -138,11 +138,11 @@ Module ReadTheWebInterfaceModule
     Private Function GetLanguageCodeFromLanguageId(ByVal lang As Short) As String
         Dim result As String = String.Empty
         Select Case Language.GetPrimaryLangFromID(lang)
-            Case Language.LANG_EN
+            Case Language.LANG_ENGLISH
                 result = "en-us"
-            Case Language.LANG_ES
+            Case Language.LANG_SPANISH
                 result = "es-mx"
-            Case Language.LANG_FR
+            Case Language.LANG_FRENCH
                 result = "fr-fr"
             Case Else
                 ' Any other primary language is reported as "en-us".
@@ -373,8 +373,8 @@ Module ReadTheWebInterfaceModule
                 frmStartupControls1.InitFSC()
             End If
             ' The dictionary is applied under English whatever the reading language is.
-            LexicalModule.SetDictForLang(Language.LANG_EN, dictionaryId)
-            LexicalModule.SelectDictionary(dictionaryId, Language.LANG_EN)
+            LexicalModule.SetDictForLang(Language.LANG_ENGLISH, dictionaryId)
+            LexicalModule.SelectDictionary(dictionaryId, Language.LANG_ENGLISH)
             Dim success = False
 
             ' At most two lookups: the word as sent, then with every character that is neither a

@@ -121,7 +121,7 @@ Partial Module SpellCheck
     ''' </summary>
     Private Sub ignore_Click(sender As Object, e As EventArgs) Handles ignore.Click
         spellCheckLogUserEvent(330, curBadWord)
-        KWSLogDataPoint(DataPoints.DP.SpellCheckIgnoreWord, curBadWord)
+        KWSLogDataPoint(DataPoints.ActionIndex.SPELLCHECKERRORIGNORED, curBadWord)
         If cmsCorrections.Visible Then
             cmsCorrections.Close()
         End If
@@ -1108,7 +1108,7 @@ NoCorrections:
                 .ReplaceList.Items.Add(LocaleModule.GetMsg(9063)) ' "(No spelling corrections appropriate)"
                 .TextReplace.Text = ""
                 spellCheckLogUserEvent(331, Word)
-                KWSLogDataPoint(DataPoints.DP.SpellCheckNoCorrections, Word)
+                KWSLogDataPoint(DataPoints.ActionIndex.SPELLCHECKERRORNOSUGGESTIONS, Word)
             Else
                 ' The first suggestion is preselected as the replacement.
                 .TextReplace.Text = .ReplaceList.Items(0)
@@ -1121,7 +1121,7 @@ NoCorrections:
             End If
             FirstCheck = False
             If Not SpellCheckDialogShown Then
-                KWSLogDataPoint(DataPoints.DP.SpellCheckDialogOpen, "")
+                KWSLogDataPoint(DataPoints.ActionIndex.INTERACTIVESPELLCHECK, "")
                 SpellCheckDialogShown = True
                 ' Modal, and shown only on the first misspelling of a run; later calls refill the
                 ' open dialog.
@@ -1143,7 +1143,7 @@ ErrorHandler:
     ' This is called when the user presses the Ignore button in the Correct Spell dialog
     Public Sub SkipIncorrectWord()
         spellCheckLogUserEvent(330, frmCorrectSpell.TextOrig.Text)
-        KWSLogDataPoint(DataPoints.DP.SpellCheckIgnoreWord, frmCorrectSpell.TextOrig.Text)
+        KWSLogDataPoint(DataPoints.ActionIndex.SPELLCHECKERRORIGNORED, frmCorrectSpell.TextOrig.Text)
         ContinueFrom(SpellCheckErrorPosition + SpellCheckErrorLen)
     End Sub
 
@@ -1181,7 +1181,7 @@ ErrorHandler:
         Document(SpellCheckDocTag).MarkDirty()
         WordsChanged = WordsChanged + 1
         spellCheckLogUserEvent(329, OldWord, NewWord)
-        KWSLogDataPoint(DataPoints.DP.SpellCheckChangeWord, OldWord & "§" & NewWord)
+        KWSLogDataPoint(DataPoints.ActionIndex.SPELLCHECKERRORREPLACED, OldWord & "§" & NewWord)
 
         If Not bSpellCheckDiagram Then
             SetupReadingStringQuick(SpellCheckDocTag, Nothing, False)
@@ -2046,7 +2046,7 @@ ErrorHandler:                          'This page has no text.
 
                     If NoCorrections Then
                         cmsCorrections.Items.Add(LocaleModule.GetMsg(9063)) ' "(No spelling corrections appropriate)"
-                        KWSLogDataPoint(DataPoints.DP.SpellCheckNoCorrections, curBadWord)
+                        KWSLogDataPoint(DataPoints.ActionIndex.SPELLCHECKERRORNOSUGGESTIONS, curBadWord)
                     End If
 
                     Dim S1 As New ToolStripSeparator

@@ -378,9 +378,9 @@ Partial Module StateModule
         bNormalView = (Document(CInt(DocTag)).GetDocView() = frmChildDoc.DOCVIEW.normal)
         ' Sub-document type 4 counts as bSubDocument. Type 3 counts only in normal view, as
         ' bDoubleNoteEditing.
-        bSubDocument = Document(CInt(DocTag)).IsSubDocument() And Document(CInt(DocTag)).SubDocumentType = 4
+        bSubDocument = Document(CInt(DocTag)).IsSubDocument And Document(CInt(DocTag)).SubDocumentType = 4
         bHasConceptMap = Document(CInt(DocTag)).ConceptMapPresent Or Document(CInt(DocTag)).FileHasConceptMap
-        bDoubleNoteEditing = bNormalView And Document(CInt(DocTag)).IsSubDocument() And Document(CInt(DocTag)).SubDocumentType = 3
+        bDoubleNoteEditing = bNormalView And Document(CInt(DocTag)).IsSubDocument And Document(CInt(DocTag)).SubDocumentType = 3
         bCapSpectagged = Document(CInt(DocTag)).bFocusSplitTextbox3
 
         ' While bFocusSplitTextbox3 is set, writing tools, Undo and the note button are off even

@@ -3,123 +3,6 @@ Partial Module StateModule
 #Region "Feature Commonalities"
 
     ''' <summary>
-    ''' Every feature can be in different states which can be represented by more than one type of UI control.
-    ''' This interface describes common properties of features that can be implemented by every control.
-    ''' </summary>
-    Public Interface IUiState
-
-        ''' <summary>
-        ''' Tells to close and hide the Find Bar
-        ''' </summary>
-        Sub HideFindBar()
-
-        ''' <summary>
-        ''' Updates UI depending on whether the current document is in the thumbnail view mode
-        ''' </summary>
-        ''' <param name="visible">True to show Next and Previous Page buttons and the page edit box</param>
-        Sub SetPageControlsVisibility(visible As Boolean)
-
-        ''' <summary>
-        ''' Returns ToolStripProgressBar control
-        ''' </summary>
-        Function GetProgressBar() As ToolStripProgressBar
-
-        ''' <summary>
-        ''' Regenerates thumbnail for the given page
-        ''' </summary>
-        Sub RefreshPageThumbnail(visibleIndex As Short)
-
-        ''' <summary>
-        ''' Changes the size of the page thumbnail for all pages
-        ''' </summary>
-        ''' <param name="height">New thumbnail height in pixels</param>
-        ''' <param name="width">New thumbnail width in pixels</param>
-        Sub ResizePageThumbnail(height As Short, width As Short)
-
-        ''' <summary>
-        ''' Retrieves the page thumbnail size
-        ''' </summary>
-        ''' <param name="height">Thumbnail height in pixels</param>
-        ''' <param name="width">Thumbnail width in pixels</param>
-        Sub GetPageThumbnailSize(ByRef height As Short, ByRef width As Short)
-		
-		''' <summary>
-		''' Receives the rectangle passed to the module's RepositionPageThumbnailWindow.
-		''' </summary>
-		Sub RepositionPageThumbnailWindow(rectShown As Rectangle)
-
-        ''' <summary>
-        ''' Receives Show/Hide from ShowFeature, Enable/Disable from EnableFeature and Check/Uncheck
-        ''' from CheckFeature. Enable arrives only after the OCR and licence filters have run.
-        ''' </summary>
-        Sub TransitionFeature(featureId As ButtonFeature, ByVal transition As FeatureTransition)
-
-        ''' <summary>
-        ''' For text features the module only ever sends Enable or Disable.
-        ''' </summary>
-        Sub TransitionFeature(textFeatureId As TextFeature, ByVal transition As FeatureTransition)
-
-        ''' <summary>
-        ''' Sets the text control to the given text
-        ''' </summary>
-        Sub SetText(textFeatureId As TextFeature, text As String)
-
-        ''' <summary>
-        ''' Assigns the list of items to the items control
-        ''' </summary>
-        Sub SetComboList(comboFeatureId As ComboFeature, items As IEnumerable(Of String))
-
-        ''' <summary>
-        ''' Selects item in the list assigned to the items control
-        ''' </summary>
-        Sub SetComboIndex(comboFeatureId As ComboFeature, index As Integer)
-
-        ''' <summary>
-        ''' Sets the editable text of the combo control. The module has already cached the same
-        ''' text.
-        ''' </summary>
-        Sub SetComboText(comboFeatureId As ComboFeature, text As String)
-
-        Sub TransitionFeature(comboFeatureId As ComboFeature, transition As FeatureTransition)
-
-        ''' <summary>
-        ''' Populates generated list with the given items
-        ''' </summary>
-        Sub SetGeneratedList(listId As GeneratedList, items As IEnumerable(Of GeneratedListItem))
-
-        ''' <summary>
-        ''' Sets availability status of an item in the generated list
-        ''' </summary>
-        Sub TransitionGeneratedListItem(listId As GeneratedList, name As String, transition As FeatureTransition)
-
-        ''' <summary>
-        ''' Receives the highlighter most recently passed to the module, which
-        ''' GetSelectedHighlighter also returns.
-        ''' </summary>
-        Sub SelectHighlighter(highlighterId As HighlighterFeature)
-
-        ''' <summary>
-        ''' True when speech recognition has started, False when it has stopped.
-        ''' </summary>
-        Sub SetSpeechToText(recStarted As Boolean)
-
-        Sub ChangeTextColor(textColorId As TextColorFeature)
-
-        Sub ChangeBackgroundColor(backgroundColorId As BackgroundColorFeature)
-
-        ''' <summary>
-        ''' While OCR is in progress the erasor and highlighter flags always arrive False, whatever
-        ''' the caller asked for.
-        ''' </summary>
-        Sub EnableHighlighterFeatures(enbleErasor As Boolean, _
-                                      enableCrossOut As Boolean, _
-                                      enableHighlighters As Boolean, _
-                                      enableCircles As Boolean)
-
-        Sub SetHighlighterNames()
-    End Interface
-
-    ''' <summary>
     ''' Each state array has one slot per enum member and is indexed by the enum value itself. This
     ''' only works while ButtonFeature values run 0 to n-1 with no gaps; any other value throws
     ''' IndexOutOfRangeException on the first read or write.
@@ -248,7 +131,7 @@ Partial Module StateModule
     Public Sub ShowFeature(featureId As ButtonFeature, shown As Boolean)
         buttonFeatureVisible(featureId) = shown
         For Each uiState As IUiState In uiStates
-            uiState.TransitionFeature(featureId, If(shown, FeatureTransition.Show, FeatureTransition.Hide))
+            uiState.TransitionFeature(featureId, If(shown, FeatureTransition.Shown, FeatureTransition.Hidden))
         Next
     End Sub
 
@@ -410,14 +293,14 @@ Partial Module StateModule
         buttonFeatureEnabled(featureId) = enabled
 
         For Each uiState As IUiState In uiStates
-            uiState.TransitionFeature(featureId, If(enabled, FeatureTransition.Enable, FeatureTransition.Disable))
+            uiState.TransitionFeature(featureId, If(enabled, FeatureTransition.Enabled, FeatureTransition.Disabled))
         Next
     End Sub
 
     Public Sub CheckFeature(featureId As ButtonFeature, checked As Boolean)
         buttonFeatureChecked(featureId) = checked
         For Each uiState As IUiState In uiStates
-            uiState.TransitionFeature(featureId, If(checked, FeatureTransition.Check, FeatureTransition.Uncheck))
+            uiState.TransitionFeature(featureId, If(checked, FeatureTransition.Checked, FeatureTransition.Unchecked))
         Next
     End Sub
 
@@ -439,7 +322,7 @@ Partial Module StateModule
     ''' </summary>
     Public Sub EnableFeature(textFeatureId As TextFeature, enabled As Boolean)
         For Each uiState As IUiState In uiStates
-            uiState.TransitionFeature(textFeatureId, If(enabled, FeatureTransition.Enable, FeatureTransition.Disable))
+            uiState.TransitionFeature(textFeatureId, If(enabled, FeatureTransition.Enabled, FeatureTransition.Disabled))
         Next
     End Sub
 
@@ -469,7 +352,7 @@ Partial Module StateModule
 
     Public Sub EnableFeature(comboFeatureId As ComboFeature, enabled As Boolean)
         For Each uiState As IUiState In uiStates
-            uiState.TransitionFeature(comboFeatureId, If(enabled, FeatureTransition.Enable, FeatureTransition.Disable))
+            uiState.TransitionFeature(comboFeatureId, If(enabled, FeatureTransition.Enabled, FeatureTransition.Disabled))
         Next
     End Sub
 
@@ -504,19 +387,19 @@ Partial Module StateModule
 
     Public Sub EnableGeneratedListItem(listId As GeneratedList, name As String, enabled As Boolean)
         For Each uiState As IUiState In uiStates
-            uiState.TransitionGeneratedListItem(listId, name, If(enabled, FeatureTransition.Enable, FeatureTransition.Disable))
+            uiState.TransitionGeneratedListItem(listId, name, If(enabled, FeatureTransition.Enabled, FeatureTransition.Disabled))
         Next
     End Sub
 
     Public Sub ShowGeneratedListItem(listId As GeneratedList, name As String, visible As Boolean)
         For Each uiState As IUiState In uiStates
-            uiState.TransitionGeneratedListItem(listId, name, If(visible, FeatureTransition.Show, FeatureTransition.Hide))
+            uiState.TransitionGeneratedListItem(listId, name, If(visible, FeatureTransition.Shown, FeatureTransition.Hidden))
         Next
     End Sub
 
     Public Sub CheckGeneratedListItem(listId As GeneratedList, name As String, checked As Boolean)
         For Each uiState As IUiState In uiStates
-            uiState.TransitionGeneratedListItem(listId, name, If(checked, FeatureTransition.Check, FeatureTransition.Uncheck))
+            uiState.TransitionGeneratedListItem(listId, name, If(checked, FeatureTransition.Checked, FeatureTransition.Unchecked))
         Next
     End Sub
 

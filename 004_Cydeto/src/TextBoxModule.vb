@@ -11,6 +11,20 @@ Module TextBoxModule
     Public Const TextBoxMaxStringLength As Short = 28000
 
     ''' <summary>
+    ''' Default colours of the text, background, word, selection and highlight settings, as the
+    ''' QBColor numbers GetColor takes. oldRed is the red of settings saved before the new colours.
+    ''' </summary>
+    Public Enum newColorType As Short
+        newBlack = 0
+        oldRed = 4
+        newBlue = 9
+        newLightBlue = 11
+        newRed = 12
+        newYellow = 14
+        newWhite = 15
+    End Enum
+
+    ''' <summary>
     ''' Print state shared between TextBoxPrintBox, which sets it before printDoc.Print(), and
     ''' TextPrintPageHandler and TextEndPrintHandler, which read and advance it once per page. Only
     ''' one print job can use it at a time.
@@ -650,6 +664,18 @@ errorhandler:
         gReadDocTag = DocTag
         SelectCurrentWord(Document(DocTag).TextBox)
     End Sub
+
+    ''' <summary>
+    ''' The paragraph that holds the caret, without its line break.
+    ''' </summary>
+    Public Function GetCurrentParagraph(ByVal TextBox As AxATX45Lib.AxATX45) As String
+        Dim text As String = TextBox.Text
+        Dim pos As Integer = Math.Max(0, Math.Min(TextBox.SelStart, text.Length))
+        Dim parStart As Integer = If(pos = 0, 0, text.LastIndexOf(vbLf, pos - 1) + 1)
+        Dim parEnd As Integer = text.IndexOf(vbCr, pos)
+        If parEnd < 0 Then parEnd = text.Length
+        Return text.Substring(parStart, parEnd - parStart)
+    End Function
 
     ''' <summary>
     ''' Moves the caret to the start of paragraph ppNum. When that paragraph begins with a form

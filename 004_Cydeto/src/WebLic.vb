@@ -674,7 +674,7 @@ ignore:
     Private Function WebLicLoginBackDoorExists() As Boolean
         On Error GoTo ErrHandler
 
-        WebLicLoginBackDoorExists = (GetRegLMInt("SOFTWARE\DALNELIO\Welnemex 3000\WebLic", "LoginBD") = 2)
+        WebLicLoginBackDoorExists = (GetRegLMInt("SOFTWARE\DALNELIO\Welnemex 3000\WebLic", "LoginBD", 0) = 2)
 
         Exit Function
 ErrHandler:

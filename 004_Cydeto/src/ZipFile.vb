@@ -667,7 +667,7 @@ L0:     Assert(False, "MoveOneFile")
         SplitPath(strTo, strToPath, strToFileName)
         Try
             Using ZpFi As New Ionic.Zip.ZipFile(strZipName)
-                For Each entity In ZpFi.Entries
+                For Each entity As Ionic.Zip.ZipEntry In ZpFi.Entries
                     Dim entityName As String = FixZipName(entity.FileName)
                     ' Entry names use "/", so both sides are normalized to "\" and compared
                     ' without case. When no entry matches, the result stays False.

@@ -375,7 +375,7 @@ DoZoneEditorGotoPage:
             If Not .CurrentPage Is Nothing Then
                 ' The COM page is released at once instead of waiting for garbage collection of
                 ' its runtime callable wrapper.
-                Marshal.FinalReleaseComObject(.CurrentPage)
+                ForcedComRelease(.CurrentPage)
                 .CurrentPage = Nothing
             End If
 
@@ -425,7 +425,7 @@ DoZoneEditorGotoPage:
                         cp = .CurrentSection.Pages
                         cp.Remove(PageNumber)
                         ' The Pages reference is released as soon as the removal is done.
-                        Marshal.ReleaseComObject(cp)
+                        UnforcedComRelease(cp)
                         cp = Nothing
                     End If
                     GoToPage(Index, DALNELIOPageNumber)
@@ -504,7 +504,7 @@ ErrorHandler:
                 ' released and taken out of the collection.
                 Call DeleteAllHighlightsAndNotesOnCurrentPage(CurrentIndex)
                 'Release the current page
-                Marshal.FinalReleaseComObject(.CurrentPage)
+                ForcedComRelease(.CurrentPage)
                 .CurrentPage = Nothing
                 cp.Remove(CurPageNumber)
                 ' Example: deleting page 5 of 5 leaves 4 pages and shows page 4. Deleting page 2
@@ -525,7 +525,7 @@ ErrorHandler:
         End If
         ' cp is set only when the deletion ran, and is released on that path.
         If Not cp Is Nothing Then
-            Marshal.ReleaseComObject(cp)
+            UnforcedComRelease(cp)
             cp = Nothing
         End If
         Exit Sub
@@ -560,13 +560,13 @@ ErrorHandler:
             Call DeleteAllHighlightsAndNotesOnCurrentPage(Index)
             'Release the current page
             If Not .CurrentPage Is Nothing Then
-                Marshal.FinalReleaseComObject(.CurrentPage)
+                ForcedComRelease(.CurrentPage)
                 .CurrentPage = Nothing
             End If
             cp.Remove(CurPageNumber)
         End With
         If Not cp Is Nothing Then
-            Marshal.ReleaseComObject(cp)
+            UnforcedComRelease(cp)
             cp = Nothing
         End If
         Exit Sub

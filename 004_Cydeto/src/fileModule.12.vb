@@ -82,8 +82,8 @@ Partial Module fileModule
 ' This point is reached on success, on refusal and on error. Either COM object may still be
 ' Nothing if its open did not happen.
 LaunchCatch:
-        If Not tFrom Is Nothing Then Marshal.FinalReleaseComObject(tFrom)
-        If Not tTo Is Nothing Then Marshal.FinalReleaseComObject(tTo)
+        If Not tFrom Is Nothing Then ForcedComRelease(tFrom)
+        If Not tTo Is Nothing Then ForcedComRelease(tTo)
         boolJoinOpen = False
 
         If bitFailed And Not boolJoinOpenFailed Then
@@ -243,12 +243,12 @@ HandleError:
 
         ' Every COM reference to the new file is released before DefragmentFile works on it by
         ' name.
-        Marshal.FinalReleaseComObject(tPageClct)
+        ForcedComRelease(tPageClct)
         tPageClct = Nothing
 
         tKES.Flush()
-        Marshal.FinalReleaseComObject(tKES.RootSection)
-        Marshal.FinalReleaseComObject(tKES)
+        ForcedComRelease(tKES.RootSection)
+        ForcedComRelease(tKES)
         tKES = Nothing
         frmInvisibleControls.PageManager1.DefragmentFile(strFileName)
 

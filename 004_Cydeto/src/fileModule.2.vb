@@ -55,7 +55,7 @@ Partial Module fileModule
                 .SaveFile
             End With
             ' The COM reference is released before the same file is reopened below.
-            Marshal.FinalReleaseComObject(.DALNELIOFile)
+            ForcedComRelease(.DALNELIOFile)
 
             'TempFilename must point to the newly saved file, otherwise the file created gets removed
             'by GC later

@@ -251,7 +251,7 @@ Partial Module fileModule
                 ' *** allow only one note file per doc
                 ' *** But open multiple note snippets
                 If .gColumnNoteOpened And Not fromSnippet And .GetDocView() = frmChildDoc.DOCVIEW.normal Then
-                    If .IsSubDocument And .SubDocumentType = frmChildDoc.SUBDOCTYPE.noteColumn Then
+                    If .IsSubDocument And .SubDocumentType = enumSubDocumentType.columnnote Then
                         sResult = GetMsg(1510) ' Only one note can be opened at a time.
                         DALNELIOBox(sResult, "", 0, vbExclamation, False, 0)
                     Else

@@ -74,8 +74,8 @@ Partial Module fileModule
             End If
             ' Marking the document untitled and dirty makes the template open as a new, unsaved
             ' document.
-            Document.Item(Index).bIsUntitled = True
-            Document.Item(Index).boolDirty = True
+            Document(Index).bIsUntitled = True
+            Document(Index).boolDirty = True
         End If
 
         ' Option Compare Text makes this search case-insensitive. Any nonzero position counts as
@@ -97,16 +97,16 @@ Partial Module fileModule
         Loop
         ' The file name is placed in the folder that was current before the dialog, not in the
         ' templates folder.
-        Document.Item(Index).strFormFile = OpenFilePath & "\" & Microsoft.VisualBasic.Right(temP, (Len(temP) - lPos2))
+        Document(Index).strFormFile = OpenFilePath & "\" & Microsoft.VisualBasic.Right(temP, (Len(temP) - lPos2))
 
 
         If isBrainstormTemplate Then
 
-            Document.Item(Index).LoadConceptMap()
+            Document(Index).LoadConceptMap()
             If isBrainstormView Then
-                Document.Item(Index).ShowDiagram()
+                Document(Index).ShowDiagram()
             Else
-                Document.Item(Index).ShowOutliner()
+                Document(Index).ShowOutliner()
             End If
             autoSpellInitDoc(Index)
         End If
@@ -139,7 +139,7 @@ L1:
 
         i = ActiveDocumentTag()
         If i <> 0 Then
-            DocViewMain = Document.Item(i).GetDocView
+            DocViewMain = Document(i).GetDocView
         Else
             DocViewMain = frmChildDoc.DOCVIEW.Normal
         End If
@@ -230,7 +230,7 @@ L1:
         Dim ULPathIn As String
 
 
-        With Document.Item(Index)
+        With Document(Index)
             ' initialize daisy flag for this doc
             .FormFileIsDaisyFile = False
             .FormFileIsEPUBFile = False
@@ -398,7 +398,7 @@ L1:
 
             .SetCaption(Caption)                               ' this sets the form caption and Window menu item
             'ModernUI: We need to inform the containing dialog about the tag value
-            ModernToolbarSet.LoadToolbarSetFromDocument(gMDIParent, Document.Item(Index).DALNELIOFile)
+            ModernToolbarSet.LoadToolbarSetFromDocument(gMDIParent, Document(Index).DALNELIOFile)
 
             'Enable button at the toolbar set for read-only file.
             ApplyDocLockFeatures(Index)
@@ -431,7 +431,7 @@ errhand:
 nextfile:
         ' For a Daisy file backupFilePath is the file the user opened, so it is not deleted here;
         ' for other files it is the private copy made above.
-        If Not Document.Item(Index).FormFileIsDaisyFile Then SafeKill(backupFilePath)
+        If Not Document(Index).FormFileIsDaisyFile Then SafeKill(backupFilePath)
 
         OpenDALNELIOFile = False
 
@@ -455,9 +455,9 @@ nextfile:
 
         eContentFilePass = False
 
-        regName = GetPropValueFromTag(Document.Item(DocIndex).DALNELIOFile.Tag, "RegisteredName")
-        regCode = GetPropValueFromTag(Document.Item(DocIndex).DALNELIOFile.Tag, "RegisteredCode")
-        regDate = GetPropValueFromTag(Document.Item(DocIndex).DALNELIOFile.Tag, "RegisteredDate")
+        regName = GetPropValueFromTag(Document(DocIndex).DALNELIOFile.Tag, "RegisteredName")
+        regCode = GetPropValueFromTag(Document(DocIndex).DALNELIOFile.Tag, "RegisteredCode")
+        regDate = GetPropValueFromTag(Document(DocIndex).DALNELIOFile.Tag, "RegisteredDate")
 
         ' A name and code already in the tag mean the file is registered. The details are only
         ' shown, and the open continues.
@@ -473,7 +473,7 @@ nextfile:
 
         ' open registration dialog to get code
         regInfo = My.Forms.frmeContentRegistration.
-            CollectRegInfo(Document.Item(DocIndex).DALNELIOFile.filename)
+            CollectRegInfo(Document(DocIndex).DALNELIOFile.filename)
 
         ' An empty result from the registration dialog leaves the return value False, so the
         ' caller aborts the open.
@@ -485,15 +485,15 @@ nextfile:
         regDate = Piece(regInfo, vbCr, 3)
 
         'Also set 'RegisteredDate' to file tag
-        Document.Item(DocIndex).DALNELIOFile.Tag =
-            SetPropValueInTag(Document.Item(DocIndex).DALNELIOFile.Tag, "RegisteredName", regName)
-        Document.Item(DocIndex).DALNELIOFile.Tag =
-            SetPropValueInTag(Document.Item(DocIndex).DALNELIOFile.Tag, "RegisteredCode", regCode)
-        Document.Item(DocIndex).DALNELIOFile.Tag =
-            SetPropValueInTag(Document.Item(DocIndex).DALNELIOFile.Tag, "RegisteredDate", regDate)
+        Document(DocIndex).DALNELIOFile.Tag =
+            SetPropValueInTag(Document(DocIndex).DALNELIOFile.Tag, "RegisteredName", regName)
+        Document(DocIndex).DALNELIOFile.Tag =
+            SetPropValueInTag(Document(DocIndex).DALNELIOFile.Tag, "RegisteredCode", regCode)
+        Document(DocIndex).DALNELIOFile.Tag =
+            SetPropValueInTag(Document(DocIndex).DALNELIOFile.Tag, "RegisteredDate", regDate)
         ' The registration is written into the file tag and the document is marked dirty so it is
         ' kept when the file is saved.
-        Document.Item(DocIndex).MarkDirty()
+        Document(DocIndex).MarkDirty()
         eContentFilePass = True
 
         Exit Function
@@ -511,7 +511,7 @@ errhand:
         On Error GoTo AllDone
 
 
-        With Document.Item(Index)
+        With Document(Index)
             ' Section full names join parent and child with ";". An error here jumps to AllDone
             ' and skips GetHighestNoteID.
             Section = .DALNELIOFile.FindSectionByFullName(.DALNELIOFile.RootSection.Name & ";" & "Notes")
@@ -529,7 +529,7 @@ AllDone:
         OpenTextFile = True
         On Error GoTo errhand
 
-        With Document.Item(Index)
+        With Document(Index)
             .DALNELIOFile = frmInvisibleControls.PageManager1.CreateNewFile()
             .DALNELIOFile.SystemIsUsingCPC = bIsUsingCPC
             .CurrentSection = .DALNELIOFile.RootSection
@@ -575,9 +575,9 @@ errhand:
         On Error GoTo L1
         ' Only .rtf is copied as rich text. Everything else, HTML included, is copied as ASCII.
         If strFile Like "*.rtf" Then
-            Document.Item(Index).CurrentPage.CopyRTFTextToPage(strFile, False)
+            Document(Index).CurrentPage.CopyRTFTextToPage(strFile, False)
         Else
-            Document.Item(Index).CurrentPage.CopyASCIITextToPage(strFile, False)
+            Document(Index).CurrentPage.CopyASCIITextToPage(strFile, False)
         End If
 
         CopyData = True
@@ -603,7 +603,7 @@ L1:
         InitOCREngine()
 
         Logtime("OpenTextPictureFile " & strFile)
-        With Document.Item(Index)
+        With Document(Index)
             If .DALNELIOFile Is Nothing Then
                 ' can be the case if opening a picture file
                 .DALNELIOFile = frmInvisibleControls.PageManager1.CreateNewFile()
@@ -614,7 +614,7 @@ L1:
                     temP = GetBackupFileName()
                     .DALNELIOFile.TempFileName = temP
                     .DALNELIOFile.SaveFile()
-                    Marshal.FinalReleaseComObject(.DALNELIOFile)
+                    ForcedComRelease(.DALNELIOFile)
                     .DALNELIOFile = frmInvisibleControls.PageManager1.OpenFile(temP, False, "")
                     .DALNELIOFile.TempFileName = .DALNELIOFile.filename
                     .DALNELIOFile.filename = "" 'load it as an empty file

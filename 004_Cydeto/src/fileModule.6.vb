@@ -60,13 +60,13 @@ Partial Module fileModule
                         Pages.Insert(Nothing, nPageInsert)
                         ' The wrapper for the previous current page is released before the
                         ' reference is replaced.
-                        Marshal.ReleaseComObject(.CurrentPage)
+                        UnforcedComRelease(.CurrentPage)
                         .CurrentPage = Pages.Item(nPageInsert)
                     Else
                         If nPageReplace >= 0 Then
                             'Replace the specified page with the new one
                             Pages.Insert(Nothing, nPageReplace)
-                            Marshal.ReleaseComObject(.CurrentPage)
+                            UnforcedComRelease(.CurrentPage)
                             ' Pages.Insert pushed the page being replaced to nPageReplace + 1. It
                             ' is made current only so the next step clears its highlights and
                             ' notes.
@@ -77,13 +77,13 @@ Partial Module fileModule
                             ' because it is removed from the collection two lines later and must
                             ' no longer be current. Reordering these steps would clear notes from
                             ' the wrong page or remove a page the document still holds.
-                            Marshal.FinalReleaseComObject(.CurrentPage)
+                            ForcedComRelease(.CurrentPage)
                             .CurrentPage = Pages(nPageReplace)
                             Pages.Remove(nPageReplace + 1)
                         Else
                             'Start a new file in the PictureBox
                             If .CurrentPage IsNot Nothing Then
-                                Marshal.ReleaseComObject(.CurrentPage)
+                                UnforcedComRelease(.CurrentPage)
                                 .CurrentPage = Nothing
                             End If
                             .CurrentPage = Pages.Add
@@ -144,12 +144,12 @@ Partial Module fileModule
 CleanupAndExit:
 
         If NewPage IsNot Nothing Then
-            Marshal.ReleaseComObject(NewPage)
+            UnforcedComRelease(NewPage)
             NewPage = Nothing
         End If
 
         If Pages IsNot Nothing Then
-            Marshal.ReleaseComObject(Pages)
+            UnforcedComRelease(Pages)
             Pages = Nothing
         End If
 
@@ -426,22 +426,24 @@ CleanupAndExit:
 
     ''' <summary>
     ''' Decrements the runtime wrapper's reference count by one and clears the caller's variable.
-    ''' Nothing is ignored.
+    ''' Nothing is ignored, and so is the release of an object that is no COM object (a managed
+    ''' class); its variable is still cleared.
     ''' </summary>
     Public Sub UnforcedComRelease(ByRef objCom As Object)
         If objCom IsNot Nothing Then
-            Marshal.ReleaseComObject(objCom)
+            If Marshal.IsComObject(objCom) Then Marshal.ReleaseComObject(objCom)
             objCom = Nothing
         End If
     End Sub
 
     ''' <summary>
     ''' Drops the wrapper's reference count to zero at once and clears the caller's variable. Use it
-    ''' only when no other holder still needs the object.
+    ''' only when no other holder still needs the object. An object that is no COM object is only
+    ''' cleared.
     ''' </summary>
     Public Sub ForcedComRelease(ByRef objCom As Object)
         If objCom IsNot Nothing Then
-            Marshal.FinalReleaseComObject(objCom)
+            If Marshal.IsComObject(objCom) Then Marshal.FinalReleaseComObject(objCom)
             objCom = Nothing
         End If
     End Sub

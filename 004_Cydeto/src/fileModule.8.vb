@@ -499,19 +499,19 @@ SaveAsDAISYFile_Error:
                 .CloseFileSystemObjects()
                 ' The old file and its section and page are released before new ones are created.
                 If Not .DALNELIOFile Is Nothing Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(.DALNELIOFile)
+                    UnforcedComRelease(.DALNELIOFile)
                     .DALNELIOFile = Nothing
                 End If
                 ' Create a new page.
                 .DALNELIOFile = frmInvisibleControls.PageManager1.CreateNewFile()
                 .DALNELIOFile.SystemIsUsingCPC = bIsUsingCPC
                 If Not .CurrentSection Is Nothing Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(.CurrentSection)
+                    UnforcedComRelease(.CurrentSection)
                     .CurrentSection = Nothing
                 End If
                 .CurrentSection = .DALNELIOFile.RootSection
                 If Not .CurrentPage Is Nothing Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(.CurrentPage)
+                    UnforcedComRelease(.CurrentPage)
                     .CurrentPage = Nothing
                 End If
                 .CurrentPage = .CurrentSection.Pages.Add

@@ -160,7 +160,7 @@ PROC_ERR:
                 SetFileGUIState(ActiveDocumentTag2, False)
 
                 If (sLicenseID = "Welnemex 3000 LearnStation 11.0") Then
-                    frmMDI.SetUpReadStation()
+                    StateModule.SetUpReadStation()
                 End If
 
                 'Added BTS 3298 to clear deactivation keys when the product is activated from floppy

@@ -350,7 +350,7 @@ mozSendDataError:
                 Else
                     cTake = cLen
                 End If
-                DisplayMozillaText(index, Left(strData, cTake))
+                DisplayMozillaText(index, Strings.Left(strData, cTake))
                 strData = Mid(strData, cTake + 1)
                 .nTextPending = .nTextPending - cTake
                 cLen = cLen - cTake
@@ -472,7 +472,7 @@ BadTextLen2:
                     ' log debug message
                     cSep = InStr(iStart + 1, strCommand, ";")
                     If cSep <= 0 Then GoTo cmdLenErr
-                    strFirefoxDebug = Left(Mid(strCommand, iStart + 1, cSep - iStart - 1), 255)
+                    strFirefoxDebug = Strings.Left(Mid(strCommand, iStart + 1, cSep - iStart - 1), 255)
                     strFirefoxDebug = "Firefox DEBUG " & strFirefoxDebug
                     ForceLogTime(strFirefoxDebug)
                     iStart = cSep
@@ -585,7 +585,7 @@ LoopExit:
         Exit Sub
 
 MozDoCommandError:
-        Assert(False, "MozDoCommand: " & Left(strCommand, 200))
+        Assert(False, "MozDoCommand: " & Strings.Left(strCommand, 200))
         Resume Next
 
 cmdLenErr:

@@ -85,7 +85,7 @@ Partial Public Class frmAssignmentPal
         Dim MarkupUniLibName As String
         Dim strTempFile As String
 
-        rc = OpenFileFromNetLibrary(DocURL, KWSUserName, False, False)
+        rc = OpenFileFromNetLibrary(DocURL, KWSUserName, False, False, False)
         If Not rc Then
             Exit Sub
         End If

@@ -310,7 +310,7 @@ Public Class frmBibliographyEntryDetail
 
             'Font Size Boost
             Dim lFontSize As Integer = 9
-            Dim lFontStyle As FontStyle = FontStyle.Normal
+            Dim lFontStyle As FontStyle = FontStyle.Regular
 
             'Set Font to bold and a special color if this is the AddContainer tab.
             If p.Equals(Me._addContainerTabPage) Then

@@ -31,12 +31,12 @@ Partial Friend Class frmChildDoc
 
         'this commands legend should not work in regular textbox3 lines area
         If IsSubDocument And SubDocumentType = 3 Then
-            SetText(TextFeature.TF_LINE, GetMsg(1226))
+            SetText(TextFeature.Status_Main, GetMsg(1226))
             If Not TextBox3.SelLength = 0 Then
                 TextBox3.SelLength = 0
             End If
         Else
-            SetText(TextFeature.TF_LINE, GetMsg(1240)) 'Line Text
+            SetText(TextFeature.Status_Main, GetMsg(1240)) 'Line Text
         End If
 
         ' An open column note loses its selection on a press here.

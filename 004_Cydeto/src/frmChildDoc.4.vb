@@ -457,6 +457,17 @@ ErrorHandler:
         End If
     End Sub
 
+    ''' <summary>
+    ''' Takes the integrated application's selection in place of the one shown; bHighlight shows
+    ''' the new one at once.
+    ''' </summary>
+    Public Sub SetAppSelection(ByVal nStart As Integer, ByVal nLength As Integer, ByVal bHighlight As Boolean)
+        UnhighlightAppSelection()
+        nAppSelectionStart = nStart
+        nAppSelectionLength = nLength
+        If bHighlight Then HighlightAppSelection()
+    End Sub
+
     Public Sub HighlightAppSelection()
 
 

@@ -365,7 +365,7 @@ mouseDownImage_Error:
         ' is moved.
         If objRubberBand Is Nothing Then
             objRubberBand = ImageControl.CreateRectangleAnnotation
-            objRubberBand.Show()
+            objRubberBand.Show(True)
             SetImageFillUI()
         End If
 

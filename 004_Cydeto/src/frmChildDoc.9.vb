@@ -734,6 +734,19 @@ ErrHandler:
         End If
     End Sub
 
+    ''' <summary>
+    ''' A double click on the ruler away from the margin lines sets a tab stop where MouseDown left
+    ''' gRulerClickX, and the ruler redraws its tab markers.
+    ''' </summary>
+    Private Sub pctRuler_DoubleClick(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles pctRuler.DoubleClick
+        If Not IsEditable() Then Exit Sub
+        If gRulerClickX <= 0 Or TextBox Is Nothing Then Exit Sub
+        TextBox.TabAdd = CInt(gRulerClickX) * gTwipsPerPixel
+        UpdateRulerMarkers()
+        ContainsComplexText = True
+        MarkDirty()
+    End Sub
+
     Private Sub TextBox1_ATXChange(ByVal eventSender As Object, ByVal eventArgs As _DATX45Events_ATXChangeEvent) Handles TextBox1.ATXChange
         ' The shared TextBox_* handlers act on TextBox, so it is pointed at the editor that raised
         ' the event first.

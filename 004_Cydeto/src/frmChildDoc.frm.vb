@@ -247,27 +247,27 @@ ErrHandler:
 		GC.Collect()
 
 		If CurrentPage IsNot Nothing Then
-			Marshal.FinalReleaseComObject(CurrentPage)
+			ForcedComRelease(CurrentPage)
 			CurrentPage = Nothing
 		End If
 
 		If CurrentSection IsNot Nothing Then
-			Marshal.FinalReleaseComObject(CurrentSection)
+			ForcedComRelease(CurrentSection)
 			CurrentSection = Nothing
 		End If
 
 		If NoteSection IsNot Nothing Then
-			Marshal.FinalReleaseComObject(NoteSection)
+			ForcedComRelease(NoteSection)
 			NoteSection = Nothing
 		End If
 
 		If SoundSection IsNot Nothing Then
-			Marshal.FinalReleaseComObject(SoundSection)
+			ForcedComRelease(SoundSection)
 			SoundSection = Nothing
 		End If
 
 		If FileSaveEncryptionScheme IsNot Nothing Then
-			Marshal.FinalReleaseComObject(FileSaveEncryptionScheme)
+			ForcedComRelease(FileSaveEncryptionScheme)
 			FileSaveEncryptionScheme = Nothing
 		End If
 
@@ -283,7 +283,7 @@ ErrHandler:
 				' The temp name is read before the file object is released.
 				TempFolder = CType(DALNELIOFile, FILESYSTEMLib.IKESIFile).TempFileName
 			End If
-			Marshal.FinalReleaseComObject(DALNELIOFile)
+			ForcedComRelease(DALNELIOFile)
 			DALNELIOFile = Nothing
 		End If
 

@@ -255,6 +255,11 @@ Partial Friend Class frmChildDoc
     Public ULMarkupFileName As String
     Public AssignmentDocIndex As Integer
     Public bIsStudentResponseDoc As Boolean
+    Public AssignmentID As Guid
+    Public ULDocumentID As Guid
+    Public reviewAssignment As KWSClasses.KWSAssignment
+    Public nMozillaSocket As Short
+    Public AttachedAppID As Integer
     Private curPrChkbox As System.Windows.Forms.CheckBox
     Private prChkboxArr() As System.Windows.Forms.CheckBox
     Public colHeaderLabel() As System.Windows.Forms.Label

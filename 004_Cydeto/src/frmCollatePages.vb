@@ -41,7 +41,7 @@ Partial Friend Class frmCollatePages
         End If
 
         ' after paginating the scan pages, it's a lot easier to collate!
-        With Document.Item(CInt(ScanDocumentTag)).CurrentSection.Pages
+        With Document(CInt(ScanDocumentTag)).CurrentSection.Pages
             ' when the pages were paginated, they were put in physical order (1,2,3,4,5...)
             ' NOW we need to re-collate them into the proper front,back,front,back order
             iPaginatedPage = gADFStartedAtPage + 2

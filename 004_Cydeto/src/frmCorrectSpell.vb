@@ -369,7 +369,7 @@ L0:
         SpellCheckDocTag = CShort(SpellCheck.SpellCheckDocTag)
         ' With no document tag above zero, Change and Change All keep their current enabled state.
         If SpellCheckDocTag > 0 Then
-            SpellCheckDoc = captureModule.Document.Item(SpellCheckDocTag)
+            SpellCheckDoc = captureModule.Document(SpellCheckDocTag)
             If SpellCheckDoc.IsEditable() Then
                 If FeatureLocks.gTTUnderlyingTextEditingEnabled Then
                     'ACCESSIBLE IMAGE CONVERSION FEATURE ENABLED
@@ -467,7 +467,7 @@ L0:
         If SpellCheck.NoSpellingCorrections Then
             Exit Sub
         End If
-        If captureModule.Document.Item(SpellCheck.SpellCheckDocTag).IsEditable() Then
+        If captureModule.Document(SpellCheck.SpellCheckDocTag).IsEditable() Then
             ChangeButton_Click(ChangeButton, New System.EventArgs())
         End If
     End Sub

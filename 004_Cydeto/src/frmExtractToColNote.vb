@@ -113,14 +113,14 @@ Partial Public Class frmExtractToColNote
 		Dim tag As Short = ActiveDocumentTag()
 		
 		' Extraction works on TextBox, so it is pointed back at TextBox1 first.
-		If Document.Item(tag).TextBox IsNot Document.Item(tag).TextBox1 Then
-			Document.Item(tag).TextBox = Document.Item(tag).TextBox1
+		If Document(tag).TextBox IsNot Document(tag).TextBox1 Then
+			Document(tag).TextBox = Document(tag).TextBox1
 		End If
 		
 		If bCPDebug Then
 			If (nShiftState And vbOldSchoolShiftMask) <> 0 Then
-				If Not GetImageControlVisible(Document.Item(tag).ImageControl) Then
-					If Document.Item(tag).TextBox.TextLength = 0 Then
+				If Not GetImageControlVisible(Document(tag).ImageControl) Then
+					If Document(tag).TextBox.TextLength = 0 Then
 						Me.Close()
 						Exit Sub
 					End If
@@ -181,11 +181,11 @@ Partial Public Class frmExtractToColNote
 				' Checked is 1 and Unchecked is 0, so a sum of 8 means all eight boxes are
 				' checked.
 				If CheckYellow.CheckState + CheckGreen.CheckState + CheckCyan.CheckState + CheckMagenta.CheckState + CheckPeach.CheckState + CheckGray.CheckState + CheckRedCircle.CheckState + CheckBlueCircle.CheckState = 8 Then
-					DALNELIOBox(InsertAtWildCard(GetMsg(4630), Document.Item(tag).Text), "", 0, 16, False, Me.Handle.ToInt32)
+					DALNELIOBox(InsertAtWildCard(GetMsg(4630), Document(tag).Text), "", 0, 16, False, Me.Handle.ToInt32)
 				Else
-					DALNELIOBox(InsertAtWildCard(GetMsg(4631), Document.Item(tag).Text), "", 0, 16, False, Me.Handle.ToInt32)
+					DALNELIOBox(InsertAtWildCard(GetMsg(4631), Document(tag).Text), "", 0, 16, False, Me.Handle.ToInt32)
 				End If
-				Document.Item(tag).Activate()
+				Document(tag).Activate()
 			Else
 				Call autoSpell.autoSpellInitDoc(ActiveDocumentTag())
 			End If

@@ -49,6 +49,153 @@ Partial Friend Class frmMDI
 		DoBrainStormFromTemplateClick
 	End Sub
 
+	Private Sub mnuNewOutlineBlank_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles mnuWritingOutlineBlank.Click, mnuFileOutlineBlank.Click
+		DoBlankOutlineClick()
+	End Sub
+
+	Private Sub mnuOutlineFromTemplate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWritingOutlineTemplate.Click, mnuFileOutlineTemplate.Click
+		DoOutlineFromTemplateClick()
+	End Sub
+
+	''' <summary>
+	''' The New button of both writing toolbars starts a blank draft, as the new UI's start screen does.
+	''' </summary>
+	Private Sub tsbWritingNew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbWritingNew.Click, tsbWritingNew2.Click
+		DoBlankDraftClick()
+	End Sub
+
+	' The writing views: each menu item and its two toolbar buttons share one command.
+	Private Sub mnuBrainstorm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuBrainstorm.Click, tsbBrainStorm.Click, tsbBrainstorm2.Click
+		DoBrainstormViewClick()
+	End Sub
+
+	Private Sub mnuOutliner_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOutliner.Click, tsbOutline.Click, tsbOutline2.Click
+		DoOutlineViewClick()
+	End Sub
+
+	Private Sub mnuDrafter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDrafter.Click, tsbDraft.Click, tsbDraft2.Click
+		DoDraftViewClick()
+	End Sub
+
+	Private Sub mnuSplitScreen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSplitScreen.Click, tsbSplit.Click, tsbSplit2.Click
+		DoSplitScreenClick()
+	End Sub
+
+	Private Sub mnuNewColumnNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuNewColumnNotes.Click, mnuNewColumnNotesFile.Click
+		DoNewColumnNotes()
+	End Sub
+
+	Private Sub mnuOpenColumnNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOpenColumnNotes.Click
+		OpenColumnNotes()
+	End Sub
+
+	Private Sub mnuCloseColumnNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCloseColumnNotes.Click
+		DoCloseColumnNotes()
+	End Sub
+
+	Private Sub mnuColumnNotesSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuColumnNotesSave.Click
+		DoColumnNotesSave()
+	End Sub
+
+	Private Sub mnuColumnNotesSaveAs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuColumnNotesSaveAs.Click
+		DoColumnNotesSaveAs()
+	End Sub
+
+	Private Sub mnuJoinColumnNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuJoinColumnNotes.Click
+		DoColumnNotesJoin()
+	End Sub
+
+	Private Sub mnuFileJoin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFileJoin.Click
+		RemoveMenuGhost()
+		DoFileJoin(False)
+	End Sub
+
+	Private Sub mnuSavePartial_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSavePartial.Click
+		RemoveMenuGhost()
+		DoSavePartial()
+	End Sub
+
+	Private Sub mnuInsertPic_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuInsertPic.Click
+		DoInsertPic()
+	End Sub
+
+	Private Sub mnuPictureProps_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPictureProps.Click
+		DoPictureProps()
+	End Sub
+
+	Private Sub mnuFieldText_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFieldText.Click
+		ToggleFieldText()
+	End Sub
+
+	Private Sub mnuEditPronounce_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEditPronounce.Click
+		EditPronounceDialog()
+	End Sub
+
+	Private Sub mnuGetPronunciation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGetPronunciation.Click
+		DoGetPronunciationClick()
+	End Sub
+
+	Private Sub mnuEditCorrections_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEditCorrections.Click
+		DoEditCorrections()
+	End Sub
+
+	Private Sub mnuPreviewCam_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPreviewCam.Click
+		DoPreviewCam()
+	End Sub
+
+	Private Sub mnuDuplex_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDuplex.Click
+		ToggleDuplexScan()
+	End Sub
+
+	Private Sub mnuTwoPageMode_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTwoPageMode.Click
+		ToggleTwoPageMode()
+	End Sub
+
+	Private Sub mnuImageReader_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuImageReader.Click
+		LaunchImageReader()
+	End Sub
+
+	Private Sub mnuOnlTranslate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOnlTranslate.Click
+		DoOnlTranslateClick()
+	End Sub
+
+	Private Sub mnuMyAccount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMyAccount.Click
+		DoMyAccountClick()
+	End Sub
+
+	Private Sub mnuOpenFromGoogleDrive_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOpenFromGoogleDrive.Click
+		' The opened document is an MDI child of this window and shows itself.
+		GoogleDriveClient.OpenGoogleDriveDocument()
+	End Sub
+
+	Private Sub mnuLogoutOfGoogleDrive_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLogoutOfGoogleDrive.Click
+		GoogleDriveClient.Logout()
+	End Sub
+
+	''' <summary>
+	''' Tags the selection with the language picked in the dialog, as the new UI's Tag Language does.
+	''' </summary>
+	Private Sub mnuLanguageTagging_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLanguageTagging.Click
+		Dim frmTagLanguage1 As New frmTagLanguage()
+		If frmTagLanguage1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+			TagTextWithLanguage(frmTagLanguage1.strTagLanguage)
+		End If
+	End Sub
+
+	''' <summary>
+	''' The fill colours are QBColor numbers 0 to 15 in the order of this array, the same numbers the
+	''' image context menu uses; Color Picker asks for any other colour.
+	''' </summary>
+	Private Sub mnuImageFill_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuImageFillBlack.Click, mnuImageFillDarkBlue.Click, mnuImageFillDarkGreen.Click, mnuImageFillDarkCyan.Click, mnuImageFillDarkRed.Click, mnuImageFillDarkMagenta.Click, mnuImageFillDarkYellow.Click, mnuImageFillGray.Click, mnuImageFillDarkGray.Click, mnuImageFillBlue.Click, mnuImageFillGreen.Click, mnuImageFillCyan.Click, mnuImageFillRed.Click, mnuImageFillMagenta.Click, mnuImageFillYellow.Click, mnuImageFillWhite.Click, mnuImageFillPick.Click
+		Dim colorItems() As ToolStripMenuItem = {mnuImageFillBlack, mnuImageFillDarkBlue, mnuImageFillDarkGreen, mnuImageFillDarkCyan, mnuImageFillDarkRed, mnuImageFillDarkMagenta, mnuImageFillDarkYellow, mnuImageFillGray, mnuImageFillDarkGray, mnuImageFillBlue, mnuImageFillGreen, mnuImageFillCyan, mnuImageFillRed, mnuImageFillMagenta, mnuImageFillYellow, mnuImageFillWhite}
+		Dim colorCode As Integer = Array.IndexOf(colorItems, sender)
+		If colorCode < 0 Then
+			DoImageFillPickColor()
+		Else
+			DoImageFill(CShort(colorCode))
+		End If
+	End Sub
+
 	Private Sub mnuNextPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNextPage.Click
 		RemoveMenuGhost
 		' The page step works on whichever document is active at the time of the click.

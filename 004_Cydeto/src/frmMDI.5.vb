@@ -42,7 +42,7 @@ Partial Friend Class frmMDI
     Private Sub Initialize()
         ' The message box only warns. Initialization carries on through the event handlers,
         ' captions and menu setup either way.
-        If Startup.ShouldUseNewUi() = True Then
+        If Cydeto.ModernUI.Startup.ShouldUseNewUi() = True Then
             MsgBox("If we're in a new UI scenario, we should not be instantiating frmMDI")
         End If
 

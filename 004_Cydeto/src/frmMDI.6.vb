@@ -10,12 +10,12 @@ Partial Friend Class frmMDI
 
     Private Sub mnuHighlightCircleBlue_Click(sender As Object, e As EventArgs) Handles mnuHighlightCircleBlue.Click
         Dim oMenu As ToolStripMenuItem = sender
-        HighlightCommonCode(oMenu.Checked, oMenu.Text, 9, Highlight.HighlightType.GHIGHLIGHT_CIRCLING, "")
+        HighlightCommonCode(oMenu.Checked, oMenu.Text, 9, Highlight.HighlightType.Ellipse, "")
     End Sub
 
     Private Sub mnuHighlightCircleRed_Click(sender As Object, e As EventArgs) Handles mnuHighlightCircleRed.Click
         Dim oMenu As ToolStripMenuItem = sender
-        HighlightCommonCode(oMenu.Checked, oMenu.Text, 12, Highlight.HighlightType.GHIGHLIGHT_CIRCLING, "")
+        HighlightCommonCode(oMenu.Checked, oMenu.Text, 12, Highlight.HighlightType.Ellipse, "")
     End Sub
     Private Sub mnuForgetPageView_Click(sender As Object, e As EventArgs) Handles mnuForgetPageView.Click
         RemoveMenuGhost()
@@ -147,6 +147,14 @@ ErrorHandler: ' Then ignore
 ErrorHandler: ' Then ignore
         Assert(False, "frmMDI::MDIVoiceComboClicked()")
         Resume Next
+    End Sub
+
+    ''' <summary>
+    ''' The voice combos start this timer, so a voice is applied once the choice has settled.
+    ''' </summary>
+    Private Sub tmrVoiceChange_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrVoiceChange.Tick
+        tmrVoiceChange.Enabled = False
+        UserChangingSpeaker(shrtNewSpeaker, strNewSpeakerName)
     End Sub
 
     Private Function ChangeReadUnit() As Boolean
@@ -655,6 +663,11 @@ ErrorHandler: ' Then ignore
     End Sub
     Private Sub mnuExtractToColumnNote_Click(sender As Object, e As EventArgs) Handles mnuExtractToColumnNote.Click
         gExtractTo = 1
+        DoExtractAnnotationsClick()
+    End Sub
+    Private Sub mnuExtractHLToVocab_Click(sender As Object, e As EventArgs) Handles mnuExtractHLToVocab.Click
+        ' 2 sends the highlights to the vocabulary study guide.
+        gExtractTo = 2
         DoExtractAnnotationsClick()
     End Sub
     Private Sub mnuExtractText_Click(sender As Object, e As EventArgs) Handles mnuExtractText.Click

@@ -414,7 +414,7 @@ Partial Friend Class frmMDI
             ' Any non-zero tag counts as True here, while comboZoom2 requires a tag above zero.
             If iDocTag Then
                 ' The spoken percent comes from the document, not from the combo's text.
-                Dim strText As String = GetMsg(5813) & Document.Item(iDocTag).GetCurrentZoomPercent() & GetMsg(5184)
+                Dim strText As String = GetMsg(5813) & Document(iDocTag).GetCurrentZoomPercent() & GetMsg(5184)
                 SpeakMessage(strText)
             End If
         End If
@@ -465,7 +465,7 @@ Partial Friend Class frmMDI
         If bMainFormActivated Then
             Dim iDocTag As Short = ActiveDocumentTag()
             If iDocTag > 0 Then
-                Dim strText As String = GetMsg(5813) & Document.Item(iDocTag).GetCurrentZoomPercent() & GetMsg(5184)
+                Dim strText As String = GetMsg(5813) & Document(iDocTag).GetCurrentZoomPercent() & GetMsg(5184)
                 SpeakMessage(strText)
             End If
         End If
@@ -498,6 +498,16 @@ Partial Friend Class frmMDI
 #End Region
 #Region "Handles Thumbnail View"
 
+    ''' <summary>
+    ''' Draws the red frame of the part of the page now shown (placed by MoveLineStruct).
+    ''' </summary>
+    Private Sub imgShrink_Paint(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.PaintEventArgs) Handles imgShrink.Paint
+        DrawLineStruct(eventArgs.Graphics, lsTNRectTop)
+        DrawLineStruct(eventArgs.Graphics, lsTNRectBot)
+        DrawLineStruct(eventArgs.Graphics, lsTNRectLeft)
+        DrawLineStruct(eventArgs.Graphics, lsTNRectRight)
+    End Sub
+
     Private Sub imgShrink_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles imgShrink.MouseDown
         ' MouseButtons values sit from bit 20 upward, so dividing gives Left = 1, Right = 2 and
         ' Middle = 4.
@@ -509,7 +519,7 @@ Partial Friend Class frmMDI
         If NoActiveDocument() Then Exit Sub
         ' A thumbnail click also repoints gReadDocTag at the active document.
         gReadDocTag = ActiveDocumentTag()
-        If Not GetImageControlVisible(Document.Item(gReadDocTag).ImageControl) Then Exit Sub
+        If Not GetImageControlVisible(Document(gReadDocTag).ImageControl) Then Exit Sub
 
         ' Highlight mode is turned off on any press, even one that starts no drag.
         If gInHighlightMode Then
@@ -550,7 +560,7 @@ Partial Friend Class frmMDI
 
         If NoActiveDocument() Then Exit Sub
         gReadDocTag = ActiveDocumentTag()
-        If Not GetImageControlVisible(Document.Item(gReadDocTag).ImageControl) Then Exit Sub
+        If Not GetImageControlVisible(Document(gReadDocTag).ImageControl) Then Exit Sub
 
         newRectY = -1
         newRectX = -1
@@ -617,7 +627,7 @@ Partial Friend Class frmMDI
 
         If NoActiveDocument() Then Exit Sub
         gReadDocTag = ActiveDocumentTag()
-        If Not GetImageControlVisible(Document.Item(gReadDocTag).ImageControl) Then Exit Sub
+        If Not GetImageControlVisible(Document(gReadDocTag).ImageControl) Then Exit Sub
 
         ' The drag flag is cleared only after the document checks above pass. If they exit early,
         ' gMovingThumbnail stays set.
@@ -628,7 +638,7 @@ Partial Friend Class frmMDI
         ' then throws OverflowException.
         Dim ImageXPercent As Double = CDbl(lsTNRectLeft.X1) / CDbl(imgShrink.Width)
         Dim ImageYPercent As Double = CDbl(lsTNRectLeft.Y1) / CDbl(imgShrink.Height)
-        With Document.Item(gReadDocTag)
+        With Document(gReadDocTag)
             SetImageControlXScroll(.ImageControl, CInt(ScaledImageWidth(.ImageControl) * ImageXPercent))
             SetImageControlYScroll(.ImageControl, CInt(ScaledImageHeight(.ImageControl) * ImageYPercent))
         End With
@@ -746,6 +756,30 @@ Err_Handler:
         Call OCR.Assert(False, "MDIForm_Activate")
         Resume Next
 
+    End Sub
+
+    ''' <summary>
+    ''' Set going by the first activation when the tip of the day is on and no document is open; it
+    ''' shows the next tip once, after start-up has finished.
+    ''' </summary>
+    Private Sub tmrFinishStartUp_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrFinishStartUp.Tick
+        tmrFinishStartUp.Enabled = False
+        TipOfTheDay(+1, -1)
+    End Sub
+
+    ''' <summary>
+    ''' Suspends or resumes background recognition, as the new UI's status-bar button does; the
+    ''' button then offers the other action.
+    ''' </summary>
+    Private Sub tsbCancelResume_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tsbCancelResume.Click
+        OCR.bSuspendRecognition = Not OCR.bSuspendRecognition
+        If OCR.bSuspendRecognition Then
+            tsbCancelResume.Image = My.Resources.Read
+            tsbCancelResume.ToolTipText = GetMsg(2110)
+        Else
+            tsbCancelResume.Image = My.Resources.Pause
+            tsbCancelResume.ToolTipText = GetMsg(5834)
+        End If
     End Sub
 
 End Class

@@ -415,16 +415,15 @@ Then
 
             Select Case fileModule.OpenFile(CommandLineInFile, True, "", False, CommandLineDeleteFile,
             False, False, False, False, "")
-                Case fileModule.returncodes.SUCCESS 'Successful open with no cancels
+                Case Is > 0 'Successful open with no cancels (OpenFile returns the file's format code)
                     ' The out file is cleared before the next operation so that it is processed
                     ' only once.
                     CommandLineOutFile = "" 'Ensure that we only do the correct amount of processing. 
                     DoNextCommandLineOperation()
 
-                Case fileModule.returncodes.IOCANCELLED, fileModule.returncodes.FILENOTFOUND 'Fall through to do nothing for these results. 
-                ' Any result other than success, cancel or file-not-found still moves on to the
-                ' next command-line operation.
-                Case Else : DoNextCommandLineOperation() 'The Else represents an unrecoverable failure. 
+                Case 0 'Cancelled, refused or not found: fall through to do nothing for these results.
+                ' -1, the file already open, still moves on to the next command-line operation.
+                Case Else : DoNextCommandLineOperation()
             End Select
         End If
 
@@ -958,7 +957,7 @@ ErrHandler: ' HACK- 1913
         If Not NoActiveDocument() Then
             Exit Sub
         End If
-        tellHelpToyUIChanged(True)
+        tellHelpToyUIChanged()
         Application.Restart()
     End Sub
     Private Sub mnuHelpTopics_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuHelpTopics.Click

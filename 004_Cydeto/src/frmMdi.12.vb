@@ -169,10 +169,10 @@ Partial Friend Class frmMDI
                 HighlightCommonCode(Button.Checked, Button.Text, Highlight.Colors.Gray, Highlight.HighlightType.Highlight, msg)
             Case "tlbCircleRed"
                 msg = ""
-                HighlightCommonCode(Button.Checked, Button.Text, Highlight.Colors.Red, Highlight.HighlightType.Circle, msg)
+                HighlightCommonCode(Button.Checked, Button.Text, Highlight.Colors.Red, Highlight.HighlightType.Ellipse, msg)
             Case "tlbCircleBlue"
                 msg = ""
-                HighlightCommonCode(Button.Checked, Button.Text, Highlight.Colors.Blue, Highlight.HighlightType.Circle, msg)
+                HighlightCommonCode(Button.Checked, Button.Text, Highlight.Colors.Blue, Highlight.HighlightType.Ellipse, msg)
             Case "tlbExtractText"
                 DoExtractTextClick()
             Case "tlbExtractAnns"

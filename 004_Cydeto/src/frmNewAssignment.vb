@@ -166,7 +166,7 @@ Public Class frmNewAssignment
                 If addStudent.outputStudentId.Count > 0 Then
                     ' The picker's outputs are parallel lists read by the same index.
                     For iCtr = 0 To addStudent.outputStudentId.Count - 1
-                        AddStudent(addStudent.outputStudentName(iCtr), _
+                        Me.AddStudent(addStudent.outputStudentName(iCtr), _
                                     addStudent.outputStudentId(iCtr), _
                                     addStudent.outputClassName(iCtr), _
                                     addStudent.outputClassId(iCtr), _
@@ -721,7 +721,7 @@ Public Class frmNewAssignment
         With Me.tbTitle
             Dim strText As String = .Text
             ' Speaks the field's current content when it gets focus.
-            SpeakButton(strButton:=strText)
+            SpeakButton(strText)
             .Text = strText
         End With
     End Sub
@@ -729,7 +729,7 @@ Public Class frmNewAssignment
     Private Sub tbDescription_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbDescription.Enter
         With Me.tbDescription
             Dim strText As String = .Text
-            SpeakButton(strButton:=strText)
+            SpeakButton(strText)
             .Text = strText
         End With
     End Sub
@@ -737,7 +737,7 @@ Public Class frmNewAssignment
     Private Sub tbTags_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbTags.TextChanged
         With Me.tbTags
             Dim strText As String = .Text
-            SpeakButton(strButton:=strText)
+            SpeakButton(strText)
             .Text = strText
         End With
     End Sub
@@ -745,7 +745,7 @@ Public Class frmNewAssignment
     Private Sub tbClass_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbClass.Enter
         With Me.tbClass
             Dim strText As String = .Text
-            SpeakButton(strButton:=strText)
+            SpeakButton(strText)
             .Text = strText
         End With
     End Sub

@@ -158,6 +158,17 @@ Public Class frmNewAssignmentBasedOnOld
         HelpTopic(s)
     End Sub
 
+    ''' <summary>
+    ''' Returns the task of the chosen row (DoUpdate keeps each row's KWSTask in its Tag); with no
+    ''' row chosen the dialog stays open.
+    ''' </summary>
+    Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+        ttsModule.SpeakButton(GetMsg(1010))
+        If DGVAssignmentList.CurrentRow Is Nothing OrElse DGVAssignmentList.CurrentRow.Tag Is Nothing Then Exit Sub
+        outputTaskID = New Guid(CType(DGVAssignmentList.CurrentRow.Tag, KWSTask).TaskID)
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+    End Sub
+
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         ttsModule.SpeakButton(GetMsg(1011))
         ' The designer also gives cmdCancel a Cancel DialogResult, so the dialog closes either
@@ -345,11 +356,17 @@ Public Class frmNewAssignmentBasedOnOld
         SpeakButton(GetMsg(1012))
     End Sub
 
-    Private Sub cbClass_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbClass.SelectedIndexChanged
+    ''' <summary>
+    ''' The tags offered depend on the level, the author and the class, so a change to any of the
+    ''' three lists them again.
+    ''' </summary>
+    Private Sub cbClass_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbClass.SelectedIndexChanged, cbAuthor.SelectedIndexChanged, cbLevel.SelectedIndexChanged
         Dim newArray As List(Of String)
         Dim cnt As Integer
 
-        SpeakButton(cbClass.Text)
+        SpeakButton(CType(sender, ComboBox).Text)
+        ' Until each of the three lists has a choice there is nothing to look the tags up by.
+        If cbLevel.SelectedIndex < 0 Or cbAuthor.SelectedIndex < 0 Or cbClass.SelectedIndex < 0 Then Exit Sub
 
         newArray = New List(Of String)
         ' clear the tag combo box except for the blank

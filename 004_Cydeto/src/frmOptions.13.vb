@@ -433,6 +433,95 @@ ErrorHandler:
 
     End Sub
 
+    ''' <summary>
+    ''' The description shown follows the chosen checklist item, and Up and Down follow its place.
+    ''' </summary>
+    Private Sub listChkbox_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles listChkbox.SelectedIndexChanged
+        Dim n As Integer = listChkbox.SelectedIndex
+        If n >= 0 And n < tempReviewItems.Length Then
+            discriptionTextbox.Text = tempReviewItems(n).Description
+            If Not DefaultingValues Then OptSpeakButton(CStr(listChkbox.Items(n)))
+        End If
+        EnableReviewButtons()
+    End Sub
+
+    ''' <summary>
+    ''' Ten items at most. frmAddChkItem adds the new item to the list and to tempReviewItems.
+    ''' </summary>
+    Private Sub cmdAddChkbox_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAddChkbox.Click
+        OptSpeakButton(StripAmper(cmdAddChkbox.Text))
+        Dim oldCount As Integer = listChkbox.Items.Count
+        If oldCount >= tempReviewItems.Length Then Exit Sub
+        frmAddChkItem.ShowDialog(Me)
+        If listChkbox.Items.Count > oldCount Then
+            listChkbox.SelectedIndex = listChkbox.Items.Count - 1
+            WritingToolsTabChanged = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' frmRenameChkItem renames the chosen item in the list and in tempReviewItems.
+    ''' </summary>
+    Private Sub cmdRenameChkbox_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRenameChkbox.Click
+        OptSpeakButton(StripAmper(cmdRenameChkbox.Text))
+        If listChkbox.SelectedIndex < 0 Then Exit Sub
+        If frmRenameChkItem.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then WritingToolsTabChanged = True
+    End Sub
+
+    ''' <summary>
+    ''' The items after the chosen one move up a place and the last slot is emptied, so the list
+    ''' and tempReviewItems keep the same order.
+    ''' </summary>
+    Private Sub cmdDeleteChkbox_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDeleteChkbox.Click
+        Dim n As Integer = listChkbox.SelectedIndex
+        OptSpeakButton(StripAmper(cmdDeleteChkbox.Text))
+        If n < 0 Then Exit Sub
+        For i As Integer = n To tempReviewItems.Length - 2
+            tempReviewItems(i) = tempReviewItems(i + 1)
+        Next
+        tempReviewItems(tempReviewItems.Length - 1) = New reviewItem
+        listChkbox.Items.RemoveAt(n)
+        If listChkbox.Items.Count > 0 Then
+            listChkbox.SelectedIndex = Math.Min(n, listChkbox.Items.Count - 1)
+        Else
+            discriptionTextbox.Text = ""
+        End If
+        EnableReviewButtons()
+        WritingToolsTabChanged = True
+    End Sub
+
+    Private Sub cmdDefaultChkbox_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDefaultChkbox.Click
+        OptSpeakButton(StripAmper(cmdDefaultChkbox.Text))
+        Array.Clear(tempReviewItems, 0, tempReviewItems.Length)
+        Array.Copy(gReviewDefauldItems, tempReviewItems, Math.Min(gReviewDefauldItems.Length, tempReviewItems.Length))
+        InitWTListbox()
+        WritingToolsTabChanged = True
+    End Sub
+
+    ''' <summary>
+    ''' Up and Down swap the chosen item with its neighbour, in the list and in tempReviewItems.
+    ''' </summary>
+    Private Sub cmdMoveChkbtn_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdUpChkbtn.Click, cmdDownChkbtn.Click
+        Dim n As Integer = listChkbox.SelectedIndex
+        Dim m As Integer = If(eventSender Is cmdUpChkbtn, n - 1, n + 1)
+        OptSpeakButton(StripAmper(CType(eventSender, Button).Text))
+        If n < 0 Or m < 0 Or m >= listChkbox.Items.Count Then Exit Sub
+        Dim item As reviewItem = tempReviewItems(n)
+        tempReviewItems(n) = tempReviewItems(m)
+        tempReviewItems(m) = item
+        listChkbox.Items(n) = tempReviewItems(n).chkItem
+        listChkbox.Items(m) = tempReviewItems(m).chkItem
+        listChkbox.SelectedIndex = m
+        WritingToolsTabChanged = True
+    End Sub
+
+    ''' <summary>
+    ''' The key mapping pane fills itself the first time it is shown.
+    ''' </summary>
+    Private Sub fraKeyMapping_VisibleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles fraKeyMapping.VisibleChanged
+        If fraKeyMapping.Visible Then InitializeKeyMappingTab()
+    End Sub
+
     Private Sub InitializeKeyMappingTab()
 
         ' The tab is built once, so switching away and back keeps unsaved key edits. After an

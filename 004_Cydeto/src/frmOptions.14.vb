@@ -329,6 +329,23 @@ ErrHandler:
         End If
     End Sub
 
+    ''' <summary>
+    ''' The ticked languages, the one being changed in its new state, become the scan languages
+    ''' saved with the tab: untranslated names joined by "|", as GetScanningLanguages reads them.
+    ''' </summary>
+    Private Sub clbScanlanguages_ItemCheck(ByVal eventSender As Object, ByVal eventArgs As ItemCheckEventArgs) Handles clbScanlanguages.ItemCheck
+        If DefaultingValues Then Exit Sub
+        Dim names As New List(Of String)
+        For i As Integer = 0 To clbScanlanguages.Items.Count - 1
+            Dim ticked As Boolean = If(i = eventArgs.Index, eventArgs.NewValue = CheckState.Checked, clbScanlanguages.GetItemChecked(i))
+            If ticked Then names.Add(UnTranslateLanguageName(CStr(clbScanlanguages.Items(i))))
+        Next
+        tempScanLanguages = String.Join("|", names)
+        ScanLanguageChanged = True
+        ScanningTabChanged = True
+        OptSpeakButton(CStr(clbScanlanguages.Items(eventArgs.Index)) & " " & LocaleModule.GetMsg(If(eventArgs.NewValue = CheckState.Checked, 1031, 1032)))
+    End Sub
+
     Private Sub chkScanLangFollows_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles chkScanLangFollows.CheckStateChanged
         If DefaultingValues Then Exit Sub
 
@@ -359,6 +376,23 @@ ErrHandler:
             msg = GetMsg(7052) 'Scan language follows reading language is off
             OptSpeakButton(msg)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Focus speaks the control's caption, or the current choice of a list; a check box adds
+    ''' whether it is checked.
+    ''' </summary>
+    Private Sub OptionControl_Enter(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CmdHighlightOptions.Enter, cmdEditPrivateSpellCheckDictionary.Enter, cmdWPEditList.Enter,
+            cmdAddChkbox.Enter, cmdDefaultChkbox.Enter, cmdDeleteChkbox.Enter, cmdRenameChkbox.Enter, cmdUpChkbtn.Enter, cmdDownChkbtn.Enter,
+            autoReadingRestartEnabledCheckBox.Enter, chkAutoUpdate.Enter, chkSkipHF.Enter, chkWPAddToSpell.Enter, chkWPAskSpell.Enter,
+            chkWPDictAuto.Enter, chkWPPhoneticSpelling.Enter, chkWPTrainOnTyping.Enter, clbScanlanguages.Enter,
+            icBackColor.Enter, icBackground.Enter, icCaretColor.Enter, icImageColors.Enter, icMagBackColor.Enter, icMagTextColor.Enter,
+            icPageOrientation.Enter, icSectHighlight.Enter, icSelection.Enter, icTextColor.Enter, icWordHighlight.Enter
+        Dim msg As String = StripAmper(CType(eventSender, Control).Text)
+        If TypeOf eventSender Is CheckBox Then
+            msg = msg & " " & LocaleModule.GetMsg(If(CType(eventSender, CheckBox).Checked, 1031, 1032))
+        End If
+        OptSpeakButton(msg)
     End Sub
 
     Private Sub OptSpeakButton(ByRef msg As String)

@@ -315,6 +315,70 @@ MagError:
     End Sub
 
     ''' <summary>
+    ''' A colour, colour scheme or page orientation chosen is kept in its temp value and flagged
+    ''' for saving with its tab; the text colours show in the preview at once.
+    ''' </summary>
+    Private Sub ImageCombo_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles icTextColor.SelectedIndexChanged, icBackColor.SelectedIndexChanged,
+            icWordHighlight.SelectedIndexChanged, icSectHighlight.SelectedIndexChanged, icImageColors.SelectedIndexChanged, icSelection.SelectedIndexChanged,
+            icCaretColor.SelectedIndexChanged, icBackground.SelectedIndexChanged, icMagTextColor.SelectedIndexChanged, icMagBackColor.SelectedIndexChanged,
+            icPageOrientation.SelectedIndexChanged
+        ' ColorsChanged and the Init routines fill the combos with DefaultingValues set.
+        If DefaultingValues Then Exit Sub
+        Dim combo As Controls.ImageCombo.ImageCombo = CType(eventSender, Controls.ImageCombo.ImageCombo)
+        If combo.SelectedIndex < 0 Then Exit Sub
+
+        If combo Is icTextColor Then
+            tempTextColor = GetTextColorFromCombo(icTextColor)
+            TextColorChanged = True
+        ElseIf combo Is icBackColor Then
+            tempBackColor = GetColorFromCombo(icBackColor)
+            TextBackColorChanged = True
+        ElseIf combo Is icWordHighlight Then
+            tempWordHighlight = GetColorFromCombo(icWordHighlight)
+            TextWordColorChanged = True
+        ElseIf combo Is icSectHighlight Then
+            tempSectHighlight = GetColorFromCombo(icSectHighlight)
+            TextSectColorChanged = True
+        ElseIf combo Is icImageColors Then
+            tempImageColorScheme = CShort(combo.SelectedIndex)
+            ImageColorsChanged = True
+            ImageTabChanged = True
+        ElseIf combo Is icSelection Then
+            tempImageSelColor = GetColorFromCombo(icSelection)
+            ImageSelColorChanged = True
+            ImageTabChanged = True
+        ElseIf combo Is icCaretColor Then
+            tempCaretColor = GetColorFromCombo(icCaretColor)
+            CaretColorChanged = True
+            ImageTabChanged = True
+        ElseIf combo Is icBackground Then
+            ' The list starts at Yellow, as in AddImageBackgroundColors.
+            tempImageBackgroundColor = CShort(combo.SelectedIndex + ImageBackgroundColorType.Yellow)
+            ImageBackgroundColorChanged = True
+            ImageTabChanged = True
+        ElseIf combo Is icMagTextColor Then
+            tempMagTextColor = GetColorFromCombo(icMagTextColor)
+            MagTextChanged = True
+            MagnifierTabChanged = True
+        ElseIf combo Is icMagBackColor Then
+            tempMagBackColor = GetColorFromCombo(icMagBackColor)
+            MagBackChanged = True
+            MagnifierTabChanged = True
+        Else
+            ' The items run Rotate0, 90, 180, 270, Auto, as tempScanOrientation counts them.
+            tempScanOrientation = CShort(combo.SelectedIndex)
+            ScanOrientationChanged = True
+            ScanningTabChanged = True
+        End If
+
+        If combo Is icTextColor Or combo Is icBackColor Or combo Is icWordHighlight Or combo Is icSectHighlight Then
+            TextTabChanged = True
+            UpdatePreviewColors()
+        End If
+        OptSpeakButton(combo.Text)
+    End Sub
+
+    ''' <summary>
     ''' Marks every font setting as changed, so the whole preset is applied on save.
     ''' </summary>
     Private Sub DefaultFonts()

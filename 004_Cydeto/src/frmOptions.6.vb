@@ -180,6 +180,29 @@ ErrHandler:
             OptSpeakButton(chkWPPhoneticSpelling.Text & " " & LocaleModule.GetMsg(1032))
         End If
     End Sub
+
+    ''' <summary>
+    ''' Skipping headers and footers, restarting reading where it stopped and automatic updates:
+    ''' each is kept in its temp value and flagged for saving with its tab.
+    ''' </summary>
+    Private Sub chkSkipHF_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSkipHF.CheckStateChanged, autoReadingRestartEnabledCheckBox.CheckStateChanged, chkAutoUpdate.CheckStateChanged
+        If DefaultingValues Then Exit Sub
+        Dim chk As CheckBox = CType(eventSender, CheckBox)
+        If chk Is chkSkipHF Then
+            tempSkipHF = (chk.CheckState <> 0)
+            SkipHFChanged = True
+            ReadingTabChanged = True
+        ElseIf chk Is autoReadingRestartEnabledCheckBox Then
+            tempAutoReadingRestartEnabled = (chk.CheckState <> 0)
+            autoReadingRestartEnabledChanged = True
+            ReadingTabChanged = True
+        Else
+            tempAutoUpdate = (chk.CheckState <> 0)
+            AutoUpdateChanged = True
+            GeneralTabChanged = True
+        End If
+        OptSpeakButton(StripAmper(chk.Text) & " " & LocaleModule.GetMsg(If(chk.Checked, 1031, 1032)))
+    End Sub
     Private Sub SaveWordPredictionTabChanges()
         Dim bUpdateToggle As Boolean
         ' If the tab was never initialized, its checkboxes do not hold the current settings, so

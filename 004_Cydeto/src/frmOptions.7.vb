@@ -83,7 +83,7 @@ ErrorHandler:
             tempSpeed = GetSpeedForLanguage(nLangID)
         End If
 
-        speakerSpeedKSliderControl.SetCurrentValue(tempSpeed)
+        _speakerSpeedKSliderControl.SetCurrentValue(tempSpeed)
         txtWPM.Text = CStr(tempSpeed)
         txtTestSpeech.Text = GetSpeechSampleText(tempSpeaker)
         InitSpeakerList(tempSpeaker, nLangID)

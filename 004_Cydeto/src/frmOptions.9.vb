@@ -127,6 +127,19 @@ err_handler:
 			OptSpeakButton(LocaleModule.GetMsg(5886))
 		End If
 	End Sub
+
+	''' <summary>
+	''' Like the image reader buttons: the button being selected stores its PDF mode, 1 or 2.
+	''' </summary>
+	Private Sub optPDFMode1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optPDFMode1.CheckedChanged, optPDFMode2.CheckedChanged
+		If DefaultingValues Then Exit Sub
+		If sender.Checked Then
+			tempPDFHandlingMode = If(sender Is optPDFMode1, 1, 2)
+			PDFHandlingModeChanged = True
+			ScanningTabChanged = True
+			OptSpeakButton(StripAmper(sender.Text))
+		End If
+	End Sub
 	
 	Private Sub optImageReaderKeepImage1_Enter(ByVal sender As System.Object, ByVal eventArgs As System.EventArgs) Handles optImageReaderKeepImage1.Enter
 		

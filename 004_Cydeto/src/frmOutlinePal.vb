@@ -141,7 +141,7 @@ Public Class frmOutlinePal
         outlineCMUndo = New ConceptMapUndo
 
         ' Cleared here and set again on closing only when undo snapshots were taken.
-        Document.Item(ctag).outlineClosedDirty = False
+        Document(ctag).outlineClosedDirty = False
 
     End Sub ' frmOutlinePal_Load
 
@@ -161,7 +161,7 @@ Public Class frmOutlinePal
             ' flag goes on the document before the snapshots are dropped; a ctag of 0 or less
             ' skips it.
             If outlineCMUndo.UndoCount > 0 And ctag > 0 Then
-                Document.Item(ctag).outlineClosedDirty = True
+                Document(ctag).outlineClosedDirty = True
             End If
             outlineCMUndo.ClearUndo()
         End If
@@ -207,7 +207,7 @@ Public Class frmOutlinePal
 
             If Not node Is Nothing Then
                 'save outliene before any change happen
-                Document.Item(ctag).OutlineToConMap()
+                Document(ctag).OutlineToConMap()
                 SetUndoPoint()
 
                 Dim newcn As New ConceptNode
@@ -262,7 +262,7 @@ Public Class frmOutlinePal
 
                 SetUndoPoint()
                 'save outliene before any change happen
-                Document.Item(ctag).OutlineToConMap()
+                Document(ctag).OutlineToConMap()
                 Dim newcn As New ConceptNode
                 cm.AddConcept(newcn)
                 Dim curSelType As Integer = .SelFType
@@ -1456,7 +1456,7 @@ Public Class frmOutlinePal
                     On Error GoTo whoops
                     .Alignment = 0
 
-                    If Document.Item(ActiveDocumentTag()).autoSpellEnabled Then
+                    If Document(ActiveDocumentTag()).autoSpellEnabled Then
                         Dim firstPos As Integer = OutLineTextBox.SelStart
                         Dim lastPos As Integer = OutLineTextBox.SelStart + OutLineTextBox.SelLength - 2
                         autoSpell.autoSpellRecheckRange(OutLineTextBox, firstPos, lastPos)
@@ -1547,7 +1547,7 @@ Public Class frmOutlinePal
                         OutLineTextBox.SelLength = 0
 
                         OutLineTextBox.SelFText = cn.Note.RTFText
-                        If Document.Item(ActiveDocumentTag()).autoSpellEnabled Then
+                        If Document(ActiveDocumentTag()).autoSpellEnabled Then
                             Dim firstPos As Integer = OutLineTextBox.SelStart
                             Dim lastPos As Integer = OutLineTextBox.SelStart + OutLineTextBox.SelLength - 2
                             autoSpell.autoSpellRecheckRange(OutLineTextBox, firstPos, lastPos)
@@ -1883,7 +1883,7 @@ whoops:
                 .FontBackColor = System.Drawing.ColorTranslator.FromOle(GetColor(gBackColor))
                 .FontSubSup = 0
 
-                If Document.Item(ActiveDocumentTag()).autoSpellEnabled Then
+                If Document(ActiveDocumentTag()).autoSpellEnabled Then
                     Dim firstPos As Integer = OutLineTextBox.SelStart
                     Dim lastPos As Integer = OutLineTextBox.SelStart + OutLineTextBox.SelLength - 2
                     autoSpell.autoSpellRecheckRange(OutLineTextBox, firstPos, lastPos)
@@ -2388,7 +2388,7 @@ whoops:
 
         Dim ctag As Short = ActiveDocumentTag()
 
-        With Document.Item(ctag)
+        With Document(ctag)
             Dim node As ConceptNode = cm.nodeAt(.TextBox3.CurPar)
 
             .TextBox3.CurPar = node.ParNumber
@@ -2398,7 +2398,7 @@ whoops:
             .TextBox3.SelToChar = 30000
 
             .entireNodeSelected = True
-            .outlinePal.checkDeleteStatus(node)
+            checkDeleteStatus(node)
         End With
     End Sub ' SelectAllTopics
 

@@ -255,6 +255,40 @@ UserBreak:
 	End Sub
 
 	''' <summary>
+	''' Replaces every match from the start of the first page to the end of the last, forward
+	''' whatever the direction chosen, so a replacement is never searched again. Esc stops it.
+	''' </summary>
+	Private Sub cmdReplaceAll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdReplaceAll.Click
+		If gReplaceDialogSearching Then Exit Sub
+		If NoActiveDocument() Then Exit Sub
+		If txtSearch.Text = "" Then Exit Sub
+		gReadDocTag = ActiveDocumentTag()
+		If SRInText() And Not Document(gReadDocTag).IsEditable() Then Exit Sub
+
+		StartSearch()
+		ReplacingAll = True
+		Dim saveDirection As Boolean = Direction
+		Direction = True
+		With Document(gReadDocTag)
+			If .CurrentPage IsNot Nothing AndAlso .CurrentPage.PageNumber <> 1 Then GoToPage(gReadDocTag, 1, False, False)
+			If SRInText() Then
+				TextBoxSelect(gReadDocTag, 0, 0)
+			Else
+				.gSelectStartWord = 1
+				.gSelectLength = 0
+			End If
+		End With
+		Do While FindNext(gReadDocTag)
+			ReplaceSelection(txtSearch.Text, txtReplace.Text)
+			If CheckForInterruption() Then Exit Do
+		Loop
+		SaveCurrentOCRPage(gReadDocTag)
+		Direction = saveDirection
+		ReplacingAll = False
+		EndSearch()
+	End Sub
+
+	''' <summary>
 	''' SearchReplaceInterrupted is 0 for none, 1 for requested and 2 for confirmed. Only 2 returns
 	''' True. Answering No resets it to 0 and the search goes on.
 	''' </summary>

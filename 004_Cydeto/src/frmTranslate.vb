@@ -62,15 +62,15 @@ Friend Class frmTranslate
         ' A selection counts if either the text box or the document's own selection length is
         ' positive.
         If intDoc > 0 Then 'JAWS needs SelLenght to work properly when OCR
-            If captureModule.Document.Item(intDoc).TextBox.SelLength > 0 Or _
-              captureModule.Document.Item(intDoc).gSelectLength > 0 Then 'Use selection
-                strTextForTranslation = captureModule.Document.Item(intDoc).GetSelWord(True)
+            If captureModule.Document(intDoc).TextBox.SelLength > 0 Or _
+              captureModule.Document(intDoc).gSelectLength > 0 Then 'Use selection
+                strTextForTranslation = captureModule.Document(intDoc).GetSelWord(True)
             Else 'Find the paragraph orientation around the current start word.
                 ' it worked better as a whole rather then piecemeal...
-                If captureModule.Document.Item(intDoc).IsDisplayingKePubReaderControl Then
-                    strTextForTranslation = captureModule.Document.Item(intDoc).kEpubReader.GetCurrentlySelectedText
-                ElseIf captureModule.Document.Item(intDoc).IsDisplayingText = True Then
-                    strTextForTranslation = TextBoxModule.GetCurrentParagraph(captureModule.Document.Item(intDoc).TextBox)
+                If captureModule.Document(intDoc).IsDisplayingKePubReaderControl Then
+                    strTextForTranslation = captureModule.Document(intDoc).kEpubReader.GetCurrentlySelectedText
+                ElseIf captureModule.Document(intDoc).IsDisplayingText = True Then
+                    strTextForTranslation = TextBoxModule.GetCurrentParagraph(captureModule.Document(intDoc).TextBox)
                 Else
                     If IsFeatureChecked(ButtonFeature.ZoneEdit) Then
                         strTextForTranslation = ""
@@ -81,10 +81,10 @@ Friend Class frmTranslate
 
                         x = 0
                         y = 0
-                        Dim intWrdPos As Integer = captureModule.Document.Item(intDoc).gSelectStartWord
+                        Dim intWrdPos As Integer = captureModule.Document(intDoc).gSelectStartWord
                         ' A start word beyond the page's word count is placed just past the end of
                         ' the page string.
-                        If intWrdPos > VirWordCount(gReadDocTag, OcrPage(captureModule.Document.Item(intDoc).NumOcrPage)) Then
+                        If intWrdPos > VirWordCount(gReadDocTag, OcrPage(captureModule.Document(intDoc).NumOcrPage)) Then
                             intWrdPos = FullPageLength + 1
                         Else
                             intWrdPos = CharFromVirWord(intWrdPos)
@@ -517,7 +517,7 @@ ErrHandler:
             If (gToLangCode > 0) Then
                 captureModule.Document(srcDocID).TextBox.NTag = gToLangCode + &H50000000
             End If
-            captureModule.Document.Item(srcDocID).TextBox.Text = strOpen
+            captureModule.Document(srcDocID).TextBox.Text = strOpen
         End If
 
         SetFileGUIState(srcDocID, False)

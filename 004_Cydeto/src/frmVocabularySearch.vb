@@ -264,6 +264,64 @@ L0:
     End Function
 
 
+    ''' <summary>
+    ''' Finds the next place in the document where the chosen entry occurs (whole word, any case).
+    ''' </summary>
+    Private Sub cmdFindNextWord_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFindNextWord.Click
+        stopSpeaking()
+        myStatus("")
+        If ActiveDocumentTag() = 0 Then
+            myStatus(GetMsg(8606))
+        ElseIf currWord < NWords Then
+            If Not VLfindNext(dlgEntries(currWord).Word, Not Document(ActiveDocumentTag()).IsDisplayingText()) Then myStatus(GetMsg(8059))
+        End If
+    End Sub
+
+
+    ''' <summary>
+    ''' Reads on through the document's text from the selection to the next word of the list, selects
+    ''' it and shows its entry and related words. Image pages have no text to read through.
+    ''' </summary>
+    Private Sub cmdFindNextFromList_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFindNextFromList.Click
+        Dim srcTextBox As AxATX45Lib.AxATX45
+        Dim txtEnd As Integer
+        Dim wordStart As Integer
+        Dim listWord As String
+        Dim helpString As String = ""
+
+        stopSpeaking()
+        myStatus("")
+        If ActiveDocumentTag() = 0 Then
+            myStatus(GetMsg(8606))
+            Exit Sub
+        End If
+        If Not Document(ActiveDocumentTag()).IsDisplayingText() Or KWordPredictionEngine Is Nothing Then
+            myStatus(GetMsg(8059))
+            Exit Sub
+        End If
+        srcTextBox = Document(ActiveDocumentTag()).TextBox
+        txtEnd = srcTextBox.TextLength
+        srcTextBox.SelStart = srcTextBox.SelStart + srcTextBox.SelLength
+        srcTextBox.SelLength = 0
+        Do While srcTextBox.SelStart < txtEnd
+            wordStart = srcTextBox.SelStart
+            listWord = VLtextGetNextWord(srcTextBox, txtEnd)
+            If Len(listWord) > 1 AndAlso KWordPredictionEngine.GetWordDescription(VLlistName, listWord, helpString) Then
+                srcTextBox.SelLength = 0
+                srcTextBox.SelStart = wordStart
+                srcTextBox.SelLength = Len(listWord)
+                loadEntryList(listWord, VLlistName)
+                If cmdFindNextWord.Visible Then cmdFindNextWord.Text = GetMsg(8598) & listWord & """"
+                Exit Sub
+            End If
+            VLtextSkipWhite(srcTextBox, txtEnd)
+        Loop
+        ' No word of the list after the selection; the caret is left at the end of the text.
+        srcTextBox.SelLength = 0
+        myStatus(GetMsg(8059))
+    End Sub
+
+
     Private Sub cmdHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdHelp.Click
         HelpTopic("dboxes/edit_menu/db_find_vocab_words")
     End Sub

@@ -339,7 +339,7 @@ ErrHandler:
         End If
 
         'set the dialog box properties
-        MyFileName = FileDialog(GetFile.OpenDialogType.fsDlgOpen, GetMsg(8666), 0, "", CurDir)
+        MyFileName = FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, GetMsg(8666), 0, "", CurDir)
 
         ' if the user selects a file then open
         If MyFileName = "" Then

@@ -18,7 +18,7 @@ Module search
 		gReadDocTag = DocIndex
 		Call AssureReadingString(gReadDocTag)
 		
-		With Document.Item(gReadDocTag)
+		With Document(gReadDocTag)
 			' Any runtime error below jumps to L0, which leaves the result False.
 			On Error GoTo L0
 			LastWordOnPage = .NumOcrPage
@@ -30,7 +30,7 @@ Module search
 				Else
 					fromWord = .gSelectStartWord
 				End If
-				toWord = OCR.VirWordCount(gReadDocTag, OCR.OcrPage.Item(LastWordOnPage))
+				toWord = OCR.VirWordCount(gReadDocTag, OCR.OcrPage(LastWordOnPage))
 				direction = 1
 			Else
 				If .gSelectLength > 0 Then
@@ -211,7 +211,7 @@ L0:
 	
 	Public Function SRInText() As Boolean
 		
-		Dim d As frmChildDoc = Document.Item(ActiveDocumentTag())
+		Dim d As frmChildDoc = Document(ActiveDocumentTag())
 		
 		With d
 			If d.TextBox1.Visible Then
@@ -247,7 +247,7 @@ L0:
 		Dim OriginalText() As String
 		Dim Spaces As String
 		Dim fromChar, toChar As Integer
-		With Document.Item(gReadDocTag)
+		With Document(gReadDocTag)
 			Call .MarkDirty()
 			' While a text box is shown or underlying text is being edited, the replacement goes
 			' into the text selection instead of the OCR words.
@@ -361,8 +361,8 @@ L0:
 		If InStr(SearchFor, " ") > 0 Then SearchFor = TextBeingReplaced
 		
 		Dim currentWord As VWord
-		If gVirValid = False Then VirBuild(OCR.OcrPage(Document.Item(DocTag).NumOcrPage), DocTag, False)
-		currentWord = OCR.VirGetWordN(DocTag, OCR.OcrPage(Document.Item(DocTag).NumOcrPage), CurrentOCRWord)
+		If gVirValid = False Then VirBuild(OCR.OcrPage(Document(DocTag).NumOcrPage), DocTag, False)
+		currentWord = OCR.VirGetWordN(DocTag, OCR.OcrPage(Document(DocTag).NumOcrPage), CurrentOCRWord)
 		
 		Call OCR.VirSetWordNText(DocTag, CurrentOCRWord, srReplaceSubString(currentWord.text, SearchFor, TextToInsert))
 	End Sub
@@ -415,8 +415,8 @@ LeaveLoop2:
 	
 	Public Sub AppendToOCRWord(ByVal DocIndex As Short, ByVal CurrentOCRWord As Short, ByVal TextToAppend As String)
 		
-		If gVirValid = False Then VirBuild(OCR.OcrPage(Document.Item(DocIndex).NumOcrPage), DocIndex, False)
-		Dim currentWord As VWord = OCR.VirGetWordN(DocIndex, OCR.OcrPage(Document.Item(DocIndex).NumOcrPage), CurrentOCRWord)
+		If gVirValid = False Then VirBuild(OCR.OcrPage(Document(DocIndex).NumOcrPage), DocIndex, False)
+		Dim currentWord As VWord = OCR.VirGetWordN(DocIndex, OCR.OcrPage(Document(DocIndex).NumOcrPage), CurrentOCRWord)
 		
 		If currentWord.WordID < 0 Then
 			Call OCR.VirSetWordNText(DocIndex, CurrentOCRWord, currentWord.text & " " & TextToAppend)

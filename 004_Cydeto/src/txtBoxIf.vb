@@ -157,6 +157,24 @@ Module txtBoxIf
 			End Set
 		End Property
 
+		Public Function GetLineHeight() As Integer Implements tbInterface.GetLineHeight
+			' Height of one space in the font at the caret, or in the control's font where the
+			' selection mixes fonts.
+			Dim fnt As Font = If(atx.FontSize > 0 AndAlso atx.FontName <> "", New Font(atx.FontName, atx.FontSize), atx.Font)
+			Return TextRenderer.MeasureText(" ", fnt).Height
+		End Function
+
+		' Word stepping as in tbRichTextBox, through this wrapper's selection.
+		Public Function GetNextWord(ByVal stPos As Integer, ByRef stWPos As Integer, ByRef ndWPos As Integer) As String Implements tbInterface.GetNextWord
+			Return tbRichTextBox.NextWordIn(Me, stPos, stWPos, ndWPos)
+		End Function
+		Public Function GetPrevWord(ByVal mxPos As Integer, ByRef stWPos As Integer, ByRef ndWPos As Integer) As String Implements tbInterface.GetPrevWord
+			Return tbRichTextBox.PrevWordIn(Me, mxPos, stWPos, ndWPos)
+		End Function
+		Public Function GetBoundedText(ByVal stPos As Integer, ByVal ndPos As Integer) As String Implements tbInterface.GetBoundedText
+			Return tbRichTextBox.BoundedTextIn(Me, stPos, ndPos)
+		End Function
+
 	End Class
 
 	Public Class tbRichTextBox
@@ -265,14 +283,18 @@ Module txtBoxIf
 			End Set
 		End Property
 		Public Function GetNextWord(ByVal stPos As Integer, ByRef stWPos As Integer, ByRef ndWPos As Integer) As String Implements tbInterface.GetNextWord
-			Dim ln As Integer = rtb.TextLength
+			Return NextWordIn(Me, stPos, stWPos, ndWPos)
+		End Function
+		' Shared with tbATX: works through the wrapper's own selection, which it saves and restores.
+		Friend Shared Function NextWordIn(ByVal tb As tbInterface, ByVal stPos As Integer, ByRef stWPos As Integer, ByRef ndWPos As Integer) As String
+			Dim ln As Integer = tb.TextLength
 			If stPos >= ln Then Return ""
-			Dim selPos As Integer = rtb.SelectionStart
-			Dim selLen As Integer = rtb.SelectionLength
+			Dim selPos As Integer = tb.SelStart
+			Dim selLen As Integer = tb.SelLength
 			' The control's own selection is used as a read window. The caller's selection is
 			' saved above and restored before returning, but the selection moves, and its events
 			' fire, during the scan.
-			rtb.SelectionLength = 0
+			tb.SelLength = 0
 			Dim cPos As Integer = stPos
 			Dim onWord As Boolean = False
 			Dim chNum As Short = 0
@@ -285,10 +307,10 @@ Module txtBoxIf
 				If (chNum >= twoPage.Length) Then
 					'need more text - read next 100
 					cPos = cPos + twoPage.Length
-					rtb.SelectionStart = cPos
-					rtb.SelectionLength = 100
-					twoPage = rtb.SelectedText
-					rtb.SelectionLength = 0
+					tb.SelStart = cPos
+					tb.SelLength = 100
+					twoPage = tb.SelText
+					tb.SelLength = 0
 					chNum = 0
 				End If
 				' The chunk came back empty, so the end of the text was reached.
@@ -314,15 +336,18 @@ Module txtBoxIf
 			' ndWPos is one past the last character, because the loop stops on the separator or at
 			' the text end.
 			If (onWord = True) Then ndWPos = cPos + chNum
-			rtb.SelectionLength = selLen
-			rtb.SelectionStart = selPos
+			tb.SelLength = selLen
+			tb.SelStart = selPos
 			Return word
 		End Function
 		Public Function GetPrevWord(ByVal mxPos As Integer, ByRef stWPos As Integer, ByRef ndWPos As Integer) As String Implements tbInterface.GetPrevWord
+			Return PrevWordIn(Me, mxPos, stWPos, ndWPos)
+		End Function
+		Friend Shared Function PrevWordIn(ByVal tb As tbInterface, ByVal mxPos As Integer, ByRef stWPos As Integer, ByRef ndWPos As Integer) As String
 			If mxPos < 0 Then Return ""
-			Dim selPos As Integer = rtb.SelectionStart
-			Dim selLen As Integer = rtb.SelectionLength
-			rtb.SelectionLength = 0
+			Dim selPos As Integer = tb.SelStart
+			Dim selLen As Integer = tb.SelLength
+			tb.SelLength = 0
 			' Starts one past mxPos so the window read below ends with the character at mxPos.
 			Dim cPos As Integer = mxPos + 1
 			Dim onWord As Boolean = False
@@ -334,12 +359,12 @@ Module txtBoxIf
 					'need more text - read prev 100
 					stPos = cPos - 100
 					If (stPos < 0) Then stPos = 0
-					rtb.SelectionStart = stPos
-					rtb.SelectionLength = cPos - stPos
-					twoPage = rtb.SelectedText
+					tb.SelStart = stPos
+					tb.SelLength = cPos - stPos
+					twoPage = tb.SelText
 					' From here cPos is the box position of twoPage's first character.
 					cPos = stPos
-					rtb.SelectionLength = 0
+					tb.SelLength = 0
 					chNum = twoPage.Length - 1
 				End If
 				If (chNum < 0) Then Exit Do
@@ -362,25 +387,28 @@ Module txtBoxIf
 			' chNum stops on the separator before the word, or at -1, so the word begins one
 			' position later.
 			If (onWord = True) Then stWPos = cPos + chNum + 1
-			rtb.SelectionStart = selPos
-			rtb.SelectionLength = selLen
+			tb.SelStart = selPos
+			tb.SelLength = selLen
 			Return word
 		End Function
 
 		Public Function GetBoundedText(ByVal stPos As Integer, ByVal ndPos As Integer) As String Implements tbInterface.GetBoundedText
+			Return BoundedTextIn(Me, stPos, ndPos)
+		End Function
+		Friend Shared Function BoundedTextIn(ByVal tb As tbInterface, ByVal stPos As Integer, ByVal ndPos As Integer) As String
 			'return the text between positions stPos and ndPos if it all exists in the box
-			If ((ndPos < stPos) Or (stPos < 0) Or (stPos > rtb.TextLength)) Then
+			If ((ndPos < stPos) Or (stPos < 0) Or (stPos > tb.TextLength)) Then
 				Return ""
 			Else
-				Dim selPos As Integer = rtb.SelectionStart
-				Dim selLen As Integer = rtb.SelectionLength
-				rtb.SelectionLength = 0
-				rtb.SelectionStart = stPos
-				rtb.SelectionLength = (ndPos - stPos) + 1
-				Dim words As String = rtb.SelectedText
-				rtb.SelectionLength = 0
-				rtb.SelectionStart = selPos
-				rtb.SelectionLength = selLen
+				Dim selPos As Integer = tb.SelStart
+				Dim selLen As Integer = tb.SelLength
+				tb.SelLength = 0
+				tb.SelStart = stPos
+				tb.SelLength = (ndPos - stPos) + 1
+				Dim words As String = tb.SelText
+				tb.SelLength = 0
+				tb.SelStart = selPos
+				tb.SelLength = selLen
 				Return words
 			End If
 		End Function

@@ -267,8 +267,8 @@ Namespace ModernUI
             AddHandler MenuBar.ItemAdded, Sub(sender, args) ChangeColorOfMdiChildWindowControlButtons(CType(args.Item, ToolStripMenuItem))
 
             ' Fix some DockStyle issues.
-            EnsureDockingOrder(Me, StatusStrip, MenuBar, Ribbon, TopToolbarHolder,
-                               StartScreen, LeftToolbarHolder, FindBar, pageTNail)
+            Me.EnsureDockingOrder(StatusStrip, MenuBar, Ribbon, TopToolbarHolder,
+                                  StartScreen, LeftToolbarHolder, FindBar, pageTNail)
 
             ' Resume layout since docking order has been fixed.
             Me.ResumeLayout()
@@ -1740,7 +1740,7 @@ Namespace ModernUI
                                                           Dim scanGroup = CType(toolbar.GetButtonGroup(ToolbarButtonType.Scan), ScanButton)
 
                                                           If scanGroup IsNot Nothing Then
-                                                              TransitionItem(scanGroup.StartScanButton, state)
+                                                              TransitionItem(scanGroup.ScanButton, state)
                                                           End If
                                                       End Sub)
 
@@ -2708,6 +2708,53 @@ Namespace ModernUI
                     Case ButtonFeature.StartReadingAlternative
                         ' Do nothing
                     Case ButtonFeature.ButtonFeatureNotFound
+                        ' Do nothing
+                    ' The older window's menus, hot keys and right-button items; this form has no
+                    ' control for them.
+                    Case ButtonFeature.ImportFile, ButtonFeature.ExportFile, ButtonFeature.OpenWith,
+                         ButtonFeature.OpenWithPDF2KES, ButtonFeature.OpenWithTagKES,
+                         ButtonFeature.SwitchUILanguage, ButtonFeature.ExternalSupport,
+                         ButtonFeature.SupportBrivodor, ButtonFeature.SupportSelvovex,
+                         ButtonFeature.SupportSensotec, ButtonFeature.SupportLexima,
+                         ButtonFeature.ReadBackward, ButtonFeature.ToggleSpeechPaused,
+                         ButtonFeature.SetFullPage, ButtonFeature.SetDocumentView,
+                         ButtonFeature.SetParagraph, ButtonFeature.DictateText,
+                         ButtonFeature.SetSentence, ButtonFeature.ToggleLineIndicatorColor,
+                         ButtonFeature.TranslateAloud, ButtonFeature.SetWord,
+                         ButtonFeature.ColorizeTabWord, ButtonFeature.ColorizeMouseWord,
+                         ButtonFeature.ReadTypingEcho, ButtonFeature.ToggleMouseEcho,
+                         ButtonFeature.BackForwardEcho, ButtonFeature.ToggleTypingEcho,
+                         ButtonFeature.ReadNote, ButtonFeature.EditNote,
+                         ButtonFeature.InsertWriteRecord, ButtonFeature.ShowInstantHelpWindow,
+                         ButtonFeature.SearchReplace, ButtonFeature.CopyText, ButtonFeature.CutText,
+                         ButtonFeature.PasteText, ButtonFeature.SelectAllText,
+                         ButtonFeature.ChangeDocumentView, ButtonFeature.ToggleWordHighlight,
+                         ButtonFeature.NewFile, ButtonFeature.OpenFile, ButtonFeature.SaveFile,
+                         ButtonFeature.PrintFile, ButtonFeature.CloseFile, ButtonFeature.InsertTab,
+                         ButtonFeature.ShowHelpPage2, ButtonFeature.ShowUndoOptions,
+                         ButtonFeature.ShowSpeechCenter, ButtonFeature.ExitApp,
+                         ButtonFeature.RedoTextFormat, ButtonFeature.LoadSystemBookshelf,
+                         ButtonFeature.ShowCurrentBookmark, ButtonFeature.ManageBookmarks,
+                         ButtonFeature.ManageSpeechDictionary, ButtonFeature.RestartReader,
+                         ButtonFeature.HyperLinkInsert, ButtonFeature.ToggleLineColorBackColor,
+                         ButtonFeature.ToggleLineIndicator, ButtonFeature.ToggleLineColor,
+                         ButtonFeature.TTSReadAloudPause, ButtonFeature.TTSFastRewind,
+                         ButtonFeature.TTSFastForward, ButtonFeature.TTSReadaHead,
+                         ButtonFeature.TTSReadBack, ButtonFeature.TTSRepeatLast,
+                         ButtonFeature.ProofRead, ButtonFeature.ShowHideDiagram,
+                         ButtonFeature.ShowHideOutline, ButtonFeature.FirstPage,
+                         ButtonFeature.LastPage, ButtonFeature.ProduceStudyGuide,
+                         ButtonFeature.FileSend, ButtonFeature.ViewBibliography,
+                         ButtonFeature.AddZoneNote, ButtonFeature.ViewImageNotes,
+                         ButtonFeature.AddImgNote, ButtonFeature.AnnotationPointer,
+                         ButtonFeature.AnnotationStickyNote, ButtonFeature.AnnotationLine,
+                         ButtonFeature.AnnotationHighlightOn, ButtonFeature.AnnotationCircle,
+                         ButtonFeature.AnnotationTextBox, ButtonFeature.AnnotationEraseSelected,
+                         ButtonFeature.Pencil, ButtonFeature.MarkerPen, ButtonFeature.FeltTipMarker,
+                         ButtonFeature.LineThinner, ButtonFeature.LineThicker, ButtonFeature.Eraser,
+                         ButtonFeature.Highlighter, ButtonFeature.ScreenCapture,
+                         ButtonFeature.ReadingHighlighter, ButtonFeature.Hyperlink,
+                         ButtonFeature.EnableAutoSpell
                         ' Do nothing
                     Case Else
                         ' Only ButtonFeature values with no case above reach this line. A value

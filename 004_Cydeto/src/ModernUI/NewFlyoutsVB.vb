@@ -33,7 +33,7 @@ Namespace ModernUI
             DisabledImage = My.Resources.ModernUI.tool_btn_draft0_disabled
             FocusOverlay = My.Resources.ModernUI.tool_double_focus
 
-            SetDescription(Me, toolTip, GetMsg(9822)) '"New"
+            Me.SetDescription(toolTip, GetMsg(9822)) '"New"
 
             Flyout = New NewFlyout(Me)
         End Sub
@@ -130,7 +130,7 @@ Namespace ModernUI
             FocusOverlay = My.Resources.ModernUI.tool_double_focus
             Size = My.Resources.ModernUI.tool_btn_open_0.Size
 
-            SetDescription(Me, toolTip, GetMsg(8431)) 'Open
+            Me.SetDescription(toolTip, GetMsg(8431)) 'Open
 
             Flyout = New OpenFlyout(Me)
         End Sub

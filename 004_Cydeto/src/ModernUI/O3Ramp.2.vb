@@ -45,8 +45,8 @@ Namespace ModernUI
             ' must be assigned before this runs, and assigning it a new object later will not
             ' redirect these menu items.
             AddHandler mf.TopScanToolbar.ScannerSetupMenu.SelectScanner.Click, AddressOf theBridge.SelectScanner
-            AddHandler mf.TopScanToolbar.ScannerSetupMenu.ScannedPageSize.Click, AddressOf theBridge.ScannerSetupPageSize
-            AddHandler mf.TopScanToolbar.ScannerSetupMenu.ScannerOptimization.Click, AddressOf theBridge.ScannerOptimization
+            AddHandler mf.TopScanToolbar.ScannerSetupMenu.ScannedPageSize.Click, AddressOf theBridge.SetScannedImageSize
+            AddHandler mf.TopScanToolbar.ScannerSetupMenu.ScannerOptimization.Click, AddressOf theBridge.OptimizeScan
             AddHandler mf.TopScanToolbar.ZoneEditorButton.Click, Sub() EditOrCreateZones()
             AddHandler mf.TopScanToolbar.HeaderFooterButton.Click, Sub() EditOrCreateHeaderFooter()
             AddHandler mf.TopScanToolbar.EditUnderlyingTextButton.Click, Sub() DoEditUnderlyingTextClick()
@@ -104,18 +104,18 @@ Namespace ModernUI
             ' Buttons already on the toolbar are hooked by the call above. This event covers only
             ' buttons added later, so both steps are needed.
             AddHandler toolbar.ButtonAdded, AddressOf HookupLeftToolbarButton
-            AddHandler toolbar.ToolbarChanged, Sub() form.UpdateToolbarLayout()
-            ' SavingToolbarSet and FinishSavingToolbarSet bracket toolbar.Save. Keep that order,
+            AddHandler toolbar.ToolbarChanged, Sub() form.PerformLayout()
+            ' SavingToolbarSet and FinishSavingToolbarSet bracket the prompted save. Keep that order,
             ' and keep it the same in the ToolbarMenu handler below.
             AddHandler toolbar.ToolMenu.SaveToolbarSet.Click, Sub() ' save the set
                                                                   SavingToolbarSet()
-                                                                  toolbar.Save()
+                                                                  ModernToolbarSet.PromptUserToSaveToolbarSet(form)
                                                                   FinishSavingToolbarSet()
                                                               End Sub
             AddHandler toolbar.ToolMenu.LoadToolbarSet.Click, Sub() LoadToolbarSet(toolbar)
             AddHandler toolbar.ToolbarMenu.SaveToolbarSet.Click, Sub() ' save the set
                                                                      SavingToolbarSet()
-                                                                     toolbar.Save()
+                                                                     ModernToolbarSet.PromptUserToSaveToolbarSet(form)
                                                                      FinishSavingToolbarSet()
                                                                  End Sub
             AddHandler toolbar.ToolbarMenu.LoadToolbarSet.Click, Sub() LoadToolbarSet(toolbar)

@@ -158,7 +158,7 @@ Namespace ModernUI
                     ' Both start buttons share DoScanNew and both cancel buttons share
                     ' DoScanCancel. They differ only in the feature that controls their enabled,
                     ' checked and visible state.
-                    HookupLeftToolbarButton(buttongroup.StartScanButton, AddressOf DoScanNew, ButtonFeature.StartScan)
+                    HookupLeftToolbarButton(buttongroup.ScanButton, AddressOf DoScanNew, ButtonFeature.StartScan)
                     HookupLeftToolbarButton(buttongroup.ColorScanButton, AddressOf DoScanNew, ButtonFeature.StartColorScan)
                     HookupLeftToolbarButton(buttongroup.CancelScanButton, AddressOf DoScanCancel, ButtonFeature.CancelScan)
                     HookupLeftToolbarButton(buttongroup.CancelColorScanButton, AddressOf DoScanCancel, ButtonFeature.CancelColorScan)
@@ -191,7 +191,7 @@ Namespace ModernUI
                     ' theBridge must already be set when this runs. The delegate binds to the
                     ' instance held now, so replacing theBridge later does not update this button.
                     ' The same applies to the other theBridge handlers.
-                    HookupLeftToolbarButton(button, AddressOf theBridge.useColorClick, ButtonFeature.UseColor)
+                    HookupLeftToolbarButton(button, AddressOf theBridge.ToggleColorScan, ButtonFeature.UseColor)
 
                 Case ToolbarButtonType.DoubleSided
                     HookupLeftToolbarButton(toolbar.GetImageButton(buttonType), AddressOf ToggleDuplexScan, ButtonFeature.SpellCheck)
@@ -213,7 +213,7 @@ Namespace ModernUI
 
                 Case ToolbarButtonType.SpellWord
                     Dim button As ModernControls.ImageButton = toolbar.GetImageButton(buttonType)
-                    HookupLeftToolbarButton(button, AddressOf theBridge.SpellWordClick, ButtonFeature.SpellWord)
+                    HookupLeftToolbarButton(button, AddressOf theBridge.SpellWord, ButtonFeature.SpellWord)
 
                 Case ToolbarButtonType.ExtractNotes
                     HookupLeftToolbarButton(toolbar.GetImageButton(buttonType), AddressOf ExNotesAndHighlights, ButtonFeature.ExtractAnnotations)
@@ -223,7 +223,7 @@ Namespace ModernUI
 
                 Case ToolbarButtonType.NoteOptions
                     Dim button As ModernControls.ImageButton = toolbar.GetImageButton(buttonType)
-                    HookupLeftToolbarButton(button, AddressOf theBridge.NoteOptionsClick, ButtonFeature.NoteOptions)
+                    HookupLeftToolbarButton(button, AddressOf theBridge.NoteOptions, ButtonFeature.NoteOptions)
 
                 Case ToolbarButtonType.BubbleNote
                     HookupLeftToolbarButton(toolbar.GetImageButton(buttonType), AddressOf DoTeacherNoteClick, ButtonFeature.BubbleNote)
@@ -233,7 +233,7 @@ Namespace ModernUI
 
                 Case ToolbarButtonType.Translate
                     Dim button As ModernControls.ImageButton = toolbar.GetImageButton(buttonType)
-                    HookupLeftToolbarButton(button, AddressOf theBridge.Translate, ButtonFeature.Translate)
+                    HookupLeftToolbarButton(button, AddressOf theBridge.TranslateText, ButtonFeature.Translate)
 
                 Case ToolbarButtonType.ImageReader
                     Dim button As ModernControls.ImageButton = toolbar.GetImageButton(buttonType)
@@ -245,7 +245,7 @@ Namespace ModernUI
 
                 Case ToolbarButtonType.TagLanguage
                     Dim button As ModernControls.ImageButton = toolbar.GetImageButton(buttonType)
-                    HookupLeftToolbarButton(button, AddressOf theBridge.TagLanguageClick, ButtonFeature.TagLanguage)
+                    HookupLeftToolbarButton(button, AddressOf theBridge.DoTagLanguageClick, ButtonFeature.TagLanguage)
 
                 Case ToolbarButtonType.OpenFromComputer
                     HookupLeftToolbarButton(toolbar.GetImageButton(buttonType), AddressOf openExisting, ButtonFeature.OpenFromComputer)

@@ -53,17 +53,17 @@ Partial Public Class O3Ramp
         AddHandler file.Join.Click, Sub() FileJoin()
 
         ' From here on, most items go to theBridge, so the rule on that field applies.
-        AddHandler file.OpenWithEditor.MicrosoftWordPad.Click, AddressOf theBridge.openPlainText
-        AddHandler file.OpenWithEditor.MicrosoftWord.Click, AddressOf theBridge.openPlainWORD
-        AddHandler file.SendTo.MailRecipientAsText.Click, AddressOf theBridge.emailCurrentFileToEditor
-        AddHandler file.SendTo.MailRecipientAsAttachment.Click, AddressOf theBridge.emailCurrentFile
+        AddHandler file.OpenWithEditor.MicrosoftWordPad.Click, AddressOf theBridge.OpenWithWordPad
+        AddHandler file.OpenWithEditor.MicrosoftWord.Click, AddressOf theBridge.OpenWithWord
+        AddHandler file.SendTo.MailRecipientAsText.Click, AddressOf theBridge.MailAsText
+        AddHandler file.SendTo.MailRecipientAsAttachment.Click, AddressOf theBridge.MailAsAttachment
 
-        AddHandler file.Print.Click, AddressOf theBridge.doPrint
-        AddHandler file.Properties.Click, AddressOf theBridge.doProperties
+        AddHandler file.Print.Click, AddressOf theBridge.FilePrint
+        AddHandler file.Properties.Click, AddressOf theBridge.FileProps
         AddHandler file.AudioFiles.CreateAudioFile.Click, AddressOf theBridge.CreateAudioFile
-        AddHandler file.AudioFiles.AudioSpoolerStatus.Click, AddressOf theBridge.AudioSpoolerStatus
+        AddHandler file.AudioFiles.AudioSpoolerStatus.Click, AddressOf theBridge.MonitorAudio
         AddHandler file.CheckinLicense.Click, Sub() CheckInNetLicenseToGo()
-        AddHandler file.MyAccount.Click, AddressOf theBridge.fileMyAccount
+        AddHandler file.MyAccount.Click, AddressOf theBridge.ShowAccount
         AddHandler file.ChangeUser.Click, AddressOf theBridge.changeUser
         AddHandler file.[Exit].Click, Sub() FileExit()
 
@@ -96,8 +96,8 @@ Partial Public Class O3Ramp
         AddHandler edit.Copy.Click, AddressOf theBridge.editCopy
         AddHandler edit.Paste.Click, AddressOf theBridge.editPaste
         AddHandler edit.SelectAll.Click, AddressOf theBridge.editSelectAll
-        AddHandler edit.ImageSelector.Click, AddressOf theBridge.editImageSelector
-        AddHandler edit.InsertPageBreak.Click, AddressOf theBridge.EditInsertPageBreak
+        AddHandler edit.ImageSelector.Click, AddressOf theBridge.SelectImage
+        AddHandler edit.InsertPageBreak.Click, AddressOf theBridge.InsertPageBreak
         ' Line spacing and alignment run on this class, not theBridge.
         AddHandler edit.LineSpacingDropDown.[Single].Click, Sub() ChangeLSpaceSingle()
         AddHandler edit.LineSpacingDropDown.[Double].Click, Sub() ChangeLSpaceDouble()
@@ -105,16 +105,16 @@ Partial Public Class O3Ramp
         AddHandler edit.TextAlignment.Left.Click, Sub() ChangeAlignmentLeft()
         AddHandler edit.TextAlignment.Right.Click, Sub() ChangeAlignmentRight()
         AddHandler edit.TextAlignment.Centered.Click, Sub() ChangeAlignmentCentered()
-        AddHandler edit.InsertPicture.Click, AddressOf theBridge.doInsertPicture
-        AddHandler edit.PictureProperties.Click, AddressOf theBridge.doPictureProperties
-        AddHandler edit.FieldText.Click, AddressOf theBridge.doEditingFieldText
-        AddHandler edit.EnableEditing.Click, AddressOf theBridge.EditEnableEditingMode
-        AddHandler edit.MoveExistingPage.Click, AddressOf theBridge.EditMoveExistingPage
-        AddHandler edit.CorrectRecognition.ChangeUnderlyingWord.Click, AddressOf theBridge.doChangeUnderlyingWord
-        AddHandler edit.CorrectRecognition.EditUnderlyingText.Click, AddressOf theBridge.doEditUnderlyingText
+        AddHandler edit.InsertPicture.Click, AddressOf theBridge.InsertPicture
+        AddHandler edit.PictureProperties.Click, AddressOf theBridge.ShowPictureProps
+        AddHandler edit.FieldText.Click, AddressOf theBridge.FieldText
+        AddHandler edit.EnableEditing.Click, AddressOf theBridge.EnableEditing
+        AddHandler edit.MoveExistingPage.Click, AddressOf theBridge.MoveExistingPage
+        AddHandler edit.CorrectRecognition.ChangeUnderlyingWord.Click, AddressOf theBridge.ChangeUnderlyingWord
+        AddHandler edit.CorrectRecognition.EditUnderlyingText.Click, AddressOf theBridge.EditUnderlyingText
         AddHandler edit.Find.TextItem.Click, Sub() EditFindText()
-        AddHandler edit.Find.[Object].Click, AddressOf theBridge.mnuE_Fi_Ok_Click
-        AddHandler edit.Find.ReplaceText.Click, AddressOf theBridge.doFindReplaceText
+        AddHandler edit.Find.[Object].Click, AddressOf theBridge.FindObject
+        AddHandler edit.Find.ReplaceText.Click, AddressOf theBridge.ReplaceText
     End Sub
 
     Private Sub AddScanMenuHandlers(ByVal scan As MainMenuStrip.ScanMenu)
@@ -125,20 +125,20 @@ Partial Public Class O3Ramp
         ' Both cancel items also share one routine.
         AddHandler scan.CancelScan.Click, Sub() DoScanCancel()
         AddHandler scan.CancelColorScan.Click, Sub() DoScanCancel()
-        AddHandler scan.RescanPage.Click, AddressOf theBridge.doRescanPage
-        AddHandler scan.InsertPage.Click, AddressOf theBridge.doInsertPage
-        AddHandler scan.Preview.Click, AddressOf theBridge.doPrv
-        AddHandler scan.InsertImage.Click, AddressOf theBridge.doInsertImage
-        AddHandler scan.DeletePage.Click, AddressOf theBridge.RemovePage
-        AddHandler scan.Corrections.Click, AddressOf theBridge.GetCorrections
-        AddHandler scan.ReRecognizePage.Click, AddressOf theBridge.doRedoRecognition
-        AddHandler scan.UseColor.Click, AddressOf theBridge.checkScanColor
-        AddHandler scan.DoubleSided.Click, AddressOf theBridge.Duplex
-        AddHandler scan.TwoPageMode.Click, AddressOf theBridge.TwoUpMode
-        AddHandler scan.ScanRepeatedly.Click, AddressOf theBridge.ScanRepeatedly
-        AddHandler scan.ScannerSetupDropDown.SelectScanner.Click, AddressOf theBridge.doSourceSelection
-        AddHandler scan.ScannerSetupDropDown.ScannedPageSize.Click, AddressOf theBridge.doScannedPageSize
-        AddHandler scan.ScannerSetupDropDown.ScannerOptimization.Click, AddressOf theBridge.doScannerOptimization
+        AddHandler scan.RescanPage.Click, AddressOf theBridge.RescanPage
+        AddHandler scan.InsertPage.Click, AddressOf theBridge.InsertPage
+        AddHandler scan.Preview.Click, AddressOf theBridge.PreviewCam
+        AddHandler scan.InsertImage.Click, AddressOf theBridge.InsertImage
+        AddHandler scan.DeletePage.Click, AddressOf theBridge.DeletePage
+        AddHandler scan.Corrections.Click, AddressOf theBridge.EditCorrections
+        AddHandler scan.ReRecognizePage.Click, AddressOf theBridge.ReRecognizePage
+        AddHandler scan.UseColor.Click, AddressOf theBridge.ToggleColorScan
+        AddHandler scan.DoubleSided.Click, AddressOf theBridge.ToggleDoubleSided
+        AddHandler scan.TwoPageMode.Click, AddressOf theBridge.ToggleTwoPageMode
+        AddHandler scan.ScanRepeatedly.Click, AddressOf theBridge.StartScanrepeatedly
+        AddHandler scan.ScannerSetupDropDown.SelectScanner.Click, AddressOf theBridge.SelectScanner
+        AddHandler scan.ScannerSetupDropDown.ScannedPageSize.Click, AddressOf theBridge.SetScannedImageSize
+        AddHandler scan.ScannerSetupDropDown.ScannerOptimization.Click, AddressOf theBridge.OptimizeScan
         ' Each preset fill colour has its own method on this class, while the custom colour picker
         ' goes to theBridge.
         AddHandler scan.ImageFill.White.Click, Sub() ImageFillWhite()
@@ -156,7 +156,7 @@ Partial Public Class O3Ramp
         AddHandler scan.ImageFill.DarkPurple.Click, Sub() ImageFillDarkPurple()
         AddHandler scan.ImageFill.DarkYellow.Click, Sub() ImageFillDarkYellow()
         AddHandler scan.ImageFill.DarkGray.Click, Sub() ImageFillDarkGray()
-        AddHandler scan.ImageFill.ColorPicker.Click, AddressOf theBridge.doSelectScanColor
+        AddHandler scan.ImageFill.ColorPicker.Click, AddressOf theBridge.PickImageFillColor
         AddHandler scan.ZoneEditor.Click, Sub() ShowZoneEditor()
         AddHandler scan.HeaderFooterEditor.Click, Sub() ShowHeaderFooterEditor()
     End Sub

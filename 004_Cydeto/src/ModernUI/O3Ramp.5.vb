@@ -8,14 +8,11 @@ Namespace ModernUI
 #Region " Edit Toolbar Handlers "
 
         ''' <summary>
-        ''' Wires the find bar. Hide goes to the bridge, while find-next, advanced and key presses
-        ''' in the text field run this class's own methods.
+        ''' Wires the find bar. Hide goes to StateModule.ShowFindBar, while find-next, advanced and
+        ''' key presses in the text field run this class's own methods.
         ''' </summary>
         Private Sub AddFindBarHandlers(ByVal fBar As FindTextControl)
-            ' A lambda like this reads theBridge when the button is clicked, not when it is wired.
-            ' It follows a later reassignment of theBridge, which the AddressOf handlers in the
-            ' other menus do not.
-            AddHandler fBar.HideButton.Click, Sub() theBridge.HideFindText()
+            AddHandler fBar.HideButton.Click, Sub() StateModule.ShowFindBar(False)
             AddHandler fBar.FindNextButton.Click, Sub() findNextClick()
             AddHandler fBar.AdvancedButton.Click, Sub() findAdvancedClick()
 
@@ -41,22 +38,22 @@ Namespace ModernUI
 
             AddHandler view.Zoom.In10.Click, AddressOf theBridge.zoomIn
             AddHandler view.Zoom.Out10.Click, AddressOf theBridge.zoomOut
-            AddHandler view.Zoom.To100.Click, AddressOf theBridge.zoom100
-            AddHandler view.Zoom.ToMyZoom.Click, AddressOf theBridge.zoomMyZoom
+            AddHandler view.Zoom.To100.Click, AddressOf theBridge.ZoomTo100
+            AddHandler view.Zoom.ToMyZoom.Click, AddressOf theBridge.ZoomToMyZoom
 
             AddHandler view.Rotate.LeftItem.Click, AddressOf theBridge.RotateLeft
             AddHandler view.Rotate.RightItem.Click, AddressOf theBridge.RotateRight
-            AddHandler view.Rotate.Invert.Click, AddressOf theBridge.InvertPage
+            AddHandler view.Rotate.Invert.Click, AddressOf theBridge.Rotate180
 
-            AddHandler view.Page.First.Click, AddressOf theBridge.FirstPageClick
-            AddHandler view.Page.Last.Click, AddressOf theBridge.LastPageClick
-            AddHandler view.Page.[Next].Click, AddressOf theBridge.NextPageClick
-            AddHandler view.Page.Previous.Click, AddressOf theBridge.PreviousPageClick
-            AddHandler view.Page.[GoTo].Click, AddressOf theBridge.GoToPageClick
+            AddHandler view.Page.First.Click, AddressOf theBridge.GoToFirstPage
+            AddHandler view.Page.Last.Click, AddressOf theBridge.GoToLastPage
+            AddHandler view.Page.[Next].Click, AddressOf theBridge.PageAhead
+            AddHandler view.Page.Previous.Click, AddressOf theBridge.PageBack
+            AddHandler view.Page.[GoTo].Click, AddressOf theBridge.GoToPage
             AddHandler view.Page.SetNumber.Click, AddressOf theBridge.setPageNumber
 
             AddHandler view.Thumbnails.PageThumbnail.Click, AddressOf TogglePageThumbNailView
-            AddHandler view.Thumbnails.ThumbnailView.Click, AddressOf theBridge.ThumbNailViewClick
+            AddHandler view.Thumbnails.ThumbnailView.Click, AddressOf theBridge.ThumbNailView
             ' Each size item passes its own ThumbNailSizeType value. The sender and args of the
             ' click are ignored.
             AddHandler view.Thumbnails.ThumbnailSize.Jumbo.Click, Sub(sender As Object, args As EventArgs) theBridge.ThumbNailSize(ThumbNailSizeType.Jumbo)
@@ -66,20 +63,17 @@ Namespace ModernUI
             AddHandler view.Thumbnails.ThumbnailSize.Small.Click, Sub(sender As Object, args As EventArgs) theBridge.ThumbNailSize(ThumbNailSizeType.Small)
             AddHandler view.Thumbnails.ThumbnailSize.Smallest.Click, Sub(sender As Object, args As EventArgs) theBridge.ThumbNailSize(ThumbNailSizeType.Smallest)
 
-            AddHandler view.PageView.Remember.Click, AddressOf theBridge.recallView
-            AddHandler view.PageView.Forget.Click, AddressOf theBridge.forgetView
+            AddHandler view.PageView.Remember.Click, AddressOf theBridge.PageViewRemember
+            AddHandler view.PageView.Forget.Click, AddressOf theBridge.PageViewForget
 
-            ' The arguments 1 to 6 follow the order of the Annotations items, and ShowHighlights
-            ' alone gives them meaning. Renumbering here changes which kind of annotation an item
-            ' shows.
-            AddHandler view.Annotations.ShowNotes.Click, Sub() theBridge.ShowHighlights(1)
-            AddHandler view.Annotations.ShowVoiceNotes.Click, Sub() theBridge.ShowHighlights(2)
-            AddHandler view.Annotations.ShowHighlighting.Click, Sub() theBridge.ShowHighlights(3)
-            AddHandler view.Annotations.ShowCircles.Click, Sub() theBridge.ShowHighlights(4)
-            AddHandler view.Annotations.ShowCrossOut.Click, Sub() theBridge.ShowHighlights(5)
-            AddHandler view.Annotations.ShowBookmarks.Click, Sub() theBridge.ShowHighlights(6)
+            AddHandler view.Annotations.ShowNotes.Click, AddressOf theBridge.AnnotationShowNotes
+            AddHandler view.Annotations.ShowVoiceNotes.Click, AddressOf theBridge.AnnotationShowVoiceNotes
+            AddHandler view.Annotations.ShowHighlighting.Click, AddressOf theBridge.AnnotationShowHighlights
+            AddHandler view.Annotations.ShowCircles.Click, AddressOf theBridge.AnnotationShowCircles
+            AddHandler view.Annotations.ShowCrossOut.Click, AddressOf theBridge.AnnotationShowCrossOut
+            AddHandler view.Annotations.ShowBookmarks.Click, AddressOf theBridge.AnnotationShowBookmarks
 
-            AddHandler view.MagnifySpokenWord.Click, AddressOf theBridge.MagnifyWord
+            AddHandler view.MagnifySpokenWord.Click, AddressOf theBridge.MagnifySpokenWord
 
             AddHandler view.ToggleLeftToolbar.Click, AddressOf theBridge.ToggleLeftToolbar
             AddHandler view.ToggleTopToolbar.Click, AddressOf theBridge.ToggleTopToolbar
@@ -173,50 +167,50 @@ Namespace ModernUI
             ' The circle and cross-out items reuse hlCommon with a different HighlightType.
             ' Cross-out passes 0 as its number.
             AddHandler tools.Highlight.RedCircle.Click, Sub(sender As Object, args As EventArgs)
-                                                            hlCommon(sender, 12, Highlight.HighlightType.circle, String.Empty)
+                                                            hlCommon(sender, 12, Highlight.HighlightType.Ellipse, String.Empty)
                                                         End Sub
 
             AddHandler tools.Highlight.BlueCircle.Click, Sub(sender As Object, args As EventArgs)
-                                                             hlCommon(sender, 9, Highlight.HighlightType.circle, String.Empty)
+                                                             hlCommon(sender, 9, Highlight.HighlightType.Ellipse, String.Empty)
                                                          End Sub
 
             AddHandler tools.Highlight.CrossOut.Click, Sub(sender As Object, args As EventArgs)
                                                            hlCommon(sender, 0, Highlight.HighlightType.crossout, String.Empty)
                                                        End Sub
 
-            AddHandler tools.Note.AddFootnote.Click, AddressOf theBridge.createNewFootNote
-            AddHandler tools.Note.AddStickyNote.Click, AddressOf theBridge.showStickyNote
-            AddHandler tools.Note.AddBubbleNote.Click, AddressOf theBridge.showBubbleNote
-            AddHandler tools.Note.EditBubbleNote.Click, AddressOf theBridge.editCursorBubbleNote
+            AddHandler tools.Note.AddFootnote.Click, AddressOf theBridge.AddFootNote
+            AddHandler tools.Note.AddStickyNote.Click, AddressOf theBridge.AddStickyNote
+            AddHandler tools.Note.AddBubbleNote.Click, AddressOf theBridge.AddBubbleNote
+            AddHandler tools.Note.EditBubbleNote.Click, AddressOf theBridge.AddBubbleNote
 
-            AddHandler tools.Note.AddTextNote.Click, AddressOf theBridge.addParagraphNote
+            AddHandler tools.Note.AddTextNote.Click, AddressOf theBridge.AddTextNote
 
-            AddHandler tools.Note.CloseFootnote.Click, AddressOf theBridge.closeCurrentFootnote
+            AddHandler tools.Note.CloseFootnote.Click, AddressOf theBridge.CloseFootNote
 
-            AddHandler tools.Note.AddVoiceNote.Click, AddressOf theBridge.createNewVoiceNote
-            AddHandler tools.Note.DeleteNote.Click, AddressOf theBridge.deleteSelectedNote
-            AddHandler tools.Note.DefaultNoteOptions.Click, AddressOf theBridge.showDefaultNoteOptionsSetup
+            AddHandler tools.Note.AddVoiceNote.Click, AddressOf theBridge.AddVoiceNote
+            AddHandler tools.Note.DeleteNote.Click, AddressOf theBridge.DeleteNote
+            AddHandler tools.Note.DefaultNoteOptions.Click, AddressOf theBridge.NoteOptions
 
 
-            AddHandler tools.Bookmarks.Click, AddressOf theBridge.ShowBookmarkSetup
+            AddHandler tools.Bookmarks.Click, AddressOf theBridge.HandleBookmarks
 
-            AddHandler tools.SpellCheck.Click, AddressOf theBridge.PromptWithSpellBox
+            AddHandler tools.SpellCheck.Click, AddressOf theBridge.CheckSpelling
 
-            AddHandler tools.RankedSpelling.Click, AddressOf theBridge.ToggleRankedSpelling
+            AddHandler tools.RankedSpelling.Click, AddressOf theBridge.RankedSpelling
 
-            AddHandler tools.WordPrediction.Click, AddressOf theBridge.ToggleWordPrediction
+            AddHandler tools.WordPrediction.Click, AddressOf theBridge.WordPrediction
             AddHandler tools.SetupWordLists.Click, AddressOf SetupWordLists
 
-            AddHandler tools.FloatingWordLists.Click, AddressOf theBridge.ShowHideFloatingWordLists
+            AddHandler tools.FloatingWordLists.Click, AddressOf theBridge.FloatingWordLists
 
-            AddHandler tools.FillInTheBlanks.Click, AddressOf theBridge.showHideFillInTheBlanks
+            AddHandler tools.FillInTheBlanks.Click, AddressOf theBridge.FillInBlanks
 
-            AddHandler tools.Pronunciations.Click, AddressOf theBridge.ToggleNonWordSpeechCorrection
+            AddHandler tools.Pronunciations.Click, AddressOf theBridge.EditPronunciation
 
-            AddHandler tools.UsageLog.Click, AddressOf theBridge.ShowHideUsageLog
+            AddHandler tools.UsageLog.Click, AddressOf theBridge.ShowUsageLog
 
             AddHandler tools.ColumnNotes.NewColumnNotes.Click, AddressOf CreateNewColumnNotes
-            AddHandler tools.ColumnNotes.OpenColumnNotes.Click, AddressOf theBridge.BrowseToOpenColumnNotes
+            AddHandler tools.ColumnNotes.OpenColumnNotes.Click, AddressOf theBridge.OpenColumnNotes
             AddHandler tools.ColumnNotes.CloseColumnNotes.Click, AddressOf DoCloseColumnNotes
             AddHandler tools.ColumnNotes.SaveColumnNotes.Click, AddressOf DoColumnNotesSave
             AddHandler tools.ColumnNotes.SaveColumnNoteToUL.Click, AddressOf DoColumnNoteSaveToUL
@@ -224,15 +218,15 @@ Namespace ModernUI
             AddHandler tools.ColumnNotes.SaveColumnNotesAs.Click, AddressOf DoColumnNotesSaveAs
             AddHandler tools.ColumnNotes.JoinColumnNotes.Click, AddressOf DoColumnNotesJoin
 
-            AddHandler tools.NoteSnippets.Click, AddressOf theBridge.WordPopup
+            AddHandler tools.NoteSnippets.Click, AddressOf theBridge.OpenNoteSnippets
 
-            AddHandler tools.AddEditHyperlink.Click, AddressOf theBridge.EditHyperlinks
+            AddHandler tools.AddEditHyperlink.Click, AddressOf theBridge.AddEditHyperLink
 
-            AddHandler tools.Options.Click, AddressOf theBridge.OptionsClick
+            AddHandler tools.Options.Click, AddressOf theBridge.ShowOptions
 
-            AddHandler tools.LockFeatures.Click, AddressOf theBridge.LockFeatures
+            AddHandler tools.LockFeatures.Click, AddressOf theBridge.ShowLockFeatures
 
-            AddHandler tools.Customize.RightMouseButton.Click, AddressOf theBridge.ShowHideRightMouseDef
+            AddHandler tools.Customize.RightMouseButton.Click, AddressOf theBridge.ShowCustomizeRMB
 
             AddHandler tools.SpeechToText.Click, AddressOf theBridge.ToggleSpeechToText
 
@@ -291,15 +285,15 @@ Namespace ModernUI
         ''' dictionary setup are wired separately.
         ''' </summary>
         Private Sub AddReferenceMenuHandlers(ByVal RefMen As ReferenceMenu)
-            AddHandler RefMen.SelectedWord.Definition.Click, AddressOf theBridge.doDefinition
-            AddHandler RefMen.SelectedWord.Synonyms.Click, AddressOf theBridge.doSynonyms
-            AddHandler RefMen.SelectedWord.Syllables.Click, AddressOf theBridge.doSyllables
-            AddHandler RefMen.SelectedWord.Picture.Click, AddressOf theBridge.doPicture
-            AddHandler RefMen.SelectedWord.HumanPronunciation.Click, AddressOf theBridge.doHumanPronunciation
+            AddHandler RefMen.SelectedWord.Definition.Click, AddressOf theBridge.GetDefinition
+            AddHandler RefMen.SelectedWord.Synonyms.Click, AddressOf theBridge.GetSynonyms
+            AddHandler RefMen.SelectedWord.Syllables.Click, AddressOf theBridge.GetSyllables
+            AddHandler RefMen.SelectedWord.Picture.Click, AddressOf theBridge.GetWordPicture
+            AddHandler RefMen.SelectedWord.HumanPronunciation.Click, AddressOf theBridge.GetHumanPronunciation
 
             AddHandler RefMen.LookUpWordIType.Click, AddressOf doLookUpTypedWord
 
-            AddHandler RefMen.SpellWord.Click, AddressOf theBridge.doSpellWord
+            AddHandler RefMen.SpellWord.Click, AddressOf theBridge.SpellWord
 
             AddHandler RefMen.SelectDictionary.PictureDictionary.Setup.Click, AddressOf mnuPictDictSetup_Click
         End Sub
@@ -311,16 +305,16 @@ Namespace ModernUI
         ''' this runs.
         ''' </summary>
         Private Sub AddOnlineMenuHandlers(ByVal onlMen As OnlineMenu)
-            AddHandler onlMen.SearchForBooks.Click, AddressOf theBridge.searchForBooks
-            AddHandler onlMen.SearchForMagazines.Click, AddressOf theBridge.searchForMagazines
+            AddHandler onlMen.SearchForBooks.Click, AddressOf theBridge.BookSearch
+            AddHandler onlMen.SearchForMagazines.Click, AddressOf theBridge.MagazineSearch
 
-            AddHandler onlMen.OnlineReferenceLookup.Click, AddressOf theBridge.doLookUpWord
+            AddHandler onlMen.OnlineReferenceLookup.Click, AddressOf theBridge.OnlineReferenceLookUp
 
-            AddHandler onlMen.OnlineReferenceHistory.Click, AddressOf theBridge.RefHistory
+            AddHandler onlMen.OnlineReferenceHistory.Click, AddressOf theBridge.OnlineReferenceHistory
 
-            AddHandler onlMen.Translate.Click, AddressOf theBridge.TranslateClick
+            AddHandler onlMen.Translate.Click, AddressOf theBridge.TranslateText
 
-            AddHandler onlMen.Updates.Click, AddressOf theBridge.updateClick
+            AddHandler onlMen.Updates.Click, AddressOf theBridge.OnlineUpdate
         End Sub
 #End Region
 #Region " Help Menu Handlers "
@@ -340,7 +334,7 @@ Namespace ModernUI
             ' visible and enabled again is enough to bring the entry back.
             AddHandler help.HowToVideos.Click, AddressOf ShowHelpTutorial
 
-            AddHandler help.AboutCydeto.Click, AddressOf theBridge.doShowMeAbout
+            AddHandler help.AboutCydeto.Click, AddressOf theBridge.ShowK3000About
 
             ' Hide Help-How To Videos
             help.HowToVideos.Enabled = False

@@ -129,9 +129,9 @@ Partial Public Class O3Ramp
     Private Sub AddMainFormHandlers(mf As MainForm)
 
         AddHandler mf.UiModeEnabledChanged, Sub()
-                                                ' The new mode is read from varModule.UiModeEnabled,
-                                                ' because the event passes no value.
-                                                ChangeUIMode(varModule.UiModeEnabled)
+                                                ' The event passes no value, so the enabled modes
+                                                ' are read back from the form.
+                                                ChangeUIMode(mf)
                                             End Sub
         AddHandler mf.MenuBar.MenuActivate, Sub()
                                                 MenuActivate()
@@ -139,19 +139,22 @@ Partial Public Class O3Ramp
 
         ' Handler called when user opens a file from command line
         ' or when the O3Ramp is launched via Print to O3.
-        ' The handler calls the other form's open file routines.
+        ' The handler opens the file through the bridge, as the Open command does.
         'ID 8163
-        ' set the active form and load the file from the other form
+        ' set the active form and load the file
         AddHandler modTopLevel.FileOpenedOnStartup, Sub(filename)
-                                                        Const WITHPASSWORD As Boolean = True
-
                                                         mf.Activate()
 
-                                                        ' Only a load that returns DOCUMENTLOADED updates
-                                                        ' the file menu actions. A silent or failed load
+                                                        ' Only a document that opened is shown and updates
+                                                        ' the recent files of the file menu; a failed open
                                                         ' leaves the menu as it was.
-                                                        If loadDocument(filename, SILENTOPEN, WITHPASSWORD) = DOCUMENTLOADED Then
-                                                            SetFileMenuOpenActions()
+                                                        Dim childDoc As frmChildDoc = TryCast(theBridge.OpenAnyFile(filename), frmChildDoc)
+                                                        If childDoc IsNot Nothing Then
+                                                            AddChildDocumentHandlers(childDoc, mf)
+                                                            childDoc.CurrentMode = MainForm.UiMode.Read
+                                                            mf.SetUiMode(childDoc.CurrentMode)
+                                                            childDoc.Show()
+                                                            UpdateMenuFileRecentFiles()
                                                         End If
 
                                                     End Sub
@@ -182,17 +185,12 @@ Partial Public Class O3Ramp
     End Sub
 
     Private Sub AddRibbonHandlers(ribbon As CydetoRibbon)
-        AddHandler ribbon.TabMenu.SaveToolbarSet.Click, Sub()
-                                                            Dim tabName = ribbon.CurrentTabName
-
-                                                            Dim right = SaveCurrentToolbarSet(currentOneWordFile, tabName, ribbon)
-                                                        End Sub
+        AddHandler ribbon.TabMenu.SaveToolbarSet.Click, Sub() ModernToolbarSet.PromptUserToSaveToolbarSet(theMainForm)
 
         AddHandler ribbon.TabMenu.LoadToolbarSet.Click, Sub(sender, eventArgs)
                                                         End Sub
-        AddHandler ribbon.CustomTabNameChanged, Sub(newName)
-                                                    UpdateCustomRibbonTabNames(newName)
-                                                End Sub
+        ' The custom tab's name is part of the toolbar set, so a new name is saved with it.
+        AddHandler ribbon.CustomTabNameChanged, Sub(newName) ModernToolbarSet.SaveCurrentToolbarSet(theMainForm)
 
 
         ' Play and Pause call the same toggle command. Which one happens depends on the current

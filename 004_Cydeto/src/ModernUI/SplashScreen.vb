@@ -152,7 +152,7 @@ Public MustInherit Class SplashScreen
             Me.Controls.Add(HighContrastPleaseWaitLabel)
 
             'Ensure the correct docking order
-            EnsureDockingOrder(Me, New Control() {HighContrastProductLabel, HighContrastPleaseWaitLabel})
+            Me.EnsureDockingOrder(HighContrastProductLabel, HighContrastPleaseWaitLabel)
 
 
             'We make sure Windows computes the position and size of all nested

@@ -2010,7 +2010,7 @@ Partial Public Class frmOutlinePalNew
                         'Troubleshoot by intializing a variable to the above value before setting the SelFText property to Variable.  
 
                         If Err.Number <> 0 Then
-                            Log.SysWarn($"Error setting SelFText to ""{cNode.Caption}"" Error msg = ""{Err.Description}""")
+                            ForceLogTime($"Error setting SelFText to ""{cNode.Caption}"" Error msg = ""{Err.Description}""")
                         End If
 
                         On Error GoTo ErrorHandler
