@@ -1178,7 +1178,7 @@ Namespace AxATX45Lib
         Public Property ShowHidden As Boolean
         Public Property PageMarginTop As Integer
         Public Property PageMarginBottom As Integer
-        Public Property BackPicture As String = ""
+        Public Property BackPicture As Object
         Public Property BackPictureX As Integer
         Public Property TableStatus As Integer
 #End Region

@@ -1,0 +1,76 @@
+Imports System.Windows.Forms
+Imports Cydeto
+Imports Xunit
+
+Namespace CommandsTests
+
+    ''' <summary>
+    ''' Command routines of modTopLevel driven on a text document held in 004's Document array, as
+    ''' the menus and toolbars call them. They wait for 004 to compile (the project does not yet
+    ''' list Commands\*.vb).
+    ''' </summary>
+    <Collection("WinForms")>
+    Public Class TopLevelCommandTests
+        Implements IDisposable
+
+        Private ReadOnly doc As New frmChildDoc()
+        Private ReadOnly mainWindow As New Form()
+
+        Public Sub New()
+            varModule.bPreventGUIUpdates = True
+            varModule.gMDIParent = mainWindow
+            doc.Tag = 1
+            doc.TextBox = doc.TextBox1
+            doc.DocEditingEnabled = True
+            doc.DocZoomPercent = 100
+            doc.lastFocus = frmChildDoc.DOCFOCUS.maindoc
+            captureModule.Document = New frmChildDoc(1) {}
+            captureModule.Document(1) = doc
+            ' The active document without an MDI parent (as ActiveDocumentTag falls back to).
+            fileModule.nDisabledChildTag = 1
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            fileModule.nDisabledChildTag = 0
+            captureModule.Document = Nothing
+            varModule.gMDIParent = Nothing
+            doc.Dispose()
+            mainWindow.Dispose()
+        End Sub
+
+        <Fact>
+        Public Sub ZoomInAndOutChangeTheActiveDocumentsZoomByTenPercent()
+            doc.TextBox1.Text = "Some text to zoom."
+            modTopLevel.DoZoomIn()
+            Xunit.Assert.Equal(110S, doc.GetCurrentZoomPercent())
+            modTopLevel.DoZoomOut()
+            modTopLevel.DoZoomOut()
+            Xunit.Assert.Equal(90S, doc.GetCurrentZoomPercent())
+        End Sub
+
+        <Fact>
+        Public Sub FieldTextMarksTheSelectionAndASecondCallUnmarksIt()
+            doc.TextBox1.Text = "Name: Jane Doe"
+            doc.TextBox1.SelStart = 6
+            doc.TextBox1.SelLength = 8
+            modTopLevel.ToggleFieldText()
+            Xunit.Assert.Equal(varModule.gFieldTextHypertextFlag, doc.TextBox1.HTag)
+            Xunit.Assert.True(doc.boolDirty)
+            modTopLevel.ToggleFieldText()
+            Xunit.Assert.Equal(0, doc.TextBox1.HTag)
+        End Sub
+
+        <Fact>
+        Public Sub ReadingUnitAndModeCommandsSetWhatReadingReadsAtEachUnit()
+            modTopLevel.SetReadingUnit(varModule.READUNIT.ENUMRUNIWord)
+            Xunit.Assert.Equal(varModule.READUNIT.ENUMRUNIWord, varModule.gReadingUnit)
+            modTopLevel.SetReadingUnit(varModule.READUNIT.ENUMRUNIParagraph)
+            Xunit.Assert.Equal(varModule.READUNIT.ENUMRUNIParagraph, varModule.gReadingUnit)
+            modTopLevel.SetReadingMode(varModule.READMODE.ENUMREADSelfPaced)
+            Xunit.Assert.Equal(varModule.READMODE.ENUMREADSelfPaced, varModule.gReadingMode)
+            Xunit.Assert.False(Reading.ReadingInProgress())
+        End Sub
+
+    End Class
+
+End Namespace
