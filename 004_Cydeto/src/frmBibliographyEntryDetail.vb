@@ -549,6 +549,7 @@ Public Class frmBibliographyEntryDetail
         If TypeOf enteredControl Is TabControl Then
             'Handle TTS access on tabs.
             Dim tc As TabControl = CType(enteredControl, TabControl)
+            If tc.SelectedTab Is Nothing Then Exit Sub
             ' For a tab control, the selected page's label is spoken rather than the control's own
             ' text.
             With tc.SelectedTab
