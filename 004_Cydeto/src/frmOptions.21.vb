@@ -37,8 +37,21 @@ Partial Friend Class frmOptions
         Return fraGeneral.Visible
     End Function
 
+    Private Function ReadingOptionsActive() As Boolean
+        Return fraReading.Visible
+    End Function
+
     Private Function ImageOptionsActive() As Boolean
         Return fraImage.Visible
+    End Function
+
+    ''' <summary>
+    ''' A function caption of the key-mapping lists as it is spoken: without the " *" (changed)
+    ''' or " #" (reserved) mark that HotKeySetting.ToString adds, and without accelerators.
+    ''' </summary>
+    Private Function PrepareKeyMappingFunctionCaptionForReading(ByVal caption As String) As String
+        If caption.EndsWith(" *") OrElse caption.EndsWith(" #") Then caption = caption.Substring(0, caption.Length - 2)
+        Return StripAmper(caption)
     End Function
 
     Private Function HighlightersOptionsActive() As Boolean

@@ -1,0 +1,43 @@
+Option Strict Off
+Option Explicit On
+
+Partial Module Highlight
+
+    ''' <summary>
+    ''' Applies the highlighter (colour, type) to the document's selection: on a page image through
+    ''' the highlight list, in text through the text colour. Colour 15 is the eraser. bRestoring is
+    ''' set when saved highlights are replayed, so the document is not marked dirty.
+    ''' </summary>
+    Public Sub DoHighlight(ByVal DocTag As Short, ByVal ColorCode As Short, ByVal type As HighlightType, ByVal bRestoring As Boolean)
+        On Error GoTo ErrHandler
+        If DocTag <= 0 Then Exit Sub
+
+        With Document(DocTag)
+            If GetImageControlVisible(.ImageControl) Then
+                If .gSelectLength <= 0 Then Exit Sub
+                If ColorCode = 15 Then
+                    RemoveImageHighlights(DocTag, .gSelectStartWord, .gSelectLength, Nothing)
+                ElseIf type = HighlightType.Ellipse Then
+                    AddImageEllipse(DocTag, .gSelectStartWord, .gSelectLength, ColorCode)
+                ElseIf type = HighlightType.CrossOut Then
+                    AddImageCrossOut(DocTag, .gSelectStartWord, .gSelectLength, ColorCode)
+                Else
+                    AddImageHighlights(DocTag, .gSelectStartWord, .gSelectLength, ColorCode)
+                End If
+                RefreshImageHighlights(DocTag)
+                If Not bRestoring Then ClearImageSelection(DocTag)
+            Else
+                If .TextBox.SelLength <= 0 Then Exit Sub
+                TextBoxHighlightColorChange(DocTag, GetColor(ColorCode))
+                If Not bRestoring Then .TextBox.SelLength = 0
+            End If
+            If Not bRestoring Then .MarkDirty()
+        End With
+        Exit Sub
+
+ErrHandler:
+        Assert(False, "DoHighlight")
+        Resume Next
+    End Sub
+
+End Module
