@@ -16,17 +16,20 @@ Namespace Handlers
         Private ReadOnly doc As New frmChildDoc()
 
         Public Sub New()
+            ProgramState.Started()
             varModule.bPreventGUIUpdates = True
             ' Document 1 is the active one (the fallback of ActiveDocumentTag with no MDI parent).
             doc.Tag = 1
             captureModule.Document = New frmChildDoc(1) {}
             captureModule.Document(1) = doc
+            captureModule.DocState = New FormState(1) {}
             fileModule.nDisabledChildTag = 1
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
             fileModule.nDisabledChildTag = 0
             captureModule.Document = Nothing
+            captureModule.DocState = Nothing
             doc.Dispose()
         End Sub
 

@@ -6,7 +6,7 @@ Imports Xunit
 Namespace Names18aTests
 
     ''' <summary>
-    ''' 004's ATX45API module (004_Cydeto/src/ATX45API.vb) on the document text control: underline
+    ''' 004's ATX45API module (004_Cydeto/src/Cydeto.ATX45API.vb) on the document text control: underline
     ''' values, embedded objects, table cells and tags.
     ''' </summary>
     <Collection("WinForms")>
@@ -32,14 +32,14 @@ Namespace Names18aTests
 
         <Fact>
         Public Sub UnderlineWithoutStyleReadsAsNotUnderlined()
-            Assert.Equal(0, ATX45API.MAKE_UNDERLINE(0, 0, 12))
-            Assert.Equal(1 Or (9 << 16), ATX45API.MAKE_UNDERLINE(1, 0, 9))
+            Assert.Equal(0, Cydeto.ATX45API.MAKE_UNDERLINE(0, 0, 12))
+            Assert.Equal(1 Or (9 << 16), Cydeto.ATX45API.MAKE_UNDERLINE(1, 0, 9))
             Dim t = NewBox()
             t.Text = "link"
             t.SelStart = 0 : t.SelLength = 4
-            t.FontUnder = ATX45API.MAKE_UNDERLINE(1, 0, 9)
+            t.FontUnder = Cydeto.ATX45API.MAKE_UNDERLINE(1, 0, 9)
             Assert.True(t.FontUnder)
-            t.FontUnder = ATX45API.MAKE_UNDERLINE(0, 0, 11)
+            t.FontUnder = Cydeto.ATX45API.MAKE_UNDERLINE(0, 0, 11)
             Assert.False(t.FontUnder)
         End Sub
 
@@ -53,13 +53,13 @@ Namespace Names18aTests
             t.OleObject = "atxpic:two.png"              ' paragraph 0, character 1
             Dim par, ch As Integer
             t.SelStart = 0 : t.SelLength = 0
-            Assert.Equal(0, ATX45API.FindNextOleObject(t, par, ch))
+            Assert.Equal(0, Cydeto.ATX45API.FindNextOleObject(t, par, ch))
             Assert.Equal(0, par) : Assert.Equal(1, ch)
             t.CurPar = par : t.CurChar = ch : t.SelLength = 1
-            Assert.Equal(0, ATX45API.FindNextOleObject(t, par, ch))
+            Assert.Equal(0, Cydeto.ATX45API.FindNextOleObject(t, par, ch))
             Assert.Equal(1, par) : Assert.Equal(1, ch)
             t.CurPar = par : t.CurChar = ch : t.SelLength = 1
-            Assert.NotEqual(0, ATX45API.FindNextOleObject(t, par, ch))
+            Assert.NotEqual(0, Cydeto.ATX45API.FindNextOleObject(t, par, ch))
         End Sub
 
         <Fact>
@@ -68,17 +68,17 @@ Namespace Names18aTests
             Assert.Equal(0, t.InsertTable(2, 3))
             t.SetCurTableRow(1, 0, 0)
             t.SelText = "alpha" & vbTab & "beta" & vbTab & "gamma"
-            Assert.Equal(0, ATX45API.ATX_SETCURTABLEROW(t, 1, 0, 0))
-            Assert.Equal(0, ATX45API.ATX_SETCURTABLEROWCELL(t, 1, 1, 1))
+            Assert.Equal(0, Cydeto.ATX45API.ATX_SETCURTABLEROW(t, 1, 0, 0))
+            Assert.Equal(0, Cydeto.ATX45API.ATX_SETCURTABLEROWCELL(t, 1, 1, 1))
             Assert.Equal("beta", t.SelText)
             t.SelLength = 0
             t.CurChar = t.CurChar + 2
             Dim row, col, inCell, inPar, length As Integer
-            Assert.Equal(0, ATX45API.ATX_GETCURCELLINFO(t, row, col, inCell, inPar, length))
+            Assert.Equal(0, Cydeto.ATX45API.ATX_GETCURCELLINFO(t, row, col, inCell, inPar, length))
             Assert.Equal(1, row) : Assert.Equal(1, col)
             Assert.Equal(2, inCell) : Assert.Equal(8, inPar) : Assert.Equal(4, length)
             Dim cols, rows, r, c As Integer
-            Assert.Equal(0, ATX45API.ATX_GETCURTABLEINFO(t, cols, rows, r, c))
+            Assert.Equal(0, Cydeto.ATX45API.ATX_GETCURTABLEINFO(t, cols, rows, r, c))
             Assert.Equal(3, cols) : Assert.Equal(2, rows) : Assert.Equal(1, r) : Assert.Equal(1, c)
         End Sub
 
@@ -92,14 +92,14 @@ Namespace Names18aTests
                 t.SelText = "a" & r & vbTab & "b" & r
             Next
             For r = 0 To 1
-                ATX45API.ATX_SETCURTABLEROW(t, r, 0, 0)
-                ATX45API.ATX_SETCURTABLEROWCELL(t, 0, 0, 0)
-                Assert.Equal(0, ATX45API.ATX_SPLITTABLECELL(t, 2))
+                Cydeto.ATX45API.ATX_SETCURTABLEROW(t, r, 0, 0)
+                Cydeto.ATX45API.ATX_SETCURTABLEROWCELL(t, 0, 0, 0)
+                Assert.Equal(0, Cydeto.ATX45API.ATX_SPLITTABLECELL(t, 2))
             Next
             Assert.StartsWith("a0" & vbTab & vbTab & "b0" & vbCrLf & "a1" & vbTab & vbTab & "b1", t.Text)
-            ATX45API.ATX_SETCURTABLEROW(t, 0, 0, 0)
-            ATX45API.ATX_SETCURTABLEROWCELL(t, 2, 0, 0)
-            Assert.Equal(0, ATX45API.ATX_DELETETABLECOL(t, 2))
+            Cydeto.ATX45API.ATX_SETCURTABLEROW(t, 0, 0, 0)
+            Cydeto.ATX45API.ATX_SETCURTABLEROWCELL(t, 2, 0, 0)
+            Assert.Equal(0, Cydeto.ATX45API.ATX_DELETETABLECOL(t, 2))
             Assert.StartsWith("a0" & vbTab & vbCrLf & "a1" & vbTab, t.Text)
         End Sub
 
@@ -109,8 +109,8 @@ Namespace Names18aTests
             t.Text = "some text"
             t.SelStart = 2 : t.SelLength = 0
             Dim name As String = "", size, a, b, c, d, e, f, g, h, i As Integer
-            Assert.Equal(1, ATX45API.FontTableGet(t, 0, a, b, name, size, c, d, e, f, g, h, i))
-            Assert.Equal(0, ATX45API.FontTablePut(t, 0, a, b, "Courier New", 20, c, -1, 0, 0, 0, h, i))
+            Assert.Equal(1, Cydeto.ATX45API.FontTableGet(t, 0, a, b, name, size, c, d, e, f, g, h, i))
+            Assert.Equal(0, Cydeto.ATX45API.FontTablePut(t, 0, a, b, "Courier New", 20, c, -1, 0, 0, 0, h, i))
             Assert.Equal(2, t.SelStart)
             t.SelStart = 0 : t.SelLength = t.TextLength
             Assert.Equal("Courier New", t.FontName)
@@ -125,10 +125,10 @@ Namespace Names18aTests
             t.SelStart = 8 : t.SelLength = 4
             t.HTag = 1073741824 + 5
             t.SelStart = 0 : t.SelLength = 0
-            Assert.Equal(4, ATX45API.FIND_HTAG(t, 1073741824 + 5, 1))
+            Assert.Equal(4, Cydeto.ATX45API.FIND_HTAG(t, 1073741824 + 5, 1))
             Assert.Equal("link", t.SelText)
             t.SelStart = 0 : t.SelLength = 0
-            Assert.True(ATX45API.FIND_HTAG(t, 1073741824 + 6, 1) <= 0)
+            Assert.True(Cydeto.ATX45API.FIND_HTAG(t, 1073741824 + 6, 1) <= 0)
         End Sub
 
     End Class

@@ -1,8 +1,11 @@
+Imports Assert = Xunit.Assert
+Imports Cydeto
+
 Namespace Win32
 
     ''' <summary>
-    ''' Sends mail through the Declares and structures of 004's own MapiVB.vb (compiled into this
-    ''' dll) and reads the .eml that the stand-in (stubs/Win32/mapi.c) leaves in the outbox folder
+    ''' Sends mail through the Declares and structures of 004's own MapiVB.vb (in Cydeto)
+    ''' and reads the .eml that the stand-in (stubs/Win32/mapi.c) leaves in the outbox folder
     ''' named by WELNEMEX_OUTBOX.
     ''' </summary>
     Public Class MapiOutboxTests

@@ -3,6 +3,7 @@
 ' directly. Needs 004 (Cydeto) to compile: include this folder once it does.
 Imports System.Reflection
 Imports System.Windows.Forms
+Imports Assert = Xunit.Assert
 Imports Cydeto
 Imports KWSClasses
 Imports WebServicesStandIn

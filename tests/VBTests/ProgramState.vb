@@ -1,0 +1,19 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Cydeto
+
+''' <summary>
+''' What the program's start leaves in place before any window opens: the message table and UI
+''' bounds loaded (InitBabelizer, as InitializeCydeto does) and a main window to hang forms on.
+''' </summary>
+Public Module ProgramState
+    Private done As Boolean
+
+    Public Sub Started()
+        If done Then Return
+        done = True
+        Dim folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "English")
+        LocaleModule.InitBabelizer(Path.Combine(folder, "K3000Msg.txt"), Path.Combine(folder, "K3000UIBounds.xml"))
+        If varModule.gMDIParent Is Nothing Then varModule.gMDIParent = New Form()
+    End Sub
+End Module
