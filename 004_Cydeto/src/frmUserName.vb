@@ -42,7 +42,7 @@ Friend Class frmUserName
                 Call SetTopmost()
                 Exit Sub
             End If
-            sNewUserName = Trim(.Text)
+            sNewUserName = UCase(Trim(.Text))
             If Not userPathsExist(sNewUserName) Then
                 If AskIfAddNewUser(sNewUserName) Then
                     Dim formGraphics As System.Drawing.Graphics = Me.CreateGraphics()
@@ -56,6 +56,7 @@ Friend Class frmUserName
                         formGraphics.Dispose()
                         Exit Sub
                     End If
+                    formGraphics.ReleaseHdc()
                     formGraphics.Dispose()
                 Else
                     .Enabled = True
@@ -69,8 +70,8 @@ Friend Class frmUserName
                 End If
                 Me.Activate()
             End If
-            ' Only this path clears the cancel flag. The name is trimmed and uppercased, so "  ann
-            ' " is stored as "ANN".
+            ' Only this path clears the cancel flag. The name is trimmed and uppercased above, so
+            ' the user folder and the stored name agree ("  ann " is stored as "ANN").
             gUserCancel = False
             gNewUserName = UCase(sNewUserName)
             Me.Close()
