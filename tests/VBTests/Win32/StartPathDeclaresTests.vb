@@ -1,33 +1,12 @@
+Imports Assert = Xunit.Assert
+Imports Cydeto
+
 Namespace Win32
 
     ''' <summary>
-    ''' The Declare lines below are copied unchanged from 004_Cydeto/src/varModule.vb, and SYSTEMTIME
-    ''' from varModule.7.vb (that module does not compile on its own). Mono resolves them through
-    ''' the dllmap lines of this dll's config to libwin32stand.so (stubs/Win32).
+    ''' Calls 004's own Declares (varModule), which Mono resolves through the dllmap lines of the
+    ''' config to libwin32stand.so (stubs/Win32).
     ''' </summary>
-    Friend Module Win32StartDeclares
-        Public Declare Function GetUserName Lib "advapi32.dll" Alias "GetUserNameA" (ByVal lpBuffer As String, ByRef nSize As Integer) As Integer
-        Public Declare Function GetTempPath Lib "kernel32" Alias "GetTempPathA" (ByVal nBufferLength As Integer, ByVal lpBuffer As String) As Integer
-        Public Declare Function GetCaretBlinkTime Lib "User32" () As Short
-        Public Declare Function GetThreadLocale Lib "kernel32" () As Integer
-        Public Declare Sub GetSystemTime Lib "kernel32" (ByRef lpSystemTime As SYSTEMTIME)
-        Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
-        Public Declare Function GetTickCount Lib "kernel32" () As Integer
-        Public Declare Function FindWindowExA Lib "User32" (ByVal parentHandle As IntPtr, ByVal childAfter As IntPtr, ByVal className As String, ByVal windowTitle As String) As IntPtr
-        Public Declare Sub OutputDebugString Lib "kernel32" Alias "OutputDebugStringA" (ByVal lpOutputString As String)
-
-        Public Structure SYSTEMTIME
-            Public wYear As Short
-            Public wMonth As Short
-            Public wDayOfWeek As Short
-            Public wDay As Short
-            Public wHour As Short
-            Public wMinute As Short
-            Public wSecond As Short
-            Public wMilliseconds As Short
-        End Structure
-    End Module
-
     Public Class StartPathDeclaresTests
 
         ' As varModule.2.vb's SetTempPath and varModule.3.vb's GetWindowsUserName read the buffers.
