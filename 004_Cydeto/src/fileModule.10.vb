@@ -56,7 +56,7 @@ Partial Module fileModule
         ' Adds Number, then the extension if one is given, to FileName and tries each suffix below
         ' 10000 until a name is not on disk.
         While Number < 10000
-            sTempFile = FileDirectory & "\" & FileName & Number
+            sTempFile = FileDirectory & System.IO.Path.DirectorySeparatorChar & FileName & Number
             If Not String.IsNullOrEmpty(Extension) Then
                 sTempFile = sTempFile & "." & Extension
             End If

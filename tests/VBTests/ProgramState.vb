@@ -10,10 +10,11 @@ Public Module ProgramState
     Private done As Boolean
 
     Public Sub Started()
+        ' The main window is put back whenever a test before has cleared it.
+        If varModule.gMDIParent Is Nothing Then varModule.gMDIParent = New Form()
         If done Then Return
         done = True
         Dim folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "English")
         LocaleModule.InitBabelizer(Path.Combine(folder, "K3000Msg.txt"), Path.Combine(folder, "K3000UIBounds.xml"))
-        If varModule.gMDIParent Is Nothing Then varModule.gMDIParent = New Form()
     End Sub
 End Module

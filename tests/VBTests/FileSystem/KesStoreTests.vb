@@ -1,12 +1,12 @@
 Imports System.IO
+Imports System.Reflection
 Imports FILESYSTEMLib
 Imports AxFILESYSTEMLib
 Imports Xunit
 
-' The KES store driven the way 004 drives it (004 does not compile yet, so these steps copy its
-' calls): new document (fileModule.2), highlights cache (frmChildDoc.17 CacheHSN/UncacheHSN),
-' bookmark (frmbookmarks.AddBookmarkToFile), File > Save (fileModule.7 SaveFile/EncryptSaveFile)
-' and reopening (fileModule.5 OpenDALNELIOFile).
+' The KES store: the round trip goes through 004's own File > New (fileModule.2 NewImageFile),
+' File > Save As (fileModule.8 SaveFileAs -> fileModule.7 EncryptSaveFile) and the KES step of
+' File > Open (fileModule.5 OpenDALNELIOFile); the other tests drive the store directly.
 Public Class KesStoreTests
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "kes" & Guid.NewGuid().ToString("N"))
 
@@ -19,65 +19,65 @@ Public Class KesStoreTests
 
     <Fact>
     Public Sub SavedDocumentReadsBackWithPagesTextHighlightAndBookmark()
-        Dim pm As New AxPageManager
-        ' fileModule.2: new document saved blank under a backup name, reopened, made untitled
-        Dim doc As KESIFILE = pm.CreateNewFile
-        doc.TempFileName = Temp("backup1.kes")
-        doc.SaveFile()
-        doc = pm.OpenFile(doc.TempFileName, False, "")
-        doc.TempFileName = doc.filename
-        doc.filename = ""
-        Assert.True(doc.IsUntitled)
-        Dim pages = doc.RootSection.Pages
-        Dim p1 = pages.Add
-        p1.CopyRTFTextToPage(Temp("p1.rtf", "{\rtf1 Page one caf\'e9}"), True)
-        Dim p2 = pages.Add
-        p2.CopyASCIITextToPage(Temp("p2.txt", "Page two"), True)
-        p1.CopyTextPictureToPage(Temp("scan.tif", "II*" & ChrW(0) & "image"), True)
-        Dim words = p1.OCRStream.Istream ' the OCR engine saves its word layer here (OCR.2 SaveToStream)
-        words.Write({1, 2, 3}, 0, 3)
-        Dim hl As HIGHLIGHT = p1.Highlights.Add()
-        hl.Start = 5 : hl.Length = 3 : hl.Color = 65535 : hl.Tag = "CrossOut=True;"
-        Dim bm As BOOKMARK = doc.Marks("bookmark").Add
-        bm.PAGE = p2 : bm.Position = 2 : bm.Description = "Second" & vbCr & "page"
-        doc.Tag = "CurrentPage= 2;CopyProtected=True;"
-        ' fileModule.7 SaveFile + EncryptSaveFile for an untitled document given a name
-        Dim target = Path.Combine(dir, "sub\saved.kes")
-        doc.Flush()
-        doc.filename = target
-        Dim backup = doc.TempFileName
-        doc.TempFileName = Temp("mutex.tmp")
-        doc.Flush()
-        doc.SaveFile()
-        Assert.True(pm.SmokeTest(doc.TempFileName, 1))
-        Assert.False(File.Exists(target.Replace("\"c, "/"c)))
-        pm.CopyFile(doc.TempFileName, target)
-        doc.TempFileName = backup
-        ' fileModule.5 OpenDALNELIOFile: the file is copied to a backup and opened from there
-        Dim copy = Temp("backup2.kes")
-        pm.CopyFile(target, copy)
-        Dim back = pm.OpenFile(copy, False, "")
-        Assert.Equal(2, back.RootSection.Pages.Count)
-        Dim r1 = back.RootSection.Pages(1)
-        Assert.True(r1.ContainsRTFText)
-        Assert.Equal("{\rtf1 Page one caf\'e9}", File.ReadAllText(r1.CopyRTFTextFromPage()))
-        Assert.True(r1.ContainsTextPicture And Not r1.TextPictureIsCPC)
-        Assert.Equal("II*" & ChrW(0) & "image", File.ReadAllText(r1.CopyTextPictureFromPage()))
-        Dim ms As New MemoryStream
-        r1.OCRStream.Istream.CopyTo(ms)
-        Assert.Equal(New Byte() {1, 2, 3}, ms.ToArray())
-        Assert.False(back.RootSection.Pages(2).ContainsRTFText)
-        Assert.Equal("Page two", back.RootSection.Pages(2).ASCIIText)
-        Dim h As HIGHLIGHT = r1.Highlights.Item(1)
-        Assert.Equal({5, 3, 65535}, {h.Start, h.Length, h.Color})
-        Assert.Equal("CrossOut=True;", h.Tag)
-        Assert.Equal(1, back.Bookmarks.Count)
-        Dim b As BOOKMARK = back.Bookmarks(1)
-        Assert.Same(back.RootSection.Pages(2), b.PAGE)
-        Assert.Equal(2, b.PAGE.PageNumber)
-        Assert.Equal("Second" & vbCr & "page", b.Description)
-        Assert.Equal("CurrentPage= 2;CopyProtected=True;", back.Tag)
-        Directory.Delete(dir, True)
+        ProgramState.Started()
+        Cydeto.varModule.bPreventGUIUpdates = True
+        Cydeto.varModule.SetTempPath()
+        Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent
+        Cydeto.varModule.gDocPath = Temp("") ' the user's document folder, where backups go
+        Cydeto.captureModule.Document = New Cydeto.frmChildDoc(0) {}
+        Cydeto.captureModule.DocState = New Cydeto.captureModule.FormState(0) {}
+        Try
+            ' File > New (fileModule.2): a blank KES document under a backup name, untitled
+            Dim n1 = Cydeto.fileModule.NewImageFile(False)
+            Dim d = Cydeto.captureModule.Document(n1)
+            Assert.True(d.bIsUntitled)
+            ' the user's work: page 1 typed in the text box, with a highlight in the page's cache
+            ' and a bookmark (frmbookmarks.AddBookmarkToFile); page 2 holds stored text
+            Dim pages = d.DALNELIOFile.RootSection.Pages
+            d.CurrentPage = pages.Add
+            pages.Add.CopyASCIITextToPage(Temp("p2.txt", "Page two"), True)
+            d.TextBox.Text = "Page one"
+            d.RedimHighlights(1)
+            d.SetNumHighlights(1)
+            d.SetHighlightStart(1, 5) : d.SetHighlightLength(1, 3) : d.SetHighlightColor(1, 65535)
+            d.SetHighlightType(1, Cydeto.Highlight.HighlightType.CrossOut)
+            Using dlg As New Cydeto.frmBookmarks()
+                GetType(Cydeto.frmBookmarks).GetMethod("AddBookmarkToFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dlg, {n1, 2, "First page"})
+            End Using
+            Dim target = Temp("saved.kes")
+            ' File > Save As with the name given (fileModule.8 SaveFileAs -> fileModule.7 EncryptSaveFile)
+            Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, target, True))
+
+            ' File > Open's KES step (fileModule.3 OpenFile calls OpenDALNELIOFile) in a new window,
+            ' under the program's main window, which takes a toolbar set saved in the document
+            Cydeto.varModule.gMDIParent = New Cydeto.ModernUI.MainForm()
+            Dim n2 = Cydeto.captureModule.CreateNewDocument()
+            Dim d2 = Cydeto.captureModule.Document(n2)
+            Dim open = GetType(Cydeto.fileModule).GetMethod("OpenDALNELIOFile", BindingFlags.NonPublic Or BindingFlags.Static)
+            Assert.True(CBool(open.Invoke(Nothing, {target, d2.Tag, target, ""})))
+            Dim back = d2.DALNELIOFile
+            Assert.Equal(target, back.filename)
+            Assert.Equal(2, back.RootSection.Pages.Count)
+            Assert.Contains("Page one", d2.TextBox.Text)
+            Assert.Equal("Page two", back.RootSection.Pages(2).ASCIIText)
+            Dim h As HIGHLIGHT = back.RootSection.Pages(1).Highlights.Item(1)
+            Assert.Equal({5, 3, 65535}, {h.Start, h.Length, h.Color})
+            Assert.Equal("CrossOut=True;", h.Tag)
+            Assert.Equal(1, back.Bookmarks.Count)
+            Dim b As BOOKMARK = back.Bookmarks(1)
+            Assert.Equal({1, 2}, {b.PAGE.PageNumber, b.Position})
+            Assert.Equal("First page", b.Description)
+        Finally
+            For Each f In Cydeto.captureModule.Document
+                If f IsNot Nothing Then f.Dispose()
+            Next
+            Cydeto.captureModule.Document = Nothing
+            Cydeto.captureModule.DocState = Nothing
+            If Cydeto.varModule.gMDIParent IsNot mainWindow Then Cydeto.varModule.gMDIParent.Dispose()
+            Cydeto.varModule.gMDIParent = mainWindow
+            Cydeto.varModule.gDocPath = docPath
+            If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        End Try
     End Sub
 
     <Fact>
