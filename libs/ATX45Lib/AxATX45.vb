@@ -60,6 +60,8 @@ Namespace AxATX45Lib
             rtb.BackColor = Color.White
             rtb.Font = GetFont(m_base)
             Controls.Add(rtb)
+            ' Mono gives all the text the box's own font once its handle is made (text loaded while hidden).
+            AddHandler rtb.HandleCreated, Sub() rtb.BeginInvoke(New MethodInvoker(AddressOf Render))
         End Sub
 
 #Region "Designer"
@@ -262,7 +264,8 @@ Namespace AxATX45Lib
                         Dim h = f.Back Xor (f.Back >> 8) Xor (f.Back >> 16)
                         Dim fore = Color.FromArgb(If(f.Back = &HFFFFFF, 255, 254 - (h And 7)), ColorTranslator.FromOle(f.Fore))
                         s_format.Invoke(doc, New Object() {x1(1), p1, x2(1), p2, Nothing, fore, Color.Empty, s_fs(1)})
-                        s_format.Invoke(doc, New Object() {x1(1), p1, x2(1), p2, Nothing, Color.Empty, ColorTranslator.FromOle(f.Back), s_fs(2)})
+                        ' White, the default, is left unset: Mono paints a run's background over the selection.
+                        s_format.Invoke(doc, New Object() {x1(1), p1, x2(1), p2, Nothing, Color.Empty, If(f.Back = &HFFFFFF, Color.Empty, ColorTranslator.FromOle(f.Back)), s_fs(2)})
                         If mode <> 0 Then s_format.Invoke(doc, New Object() {x1(1), p1, x2(1), p2, GetFont(f), Color.Empty, Color.Empty, s_fs(0)})
                     Else
                         rtb.Select(i, j - i)

@@ -442,6 +442,8 @@ Namespace ModernUI
         ''' ChangeFocusGroup calls this with Nothing before activating the current child again.
         ''' </summary>
         Public Sub ActivateChild(ByRef childForm As Form)
+            ' Mono's ActivateMdiChild throws for Nothing, where Windows deactivates the child.
+            If childForm Is Nothing Then Return
             ActivateMdiChild(childForm)
         End Sub
 #End Region
@@ -870,7 +872,7 @@ Namespace ModernUI
         ''' </summary>
         Private Shared Sub ChangeColorOfMdiChildWindowControlButtons(ByVal item As ToolStripMenuItem)
             'Based on recommendation one more check is added to make sure it is not SystemMenuItem
-            If item.GetType().Name <> "SystemMenuItem" Then
+            If item.GetType().Name <> "SystemMenuItem" AndAlso item.Image IsNot Nothing Then
                 ' The pixels are edited on a new Bitmap copy, and the item's Image is then
                 ' replaced by that copy rather than changed in place.
                 Dim currentImage As Bitmap = New Bitmap(item.Image)
