@@ -31,7 +31,6 @@ Public Module GoogleDriveClient
 
     Public Sub Startup()
         Dim bEnable As Boolean = True
-        bEnable = False
         If bOfflineMode Then bEnable = False
         ShowFeature(ButtonFeature.OpenFromGoogleDrive, bEnable)
         ShowFeature(ButtonFeature.CopyToGoogleDrive, bEnable)
@@ -281,10 +280,9 @@ Public Module GoogleDriveClient
                 .MimeType = mimeType
             }
             ' The "root" node means the top of My Drive, so Parents is left unset. Any other node
-            ' name is used as a Drive folder ID. With no selected node this throws, and the Catch
-            ' below reports it.
-            If Not copyDialog.FolderViewer.SelectedNode.Name.Equals("root", StringComparison.OrdinalIgnoreCase) Then
-                fileMetadata.Parents = New List(Of String) From {copyDialog.FolderViewer.SelectedNode.Name}
+            ' name is used as a Drive folder ID.
+            If Not copyDialog.SelectedFolderId.Equals("root", StringComparison.OrdinalIgnoreCase) Then
+                fileMetadata.Parents = New List(Of String) From {copyDialog.SelectedFolderId}
             End If
             Using fs As New FileStream(sourceFilename, FileMode.Open, FileAccess.Read)
                 Dim requestUpload As FilesResource.CreateMediaUpload = service.Files.Create(fileMetadata, fs, mimeType)

@@ -38,6 +38,8 @@ Public Class frmCopyToGoogleDrive
     Public Property FilterComboBox As ComboBox
     Public Property FileNameLabel As Label
     Public Property FileNameTextBox As TextBox
+    ''' <summary>The chosen folder's node key, kept by Copy: the tree's selection is gone once the dialog closes.</summary>
+    Public Property SelectedFolderId As String
     Public Property FileExtensionLabel As Label
 
     Public Property FileToBeCopied As String
@@ -399,6 +401,7 @@ Public Class frmCopyToGoogleDrive
 
         ' The text box then holds the full name, for example "Q3" becomes "Q3.docx".
         FileNameTextBox.Text = fileName
+        SelectedFolderId = FolderViewer.SelectedNode.Name
         DialogResult = DialogResult.OK
     End Sub
 

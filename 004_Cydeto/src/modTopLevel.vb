@@ -128,8 +128,8 @@ NoPage:
         If bAttachment Then
             ' An unsaved or changed document is saved first, so the attachment is what is shown.
             If doc.bIsUntitled OrElse doc.boolDirty OrElse doc.FullFileName = "" Then SaveCommand()
-            If doc.FullFileName = "" OrElse Not System.IO.File.Exists(doc.FullFileName) Then Exit Sub
-            frmMAPI.SendMail(subject, "", doc.FullFileName)
+            If Not System.IO.File.Exists(doc.GetMyFileName()) Then Exit Sub
+            frmMAPI.SendMail(subject, "", doc.GetMyFileName())
         Else
             frmMAPI.SendMail(subject, doc.TextBox.Text)
         End If

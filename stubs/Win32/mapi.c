@@ -53,6 +53,14 @@ static const char *base_name(const char *path)
     return s ? s + 1 : path;
 }
 
+/* The program's paths are Windows paths: a copy with "\" turned into "/". */
+static const char *unix_path(const char *path)
+{
+    char *p = path ? strdup(path) : NULL, *c;
+    for (c = p; c && *c; c++) if (*c == '\\') *c = '/';
+    return p;
+}
+
 /* Writes one message; recipients and files are given as arrays. Returns a MAPI code. */
 static int write_message(const char *subject, const char *text, const MapiRecip *recips, int nrecips,
                          const char **paths, const char **names, int nfiles)
@@ -65,7 +73,7 @@ static int write_message(const char *subject, const char *text, const MapiRecip 
     struct tm tm;
     int i, c;
 
-    for (i = 0; i < nfiles; i++) if (!paths[i] || access(paths[i], R_OK) != 0) return E_ATTACHMENT_NOT_FOUND;
+    for (i = 0; i < nfiles; i++) if (!(paths[i] = unix_path(paths[i])) || access(paths[i], R_OK) != 0) return E_ATTACHMENT_NOT_FOUND;
     if (env && *env) snprintf(dir, sizeof dir, "%s", env);
     else snprintf(dir, sizeof dir, "%s/WelnemexOutbox", win32_home());
     for (char *p = dir + 1; *p; p++) if (*p == '/') { *p = 0; mkdir(dir, 0777); *p = '/'; }
