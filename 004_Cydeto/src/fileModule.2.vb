@@ -448,6 +448,7 @@ L0:     On Error GoTo L2
 
             .bStillSettingUp = False
             .HandleActivation()
+            .SetFocusSomewhere()
         End With
         Exit Function
 

@@ -113,7 +113,7 @@ SearchError:
         ' name, so "abc.rtf" pairs with "abc.txt".
         strTextFile = CreateTempFileName("rtf")
         SplitPath(strTextFile, strFolder, filename)
-        strOutFile = strFolder & "\" & filename
+        strOutFile = Path.Combine(strFolder, filename)
         strTextFile = Left(strOutFile, Len(strOutFile) - 4) & ".txt"
 
         ' Old outputs are removed first so that checking for them afterwards reflects only this

@@ -315,6 +315,7 @@ Partial Class frmChildDoc
         Me.TextBox3.OcxState = CType(resources.GetObject("TextBox3.OcxState"), System.Windows.Forms.AxHost.State)
         Me.TextBox3.Size = New System.Drawing.Size(127, 22)
         Me.TextBox3.TabIndex = 19
+        Me.TextBox3.Visible = False
         '
         'prChkGroupBox
         '
