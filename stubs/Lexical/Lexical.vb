@@ -181,7 +181,9 @@ Namespace IMAGEPROCESSORLib
 
         Public Function SaveResult(fileName As String) As Boolean
             If m_result Is Nothing Then Return False
-            m_result.Save(fileName, ImageFormat.Tiff)
+            Using copy As New Bitmap(m_result) ' libgdiplus cannot write a 1 bpp TIFF
+                copy.Save(fileName, ImageFormat.Tiff)
+            End Using
             Return True
         End Function
 

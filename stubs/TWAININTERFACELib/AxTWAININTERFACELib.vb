@@ -39,6 +39,7 @@ Namespace TWAININTERFACELib
         Public Shared Function Feed(target As String) As Boolean
             Dim sheet = NextSheet()
             If sheet Is Nothing OrElse String.IsNullOrEmpty(target) Then Return False
+            target = target.Replace("\"c, Path.DirectorySeparatorChar) ' GDI+ Save does not see MONO_IOMAP
             Using img = Image.FromFile(sheet), bmp As New Bitmap(img)
                 Dim ext = Path.GetExtension(target).ToLowerInvariant()
                 Dim fmt = If(ext = ".jpg" OrElse ext = ".jpeg", ImageFormat.Jpeg, If(ext = ".png", ImageFormat.Png, If(ext = ".bmp", ImageFormat.Bmp, ImageFormat.Tiff)))
