@@ -163,6 +163,13 @@ Partial Friend Class frmMDI
 		DoMyAccountClick()
 	End Sub
 
+	''' <summary>
+	''' The language picker (006_SwitchUILanguage) is installed beside the program.
+	''' </summary>
+	Private Sub mnuSwitchUILanguage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSwitchUILanguage.Click
+		LaunchExternalProgram(System.IO.Path.Combine(gStartPath, "SwitchUILanguage.exe"), mnuSwitchUILanguage.Text.Replace("&", ""))
+	End Sub
+
 	Private Sub mnuOpenFromGoogleDrive_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOpenFromGoogleDrive.Click
 		' The opened document is an MDI child of this window and shows itself.
 		GoogleDriveClient.OpenGoogleDriveDocument()
