@@ -2,10 +2,10 @@ Imports System.Collections.Generic
 Imports System.Drawing
 Imports Xunit
 
-Namespace Names18b2Tests
+Namespace RulesTests
 
     ''' <summary>
-    ''' Rules computed by the routines of issue 18 (part b2): pages of the text (form feeds), word
+    ''' Rules computed by the routines: pages of the text (form feeds), word
     ''' positions, hyphen and white-space handling, zoom text, scaling between recognized-page and
     ''' image coordinates, toolbar defaults and separators, menu names and small value maps.
     ''' </summary>

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports AxATX45Lib
 Imports Xunit
 
-Namespace Names18aTests
+Namespace ATX45Tests
 
     ''' <summary>
     ''' 004's ATX45API module (004_Cydeto/src/Cydeto.ATX45API.vb) on the document text control: underline

@@ -2,10 +2,10 @@ Imports System.Collections.Generic
 Imports System.Drawing
 Imports Xunit
 
-Namespace Names18b1Tests
+Namespace RulesTests
 
     ''' <summary>
-    ''' Rules computed by the routines of issue 18 (part b1): character clean-up, word, sentence and
+    ''' Rules computed by the routines: character clean-up, word, sentence and
     ''' paragraph bounds, find, toolbar lists, highlight rectangles, bibliography exclusions.
     ''' </summary>
     Public Class TextRulesTests
