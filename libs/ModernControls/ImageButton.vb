@@ -269,4 +269,29 @@ Namespace ModernControls
         End Sub
     End Class
 
+    ''' <summary>
+    ''' Hosts a control (a flyout's button pane) in a ToolStrip at the control's own preferred size,
+    ''' and keeps the control the size of the item, as .NET's ToolStripControlHost does. Mono's host
+    ''' keeps the control's first size (an AutoSize pane that began 10 px wide stays so, its buttons
+    ''' cut off) and asks a wrapping pane its size within the strip's width, which wraps its last
+    ''' button onto a row the item then cuts off.
+    ''' </summary>
+    Public Class PaneHost
+        Inherits ToolStripControlHost
+
+        Public Sub New(c As Control)
+            MyBase.New(c)
+        End Sub
+
+        Public Overrides Function GetPreferredSize(constrainingSize As Size) As Size
+            Return Control.GetPreferredSize(Size.Empty) + Padding.Size
+        End Function
+
+        Protected Overrides Sub OnBoundsChanged()
+            MyBase.OnBoundsChanged()
+            Control.Bounds = New Rectangle(Bounds.X + Padding.Left, Bounds.Y + Padding.Top,
+                                           Bounds.Width - Padding.Horizontal, Bounds.Height - Padding.Vertical)
+        End Sub
+    End Class
+
 End Namespace

@@ -42,7 +42,7 @@ Public Class StartScreenFlyout
             .Size = New Size(10, dividerImage.Height)
         }
 
-        Dim panelHost As New ToolStripControlHost(Pane) With {
+        Dim panelHost As New PaneHost(Pane) With {
             .Margin = New Padding()
         }
         ' Zero padding on the flyout and zero margin on the host keep the flyout tight around the

@@ -31,7 +31,7 @@ Namespace ModernUI
                 .Padding = New Padding(Spacing)
             }
 
-            Dim panelHost = New ToolStripControlHost(Pane) With {
+            Dim panelHost = New ModernControls.PaneHost(Pane) With {
                 .Margin = New Padding()
             }
             Me.Items.Add(panelHost)

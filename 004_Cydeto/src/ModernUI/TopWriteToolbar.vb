@@ -292,11 +292,9 @@ Public Class TopWriteToolbar : Inherits TopToolbar
       .AutoSize = True,
       .Margin = BottomRowMargin
     }
-    Panel.Controls.Add(DocumentViewLabel, Panel.ColumnStyles.Count - 1, 1)
-    Panel.SetColumnSpan(DocumentViewLabel, 4)
 
 
-    Panel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent))
+    Panel.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
 
     BrainstormButton = New ImageButton() With {
       .BaseImage = My.Resources.ModernUI.tool_btn_write_brainstorm0,
@@ -315,7 +313,7 @@ Public Class TopWriteToolbar : Inherits TopToolbar
     Panel.Controls.Add(BrainstormButton, Panel.ColumnStyles.Count - 1, 0)
 
 
-    Panel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent))
+    Panel.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
 
     OutlineButton = New ImageButton() With {
       .BaseImage = My.Resources.ModernUI.tool_btn_write_outline0,
@@ -333,7 +331,7 @@ Public Class TopWriteToolbar : Inherits TopToolbar
     Panel.Controls.Add(OutlineButton, Panel.ColumnStyles.Count - 1, 0)
 
 
-    Panel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent))
+    Panel.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
 
     SplitscreenButton = New ImageButton() With {
       .BaseImage = My.Resources.ModernUI.tool_btn_write_split0,
@@ -350,7 +348,7 @@ Public Class TopWriteToolbar : Inherits TopToolbar
     SplitscreenButton.SetDescription(ToolTip, GetMsg(5874))
     Panel.Controls.Add(SplitscreenButton, Panel.ColumnStyles.Count - 1, 0)
 
-    Panel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent))
+    Panel.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
 
     DraftButton = New ImageButton() With {
       .BaseImage = My.Resources.ModernUI.tool_btn_write_draft0,
@@ -366,6 +364,12 @@ Public Class TopWriteToolbar : Inherits TopToolbar
       }
     DraftButton.SetDescription(ToolTip, GetMsg(5440))
     Panel.Controls.Add(DraftButton, Panel.ColumnStyles.Count - 1, 0)
+
+    ' The label spans the four view buttons' columns in the row under them. The separator's column
+    ' is taken in both rows, and Mono places controls in the order added and refuses a span past the
+    ' columns placed so far, so the label goes in after the buttons.
+    Panel.Controls.Add(DocumentViewLabel, Panel.GetColumn(BrainstormButton), 1)
+    Panel.SetColumnSpan(DocumentViewLabel, 4)
 
 
     Panel.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
