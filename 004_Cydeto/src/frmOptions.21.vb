@@ -118,18 +118,19 @@ Partial Friend Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' Gives the other open editable documents the new text settings: background colour, and for
-    ''' plain text files (one font throughout) the font.
+    ''' Gives the open editable documents the new background colour, the active one too (the text
+    ''' tab gives it only the fonts), and the others that are plain text files (one font
+    ''' throughout) the font.
     ''' </summary>
     Private Sub ApplyTextChangesToAllFiles()
         On Error Resume Next
         Dim iActive As Short = ActiveDocumentTag()
         If Document Is Nothing Then Exit Sub
         For i As Short = 1 To CShort(UBound(Document))
-            If i = iActive OrElse Document(i) Is Nothing Then Continue For
+            If Document(i) Is Nothing Then Continue For
             With Document(i)
                 If .IsEditable() And .IsDisplayingText() Then
-                    If .FormFileIsASCIIText Then
+                    If i <> iActive And .FormFileIsASCIIText Then
                         TextBoxCheckFonts(i, 0, .TextBox1.TextLength(), (gFontName), (gFontSize), (gFontBold), (gFontItalic), (gFontUnderline), (gTextColor))
                     End If
                     SetTextBoxBackColor(.TextBox1, gBackColor)

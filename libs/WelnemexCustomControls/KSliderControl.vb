@@ -2,7 +2,8 @@ Namespace WelnemexCustomControls
 
     ''' <summary>
     ''' A slider (track bar) with a value range. ControlValueChanged is raised when the user moves
-    ''' it; SetCurrentValue sets the value from code (clamped to the range) without raising it.
+    ''' it; SetCurrentValue sets the value from code (clamped to the range) without raising it, and
+    ''' making its window does not raise it either.
     ''' </summary>
     Public Class KSliderControl
         Inherits TrackBar
@@ -40,6 +41,17 @@ Namespace WelnemexCustomControls
             _settingFromCode = True
             Try
                 Value = Math.Max(Minimum, Math.Min(Maximum, newValue))
+            Finally
+                _settingFromCode = False
+            End Try
+        End Sub
+
+        ' Mono's TrackBar raises ValueChanged when its window is made (the designer's value then
+        ' became the reading speed as the options opened); that is not the user moving it.
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            _settingFromCode = True
+            Try
+                MyBase.OnHandleCreated(e)
             Finally
                 _settingFromCode = False
             End Try

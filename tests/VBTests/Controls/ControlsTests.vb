@@ -98,6 +98,12 @@ Namespace UIControls
             Assert.Equal(50, s.CurrentValue)
             s.Value = 200 ' as the track bar does when the user drags or presses a key
             Assert.Equal({200}, seen.ToArray())
+            ' As the options' speed slider: range from the designer, value never set, then its window is
+            ' made (Mono then brings the value into the range and reports it).
+            Dim fresh As New KSliderControl With {.MaximumValue = 390, .MinimimumValue = 50}
+            AddHandler fresh.ControlValueChanged, Sub() seen.Add(fresh.CurrentValue)
+            Assert.NotEqual(IntPtr.Zero, fresh.Handle)
+            Assert.Equal({200}, seen.ToArray())
         End Sub
     End Class
 
