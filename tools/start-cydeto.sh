@@ -13,6 +13,8 @@ if [ ! -f "$key/user/values.xml" ]; then
   printf '<values>\n<value name="MyDocumentsLocation" type="string">%s</value>\n</values>\n' "$docs" > "$key/user/values.xml"
   [ -f "$key/installed/values.xml" ] || printf '<values>\n<value name="CommonFilesPath" type="string">%s/Common Files/</value>\n</values>\n' "$(dirname "$exe")" > "$key/installed/values.xml"
 fi
+# HKCR\TypeLib is on every Windows machine; the scanner list looks for a camera's type library in it.
+mkdir -p "${MONO_REGISTRY_PATH:-/etc/mono/registry}/ClassesRoot/typelib"
 export MONO_IOMAP=all   # the program builds its paths with "\"
 cd "$(dirname "$exe")"
 if [ -z "${DISPLAY:-}" ]; then

@@ -694,7 +694,9 @@ ErrHandler:
 		On Error GoTo ErrHandler
 		
 		TempChild = Document(DocTag)
-        TempChild.Activate()
+        ' Mono re-focuses an MDI child that is activated again, which ends a mouse drag selecting
+        ' text (this runs on every mouse move); Windows ignores it for the active child.
+        If TempChild IsNot gMDIParent.ActiveMdiChild Then TempChild.Activate()
 		TempChild.TextBox1.MousePointer = CType(10, ATX45Lib.enumMousePointerLTD)
 		TempChild.TextBox2.MousePointer = CType(10, ATX45Lib.enumMousePointerLTD)
 		

@@ -52,6 +52,20 @@ Partial Module StateModule
         EnableFeature(ButtonFeature.DeleteNoteRMB2, bSelected And bEditable)
         EnableFeature(ButtonFeature.CloseFootnote, bFootnoteOpen)
         EnableFeature(ButtonFeature.CloseFootnoteRMB, bFootnoteOpen)
+        ' New notes need an editable document with no footnote open; sticky, text and voice notes
+        ' are placed on a page image.
+        Dim bNewNote As Boolean = bEditable And Not bFootnoteOpen
+        Dim bImageNote As Boolean = bNewNote AndAlso Document(DocTag).IsDisplayingPicture()
+        EnableFeature(ButtonFeature.Footnote, bNewNote)
+        EnableFeature(ButtonFeature.FootnoteRMB, bNewNote)
+        EnableFeature(ButtonFeature.BubbleNote, bNewNote)
+        EnableFeature(ButtonFeature.BubbleNoteRMB, bNewNote)
+        EnableFeature(ButtonFeature.StickyNote, bImageNote)
+        EnableFeature(ButtonFeature.StickyNoteRMB, bImageNote)
+        EnableFeature(ButtonFeature.TextNote, bImageNote)
+        EnableFeature(ButtonFeature.TextNoteRMB, bImageNote)
+        EnableFeature(ButtonFeature.VoiceNote, bImageNote)
+        EnableFeature(ButtonFeature.VoiceNoteRMB, bImageNote)
     End Sub
 
     ''' <summary>Turns off the commands that create notes in the document.</summary>

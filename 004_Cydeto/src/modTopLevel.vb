@@ -75,9 +75,15 @@ NoPage:
         SaveCommand()
     End Sub
 
+    ''' <summary>Asks for a page range, then for a KES file name, and saves those pages there.</summary>
     Public Sub DoSavePartial()
         If NoActiveDocument() Then Exit Sub
         ShowModal(frmSaveRange)
+        If Not boolSavePartialOK Then Exit Sub
+        Dim tag As Short = ActiveDocumentTag()
+        Dim strFile As String = GetDALNELIOSaveFileName(tag, True)
+        If strFile = "" Then Exit Sub
+        SavePartialKESFile(strFile, SaveRangeStartPageNum - Document(tag).nPageOffset, SaveRangeEndPageNum - Document(tag).nPageOffset)
     End Sub
 
     Public Sub DoPrintClick()

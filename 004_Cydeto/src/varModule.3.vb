@@ -720,7 +720,8 @@ errorHandler:
             PathName = Left(PathName, MaxLen)
         End If
         For i = MaxLen To 1 Step -1
-            If Mid(PathName, i, 1) = "\" Then
+            ' Paths from Mono's dialogs, and names made with the platform's separator, use "/".
+            If Mid(PathName, i, 1) = "\" Or Mid(PathName, i, 1) = "/" Then
                 DirName = Left(PathName, i - 1)
                 FileName = Mid(PathName, i + 1)
                 Exit Sub
