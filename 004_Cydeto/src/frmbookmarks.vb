@@ -133,6 +133,7 @@ ErrHandler:
             ' open.
             If CloseDialog Then
                 Me.Hide()
+                Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
                 System.Windows.Forms.Application.DoEvents()
             End If
 

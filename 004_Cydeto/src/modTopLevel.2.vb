@@ -404,6 +404,7 @@ Partial Module modTopLevel
         Dim tag As Short = ActiveDocumentTag()
         If tag <= 0 Then tag = NewBlankDoc(frmChildDoc.DOCVIEW.normal)
         If tag <= 0 Then Exit Sub
+        If Document(tag).notedata Is Nothing Then Document(tag).notedata = New ColumnnoteFiles.ColumnNoteData
         CreateColumnnote(tag)
     End Sub
 
@@ -458,13 +459,12 @@ Partial Module modTopLevel
         CopyToGoogleDrive(tag)
     End Sub
 
-    ''' <summary>Bibliography notes beside the active document (a new draft when none), then the new-entry dialog.</summary>
+    ''' <summary>Bibliography notes beside the active document (a new draft when none); the caller shows the new-entry dialog.</summary>
     Public Sub DoNewBibliographyNotes()
         Dim tag As Short = ActiveDocumentTag()
         If tag <= 0 Then tag = NewBlankDoc(frmChildDoc.DOCVIEW.normal)
         If tag <= 0 Then Exit Sub
         If Not Document(tag).gBibliographyNoteOpened Then CreateBibliographyNote(tag)
-        Document(tag).AddOrOpenBibliograpyNote(True)
     End Sub
 
     Public Sub DoCloseBibliographyNotes()

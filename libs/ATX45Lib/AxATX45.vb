@@ -1020,6 +1020,12 @@ Namespace AxATX45Lib
                 Dim f = InsertFmt().Clone() : f.HTag = 0
                 Dim key = value & "#" & Guid.NewGuid().ToString("N")
                 m_objProps(key) = value
+                If value.StartsWith("atxpic:") AndAlso System.IO.File.Exists(value.Substring(7)) Then
+                    Using img = System.Drawing.Image.FromFile(value.Substring(7))
+                        m_objProps(key & "|Width") = CStr(CInt(img.Width * 1440 / img.HorizontalResolution))
+                        m_objProps(key & "|Height") = CStr(CInt(img.Height * 1440 / img.VerticalResolution))
+                    End Using
+                End If
                 f.NTag = 0 : f.Name = f.Name
                 Dim p = SS
                 Replace(p, SL, ChrW(&HFFFC), Repeat(f, 1))
