@@ -309,7 +309,7 @@ ErrHandler:
     Public Function GetLanguageCodeFromSpeakerLanguageName(sLangName As String) As Short
         Dim nListLen As Short
         Dim i As Short
-        nListLen = sSpeakerLanguageList.Length
+        nListLen = SpeakerLanguageListCount() + 1
         ' Starts at 1 because slot 0 holds no entry.
         For i = 1 To nListLen - 1
             ' String.Compare without options is case-sensitive, unlike SpeakerLangOnList, which

@@ -449,10 +449,11 @@ Module Reading
         If bActive Then StopReadingWithoutCaret()
     End Sub
 
-    ''' <summary>After a left click, reading starts at the clicked word when it was reading or instant reading is on.</summary>
+    ''' <summary>After a left click, reading starts at the clicked word when it was reading or instant reading is on; a right click opens the document menu.</summary>
     Public Sub ReadingMouseUp(ByVal Button As Short, ByVal SelLength As Integer)
         If Not mouseDownPending Then Exit Sub
         mouseDownPending = False
+        If Button = 2 Then RightButtonPopUp() ' the right button's menu
         If Button <> 1 Or gInHighlightMode Then Exit Sub
         If readingAtMouseDown Or gInstantReading Then
             readingAtMouseDown = False

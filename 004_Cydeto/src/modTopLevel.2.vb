@@ -195,8 +195,10 @@ Partial Module modTopLevel
     End Sub
 
     Public Sub DoNoteSnippetClick()
-        frmNoteSnippet.Show()
-        frmNoteSnippet.Activate()
+        gOpeningColumnNotes = True
+        gOpeningBibliographyNotes = False
+        fileModule.OpenFile("", False, fromSnippet:=True)
+        gOpeningColumnNotes = False
     End Sub
 
     Public Sub DoShowAnnNotes()
@@ -886,13 +888,13 @@ Partial Module modTopLevel
 
 #Region "Online, help, other programs"
 
-    ''' <summary>Search for books: the search dialog, then the AccessText search with its terms.</summary>
+    ''' <summary>Search for books: the search dialog, then the status window searches the book sites, or AccessText when it is chosen.</summary>
     Public Sub DoBookSearch()
         gOnlSearchReturn = 0
         ShowModal(frmOnlSearch)
         If gOnlSearchReturn <> 1 Then Exit Sub
         gOnlSearchType = OnlineSearchType.onlSearchDALNELIO
-        DoAccessTextSearch()
+        If gOnlineSearchUseAccessTextSearch Then DoAccessTextSearch() Else frmOnlStatus.Show()
     End Sub
 
     ''' <summary>Search for magazines: the search dialog, then the status window searches the magazine sites.</summary>

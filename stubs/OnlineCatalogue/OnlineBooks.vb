@@ -54,6 +54,12 @@ Namespace ONLINEBOOKSLib
 
         Public Property Location As String Implements IBookSite.Location
 
+        ''' <summary>Who the site is for: the sites here are not Braille-only.</summary>
+        Public ReadOnly Property Audience As New BookAudience
+
+        ''' <summary>0: the site asks for no membership.</summary>
+        Public ReadOnly Property Membership As Integer
+
         Public ReadOnly Property CacheDate As Date Implements IBookSite.CacheDate
             Get
                 Return Date.MinValue
@@ -144,7 +150,7 @@ Namespace ONLINEBOOKSLib
             Dim size = CInt(Math.Min(New FileInfo(dest).Length, Integer.MaxValue))
             Catalogue.Raise(context, Sub()
                                          owner.OnFetchProgress(Me, size, size)
-                                         owner.OnFetchDone(Me, New String() {dest}, 0, "")
+                                         owner.OnFetchDone(Me, New String() {dest.Replace(Path.DirectorySeparatorChar, "\"c)}, 0, "") ' the program splits the names at "\"
                                      End Sub)
         End Sub
 

@@ -136,6 +136,17 @@ Partial Public Class O3Ramp
         AddHandler mf.MenuBar.MenuActivate, Sub()
                                                 MenuActivate()
                                             End Sub
+        ' A document opened by a command outside these handlers (online reference, image reader)
+        ' still has no mode once the command is done; it is shown in Read like an opened file.
+        AddHandler mf.MdiChildActivate, Sub()
+                                            Dim childDoc As frmChildDoc = TryCast(mf.ActiveMdiChild, frmChildDoc)
+                                            If childDoc IsNot Nothing Then mf.BeginInvoke(Sub()
+                                                                                              If childDoc.CurrentMode <> MainForm.UiMode.StartScreen OrElse childDoc.IsDisposed Then Return
+                                                                                              AddChildDocumentHandlers(childDoc, mf)
+                                                                                              childDoc.CurrentMode = MainForm.UiMode.Read
+                                                                                              mf.SetUiMode(childDoc.CurrentMode)
+                                                                                          End Sub)
+                                        End Sub
 
         ' Handler called when user opens a file from command line
         ' or when the O3Ramp is launched via Print to O3.
