@@ -236,7 +236,7 @@ Public Module modToolButtons
             New ToolbarButtonTemplate(ToolbarButtonType.UseColor, ToolbarButtonCategory.Files, 5774, "tool_btn_color_scan"),
             New ToolbarButtonTemplate(ToolbarButtonType.TwoPages, ToolbarButtonCategory.View, 5719, "tool_btn_two_page"),
             New ToolbarButtonTemplate(ToolbarButtonType.ReRecognizePage, ToolbarButtonCategory.Files, 8840, "tool_btn_re_recognize"),
-            New ToolbarButtonTemplate(ToolbarButtonType.ZoneEditor, ToolbarButtonCategory.Tools, 2184, "tool_btn_zone"),
+            New ToolbarButtonTemplate(ToolbarButtonType.ZoneEditor, ToolbarButtonCategory.Tools, 2184, "toolbar_btn_zone"),
             New ToolbarButtonTemplate(ToolbarButtonType.HdrFtrEdit, ToolbarButtonCategory.Tools, 5481, "tools_btn_head_foot_edit"),
             New ToolbarButtonTemplate(ToolbarButtonType.EditUnderlyingText, ToolbarButtonCategory.Tools, 8409, "tool_btn_corrections"),
             New ToolbarButtonTemplate(ToolbarButtonType.TalkingCalculator, ToolbarButtonCategory.Tools, 9166, "tool_btn_calc"),
