@@ -238,6 +238,13 @@ Namespace ModernControls
             TabStop = False
         End Sub
 
+        ' One pixel across, so a separator laid out at its own size still draws its line.
+        Protected Overrides ReadOnly Property DefaultSize As Size
+            Get
+                Return New Size(1, 1)
+            End Get
+        End Property
+
         Public Property SeparatorDirection As Direction
             Get
                 Return _direction
