@@ -52,8 +52,8 @@ Partial Module StateModule
         EnableFeature(ButtonFeature.DeleteNoteRMB2, bSelected And bEditable)
         EnableFeature(ButtonFeature.CloseFootnote, bFootnoteOpen)
         EnableFeature(ButtonFeature.CloseFootnoteRMB, bFootnoteOpen)
-        ' New notes need an editable document with no footnote open; sticky, text and voice notes
-        ' are placed on a page image.
+        ' New notes need an editable document with no footnote open; sticky, text and voice notes,
+        ' and the answer notes of fill in the blanks, are placed on a page image.
         Dim bNewNote As Boolean = bEditable And Not bFootnoteOpen
         Dim bImageNote As Boolean = bNewNote AndAlso Document(DocTag).IsDisplayingPicture()
         EnableFeature(ButtonFeature.Footnote, bNewNote)
@@ -66,6 +66,7 @@ Partial Module StateModule
         EnableFeature(ButtonFeature.TextNoteRMB, bImageNote)
         EnableFeature(ButtonFeature.VoiceNote, bImageNote)
         EnableFeature(ButtonFeature.VoiceNoteRMB, bImageNote)
+        EnableFeature(ButtonFeature.FillInTheBlanks, bImageNote)
     End Sub
 
     ''' <summary>Turns off the commands that create notes in the document.</summary>

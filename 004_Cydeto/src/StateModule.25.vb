@@ -144,6 +144,11 @@ Partial Module StateModule
         Call EnableFeature(ButtonFeature.RotateViewLeft, Not bThumbView)
         Call EnableFeature(ButtonFeature.InvertView, Not bThumbView)
         Call EnablePageMenus(True)
+        ' The annotation show/hide toggles follow whether the image control is visible, as for a text file.
+        For Each f As ButtonFeature In New ButtonFeature() {ButtonFeature.ShowNotes, ButtonFeature.ShowVoiceNotes, ButtonFeature.ShowHighlights, _
+                ButtonFeature.ShowCircles, ButtonFeature.ShowCrossOut, ButtonFeature.ShowBookmarks}
+            Call EnableFeature(f, GetImageControlVisible(doc.ImageControl))
+        Next
         ' A page still being recognized keeps the commands that need its words off.
         If CheckGUIOCRInProgress() Then SetOCRState(True)
     End Sub

@@ -595,7 +595,8 @@ ErrHandler:
         If comboSite.Items.Count > (SiteNum - 1) Then
             comboSite.SelectedIndex = SiteNum - 1
         End If
-        OnlineReference.ReferenceSites.Item(SiteNum).GetArticle(URL)
+        ' A direct hit is kept in the history with an empty link; its topic is searched again.
+        If URL = "" Then OnlineReference.ReferenceSites.Item(SiteNum).SearchForEntry(Desc) Else OnlineReference.ReferenceSites.Item(SiteNum).GetArticle(URL)
         ResetReadingString(True)
 EXIT_HERE:
         Exit Sub

@@ -582,8 +582,9 @@ Partial Module modTopLevel
         StopIfReading()
         ' The dialog lays itself out for find or for replace from gReplaceDialog at each activation.
         gReplaceDialog = bReplace
-        If strFind <> "" Then frmReplace.txtSearch.Text = strFind
+        ' Set after Show: the dialog's Load turns Find Next off and only a change of the text turns it on.
         frmReplace.Show()
+        If strFind <> "" Then frmReplace.txtSearch.Text = strFind
         frmReplace.Activate()
     End Sub
 

@@ -144,6 +144,8 @@ Namespace AxKEYCAPTURELib
         Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
             Try
                 Dim key = CInt(m.WParam.ToInt64() And &HFFFF)
+                ' Mono's X11 keyboard gives the Menu key (X keycode 135, passed as its scan code) no virtual key.
+                If key = 0 AndAlso ((m.LParam.ToInt64() >> 16) And &HFF) = 135 Then key = Keys.Apps
                 Select Case m.Msg
                     Case WM_KEYDOWN, WM_SYSKEYDOWN
                         Return ReportKeyDown(key, ShiftState())
