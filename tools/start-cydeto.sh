@@ -2,7 +2,8 @@
 # Starts 004 (Cydeto) under Mono, under Xvfb when there is no display. On the first start on this
 # machine it tells the program where the user documents go (HKLM ...\Welnemex 3000\User
 # MyDocumentsLocation) and where its common files lie (...\Installed CommonFilesPath, beside the
-# program): without them the program falls back to Windows paths ("C:\My Documents", "..\Common Files").
+# program) and its all-users data (...\Installed CommonAppDataFolder, beside the program): without them
+# the program falls back to Windows paths ("C:\My Documents", "..\Common Files").
 set -eu
 top=$(cd "$(dirname "$0")/.." && pwd)
 exe="$top/004_Cydeto/src/bin/Release/net48/Cydeto.exe"
@@ -11,8 +12,11 @@ if [ ! -f "$key/user/values.xml" ]; then
   docs="${WELNEMEX_DOCUMENTS:-$HOME/Documents/Welnemex 3000}"
   mkdir -p "$key/user" "$key/installed" "$docs"
   printf '<values>\n<value name="MyDocumentsLocation" type="string">%s</value>\n</values>\n' "$docs" > "$key/user/values.xml"
-  [ -f "$key/installed/values.xml" ] || printf '<values>\n<value name="CommonFilesPath" type="string">%s/Common Files/</value>\n</values>\n' "$(dirname "$exe")" > "$key/installed/values.xml"
+  [ -f "$key/installed/values.xml" ] || printf '<values>\n<value name="CommonFilesPath" type="string">%s/Common Files/</value>\n<value name="CommonAppDataFolder" type="string">%s/ProgramData</value>\n</values>\n' "$(dirname "$exe")" "$(dirname "$exe")" > "$key/installed/values.xml"
 fi
+# The installer's part: the bibliography formats go to the all-users data folder, where the program reads them.
+common="$(dirname "$exe")/ProgramData/DALNELIO/Welnemex 3000"
+[ -d "$common/BibliographyFormats" ] || { mkdir -p "$common" && cp -r "$(dirname "$exe")/BibliographyFormats" "$common/"; }
 # HKCR\TypeLib is on every Windows machine; the scanner list looks for a camera's type library in it.
 mkdir -p "${MONO_REGISTRY_PATH:-/etc/mono/registry}/ClassesRoot/typelib"
 export MONO_IOMAP=all   # the program builds its paths with "\"

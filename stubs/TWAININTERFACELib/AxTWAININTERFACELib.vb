@@ -146,9 +146,10 @@ Namespace AxTWAININTERFACELib
             End Get
         End Property
 
+        ''' <summary>The one source is always connected; whether paper waits is ADFReady.</summary>
         Public ReadOnly Property ScannerReady As Boolean
             Get
-                Return Directory.Exists(TWAININTERFACELib.SheetFeeder.Folder)
+                Return True
             End Get
         End Property
 
@@ -191,10 +192,10 @@ Namespace AxTWAININTERFACELib
         Public Property Rotation As Integer
         Public Property EnableDuplex As Boolean
         Public Property LightSource As Integer
-        Public Property LeftMargin As Integer
-        Public Property TopMargin As Integer
-        Public Property RightMargin As Integer
-        Public Property BottomMargin As Integer
+        Public Property LeftMargin As Double
+        Public Property TopMargin As Double
+        Public Property RightMargin As Double
+        Public Property BottomMargin As Double
         Public Property PreserveForegroundWindow As Boolean
         Public Property SCLPreferred As Boolean
         Public Property TryABiSee As Boolean
@@ -202,9 +203,9 @@ Namespace AxTWAININTERFACELib
         Public ReadOnly Property ConstantResolution As Integer = 0
         Public ReadOnly Property DuplexSupported As Boolean = False
         Public ReadOnly Property SCLAvailable As Boolean = False
-        ''' <summary>Letter size in thousandths of an inch.</summary>
-        Public ReadOnly Property PhysicalWidth As Integer = 8500
-        Public ReadOnly Property PhysicalHeight As Integer = 11000
+        ''' <summary>Letter size in inches.</summary>
+        Public ReadOnly Property PhysicalWidth As Double = 8.5
+        Public ReadOnly Property PhysicalHeight As Double = 11
         Public ReadOnly Property SupportsBinary As Boolean = True
         Public ReadOnly Property SupportsColor As Boolean = True
         Public ReadOnly Property SupportsGray As Boolean = True
