@@ -149,6 +149,20 @@ Partial Module StateModule
                 ButtonFeature.ShowCircles, ButtonFeature.ShowCrossOut, ButtonFeature.ShowBookmarks}
             Call EnableFeature(f, GetImageControlVisible(doc.ImageControl))
         Next
+        ' Column and bibliography notes beside the page, as for a text file.
+        For Each f As ButtonFeature In New ButtonFeature() {ButtonFeature.OpenColumnNotes, ButtonFeature.NewColumnNotesFile, ButtonFeature.NewColumnNotes}
+            Call EnableFeature(f, Not doc.noteTextBox.Visible And bEditable)
+        Next
+        For Each f As ButtonFeature In New ButtonFeature() {ButtonFeature.SaveColumnNotes, ButtonFeature.SaveColumnNotesAs, ButtonFeature.SaveColumnNoteToUL, _
+                ButtonFeature.SaveColumnNoteToGoogleDrive, ButtonFeature.CloseColumnNotes, ButtonFeature.JoinColumnNotes}
+            Call EnableFeature(f, doc.gColumnNoteOpened)
+        Next
+        Call EnableFeature(ButtonFeature.NewBibliographyNotes, Not doc.bibliographyNoteTextBox.Visible And bEditable)
+        Call EnableFeature(ButtonFeature.OpenBibliographyNotes, Not doc.bibliographyNoteTextBox.Visible And bEditable)
+        For Each f As ButtonFeature In New ButtonFeature() {ButtonFeature.CloseBibliographyNotes, ButtonFeature.SaveBibliographyNotes, _
+                ButtonFeature.SaveBibliographyNotesAs, ButtonFeature.GenerateBibliography}
+            Call EnableFeature(f, doc.gBibliographyNoteOpened)
+        Next
         ' A page still being recognized keeps the commands that need its words off.
         If CheckGUIOCRInProgress() Then SetOCRState(True)
     End Sub
