@@ -178,7 +178,7 @@ Module ATX45API
     ''' <summary>Columns, rows, and the caret's row and column of the table at the caret; 0 when the caret is in a table.</summary>
     Public Function ATX_GETCURTABLEINFO(ByVal tb As AxATX45, ByRef cols As Integer, ByRef rows As Integer, ByRef row As Integer, ByRef col As Integer) As Integer
         If tb Is Nothing Then Return 1
-        Return If(tb.GetCurTableInfo(cols, rows, col, row) <> 0, 0, 1)
+        Return tb.GetCurTableInfo(cols, rows, col, row)
     End Function
 
     ''' <summary>
@@ -188,7 +188,7 @@ Module ATX45API
     Public Function ATX_GETCURCELLINFO(ByVal tb As AxATX45, ByRef row As Integer, ByRef col As Integer, ByRef charInCell As Integer, ByRef charInPar As Integer, ByRef cellLength As Integer) As Integer
         If tb Is Nothing Then Return 1
         Dim cols, rows, r, c As Integer
-        If tb.GetCurTableInfo(cols, rows, c, r) = 0 Then Return 1
+        If tb.GetCurTableInfo(cols, rows, c, r) <> 0 Then Return 1
         Dim parText As String = "", cs, ce As Integer
         If CellBounds(tb, parText, cs, ce, c) <> 0 Then Return 1
         row = r

@@ -267,6 +267,12 @@ Namespace AxATX45Lib
                         ' White, the default, is left unset: Mono paints a run's background over the selection.
                         s_format.Invoke(doc, New Object() {x1(1), p1, x2(1), p2, Nothing, Color.Empty, If(f.Back = &HFFFFFF, Color.Empty, ColorTranslator.FromOle(f.Back)), s_fs(2)})
                         If mode <> 0 Then s_format.Invoke(doc, New Object() {x1(1), p1, x2(1), p2, GetFont(f), Color.Empty, Color.Empty, s_fs(0)})
+                        ' Each run formatted stays a tag of its own, and Mono draws a tag's text on to
+                        ' the next tab: tags alike are joined again, so typed text before a tab (a table
+                        ' cell's) is drawn once, not once more for every key.
+                        For ln = CInt(s_lineNo.GetValue(x1(1))) To CInt(s_lineNo.GetValue(x2(1)))
+                            s_streamline.Invoke(s_getLine.Invoke(doc, New Object() {ln}), New Object() {s_lines.GetValue(doc)})
+                        Next
                     Else
                         rtb.Select(i, j - i)
                         rtb.SelectionFont = GetFont(f)
@@ -307,7 +313,8 @@ Namespace AxATX45Lib
         ' colours need no layout, and text the program inserts is laid out once, when the message
         ' loop next runs (or before a position is measured).
         Private Shared ReadOnly s_fl As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-        Private Shared s_docField As FieldInfo, s_c2l, s_format, s_suspend, s_resume, s_calc As MethodInfo, s_fs(2) As Object
+        Private Shared s_docField As FieldInfo, s_c2l, s_format, s_suspend, s_resume, s_calc, s_getLine, s_streamline As MethodInfo, s_fs(2) As Object
+        Private Shared s_lines, s_lineNo As PropertyInfo
         Private Shared ReadOnly s_mono As Boolean = InitMono()
         Private m_deferred, m_layoutDirty As Boolean
 
@@ -321,9 +328,18 @@ Namespace AxATX45Lib
                 s_suspend = t.GetMethod("SuspendRecalc", s_fl)
                 s_resume = t.GetMethod("ResumeRecalc", s_fl)
                 s_calc = GetType(TextBoxBase).GetMethod("CalculateDocument", s_fl)
+                Dim lt = t.Assembly.GetType("System.Windows.Forms.Line")
+                s_getLine = t.GetMethod("GetLine", s_fl) : s_lines = t.GetProperty("Lines", s_fl)
+                s_streamline = lt.GetMethod("Streamline", s_fl) : s_lineNo = lt.GetProperty("LineNo", s_fl)
                 Dim fst = t.Assembly.GetType("System.Windows.Forms.FormatSpecified")
                 s_fs(0) = [Enum].Parse(fst, "Font") : s_fs(1) = [Enum].Parse(fst, "Color") : s_fs(2) = [Enum].Parse(fst, "BackColor")
-                Return s_c2l IsNot Nothing AndAlso s_format IsNot Nothing AndAlso s_suspend IsNot Nothing AndAlso s_resume IsNot Nothing AndAlso s_calc IsNot Nothing
+                ' A line in a kerned font is measured from its start, tabs included, and the tabs'
+                ' widths are added again: measured as a pixel, a tab no longer pushes the text after
+                ' it (a table's next cells) one tab further on.
+                Dim sf = TryCast(t.Assembly.GetType("System.Windows.Forms.TextBoxTextRenderer")?.GetField("sf_nonprinting", BindingFlags.NonPublic Or BindingFlags.Static)?.GetValue(Nothing), StringFormat)
+                If sf IsNot Nothing Then sf.SetTabStops(0, New Single() {1})
+                Return s_c2l IsNot Nothing AndAlso s_format IsNot Nothing AndAlso s_suspend IsNot Nothing AndAlso s_resume IsNot Nothing AndAlso s_calc IsNot Nothing AndAlso
+                    s_getLine IsNot Nothing AndAlso s_lines IsNot Nothing AndAlso s_streamline IsNot Nothing AndAlso s_lineNo IsNot Nothing
             Catch ex As Exception
                 Return False
             End Try
@@ -1248,29 +1264,29 @@ Namespace AxATX45Lib
             Next
         End Sub
 
-        ''' <summary>Returns 1 when the caret is in the table, with its cells, rows and the caret's
-        ''' column and row; 0 otherwise.</summary>
+        ''' <summary>Returns 0 when the caret is in the table, with its cells, rows and the caret's
+        ''' column and row; 1 otherwise.</summary>
         Public Function GetCurTableInfo(ByRef cells As Integer, ByRef rows As Integer, ByRef col As Integer, ByRef row As Integer) As Integer
-            If Not InTable() Then Return 0
+            If Not InTable() Then Return 1
             cells = m_tbl(2) : rows = m_tbl(1)
             CellAt(row, col)
-            Return 1
+            Return 0
         End Function
 
         Public Function GetCurRowInfo(rowIndex As Integer, ByRef cells As Integer, ByRef col As Integer, ByRef row As Integer) As Integer
-            If Not InTable() Then Return 0
+            If Not InTable() Then Return 1
             cells = m_tbl(2)
             CellAt(row, col)
-            Return 1
+            Return 0
         End Function
 
         ''' <summary>Row, column, left and top (twips) and width (twips) of the caret's cell.</summary>
         Public Function GetCurCellInfo(ByRef row As Integer, ByRef col As Integer, ByRef x As Integer, ByRef y As Integer, ByRef width As Integer) As Integer
-            If Not InTable() Then Return 0
+            If Not InTable() Then Return 1
             CellAt(row, col)
             CurToXY(CurPar, CurChar, x, y)
             width = If(m_colWidths.ContainsKey(col), m_colWidths(col), DocWidth \ Math.Max(1, m_tbl(2)))
-            Return 1
+            Return 0
         End Function
 
         Public Function ChangeTableBound(col As Integer, rows As Integer, width As Integer) As Integer
