@@ -210,8 +210,8 @@ ErrHandler:
         System.Console.WriteLine("NextCmdLinePiece: piece {0}, remainder {1}", LCase(Trim(NextCmdLinePiece)), Trim(ParseString))
         ParseString = Trim(ParseString)
 
-        ' Only -ir and -pwd read strOldCase to keep their case. Every other value, file names
-        ' included, comes from the lowercased piece.
+        ' Only -ir, -pwd, -in and a bare input file name read strOldCase to keep their case.
+        ' Every other value comes from the lowercased piece.
         strOldCase = Trim(NextCmdLinePiece)
         NextCmdLinePiece = LCase(strOldCase)
         Exit Function
@@ -303,7 +303,7 @@ ErrHandler:
 
                 ElseIf Left(strCurrent, 3) = "-in" Then
                     'get infile file name, taking into account just the parameter name and long file names
-                    CommandLineInFile = DeQuote(CmdLineTrim(strCurrent))
+                    CommandLineInFile = DeQuote(CmdLineTrim(strOldCase))
 
                 ElseIf Left(strCurrent, 4) = "-out" Then
                     'get outfile file name, taking into account just the parameter name and long file names
@@ -380,7 +380,7 @@ ErrHandler:
                     If CommandLineInFile Is Nothing OrElse CommandLineInFile.Length = 0 Then
                         ' The first bare name wins over later ones, but a -in anywhere overwrites
                         ' it. A quoted bare name keeps its quotes.
-                        CommandLineInFile = Trim(strCurrent)
+                        CommandLineInFile = Trim(strOldCase)
                     End If
                 End If
             Loop

@@ -48,7 +48,7 @@ Namespace ModernUI
         Public Property LeftToolbars As List(Of LeftToolbar)
 
 
-        Private Sub MainForm_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+        Private Sub MainForm_Activated(sender As Object, e As EventArgs) Handles Me.Activated, Me.Shown
             ' This is called several times, so use MainForm_ActivationOnce.
             MainForm_ActivationOnce()
         End Sub
