@@ -271,6 +271,9 @@ ErrorHandler:
         If args.sourceTag <= 0 Then Exit Function
         Dim src As frmChildDoc = Document(args.sourceTag)
         If src Is Nothing OrElse src.CurrentSection Is Nothing Then Exit Function
+        ' The page's highlights and notes are read back from the file, so the current page's go there first.
+        src.CacheHSN(True)
+        ExtractHLPrologue(args.sourceTag)
         Dim bPassedBox As Boolean = args.destinationBox IsNot Nothing
         Dim isImageDoc As Boolean = GetImageControlVisible(src.ImageControl)
 

@@ -635,6 +635,7 @@ L1:
             End If
 
             .FormFileIsDALNELIOFile = True
+            .SetIsPicture()
             ' Bitmap, JPEG and PNG images are rendered and saved to a temporary TIFF, because only
             ' that file is passed to QueueTIFFFile. TIFF input is queued as is.
             If strFile Like "*.bmp" _

@@ -84,6 +84,10 @@ Namespace ACCESSIBLEIMAGELib
             Using ms = New MemoryStream(File.ReadAllBytes(fileName)), src = Image.FromStream(ms)
                 If page > 0 Then src.SelectActiveFrame(FrameDimension.Page, page)
                 SetPic(src)
+                ' libgdiplus decodes every TIFF to 24 bits; the file's own depth is in its tags.
+                If Array.IndexOf(src.PropertyIdList, 258) >= 0 Then
+                    bpp = BitConverter.ToInt16(src.GetPropertyItem(258).Value, 0) * If(Array.IndexOf(src.PropertyIdList, 277) >= 0, BitConverter.ToInt16(src.GetPropertyItem(277).Value, 0), 1S)
+                End If
             End Using
         End Sub
 
