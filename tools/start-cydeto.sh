@@ -17,6 +17,8 @@ fi
 # The installer's part: the bibliography formats go to the all-users data folder, where the program reads them.
 common="$(dirname "$exe")/ProgramData/DALNELIO/Welnemex 3000"
 [ -d "$common/BibliographyFormats" ] || { mkdir -p "$common" && cp -r "$(dirname "$exe")/BibliographyFormats" "$common/"; }
+# And the writing templates to the common documents folder (HOME/Documents under Mono), where the program reads them.
+[ -d "$HOME/Documents/DALNELIO/Welnemex 3000 Templates" ] || { mkdir -p "$HOME/Documents/DALNELIO" && cp -r "$(dirname "$exe")/Welnemex 3000 Templates" "$HOME/Documents/DALNELIO/"; }
 # HKCR\TypeLib is on every Windows machine; the scanner list looks for a camera's type library in it.
 mkdir -p "${MONO_REGISTRY_PATH:-/etc/mono/registry}/ClassesRoot/typelib"
 export MONO_IOMAP=all   # the program builds its paths with "\"

@@ -281,7 +281,7 @@ Partial Module modTopLevel
         If tag <= 0 Then Exit Sub
         With Document(tag)
             .SetConceptMap(map)
-            .ShowOutliner()
+            .showColNoteOutline()
             .MarkDirty()
         End With
         SetFileGUIState(tag, False)
