@@ -1427,6 +1427,8 @@ Namespace AxATX45Lib
 
         Private Sub rtb_SelectionChanged(sender As Object, e As EventArgs) Handles rtb.SelectionChanged
             If m_busy > 0 Then Return
+            ' Mono moves the caret past a typed character before it reports the text change: the change is taken first
+            rtb_TextChanged(sender, e)
             TakeSel()
             m_anchor = SS
             Dim a = Ext(SS)

@@ -132,8 +132,8 @@ Namespace WordPredictionSuggestionControl
 
         ''' <summary>Adds a word (with an optional background colour) and counts it in index.</summary>
         Public Sub AddWordSuggestion(word As String, backColor As Color?, ByRef index As Integer)
-            _list.Items.Add(word)
             _colors.Add(backColor)
+            _list.Items.Add(word)
             index += 1
         End Sub
 
@@ -174,10 +174,23 @@ Namespace WordPredictionSuggestionControl
             If _list.Items.Count = 0 Then
                 Hide()
             Else
-                If Not Visible Then Show()
+                If Not Visible Then
+                    ' Mono focuses a form's first control whenever it is shown: the focus is handed back
+                    Dim focused As Control = FocusedIn(Application.OpenForms)
+                    Show()
+                    If focused IsNot Nothing Then focused.Focus()
+                End If
                 _list.Invalidate()
             End If
         End Sub
+
+        ''' <summary>The innermost of the controls (and their children) that holds the focus, or Nothing.</summary>
+        Private Shared Function FocusedIn(controls As IEnumerable) As Control
+            For Each c As Control In controls
+                If c.ContainsFocus Then Return If(FocusedIn(c.Controls), c)
+            Next
+            Return Nothing
+        End Function
 
         ''' <summary>Moves the focus into the list, first word selected.</summary>
         Public Overloads Sub Activate()
