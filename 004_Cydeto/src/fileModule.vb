@@ -452,7 +452,7 @@ Bye:
         Dim strFile As String
         Dim lSlashPos, I As Short
 
-        FullName = Trim(FullName)
+        FullName = Trim(FullName).Replace("/", "\") ' Mono's file dialogs join names with "/"
         If InStr(FullName, "\", CompareMethod.Text) < 1 Then 'First check for no backslashes
             GetFileNameFromPath = FullName
             Exit Function

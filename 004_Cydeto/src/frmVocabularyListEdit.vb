@@ -64,7 +64,7 @@ Friend Class frmVocabularyListEdit
         ' From the wizard the editor takes the wizard's place on the screen.
         If fromWizard And dlgWidth > 0 And dlgHeight > 0 Then
             Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-            Me.SetBounds(dlgLeft, dlgTop, Math.Max(dlgWidth, Me.MinimumSize.Width), Math.Max(dlgHeight, Me.MinimumSize.Height))
+            Me.SetBounds(dlgLeft, dlgTop, Math.Max(dlgWidth, Me.Width), Math.Max(dlgHeight, Me.Height))
         End If
         cmdPrevious.Visible = fromWizard
 
