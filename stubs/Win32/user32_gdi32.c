@@ -50,11 +50,16 @@ int GetSystemMetrics(int index)
 
 int GetCaretBlinkTime(void) { return 530; }         /* the Windows default, in ms */
 
-/* Windows opens a modal box; here the text goes to stderr and the default button answers. */
+/* Windows opens a modal box; here the text goes to stderr and the default button answers.
+ * A lone CR breaks the line in a Windows message box, so it is written as a line break. */
 int MessageBoxA(int hwnd, const char *text, const char *caption, int type)
 {
     static const int buttons[6][3] = { {1}, {1, 2}, {3, 4, 5}, {6, 7, 2}, {6, 7}, {4, 2} };
-    fprintf(stderr, "[MessageBox] %s: %s\n", caption ? caption : "", text ? text : "");
+    fprintf(stderr, "[MessageBox] %s: ", caption ? caption : "");
+    for (const char *c = text ? text : ""; *c; c++)
+        if (*c != '\r') fputc(*c, stderr);
+        else if (c[1] && c[1] != '\n') fputc('\n', stderr);
+    fputc('\n', stderr);
     int set = type & 0xF, def = (type >> 8) & 0xF;
     if (set > 5) set = 0;
     if (def > 2 || !buttons[set][def]) def = 0;
