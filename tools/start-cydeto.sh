@@ -22,6 +22,7 @@ common="$(dirname "$exe")/ProgramData/DALNELIO/Welnemex 3000"
 # HKCR\TypeLib is on every Windows machine; the scanner list looks for a camera's type library in it.
 mkdir -p "${MONO_REGISTRY_PATH:-/etc/mono/registry}/ClassesRoot/typelib"
 export MONO_IOMAP=all   # the program builds its paths with "\"
+export PATH="$(dirname "$exe")/Windows:$PATH"   # the Windows folder, where the shell (explorer.exe) lies
 cd "$(dirname "$exe")"
 if [ -z "${DISPLAY:-}" ]; then
   exec xvfb-run -a -s "-screen 0 1280x900x24" mono "$exe" "$@"

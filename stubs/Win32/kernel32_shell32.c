@@ -216,9 +216,22 @@ int SHFileOperationA(SHFILEOPSTRUCT *op)
     return nftw(op->from, remove_entry, 16, FTW_DEPTH | FTW_PHYS) == 0 ? 0 : 2;
 }
 
-/* No folder picker: the user "cancels", so there is no item and no path. */
-int SHBrowseForFolderA(void *info) { return 0; }
-int SHGetPathFromIDListA(int pidl, char *path) { return 0; }
+/* No folder picker to show: the user "picks" the folder named by $WELNEMEX_PICK_FOLDER, and
+ * "cancels" (no item, no path) when it names no folder. The item is 1; its path is read again. */
+static const char *picked_folder(void)
+{
+    const char *d = getenv("WELNEMEX_PICK_FOLDER");
+    struct stat st;
+    return d && *d && stat(d, &st) == 0 && S_ISDIR(st.st_mode) && strlen(d) < 260 ? d : NULL;
+}
+int SHBrowseForFolderA(void *info) { return picked_folder() ? 1 : 0; }
+int SHGetPathFromIDListA(int pidl, char *path)
+{
+    const char *d = pidl == 1 ? picked_folder() : NULL;
+    if (!d || !path) return 0;
+    strcpy(path, d);
+    return 1;
+}
 
 /* ---- ole32 ---- */
 void CoTaskMemFree(int pv) {}
