@@ -3,7 +3,8 @@
 set -euo pipefail
 pkgs=(mono-runtime mono-devel libmono-system-windows-forms4.0-cil
       libmono-system-web-extensions4.0-cil xvfb xauth gcc make poppler-utils libtiff-tools antiword
-      apertium apertium-en-es espeak-ng tesseract-ocr tesseract-ocr-eng tesseract-ocr-osd wordnet hyphen-en-us lame hunspell-en-us)
+      apertium apertium-en-es espeak-ng tesseract-ocr tesseract-ocr-eng tesseract-ocr-osd wordnet hyphen-en-us lame hunspell-en-us
+      libexttextcat-data)
 missing=()
 for p in "${pkgs[@]}"; do dpkg -s "$p" >/dev/null 2>&1 || missing+=("$p"); done
 if [ ${#missing[@]} -gt 0 ]; then

@@ -1,8 +1,11 @@
 ' Translator.DALNELIOTranslator: machine translation with Apertium (Debian packages "apertium" plus language
 ' pairs such as "apertium-en-es"). The installed pairs are the *.mode files in /usr/share/apertium/modes.
 ' Translation runs "apertium -u <from>-<to>" with the text on standard input.
-' Automatic source language: each installed pair into the target language is tried, and the source whose
-' translation leaves the fewest unknown words (marked * by Apertium) is taken.
+' Automatic source language: the text's language is identified among the languages of the installed pairs by its
+' character n-grams (the NTextCat stand-in), against the fingerprints of Debian's libexttextcat-data
+' (/usr/share/libexttextcat/<code>.lm: one n-gram a line, the most frequent first); text already in the target
+' language is given back as it is.
+Imports IvanAkcheurov.NTextCat.Lib
 Imports System.Diagnostics
 Imports System.Globalization
 Imports System.Text
@@ -64,17 +67,12 @@ Namespace Translator
             detectedLanguage = ""
             Try
                 If String.IsNullOrEmpty(fromIso) Then
-                    Dim best As String = Nothing, fewest As Integer = Integer.MaxValue
-                    For Each p In Pairs().Where(Function(x) x.Item2 = toIso)
-                        Dim unknown As Integer = Regex.Matches(Run(p.Item1 & "-" & toIso, text, False), "(^|\s)\*\S").Count
-                        If unknown < fewest Then fewest = unknown : best = p.Item1
-                    Next
-                    If best Is Nothing Then
-                        result = "No translation into " & LanguageName(toIso) & " is installed."
+                    fromIso = Identify(text)
+                    If fromIso Is Nothing Then
+                        result = "The language of the text could not be identified."
                         Return False
                     End If
-                    fromIso = best
-                    detectedLanguage = LanguageName(best)
+                    detectedLanguage = LanguageName(fromIso)
                 End If
                 If fromIso = toIso Then
                     result = text
@@ -90,6 +88,26 @@ Namespace Translator
                 result = ex.Message
                 Return False
             End Try
+        End Function
+
+        Private Const FingerprintsFolder As String = "/usr/share/libexttextcat"
+
+        ''' <summary>The language of the installed pairs whose fingerprint is closest to the text, or Nothing.</summary>
+        Private Shared Function Identify(ByVal text As String) As String
+            Dim profiles As New List(Of Tuple(Of LanguageInfo, Dictionary(Of String, Integer)))
+            For Each code As String In Pairs().SelectMany(Function(p) {p.Item1, p.Item2}).Distinct()
+                Dim c As CultureInfo = CultureInfo.GetCultures(CultureTypes.NeutralCultures).FirstOrDefault(Function(x) x.ThreeLetterISOLanguageName = code)
+                Dim f As String = Path.Combine(FingerprintsFolder, If(c Is Nothing, code, c.TwoLetterISOLanguageName) & ".lm")
+                If Not File.Exists(f) Then Continue For
+                Dim ranks As New Dictionary(Of String, Integer)
+                For Each line As String In File.ReadLines(f)
+                    Dim g As String = line.Split(ChrW(9))(0)
+                    If g <> "" AndAlso Not ranks.ContainsKey(g) Then ranks(g) = ranks.Count
+                Next
+                profiles.Add(Tuple.Create(New LanguageInfo With {.Iso639_3 = code}, ranks))
+            Next
+            Dim best = New RankedLanguageIdentifier(profiles).Identify(text).FirstOrDefault()
+            Return If(best Is Nothing, Nothing, best.Item1.Iso639_3)
         End Function
 
         Private Shared Function Run(ByVal pair As String, ByVal text As String, ByVal dropUnknownMarks As Boolean) As String

@@ -3,7 +3,7 @@ Imports Xunit
 Namespace Utils
 
     Public Class TranslatorTests
-        ' Needs the Debian packages apertium and apertium-en-es (modes eng-spa, spa-eng).
+        ' Needs the Debian packages apertium and apertium-en-es (modes eng-spa, spa-eng), and libexttextcat-data.
         <Fact>
         Public Sub TextIsTranslatedAndItsSourceLanguageFound()
             Dim t As New Translator.DALNELIOTranslator("Welnemex 3000")

@@ -1,0 +1,37 @@
+Imports Cydeto
+
+Namespace Forms
+
+    Public Class TranslateTests
+
+        ''' <summary>Translates txtFrom as the Translate button does, from Automatic into English, and waits for the result.</summary>
+        Private Shared Function TranslateAutomatic(ByVal f As frmTranslate, ByVal text As String) As String
+            f.txtFrom.Text = text
+            f.comboFrom.SelectedIndex = f.comboFrom.Items.Count - 1
+            f.comboTo.SelectedIndex = f.comboTo.Items.IndexOf("English")
+            f.cmdTranslate.PerformClick()
+            Dim until = DateTime.Now.AddSeconds(60)
+            While f.txtTo.Text = "" AndAlso DateTime.Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
+            Return f.txtTo.Text
+        End Function
+
+        ''' <summary>Automatic finds the text's language: English into English is given back as it is, Spanish is translated.
+        ''' Needs apertium-en-es and libexttextcat-data.</summary>
+        <Fact>
+        Public Sub AutomaticTranslatesOnlyTextInAnotherLanguage()
+            ProgramState.Started()
+            varModule.gFontName = "Arial" : varModule.gFontSize = 12   ' the text boxes take the program's font
+            Dim voices = GetType(ttsModule).GetField("arrVoiceProps", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            voices.SetValue(Nothing, Array.CreateInstance(voices.FieldType.GetElementType(), 1))   ' no voice
+            Using f As New frmTranslate()
+                f.Show()
+                Xunit.Assert.Equal("I saw a red car.", TranslateAutomatic(f, "I saw a red car."))
+                Xunit.Assert.Equal("The house is big.", TranslateAutomatic(f, "La casa es grande."))
+            End Using
+        End Sub
+    End Class
+
+End Namespace
