@@ -466,7 +466,12 @@ tmrMarathonMode_Error:
             If (KMathReader IsNot Nothing) Then
                 KMathReader.SpeechStoppedEvent()
             End If
-
+        ElseIf bTestingSpeech Then
+            ' Options' Test Speech or Translate's Read has been spoken: the open dialog is put back.
+            For Each f As Form In Application.OpenForms
+                If TypeOf f Is frmOptions Then DirectCast(f, frmOptions).SpeechTestReset()
+                If TypeOf f Is frmTranslate Then DirectCast(f, frmTranslate).SpeechTranslationReset()
+            Next
         Else
             speechStopEventReceived = True
             AudioStopEvent(eventArgs.voice)
