@@ -14,6 +14,10 @@ if [ ! -f "$key/user/values.xml" ]; then
   printf '<values>\n<value name="MyDocumentsLocation" type="string">%s</value>\n</values>\n' "$docs" > "$key/user/values.xml"
   [ -f "$key/installed/values.xml" ] || printf '<values>\n<value name="CommonFilesPath" type="string">%s/Common Files/</value>\n<value name="CommonAppDataFolder" type="string">%s/ProgramData</value>\n</values>\n' "$(dirname "$exe")" "$(dirname "$exe")" > "$key/installed/values.xml"
 fi
+# The installer also writes where the program is installed (...\Installed ProgramPath): Apps\ (the Talking Calculator) lies there.
+if [ -f "$key/installed/values.xml" ] && ! grep -q '"ProgramPath"' "$key/installed/values.xml"; then
+  sed -i "s|</values>|<value name=\"ProgramPath\" type=\"string\">$(dirname "$exe")</value>\n</values>|" "$key/installed/values.xml"
+fi
 # The installer's part: the bibliography formats go to the all-users data folder, where the program reads them.
 common="$(dirname "$exe")/ProgramData/DALNELIO/Welnemex 3000"
 [ -d "$common/BibliographyFormats" ] || { mkdir -p "$common" && cp -r "$(dirname "$exe")/BibliographyFormats" "$common/"; }
