@@ -92,7 +92,7 @@ Partial Module StateModule
         EnableFeature(ButtonFeature.ExtractHighlightsToVocabularyStudyGuide, Enable)
     End Sub
 
-    ''' <summary>Text formatting and editing commands of the writing toolbar.</summary>
+    ''' <summary>Text formatting and editing commands of the writing toolbar, and dictation (Speech to Text).</summary>
     Public Sub EnableWritingTools(ByVal Enable As Boolean)
         If bPreventGUIUpdates Then Exit Sub
         For Each f As ButtonFeature In New ButtonFeature() {ButtonFeature.Bold, ButtonFeature.Italic, ButtonFeature.Underline, _
@@ -107,6 +107,7 @@ Partial Module StateModule
         EnableFeature(ComboFeature.WritingFontSize, Enable)
         EnableFeature(ComboFeature.WritingTextAlignment, Enable)
         EnableFeature(ComboFeature.WritingLineSpacing, Enable)
+        EnableSpeechToText(Enable)
     End Sub
 
     ''' <summary>Spelling, word prediction and language tagging; each also needs its licence flag.</summary>
