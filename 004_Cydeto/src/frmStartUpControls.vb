@@ -254,7 +254,7 @@ ErrHandler:
                                 DoScanNew()
                             End If
                         End If
-                    Case ButtonFeature.StartReading
+                    Case ButtonFeature.StartReading, ButtonFeature.StartReadingAlternative
                         gReadDocTag = ActiveDocumentTag()
                         ' Reading needs an active document. Tags of 0 or below mean none is
                         ' active.
@@ -270,8 +270,14 @@ ErrHandler:
                         m.ChangeFocusGroup()
                     Case ButtonFeature.ReadFastForward
                         ReadingFastForward()
-                    Case ButtonFeature.ReadRewind
+                    Case ButtonFeature.ReadRewind, ButtonFeature.ReadBackward
                         ReadingRewind()
+                    Case ButtonFeature.SetParagraph
+                        SetReadingUnit(READUNIT.ENUMRUNIParagraph)
+                    Case ButtonFeature.ShowFindBar
+                        DirectCast(gMDIParent, Cydeto.ModernUI.MainForm).MenuBar.Edit.Find.TextItem.PerformClick()
+                    Case ButtonFeature.ShowHelpPage
+                        DoHelpTopicsClick()
                 End Select
                 ' Every hotkey that gets this far is suppressed, even one with no matching
                 ' feature.

@@ -279,11 +279,11 @@ Module modHotKeyConfiguration
     ''' conflict or throws. Display texts are read once, when the module is first used.
     ''' </summary>
     Private ReadOnly _hotKeyConfigurableFeatureSettings As Dictionary(Of ButtonFeature, ConfigurableFeatureSetting) = New Dictionary(Of ButtonFeature, ConfigurableFeatureSetting) From {
-        {ButtonFeature.StartReadingAlternative, New ConfigurableFeatureSetting() With {.Display = GetMsg(10705), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F2}},
+        {ButtonFeature.StartReadingAlternative, New ConfigurableFeatureSetting() With {.Display = GetMsg(10705), .RequiresKeyCapAction = True, .DefaultHotKey = Windows.Forms.Keys.F2}},
         {ButtonFeature.ChangeFocusGroup, New ConfigurableFeatureSetting() With {.Display = GetMsg(10706), .RequiresKeyCapAction = True, .DefaultHotKey = Windows.Forms.Keys.F2 Or Windows.Forms.Keys.Shift}},
         {ButtonFeature.ReadBackward, New ConfigurableFeatureSetting() With {.Display = GetMsg(10707), .RequiresKeyCapAction = True, .DefaultHotKey = Windows.Forms.Keys.F3}},
-        {ButtonFeature.ShowFindBar, New ConfigurableFeatureSetting() With {.Display = GetMsg(10708), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F3 Or Windows.Forms.Keys.Control}},
-        {ButtonFeature.ReadRewind, New ConfigurableFeatureSetting() With {.Display = GetMsg(10709), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F4}},
+        {ButtonFeature.ShowFindBar, New ConfigurableFeatureSetting() With {.Display = GetMsg(10708), .RequiresKeyCapAction = True, .DefaultHotKey = Windows.Forms.Keys.F3 Or Windows.Forms.Keys.Control}},
+        {ButtonFeature.ReadRewind, New ConfigurableFeatureSetting() With {.Display = GetMsg(10709), .RequiresKeyCapAction = True, .DefaultHotKey = Windows.Forms.Keys.F4}},
         {ButtonFeature.ReadFastForward, New ConfigurableFeatureSetting() With {.Display = GetMsg(10710), .RequiresKeyCapAction = True, .DefaultHotKey = Windows.Forms.Keys.F4 Or Windows.Forms.Keys.Shift}},
         {ButtonFeature.ToggleSpeechPaused, New ConfigurableFeatureSetting() With {.Display = GetMsg(10711), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F5}},
         {ButtonFeature.SetFullPage, New ConfigurableFeatureSetting() With {.Display = GetMsg(10712), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F5 Or Windows.Forms.Keys.Control}},
@@ -303,7 +303,7 @@ Module modHotKeyConfiguration
         {ButtonFeature.ReadNote, New ConfigurableFeatureSetting() With {.Display = GetMsg(10726), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F11}},
         {ButtonFeature.EditNote, New ConfigurableFeatureSetting() With {.Display = GetMsg(10727), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F11 Or Windows.Forms.Keys.Control}},
         {ButtonFeature.InsertWriteRecord, New ConfigurableFeatureSetting() With {.Display = GetMsg(10728), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F11 Or Windows.Forms.Keys.Shift}},
-        {ButtonFeature.ShowHelpPage, New ConfigurableFeatureSetting() With {.Display = GetMsg(10729), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F12}},
+        {ButtonFeature.ShowHelpPage, New ConfigurableFeatureSetting() With {.Display = GetMsg(10729), .RequiresKeyCapAction = True, .DefaultHotKey = Windows.Forms.Keys.F12}},
         {ButtonFeature.ShowInstantHelpWindow, New ConfigurableFeatureSetting() With {.Display = GetMsg(10730), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.F12 Or Windows.Forms.Keys.Control}},
         {ButtonFeature.SearchReplace, New ConfigurableFeatureSetting() With {.Display = GetMsg(10776), .RequiresKeyCapAction = False, .DefaultHotKey = Windows.Forms.Keys.S Or Windows.Forms.Keys.Shift Or Windows.Forms.Keys.Control}}
     }

@@ -475,6 +475,16 @@ Namespace ModernUI
                     MenuBar.Tools.Note.UpdateHotKey(feature, shortcut)
                 Case ButtonFeature.FitToTextWidth
                     MenuBar.View.FitTo.UpdateHotKey(feature, shortcut)
+                Case ButtonFeature.ToggleSpeechPaused : MenuBar.Read.PauseReading.ShortcutKeys = shortcut
+                Case ButtonFeature.SetSentence : MenuBar.Read.ReadUnit.Sentence.ShortcutKeys = shortcut
+                Case ButtonFeature.SetWord : MenuBar.Read.ReadUnit.Word.ShortcutKeys = shortcut
+                Case ButtonFeature.SetFullPage : MenuBar.View.FitTo.Page.ShortcutKeys = shortcut
+                Case ButtonFeature.SetDocumentView : MenuBar.Write.Draft.ShortcutKeys = shortcut
+                Case ButtonFeature.DictateText : MenuBar.Tools.SpeechToText.ShortcutKeys = shortcut
+                Case ButtonFeature.EditNote : MenuBar.Tools.Note.EditBubbleNote.ShortcutKeys = shortcut
+                Case ButtonFeature.InsertWriteRecord : MenuBar.Tools.Note.AddVoiceNote.ShortcutKeys = shortcut
+                Case ButtonFeature.TranslateAloud : MenuBar.Online.Translate.ShortcutKeys = shortcut
+                Case ButtonFeature.SearchReplace : MenuBar.Edit.Find.ReplaceText.ShortcutKeys = shortcut
                 Case ButtonFeature.ButtonFeatureNotFound
                     ' Do nothing.
             End Select
@@ -482,6 +492,26 @@ Namespace ModernUI
             ' The menu bar is repainted after every call, whether or not a feature matched.
             MenuBar.Refresh()
         End Sub
+
+        ''' <summary>
+        ''' Mono's menus answer only the keys that an item had when it was added to its menu, so a
+        ''' key given later by UpdateHotKeyCaption is looked for here among the menu bar's items.
+        ''' </summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+            If MyBase.ProcessCmdKey(msg, keyData) Then Return True
+            Dim item = FindShortcutItem(MenuBar.Items, keyData)
+            If item IsNot Nothing Then item.PerformClick()
+            Return item IsNot Nothing
+        End Function
+
+        Private Shared Function FindShortcutItem(items As ToolStripItemCollection, keyData As Keys) As ToolStripMenuItem
+            For Each item In items.OfType(Of ToolStripMenuItem)()
+                If item.Enabled AndAlso item.ShortcutKeys = keyData Then Return item
+                Dim found = FindShortcutItem(item.DropDownItems, keyData)
+                If found IsNot Nothing Then Return found
+            Next
+            Return Nothing
+        End Function
 #End Region
 
 #Region " Toolbar and Ribbon toggle "
