@@ -761,23 +761,16 @@ L0:
         ShowTool(mnuHFDeleteAll, bInHFEditMode) '"Delete All Zones"
         ShowTool(mnuCopyPopup, RMBVisibleNZ(1))
         ShowTool(mnuPastePopup, RMBVisibleNZ(2))
-        ShowFeature(ButtonFeature.FindText, RMBVisibleNZ(3))
-        ShowFeature(ButtonFeature.ReplaceText, RMBVisibleNZ(4))
-        'TTS
-        ShowFeature(ButtonFeature.TTSReadAloudPause, RMBVisibleNZ(5) And Not ReadingInProgress() And ReadingEnabled())
-        'TTS
-        ShowFeature(ButtonFeature.TTSFastRewind, RMBVisibleNZ(6))
-        'TTS
-        ShowFeature(ButtonFeature.TTSFastForward, RMBVisibleNZ(7))
-        'TTS
-        ShowFeature(ButtonFeature.TTSReadaHead, RMBVisibleNZ(8) And bAHDAvailable)
-        'TTS
-        ShowFeature(ButtonFeature.TTSReadBack, RMBVisibleNZ(9))
-        'TTS
-        ShowFeature(ButtonFeature.TTSRepeatLast, RMBVisibleNZ(10))
-
-        ShowFeature(ButtonFeature.ProofRead, RMBVisibleNZ(11))
-        'only show proofread when Word is the UL
+        ' The indexes follow the list of Tools > Customize > Right Mouse Button (frmRMBCustomize).
+        ShowFeature(ButtonFeature.EditUnderlyingTextRMB, RMBVisibleNZ(3))
+        ShowFeature(ButtonFeature.ChangeUnderlyingWordRMB, RMBVisibleNZ(4))
+        ShowFeature(ButtonFeature.StartReadingRMB, RMBVisibleNZ(5) And Not ReadingInProgress() And ReadingEnabled())
+        ShowFeature(ButtonFeature.GetDefinitionRMB, RMBVisibleNZ(6))
+        ShowFeature(ButtonFeature.GetSynonymsRMB, RMBVisibleNZ(7))
+        ShowFeature(ButtonFeature.GetSyllablesRMB, RMBVisibleNZ(8))
+        ShowFeature(ButtonFeature.GetPictureRMB, RMBVisibleNZ(9))
+        ShowFeature(ButtonFeature.SpellWordRMB, RMBVisibleNZ(10))
+        ShowFeature(ButtonFeature.SpellCheckRMB, RMBVisibleNZ(11))
         ShowFeature(ButtonFeature.ZoomRMB, RMBVisible(12) And Not (Document(gReadDocTag).GetDocView = frmChildDoc.DOCVIEW.outline))
 
         ShowFeature(ButtonFeature.ZoomIn10RMB, RMBVisible(13))
@@ -789,43 +782,34 @@ L0:
         ShowFeature(ButtonFeature.Zoom300RMB, RMBVisible(19))
         ShowFeature(ButtonFeature.Zoom400RMB, RMBVisible(20))
         ShowFeature(ButtonFeature.Zoom500RMB, RMBVisible(21))
-        ShowFeature(ButtonFeature.ShowHideDiagram, RMBVisibleNZ(22))
-        ShowFeature(ButtonFeature.ShowHideOutline, RMBVisibleNZ(23))
-        ShowFeature(ButtonFeature.FirstPage, RMBVisibleNZ(24))
-        ShowFeature(ButtonFeature.LastPage, RMBVisibleNZ(25))
-        ShowFeature(ButtonFeature.NextPage, RMBVisibleNZ(26))
-        ShowFeature(ButtonFeature.PreviousPage, RMBVisibleNZ(27))
-
-        ShowFeature(ButtonFeature.ProduceStudyGuide, RMBVisibleNZ(28))
-
-        ShowFeature(ButtonFeature.FileSend, RMBVisibleNZ(29))
-        ShowFeature(ButtonFeature.ViewBibliography, RMBVisibleNZ(30))
-        'if the only license you have is Reading if you right click on an image AND you are running RADVision
-        'DO not show "insert zone notes" DO show "view imag notes"
-        'if you have LectureHelper and read-only you do see Insert Zone Notes in RADVision.
-        ShowFeature(ButtonFeature.AddZoneNote, RMBVisibleNZ(31) And Not RegistrySaysReadStation())
-        ShowFeature(ButtonFeature.ViewImageNotes, RMBVisibleNZ(32))
-        ShowFeature(ButtonFeature.AddImgNote, RMBVisibleNZ(33))
-
-        ShowFeature(ButtonFeature.AnnotationPointer, RMBVisibleNZ(34) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.AnnotationStickyNote, RMBVisibleNZ(35) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.AnnotationLine, RMBVisibleNZ(36) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.AnnotationHighlightOn, RMBVisibleNZ(37) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.AnnotationCircle, RMBVisibleNZ(38) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.AnnotationTextBox, RMBVisibleNZ(39) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.AnnotationEraseSelected, RMBVisibleNZ(40) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.Pencil, RMBVisibleNZ(41) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.MarkerPen, RMBVisibleNZ(42) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.FeltTipMarker, RMBVisibleNZ(43) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.LineThinner, RMBVisibleNZ(44) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.LineThicker, RMBVisibleNZ(45) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.Eraser, RMBVisibleNZ(46) And bIsDisplayingColor)
-
-        ShowFeature(ButtonFeature.Highlighter, RMBVisibleNZ(47) And bIsDisplayingColor)
-        ShowFeature(ButtonFeature.ScreenCapture, RMBVisibleNZ(48))
-
-        ShowFeature(ButtonFeature.ReadingHighlighter, RMBVisibleNZ(49) And _
-                    Document(gReadDocTag).GetDocView = frmChildDoc.DOCVIEW.normal)
+        ShowFeature(ButtonFeature.FootnoteRMB, RMBVisibleNZ(22))
+        ShowFeature(ButtonFeature.StickyNoteRMB, RMBVisibleNZ(23))
+        ShowFeature(ButtonFeature.TextNoteRMB, RMBVisibleNZ(24))
+        ShowFeature(ButtonFeature.CloseFootnoteRMB, RMBVisibleNZ(25))
+        ShowFeature(ButtonFeature.VoiceNoteRMB, RMBVisibleNZ(26))
+        ShowFeature(ButtonFeature.DeleteNoteRMB2, RMBVisibleNZ(27))
+        ShowFeature(ButtonFeature.TrainWordPredictionRMB, RMBVisibleNZ(28))
+        ShowFeature(ButtonFeature.ZoneEditRMB, RMBVisibleNZ(29))
+        ShowFeature(ButtonFeature.ImageSelectorRMB, RMBVisibleNZ(30))
+        ShowFeature(ButtonFeature.ImageFillRMB, RMBVisibleNZ(31))
+        ShowFeature(ButtonFeature.ImageFillWhiteRMB, RMBVisibleNZ(32))
+        ShowFeature(ButtonFeature.ImageFillBlackRMB, RMBVisibleNZ(33))
+        ShowFeature(ButtonFeature.ImageFillGrayRMB, RMBVisibleNZ(34))
+        ShowFeature(ButtonFeature.ImageFillBlueRMB, RMBVisibleNZ(35))
+        ShowFeature(ButtonFeature.ImageFillGreenRMB, RMBVisibleNZ(36))
+        ShowFeature(ButtonFeature.ImageFillLightBlueRMB, RMBVisibleNZ(37))
+        ShowFeature(ButtonFeature.ImageFillRedRMB, RMBVisibleNZ(38))
+        ShowFeature(ButtonFeature.ImageFillPinkRMB, RMBVisibleNZ(39))
+        ShowFeature(ButtonFeature.ImageFillYellowRMB, RMBVisibleNZ(40))
+        ShowFeature(ButtonFeature.ImageFillDarkBlueRMB, RMBVisibleNZ(41))
+        ShowFeature(ButtonFeature.ImageFillDarkGreenRMB, RMBVisibleNZ(42))
+        ShowFeature(ButtonFeature.ImageFillTealRMB, RMBVisibleNZ(43))
+        ShowFeature(ButtonFeature.ImageFillDarkRedRMB, RMBVisibleNZ(44))
+        ShowFeature(ButtonFeature.ImageFillDarkPurpleRMB, RMBVisibleNZ(45))
+        ShowFeature(ButtonFeature.ImageFillDarkYellowRMB, RMBVisibleNZ(46))
+        ShowFeature(ButtonFeature.ImageFillDarkGrayRMB, RMBVisibleNZ(47))
+        ShowFeature(ButtonFeature.ImageFillColorPickerRMB, RMBVisibleNZ(48))
+        ShowFeature(ButtonFeature.HeaderFooterEditorRMB, RMBVisibleNZ(49))
         ShowTool(mnuInsertTableRow, gColumnNoteGetFocus) 'insert table row
         ShowTool(mnuDeleteTableRow, gColumnNoteGetFocus) 'delete table row
         ShowTool(mnuHideShowCol, gHideShowThirdCol) 'hide Show second column
@@ -845,9 +829,8 @@ L0:
         Dim enableLinks As Boolean = Document(gReadDocTag).GetDocView = frmChildDoc.DOCVIEW.normal
         ShowTool(mnuRMBHyperlink, gReadDocTag >= 0 And RMBVisibleNZ(50) And enableLinks And Not gColumnNoteGetFocus)
         '
-        ShowFeature(ButtonFeature.hyperlink, gReadDocTag >= 0 And RMBVisibleNZ(51) And enableLinks And Not gColumnNoteGetFocus And Not Document(gReadDocTag).TextBox2.Focused)
-        'just for record, ATIP1-241
-        ShowFeature(ButtonFeature.EnableAutoSpell, gReadDocTag >= 0 And RMBVisibleNZ(52) And enableLinks)
+        ShowFeature(ButtonFeature.BubbleNoteRMB, RMBVisibleNZ(51))
+        ShowFeature(ButtonFeature.BookmarksRMB, RMBVisibleNZ(52))
 
         Dim showOutline As Boolean = Document(gReadDocTag).GetDocView = frmChildDoc.DOCVIEW.outline
         ShowTool(mnuOutlineTopic, showOutline) 'Outline Topic

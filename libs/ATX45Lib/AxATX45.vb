@@ -1364,6 +1364,13 @@ Namespace AxATX45Lib
         End Function
 
         Private Sub rtb_MouseDown(sender As Object, e As MouseEventArgs) Handles rtb.MouseDown
+            ' A right click outside the selection puts the caret where it is made, so the commands
+            ' of the right-button menu act on the word clicked.
+            If e.Button = MouseButtons.Right AndAlso m_text.Length > 0 Then
+                Flush()
+                Dim i = Math.Min(rtb.GetCharIndexFromPosition(e.Location), m_text.Length)
+                If i < SS OrElse i > SS + SL Then SelectInt(i, i) : m_anchor = i
+            End If
             RaiseEvent MouseDownEvent(Me, New _DATX45Events_MouseDownEvent(Btn(e.Button), ShiftState(), e.X, e.Y))
         End Sub
 
