@@ -121,7 +121,8 @@ Friend Class frmLockFeatures
         End If
 
         gInMachineOptions = True
-        BuildFeatureBoxes()
+        ' The form is shown again after it closes, so its boxes are built on the first load only.
+        If featureBoxes.Count = 0 Then BuildFeatureBoxes()
         For Each f As LockableFeature In Features
             featureBoxes(f.Feature).Checked = FeatureLocks.machineEnabled(f.Feature)
         Next
