@@ -198,8 +198,7 @@ Partial Public Class O3Ramp
     Private Sub AddRibbonHandlers(ribbon As CydetoRibbon)
         AddHandler ribbon.TabMenu.SaveToolbarSet.Click, Sub() ModernToolbarSet.PromptUserToSaveToolbarSet(theMainForm)
 
-        AddHandler ribbon.TabMenu.LoadToolbarSet.Click, Sub(sender, eventArgs)
-                                                        End Sub
+        AddHandler ribbon.TabMenu.LoadToolbarSet.Click, Sub() ModernToolbarSet.PromptUserToLoadToolbarSet(theMainForm)
         ' The custom tab's name is part of the toolbar set, so a new name is saved with it.
         AddHandler ribbon.CustomTabNameChanged, Sub(newName) ModernToolbarSet.SaveCurrentToolbarSet(theMainForm)
 
