@@ -767,7 +767,7 @@ L0:
         ShowFeature(ButtonFeature.StartReadingRMB, RMBVisibleNZ(5) And Not ReadingInProgress() And ReadingEnabled())
         ShowFeature(ButtonFeature.GetDefinitionRMB, RMBVisibleNZ(6))
         ShowFeature(ButtonFeature.GetSynonymsRMB, RMBVisibleNZ(7))
-        ShowFeature(ButtonFeature.GetSyllablesRMB, RMBVisibleNZ(8))
+        ShowFeature(ButtonFeature.GetSyllablesRMB, RMBVisibleNZ(8) And bAHDAvailable)
         ShowFeature(ButtonFeature.GetPictureRMB, RMBVisibleNZ(9))
         ShowFeature(ButtonFeature.SpellWordRMB, RMBVisibleNZ(10))
         ShowFeature(ButtonFeature.SpellCheckRMB, RMBVisibleNZ(11))
@@ -791,25 +791,26 @@ L0:
         ShowFeature(ButtonFeature.TrainWordPredictionRMB, RMBVisibleNZ(28))
         ShowFeature(ButtonFeature.ZoneEditRMB, RMBVisibleNZ(29))
         ShowFeature(ButtonFeature.ImageSelectorRMB, RMBVisibleNZ(30))
-        ShowFeature(ButtonFeature.ImageFillRMB, RMBVisibleNZ(31))
+        ShowFeature(ButtonFeature.ImageFillRMB, RMBVisibleNZ(31) And Not RegistrySaysReadStation())
         ShowFeature(ButtonFeature.ImageFillWhiteRMB, RMBVisibleNZ(32))
         ShowFeature(ButtonFeature.ImageFillBlackRMB, RMBVisibleNZ(33))
-        ShowFeature(ButtonFeature.ImageFillGrayRMB, RMBVisibleNZ(34))
-        ShowFeature(ButtonFeature.ImageFillBlueRMB, RMBVisibleNZ(35))
-        ShowFeature(ButtonFeature.ImageFillGreenRMB, RMBVisibleNZ(36))
-        ShowFeature(ButtonFeature.ImageFillLightBlueRMB, RMBVisibleNZ(37))
-        ShowFeature(ButtonFeature.ImageFillRedRMB, RMBVisibleNZ(38))
-        ShowFeature(ButtonFeature.ImageFillPinkRMB, RMBVisibleNZ(39))
-        ShowFeature(ButtonFeature.ImageFillYellowRMB, RMBVisibleNZ(40))
-        ShowFeature(ButtonFeature.ImageFillDarkBlueRMB, RMBVisibleNZ(41))
-        ShowFeature(ButtonFeature.ImageFillDarkGreenRMB, RMBVisibleNZ(42))
-        ShowFeature(ButtonFeature.ImageFillTealRMB, RMBVisibleNZ(43))
-        ShowFeature(ButtonFeature.ImageFillDarkRedRMB, RMBVisibleNZ(44))
-        ShowFeature(ButtonFeature.ImageFillDarkPurpleRMB, RMBVisibleNZ(45))
-        ShowFeature(ButtonFeature.ImageFillDarkYellowRMB, RMBVisibleNZ(46))
-        ShowFeature(ButtonFeature.ImageFillDarkGrayRMB, RMBVisibleNZ(47))
+        ShowFeature(ButtonFeature.ImageFillGrayRMB, RMBVisibleNZ(34) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillBlueRMB, RMBVisibleNZ(35) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillGreenRMB, RMBVisibleNZ(36) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillLightBlueRMB, RMBVisibleNZ(37) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillRedRMB, RMBVisibleNZ(38) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillPinkRMB, RMBVisibleNZ(39) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillYellowRMB, RMBVisibleNZ(40) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillDarkBlueRMB, RMBVisibleNZ(41) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillDarkGreenRMB, RMBVisibleNZ(42) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillTealRMB, RMBVisibleNZ(43) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillDarkRedRMB, RMBVisibleNZ(44) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillDarkPurpleRMB, RMBVisibleNZ(45) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillDarkYellowRMB, RMBVisibleNZ(46) And bIsDisplayingColor)
+        ShowFeature(ButtonFeature.ImageFillDarkGrayRMB, RMBVisibleNZ(47) And bIsDisplayingColor)
         ShowFeature(ButtonFeature.ImageFillColorPickerRMB, RMBVisibleNZ(48))
-        ShowFeature(ButtonFeature.HeaderFooterEditorRMB, RMBVisibleNZ(49))
+        ShowFeature(ButtonFeature.HeaderFooterEditorRMB, RMBVisibleNZ(49) And _
+                    Document(gReadDocTag).GetDocView = frmChildDoc.DOCVIEW.normal)
         ShowTool(mnuInsertTableRow, gColumnNoteGetFocus) 'insert table row
         ShowTool(mnuDeleteTableRow, gColumnNoteGetFocus) 'delete table row
         ShowTool(mnuHideShowCol, gHideShowThirdCol) 'hide Show second column
@@ -829,8 +830,8 @@ L0:
         Dim enableLinks As Boolean = Document(gReadDocTag).GetDocView = frmChildDoc.DOCVIEW.normal
         ShowTool(mnuRMBHyperlink, gReadDocTag >= 0 And RMBVisibleNZ(50) And enableLinks And Not gColumnNoteGetFocus)
         '
-        ShowFeature(ButtonFeature.BubbleNoteRMB, RMBVisibleNZ(51))
-        ShowFeature(ButtonFeature.BookmarksRMB, RMBVisibleNZ(52))
+        ShowFeature(ButtonFeature.BubbleNoteRMB, gReadDocTag >= 0 And RMBVisibleNZ(51) And enableLinks And Not gColumnNoteGetFocus And Not Document(gReadDocTag).TextBox2.Focused)
+        ShowFeature(ButtonFeature.BookmarksRMB, gReadDocTag >= 0 And RMBVisibleNZ(52) And enableLinks)
 
         Dim showOutline As Boolean = Document(gReadDocTag).GetDocView = frmChildDoc.DOCVIEW.outline
         ShowTool(mnuOutlineTopic, showOutline) 'Outline Topic
