@@ -634,15 +634,7 @@ Partial Module StateModule
         End If
 
         Call EnableFeature(ButtonFeature.FileProperties, Not bDisplayingIEControl And Document(CInt(DocTag)).FormFileIsDALNELIOFile)
-        Call EnableFeature(ButtonFeature.GetDefinition, gTTDictEnabled And Not bDisplayingIEControl)
-        Call EnableFeature(ButtonFeature.GetDefinitionRMB, gTTDictEnabled And Not bDisplayingIEControl)
-        Call EnableFeature(ButtonFeature.GetPicture, Not bDisplayingIEControl)
-        Call EnableFeature(ButtonFeature.GetPictureRMB, Not bDisplayingIEControl)
-        Call EnableFeature(ButtonFeature.GetSynonyms, gTTSynonymsEnabled And Not bDisplayingIEControl)
-        Call EnableFeature(ButtonFeature.GetSynonymsRMB, gTTSynonymsEnabled And Not bDisplayingIEControl)
-        Call EnableFeature(ButtonFeature.GetSyllables, gTTSyllablesLookupEnabled And bAHDAvailable And Not bDisplayingIEControl)
-        Call EnableFeature(ButtonFeature.GetSyllablesRMB, gTTSyllablesLookupEnabled And bAHDAvailable And Not bDisplayingIEControl)
-        Call EnableFeature(ButtonFeature.SpellWord, bAHDAvailable And Not bDisplayingIEControl)
+        Call EnableWordLookups(Not bDisplayingIEControl)
 
         Call ShowFeature(ButtonFeature.PauseReadingRMB, False)
         Call EnableFeature(ButtonFeature.PauseReadingRMB, False)
@@ -665,6 +657,19 @@ Partial Module StateModule
         ' This comes last so that highlighting stays off while bFocusSplitTextbox3 is set, even if
         ' ChangeGUIEditing enabled it.
         If bCapSpectagged Then Call EnableHighlight(False)
+    End Sub
+
+    ''' <summary>The look-ups of the selected word, in the menus and on the right-button menu.</summary>
+    Public Sub EnableWordLookups(ByVal Enable As Boolean)
+        Call EnableFeature(ButtonFeature.GetDefinition, gTTDictEnabled And Enable)
+        Call EnableFeature(ButtonFeature.GetDefinitionRMB, gTTDictEnabled And Enable)
+        Call EnableFeature(ButtonFeature.GetPicture, Enable)
+        Call EnableFeature(ButtonFeature.GetPictureRMB, Enable)
+        Call EnableFeature(ButtonFeature.GetSynonyms, gTTSynonymsEnabled And Enable)
+        Call EnableFeature(ButtonFeature.GetSynonymsRMB, gTTSynonymsEnabled And Enable)
+        Call EnableFeature(ButtonFeature.GetSyllables, gTTSyllablesLookupEnabled And bAHDAvailable And Enable)
+        Call EnableFeature(ButtonFeature.GetSyllablesRMB, gTTSyllablesLookupEnabled And bAHDAvailable And Enable)
+        Call EnableFeature(ButtonFeature.SpellWord, bAHDAvailable And Enable)
     End Sub
 
 End Module

@@ -125,6 +125,9 @@ Partial Module StateModule
         Call EnableFeature(ButtonFeature.ReplaceText, False)
         Call EnableFeature(ButtonFeature.DeletePage, bEditable And bHasPages)
         Call EnableFeature(ButtonFeature.TrainWordPredictionRMB, False)
+        ' The selected word's look-ups and the right-button zoom, as for a text file.
+        Call EnableWordLookups(Not bThumbView)
+        Call EnableRMBZoom(Not bThumbView)
 
         If bEditable Then
             Call ChangeGUIEditing(DocTag)

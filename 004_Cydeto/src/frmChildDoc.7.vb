@@ -299,6 +299,11 @@ Exit_picture_click:
                         ' division. An anchor of 16 at zoom 1.5 gives 24 \ 4 = 6 pixels.
                         footOrBubbleNoteDragMin = (GetFootnoteAnchorDimension(Me.Tag) * gZoomFactor) \ 4
                     End If
+                ElseIf eventArgs.button = vbOldSchoolRightButton And gCreatingNoteType = 0 And gAnimImageState = 0 Then
+                    ' The right-button menu's commands act on the word clicked: outside the
+                    ' selection the press selects that word, as a left double-click does.
+                    MouseSelection(Me.Tag, Selection.MouseSelectionState.Down, eventArgs.shiftState, eventArgs.x, eventArgs.y, False)
+                    MouseSelection(Me.Tag, Selection.MouseSelectionState.DoubleClick, eventArgs.shiftState, eventArgs.x, eventArgs.y, False)
                 End If
 
             End If

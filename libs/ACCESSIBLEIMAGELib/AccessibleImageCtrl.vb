@@ -23,6 +23,8 @@ Namespace ACCESSIBLEIMAGELib
         Private ReadOnly anns As New List(Of IAnnotation)
         Private WithEvents editor As TextBox
         Private editAnn As IAnnotation
+        ' The edited note has reported GotFocus and not yet LostFocus.
+        Private editHasFocus As Boolean
         ' Dragging an annotation: 0 none, 1 move, 2 size; menuDrag = started by DragAnnotation.
         Private dragMode As Integer
         Private dragAnn As IAnnotation
@@ -568,6 +570,8 @@ Namespace ACCESSIBLEIMAGELib
             editor = Nothing : editAnn = Nothing
             Controls.Remove(ed)
             ed.Dispose()
+            ' An edit ended while its note had focus reports LostFocus, as the note's focus goes.
+            If editHasFocus Then editHasFocus = False : RaiseImageEvent("AnnotationEvent", a, "LostFocus", Nothing)
             Invalidate()
         End Sub
 
@@ -605,12 +609,14 @@ Namespace ACCESSIBLEIMAGELib
         End Sub
 
         Private Sub editor_GotFocus(sender As Object, e As EventArgs) Handles editor.GotFocus
+            editHasFocus = True
             RaiseImageEvent("AnnotationEvent", editAnn, "GotFocus", Nothing)
         End Sub
 
         Private Sub editor_LostFocus(sender As Object, e As EventArgs) Handles editor.LostFocus
             Dim a = editAnn
             If a Is Nothing Then Return
+            editHasFocus = False
             BeginInvokeSafe(Sub() If editor IsNot Nothing AndAlso Not editor.Focused AndAlso editAnn Is a Then EndEdit())
             RaiseImageEvent("AnnotationEvent", a, "LostFocus", Nothing)
         End Sub
