@@ -740,7 +740,7 @@ Namespace AxATX45Lib
             End Set
         End Property
 
-        ''' <summary>Raise (positive) or lowering (negative) of the characters, in twips.</summary>
+        ''' <summary>Raise (positive) or lowering (negative) of the characters, in points.</summary>
         Public Property FontSubSup As Integer
             Get
                 Return GetFmt(Function(c) c.SubSup)

@@ -88,8 +88,8 @@ Namespace AxATX45Lib
                     If f.Strike Then sb.Append("\strike")
                     If f.Fore <> 0 Then sb.Append("\cf").Append(colors.IndexOf(f.Fore))
                     If f.Back <> &HFFFFFF Then sb.Append("\cb").Append(colors.IndexOf(f.Back)).Append("\highlight").Append(colors.IndexOf(f.Back))
-                    If f.SubSup > 0 Then sb.Append("\up").Append(f.SubSup \ 10)
-                    If f.SubSup < 0 Then sb.Append("\dn").Append(-f.SubSup \ 10)
+                    If f.SubSup > 0 Then sb.Append("\up").Append(f.SubSup * 2)
+                    If f.SubSup < 0 Then sb.Append("\dn").Append(-f.SubSup * 2)
                     If f.HTag <> 0 Then sb.Append("\atxh").Append(f.HTag)
                     If f.NTag <> 0 Then sb.Append("\atxn").Append(f.NTag)
                     If f.Mark1 Then sb.Append("\atxm")
@@ -178,10 +178,10 @@ Namespace AxATX45Lib
                             Case "strike" : cf = cf.Clone() : cf.Strike = Not hasArg OrElse arg <> 0
                             Case "cf" : cf = cf.Clone() : cf.Fore = If(arg > 0 AndAlso arg < colors.Count, colors(arg), baseCf.Fore)
                             Case "cb", "highlight", "chcbpat" : cf = cf.Clone() : cf.Back = If(arg > 0 AndAlso arg < colors.Count, colors(arg), baseCf.Back)
-                            Case "up" : cf = cf.Clone() : cf.SubSup = arg * 10
-                            Case "dn" : cf = cf.Clone() : cf.SubSup = -arg * 10
-                            Case "super" : cf = cf.Clone() : cf.SubSup = 60
-                            Case "sub" : cf = cf.Clone() : cf.SubSup = -60
+                            Case "up" : cf = cf.Clone() : cf.SubSup = arg \ 2
+                            Case "dn" : cf = cf.Clone() : cf.SubSup = -arg \ 2
+                            Case "super" : cf = cf.Clone() : cf.SubSup = 3
+                            Case "sub" : cf = cf.Clone() : cf.SubSup = -3
                             Case "nosupersub" : cf = cf.Clone() : cf.SubSup = 0
                             Case "atxh" : cf = cf.Clone() : cf.HTag = arg
                             Case "atxn" : cf = cf.Clone() : cf.NTag = arg
