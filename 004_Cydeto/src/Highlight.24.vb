@@ -47,7 +47,8 @@ Partial Module Highlight
     ''' <summary>
     ''' Text counterpart of ExtractImageHighlightsColumnNote for the open column note: each
     ''' highlight run of an enabled colour goes to a new row, in the column set for its colour
-    ''' (column 3 as a bullet). Returns the number of highlights extracted.
+    ''' (column 3 as a bullet), or, for the vocabulary study guide (gExtractTo 2), as a word
+    ''' with its definitions. Returns the number of highlights extracted.
     ''' </summary>
     Public Function ExtractTextHighlightsColumnNote(ByVal SourceTag As Short) As Integer
         Dim count As Integer = 0, hlLen As Integer, clr As Integer, col As Integer
@@ -65,14 +66,38 @@ Partial Module Highlight
             hlText = tb.SelText.TrimEnd(ChrW(13), ChrW(10))
             If ExtractHighlightEnabled(clr) AndAlso hlText <> "" Then
                 count += 1
-                col = highlightExtractSpec(extractIndexForColor(clr)).colNum - 1
-                If col >= 2 Then hlText = "- " & hlText & vbCrLf
-                insertExtractedHighlightToColumnNote(hlText, clr, Document(SourceTag).getFirstBlankRow(), col)
+                If gExtractTo = 2 Then
+                    If count = 1 Then setVocabularyColNotesHeader(SourceTag)
+                    insertVocabularyRow(hlText, clr, Document(SourceTag).getFirstBlankRow())
+                Else
+                    col = highlightExtractSpec(extractIndexForColor(clr)).colNum - 1
+                    If col >= 2 Then hlText = "- " & hlText & vbCrLf
+                    insertExtractedHighlightToColumnNote(hlText, clr, Document(SourceTag).getFirstBlankRow(), col)
+                End If
             End If
             pos = NextHighlightPosInText(SourceTag, pos + hlLen, hlLen, True)
         Loop
         tb.SelLength = 0
         Return count
     End Function
+
+    ''' <summary>
+    ''' A vocabulary study guide row: the word in the first column and the two definitions the
+    ''' dictionary gives (the bilingual one above 9) in the second and third; an empty result
+    ''' leaves its cell untouched.
+    ''' </summary>
+    Private Sub insertVocabularyRow(ByVal word As String, ByVal clr As Integer, ByVal row As Integer)
+        insertExtractedHighlightToColumnNote(word, clr, row, 0)
+        Dim id As String = "", bi As String = ""
+        ' As a look-up from the menu does: the reading language's dictionary is the one in use.
+        SelectDictionary(GetDictForLang(gReadingLanguage), gReadingLanguage)
+        If Not GetDictForLang(gReadingLanguage) > 9 Then
+            EnglishLookupAndParse(word, id, bi)
+        Else
+            BilingualLookupAndParse(word, id, bi)
+        End If
+        If id <> "" Then insertExtractedHighlightToColumnNote(id, clr, row, 1)
+        If bi <> "" Then insertExtractedHighlightToColumnNote(bi, clr, row, 2)
+    End Sub
 
 End Module

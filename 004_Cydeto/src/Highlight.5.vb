@@ -367,25 +367,10 @@ FirstPage As Integer, ByRef LastPage As Integer, ByVal DoInserts As Boolean) As 
                                         End If
                                         needBullet = False
                                         lastBullet = False
-                                        insertExtractedHighlightToColumnNote(HiText, currHiColor, notesPast, 0)
                                         If gExtractTo = 2 Then
-                                            Dim id As String = ""
-                                            Dim bi As String = ""
-                                            ' A dictionary value above 9 selects the bilingual
-                                            ' lookup. The two results fill columns 1 and 2, and an
-                                            ' empty result leaves its cell untouched.
-                                            If Not GetDictForLang(gReadingLanguage) > 9 Then
-                                                EnglishLookupAndParse(HiText, id, bi)
-                                            Else
-                                                BilingualLookupAndParse(HiText, id, bi)
-
-                                            End If
-                                            If id <> "" Then
-                                                insertExtractedHighlightToColumnNote(id, currHiColor, notesPast, 1)
-                                            End If
-                                            If bi <> "" Then
-                                                insertExtractedHighlightToColumnNote(bi, currHiColor, notesPast, 2)
-                                            End If
+                                            insertVocabularyRow(HiText, currHiColor, notesPast)
+                                        Else
+                                            insertExtractedHighlightToColumnNote(HiText, currHiColor, notesPast, 0)
                                         End If
 
                                     Else
