@@ -167,9 +167,10 @@ Partial Friend Class frmChildDoc
 		End If
 		
 		' A right click activates this window and keeps its position in the right-click globals.
-		' Other buttons store the left-click position.
+		' Other buttons store the left-click position. The window already active is left as it
+		' is: Mono would take the focus from its text box (column notes lose their menu).
 		If Button = vbOldSchoolRightButton Then
-			Activate()
+			If MdiParent Is Nothing OrElse MdiParent.ActiveMdiChild IsNot Me Then Activate()
 			gRightClickX = X
 			gRightClickY = Y
 		Else
