@@ -141,8 +141,13 @@ Namespace AxKEYCAPTURELib
             Return m_suppress
         End Function
 
+        ' Mono hands the keys to an open menu (the one holding Application's keyboard capture) after
+        ' the filters: such a key is the menu's, and the program does not see it.
+        Private Shared ReadOnly s_menuKeys As Reflection.FieldInfo = GetType(Application).GetField("keyboard_capture", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+
         Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
             Try
+                If s_menuKeys IsNot Nothing AndAlso s_menuKeys.GetValue(Nothing) IsNot Nothing Then Return False
                 Dim key = CInt(m.WParam.ToInt64() And &HFFFF)
                 ' Mono's X11 keyboard gives the Menu key (X keycode 135, passed as its scan code) no virtual key.
                 If key = 0 AndAlso ((m.LParam.ToInt64() >> 16) And &HFF) = 135 Then key = Keys.Apps
