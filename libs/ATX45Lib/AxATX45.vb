@@ -315,6 +315,7 @@ Namespace AxATX45Lib
         Private Shared ReadOnly s_fl As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
         Private Shared s_docField As FieldInfo, s_c2l, s_format, s_suspend, s_resume, s_calc, s_getLine, s_streamline As MethodInfo, s_fs(2) As Object
         Private Shared s_lines, s_lineNo As PropertyInfo
+        Private Shared s_lineText, s_widths As FieldInfo
         Private Shared ReadOnly s_mono As Boolean = InitMono()
         Private m_deferred, m_layoutDirty As Boolean
 
@@ -331,6 +332,7 @@ Namespace AxATX45Lib
                 Dim lt = t.Assembly.GetType("System.Windows.Forms.Line")
                 s_getLine = t.GetMethod("GetLine", s_fl) : s_lines = t.GetProperty("Lines", s_fl)
                 s_streamline = lt.GetMethod("Streamline", s_fl) : s_lineNo = lt.GetProperty("LineNo", s_fl)
+                s_lineText = lt.GetField("text", s_fl) : s_widths = lt.GetField("widths", s_fl)
                 Dim fst = t.Assembly.GetType("System.Windows.Forms.FormatSpecified")
                 s_fs(0) = [Enum].Parse(fst, "Font") : s_fs(1) = [Enum].Parse(fst, "Color") : s_fs(2) = [Enum].Parse(fst, "BackColor")
                 ' A line in a kerned font is measured from its start, tabs included, and the tabs'
@@ -372,6 +374,29 @@ Namespace AxATX45Lib
                 m_busy -= 1
             End If
             rtb.Invalidate()
+        End Sub
+
+        ''' <summary>Mono's RichTextBox has no tab stops: once it has laid the text out (it then
+        ''' invalidates), the text after each tab is moved on to the next stop, so a table's cells
+        ''' stand under their columns. Each line's widths are the x where its characters end.</summary>
+        Private Sub rtb_Invalidated(sender As Object, e As InvalidateEventArgs) Handles rtb.Invalidated
+            If Not s_mono OrElse m_deferred OrElse m_tabs.Count = 0 OrElse s_widths Is Nothing Then Return
+            Dim doc = MonoDoc()
+            For ln = 1 To CInt(s_lines.GetValue(doc))
+                Dim line = s_getLine.Invoke(doc, New Object() {ln})
+                Dim s = s_lineText.GetValue(line).ToString()
+                If s.IndexOf(vbTab(0)) < 0 Then Continue For
+                Dim w = DirectCast(s_widths.GetValue(line), Single()), shift = 0.0F
+                For j = 0 To Math.Min(s.Length, w.Length - 1) - 1
+                    Dim x = w(j + 1) + shift
+                    If s(j) = vbTab(0) Then
+                        For Each t In m_tabs
+                            If t / Twips > w(j) Then shift += t / Twips - x : x = t / Twips : Exit For
+                        Next
+                    End If
+                    w(j + 1) = x
+                Next
+            Next
         End Sub
 
         Private Sub ApplyPars(p0 As Integer, p1 As Integer, Optional onlySet As Boolean = False)
@@ -1273,28 +1298,44 @@ Namespace AxATX45Lib
             Return 0
         End Function
 
-        Public Function GetCurRowInfo(rowIndex As Integer, ByRef cells As Integer, ByRef col As Integer, ByRef row As Integer) As Integer
+        ''' <summary>The caret's row (first, as the row editing reads it), the table's cells, and the
+        ''' caret's column and row.</summary>
+        Public Function GetCurRowInfo(ByRef rowIndex As Integer, ByRef cells As Integer, ByRef col As Integer, ByRef row As Integer) As Integer
             If Not InTable() Then Return 1
             cells = m_tbl(2)
             CellAt(row, col)
+            rowIndex = row
             Return 0
         End Function
 
-        ''' <summary>Row, column, left and top (twips) and width (twips) of the caret's cell.</summary>
-        Public Function GetCurCellInfo(ByRef row As Integer, ByRef col As Integer, ByRef x As Integer, ByRef y As Integer, ByRef width As Integer) As Integer
+        ''' <summary>Row and column of the caret's cell, the caret's x, and the cell's left and width
+        ''' (twips, from the text's left edge), which its callers use to move the cell's bounds.</summary>
+        Public Function GetCurCellInfo(ByRef row As Integer, ByRef col As Integer, ByRef x As Integer, ByRef left As Integer, ByRef width As Integer) As Integer
             If Not InTable() Then Return 1
             CellAt(row, col)
+            ' Callers pass one variable for the outputs they don't read: the column is kept first.
+            Dim cl = col, l = 0, y As Integer
+            For c = 0 To cl - 1 : l += ColWidth(c) : Next
             CurToXY(CurPar, CurChar, x, y)
-            width = If(m_colWidths.ContainsKey(col), m_colWidths(col), DocWidth \ Math.Max(1, m_tbl(2)))
+            left = l
+            width = ColWidth(cl)
             Return 0
         End Function
 
-        Public Function ChangeTableBound(col As Integer, rows As Integer, width As Integer) As Integer
-            m_colWidths(col - 1) = width
+        ''' <summary>Width of column c in twips; columns start with an equal share of the text width.</summary>
+        Private Function ColWidth(c As Integer) As Integer
+            Return If(m_colWidths.ContainsKey(c), m_colWidths(c), DocWidth \ Math.Max(1, If(m_tbl Is Nothing, 1, m_tbl(2))))
+        End Function
+
+        ''' <summary>Moves the right bound of column col (from 1) by delta twips, as dragging it does:
+        ''' the column widens and the next one gives up the same width.</summary>
+        Public Function ChangeTableBound(col As Integer, rows As Integer, delta As Integer) As Integer
+            If m_tbl IsNot Nothing AndAlso col < m_tbl(2) Then m_colWidths(col) = ColWidth(col) - delta
+            m_colWidths(col - 1) = ColWidth(col - 1) + delta
             Dim pos = 0
             TabCount = 0
             For c = 0 To If(m_tbl Is Nothing, 0, m_tbl(2) - 2)
-                pos += If(m_colWidths.ContainsKey(c), m_colWidths(c), 1440)
+                pos += ColWidth(c)
                 TabAdd = pos
             Next
             Return 0
