@@ -1431,6 +1431,33 @@ Namespace AxATX45Lib
             RaiseEvent DblClick(Me, e)
         End Sub
 
+        ''' <summary>Dragging text into the box (ENABLEDRAGDROP) is allowed on the text inside.</summary>
+        Public Overrides Property AllowDrop As Boolean
+            Get
+                Return rtb.AllowDrop
+            End Get
+            Set(value As Boolean)
+                rtb.AllowDrop = value
+            End Set
+        End Property
+
+        Private Sub rtb_DragOver(sender As Object, e As DragEventArgs) Handles rtb.DragEnter, rtb.DragOver
+            e.Effect = If(m_wp = 0 AndAlso e.Data.GetDataPresent(DataFormats.StringFormat), DragDropEffects.Copy, DragDropEffects.None)
+        End Sub
+
+        ''' <summary>Text dropped on the box goes in where the mouse is, as the user's insertion.</summary>
+        Private Sub rtb_DragDrop(sender As Object, e As DragEventArgs) Handles rtb.DragDrop
+            Dim s = Norm(TryCast(e.Data.GetData(DataFormats.StringFormat), String))
+            If m_wp <> 0 OrElse s = "" Then Return
+            Flush()
+            Dim i = Math.Max(0, Math.Min(rtb.GetCharIndexFromPosition(rtb.PointToClient(New Point(e.X, e.Y))), m_text.Length))
+            Snapshot()
+            Replace(i, 0, s, Repeat(If(i > 0, m_fmt(i - 1), InsertFmt()), s.Length))
+            Modifications = CType(CInt(Modifications) Or 8, enumModifications)
+            OnTextChanged(EventArgs.Empty)
+            RaiseEvent ATXChange(Me, New _DATX45Events_ATXChangeEvent(18, Ext(i), Ext(i + s.Length)))
+        End Sub
+
         Private Sub rtb_GotFocus(sender As Object, e As EventArgs) Handles rtb.GotFocus
             MyBase.OnGotFocus(e)
         End Sub
