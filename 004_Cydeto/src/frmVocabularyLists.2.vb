@@ -3,6 +3,15 @@ Option Explicit On
 
 Partial Friend Class frmVocabularyLists
 
+    ''' <summary>The files of the lists ticked in Set Up Word Lists (the loaded ones).</summary>
+    Public Shared Function VLTickedListPaths() As List(Of String)
+        Dim paths As New List(Of String)
+        For i As Integer = 0 To nLists - 1
+            paths.Add(vocabularyLists(i).path)
+        Next
+        Return paths
+    End Function
+
     ' Words of a text: letters and digits, with inner apostrophes or hyphens.
     Private Shared ReadOnly WordPattern As New System.Text.RegularExpressions.Regex("[\p{L}\p{N}]+(?:['’-][\p{L}\p{N}]+)*")
 

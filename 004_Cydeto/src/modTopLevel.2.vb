@@ -517,7 +517,8 @@ Partial Module modTopLevel
         ToggleWordPrediction()
     End Sub
 
-    ''' <summary>Opens the floating word lists (the saved lists that exist), or closes them.</summary>
+    ''' <summary>Opens the floating word lists (the saved lists that exist, or else the lists ticked in
+    ''' Set Up Word Lists), or closes them.</summary>
     Public Sub DoFloatingWordlistClick()
         If ActiveDocumentTag() <= 0 Then Exit Sub
         If gFloatingWLOpened Then
@@ -527,6 +528,9 @@ Partial Module modTopLevel
         Dim lists As New List(Of WTInputList)
         For Each wl As WTInputList In savedInputWLArr
             If wl.wlPath <> "" AndAlso System.IO.File.Exists(wl.wlPath) Then lists.Add(wl)
+        Next
+        For Each listPath As String In If(lists.Count = 0, frmVocabularyLists.VLTickedListPaths(), New List(Of String))
+            If lists.Count < 4 AndAlso System.IO.File.Exists(listPath) Then lists.Add(New WTInputList With {.wlPath = listPath})
         Next
         frmFloatingWL.Show()
         frmFloatingWL.initFloatingWL(lists.ToArray())
