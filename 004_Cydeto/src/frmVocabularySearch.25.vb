@@ -9,6 +9,9 @@ Partial Friend Class frmVocabularySearch
     ''' </summary>
     Private Sub SearchMenuClickLoad()
         VLlistName = VocabularyListFromMenuID(strMenuID)
+        ' The list's words are looked up in the word predictor: it is started (prediction stays
+        ' off) with the lists loaded, as Set Up Word Lists does.
+        InitWordPrediction(False)
         myStatus("")
         Text = GetMsg(8545) & " - " & VLlistName
         cmdInsert.Visible = False
