@@ -4,7 +4,8 @@
 ' program's key strokes). AxKeyCapture watches the key messages of its own program through a WinForms
 ' message filter: a key that matches a hot key set with SetHotKey raises HotKeyPressed(id); other keys
 ' raise KeyDownEvent and KeyUpEvent with keyCode and shift (1 Shift, 2 Ctrl, 4 Alt). A handler that
-' calls SuppressKey keeps that key from the window it was meant for.
+' calls SuppressKey keeps that key from the window it was meant for. A key an open menu takes is
+' not reported.
 Imports System.ComponentModel
 
 Namespace AxDIRECTINPUTMANAGERLib
