@@ -127,6 +127,27 @@ Namespace ATX45Tests
             Assert.NotEqual(0, t.FileLoad)
         End Sub
 
+        ''' <summary>A table's column bound moves by the offset given (the next column gives it up),
+        ''' cells report their left and width, and the row info gives the caret's row first.</summary>
+        <Fact>
+        Public Sub TableBoundsMoveByTheirOffsetAndCellsReportLeftAndWidth()
+            Dim t = NewBox()
+            t.DocWidth = 9000
+            t.InsertTable(3, 3)
+            Dim row, col, x, left, width As Integer
+            t.SetCurTableRow(0, 0, 0) : t.SetCurTableRowCell(1, 0, 0)
+            t.GetCurCellInfo(row, col, x, left, width)
+            Assert.Equal({0, 1, 3000, 3000}, {row, col, left, width})
+            t.ChangeTableBound(1, 3, 600)
+            t.GetCurCellInfo(row, col, x, left, width)
+            Assert.Equal({3600, 2400}, {left, width})
+            Assert.Equal({3600, 6000}, {t.TabLocations(0), t.TabLocations(1)})
+            Dim r = 0, cells = 0
+            t.SetCurTableRow(2, 0, 0)
+            Assert.Equal(0, t.GetCurRowInfo(r, cells, col, row))
+            Assert.Equal({2, 3}, {r, cells})
+        End Sub
+
     End Class
 
 End Namespace
