@@ -47,9 +47,18 @@ NoPage:
 
     ''' <summary>Shows a dialog over the main window.</summary>
     Private Function ShowModal(ByVal dlg As Form) As DialogResult
-        If gMDIParent IsNot Nothing AndAlso gMDIParent.Visible Then Return dlg.ShowDialog(gMDIParent)
-        Return dlg.ShowDialog()
+        If gMDIParent Is Nothing OrElse Not gMDIParent.Visible Then Return dlg.ShowDialog()
+        ' A dialog that ended by hiding keeps its window, which shows again under the main window.
+        AddHandler dlg.Shown, AddressOf RaiseDialog
+        ShowModal = dlg.ShowDialog(gMDIParent)
+        RemoveHandler dlg.Shown, AddressOf RaiseDialog
+        ' Mono leaves the owner disabled when a dialog ends by hiding.
+        gMDIParent.Enabled = True
     End Function
+
+    Private Sub RaiseDialog(ByVal sender As Object, ByVal e As EventArgs)
+        DirectCast(sender, Form).BringToFront()
+    End Sub
 
     ''' <summary>Runs a document-creating command and returns the new active tag, or 0.</summary>
     Private Function NewDocTag(ByVal create As Action) As Short

@@ -71,6 +71,33 @@ Namespace CommandsTests
             Xunit.Assert.False(Reading.ReadingInProgress())
         End Sub
 
+        <Fact>
+        Public Sub SavePageRangeShowsAgainAfterAReversedRangeHidItAndLeavesTheMainWindowEnabled()
+            ProgramState.Started()
+            doc.TextBox1.Text = "One" & TextBoxModule.PAGE_BREAK_CHAR & "Two"
+            mainWindow.Show()
+            Dim showings As Integer
+            Dim timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    Dim dlg = Application.OpenForms.OfType(Of frmSaveRange)().FirstOrDefault(Function(f) f.Visible)
+                    If dlg Is Nothing Then Return
+                    showings += 1
+                    If showings = 1 Then
+                        dlg.txtFrom.Text = "2" : dlg.txtTo.Text = "1" : dlg.cmdOK.PerformClick()
+                    Else
+                        dlg.cmdCancel.PerformClick()
+                    End If
+                End Sub
+            timer.Start()
+            modTopLevel.DoSavePartial()
+            Xunit.Assert.True(mainWindow.Enabled)
+            modTopLevel.DoSavePartial()
+            timer.Dispose()
+            Xunit.Assert.Equal(2, showings)
+            Xunit.Assert.False(varModule.boolSavePartialOK)
+        End Sub
+
     End Class
 
 End Namespace
