@@ -446,6 +446,8 @@ SaveAsDAISYFile_Error:
 
     Private Sub SaveAsTextFile(ByVal FileName As String, ByVal Index As Short)
         Dim TempName As String
+        ' HTML gets the text control's HTML output; every other name but RTF and Word gets plain text.
+        Dim nPlainType As Short = If(FileName Like "*.htm" Or FileName Like "*.html", 5S, 0S)
 
         With captureModule.Document(Index)
             If Not .CurrentSection Is Nothing Then
@@ -471,7 +473,7 @@ SaveAsDAISYFile_Error:
 
                     Call .SetIsRTFText()
                 Else
-                    Call TextBoxSaveFile(Index, FileName, 0)
+                    Call TextBoxSaveFile(Index, FileName, nPlainType)
 
                     Call .SetIsASCIIText()
                 End If
@@ -491,7 +493,7 @@ SaveAsDAISYFile_Error:
                     Call .SetIsRTFText()
                 Else
                     .TextBox1.Text = OCR.ExportASCIIText(Index)
-                    Call TextBoxSaveFile(Index, FileName, 0)
+                    Call TextBoxSaveFile(Index, FileName, nPlainType)
                     Call .SetIsASCIIText()
                 End If
 
@@ -526,6 +528,10 @@ SaveAsDAISYFile_Error:
                     TempName = TextBoxSaveTemp(Index, 3)
                     .CurrentPage.CopyRTFTextToPage(TempName, True)
                     Call DisplayRTFText("", False, Index)
+                ElseIf nPlainType = 5 Then
+                    Call DisplayHTMLText(FileName, Index)
+                    TempName = TextBoxSaveTemp(Index, 0)
+                    .CurrentPage.CopyASCIITextToPage(TempName, True)
                 Else
                     Call DisplayASCIIText(FileName, False, Index)
                     TempName = TextBoxSaveTemp(Index, 0)

@@ -81,6 +81,36 @@ Public Class KesStoreTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsHtmlWritesHtmlThatOpensAgainWithItsText()
+        ProgramState.Started()
+        Cydeto.varModule.bPreventGUIUpdates = True
+        Cydeto.varModule.SetTempPath()
+        Cydeto.captureModule.Document = New Cydeto.frmChildDoc(0) {}
+        Cydeto.captureModule.DocState = New Cydeto.captureModule.FormState(0) {}
+        Try
+            ' File > New with a page of text, then File > Save As with the HTML type
+            Dim n1 = Cydeto.fileModule.NewImageFile(False)
+            Dim d = Cydeto.captureModule.Document(n1)
+            d.CurrentPage = d.DALNELIOFile.RootSection.Pages.Add
+            d.CurrentPage.CopyASCIITextToPage(Temp("p1.txt", "Fish & chips"), True)
+            Dim target = Temp("saved.htm")
+            Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, target, True))
+            Assert.Contains("<p>Fish &amp; chips</p>", File.ReadAllText(target))
+            ' File > Open's HTML step (fileModule.5 OpenTextFile) in a new window
+            Dim n2 = Cydeto.captureModule.CreateNewDocument()
+            Assert.True(Cydeto.fileModule.DisplayHTMLText(target, n2))
+            Assert.Equal("Fish & chips", Cydeto.captureModule.Document(n2).TextBox.Text.Trim())
+        Finally
+            For Each f In Cydeto.captureModule.Document
+                If f IsNot Nothing Then f.Dispose()
+            Next
+            Cydeto.captureModule.Document = Nothing
+            Cydeto.captureModule.DocState = Nothing
+            If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PasswordProtectedFileAsksUntilPasswordFits()
         Dim pm As New AxPageManager
         Dim doc = pm.CreateNewFileEx(False, True, "s3cret", pm.EncryptionSchemes(1))
