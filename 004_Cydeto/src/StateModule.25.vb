@@ -107,6 +107,7 @@ Partial Module StateModule
         Call EnableFeature(ButtonFeature.Save, bEditable)
         Call EnableFeature(ButtonFeature.SaveToComputer, bEditable)
         Call EnableFeature(ButtonFeature.SaveAs, doc.eContentFile = False)
+        Call EnableFeature(ButtonFeature.FileProperties, doc.FormFileIsDALNELIOFile)
         Call EnableFeature(ButtonFeature.SavePageRange, (bCopyAllowed Or doc.CopyProtectedLight) And Not doc.eContentFile)
         Call ShowFeature(ButtonFeature.SendTo, True)
         Call EnableFeature(ButtonFeature.SendToMailRecipientAsText, bCopyAllowed)
