@@ -136,7 +136,10 @@ Namespace ACCESSIBLEIMAGELib
 
         Public Sub SaveToTIFF(fileName As String)
             If pic Is Nothing Then Return
-            pic.Save(fileName, ImageFormat.Tiff)
+            ' Through a stream, as LoadFile reads, so the program's "\" paths reach the file.
+            Using fs = File.Create(fileName)
+                pic.Save(fs, ImageFormat.Tiff)
+            End Using
             WriteTiffResolution(fileName, dpi)
         End Sub
 
