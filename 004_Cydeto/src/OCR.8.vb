@@ -226,6 +226,8 @@ Partial Module OCR
 
 REMOVE_QUEUE_ENTRY:
                 Call HideMultiPageRecDisplay()
+                ' Each page shows as it is added; a file of several pages opens on its first page.
+                If AsyncTIFFFileQueue(1).nTIFFPages > 1 AndAlso Document(docTemp) IsNot Nothing Then GoToPage(docTemp, 1)
 
                 Call DeleteImageRecInfo(docTemp)
 
