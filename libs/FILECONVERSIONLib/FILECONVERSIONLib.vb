@@ -85,6 +85,10 @@ Namespace FILECONVERSIONLib
                     File.Copy(src, dst, True)
                     Return fmt
                 End If
+                If fmt = FormatDOCX AndAlso outputFormat = FormatRTF Then
+                    File.WriteAllText(dst, RtfHead & DocxParagraphs(src, "\par" & vbCrLf, AddressOf RtfRun) & "}", Encoding.ASCII)
+                    Return fmt
+                End If
                 Dim text As String
                 Select Case fmt
                     Case FormatRTF : text = RtfToText(ReadText(src))
@@ -233,25 +237,47 @@ Namespace FILECONVERSIONLib
         End Function
 
         Public Shared Function DocxToText(fileName As String) As String
+            Return DocxParagraphs(fileName, ChrW(10), Function(run, text) text)
+        End Function
+
+        ''' <summary>The paragraphs of a DOCX document joined by separator, each run's text passed
+        ''' through runOut with its run.</summary>
+        Private Shared Function DocxParagraphs(fileName As String, separator As String, runOut As Func(Of W.Run, String, String)) As String
             Dim sb As New StringBuilder
             Using doc = WordprocessingDocument.Open(fileName, False)
                 Dim first = True
                 For Each para In doc.MainDocumentPart.Document.Body.Descendants(Of W.Paragraph)()
-                    If Not first Then sb.Append(ChrW(10))
+                    If Not first Then sb.Append(separator)
                     first = False
-                    For Each el In para.Descendants()
-                        If TypeOf el Is W.Text Then
-                            sb.Append(DirectCast(el, W.Text).Text)
-                        ElseIf TypeOf el Is W.TabChar Then
-                            sb.Append(ChrW(9))
-                        ElseIf TypeOf el Is W.Break Then
-                            Dim br = DirectCast(el, W.Break)
-                            sb.Append(If(br.Type IsNot Nothing AndAlso br.Type.Value = W.BreakValues.Page, ChrW(12), ChrW(10)))
-                        End If
+                    For Each run In para.Descendants(Of W.Run)()
+                        Dim rs As New StringBuilder
+                        For Each el In run.Descendants()
+                            If TypeOf el Is W.Text Then
+                                rs.Append(DirectCast(el, W.Text).Text)
+                            ElseIf TypeOf el Is W.TabChar Then
+                                rs.Append(ChrW(9))
+                            ElseIf TypeOf el Is W.Break Then
+                                Dim br = DirectCast(el, W.Break)
+                                rs.Append(If(br.Type IsNot Nothing AndAlso br.Type.Value = W.BreakValues.Page, ChrW(12), ChrW(10)))
+                            End If
+                        Next
+                        sb.Append(runOut(run, rs.ToString()))
                     Next
                 Next
             End Using
             Return sb.ToString()
+        End Function
+
+        ''' <summary>A run as RTF, in a group with its bold, italic and underline.</summary>
+        Private Shared Function RtfRun(run As W.Run, text As String) As String
+            Dim rp = run.RunProperties, codes = ""
+            If rp IsNot Nothing Then
+                If rp.Bold IsNot Nothing AndAlso (rp.Bold.Val Is Nothing OrElse rp.Bold.Val.Value) Then codes &= "\b"
+                If rp.Italic IsNot Nothing AndAlso (rp.Italic.Val Is Nothing OrElse rp.Italic.Val.Value) Then codes &= "\i"
+                If rp.Underline IsNot Nothing AndAlso (rp.Underline.Val Is Nothing OrElse rp.Underline.Val.Value <> W.UnderlineValues.None) Then codes &= "\ul"
+            End If
+            Dim body = RtfText(text.Replace(ChrW(10), ChrW(11)))
+            Return If(codes = "", body, "{" & codes & " " & body & "}")
         End Function
 
         ''' <summary>Word 97-2003 text through Debian's antiword; Nothing when antiword is missing or fails.</summary>
@@ -283,23 +309,26 @@ Namespace FILECONVERSIONLib
 
         ' ---- writing ----
 
+        Private Const RtfHead As String = "{\rtf1\ansi\ansicpg1252\deff0{\fonttbl{\f0\fswiss Arial;}}\uc1\f0\fs24 "
+
         Public Shared Function TextToRtf(paras As IEnumerable(Of String)) As String
-            Dim sb As New StringBuilder("{\rtf1\ansi\ansicpg1252\deff0{\fonttbl{\f0\fswiss Arial;}}\uc1\f0\fs24 ")
-            Dim first = True
-            For Each para In paras
-                If Not first Then sb.Append("\par" & vbCrLf)
-                first = False
-                For Each c In para
-                    Select Case c
-                        Case "\"c, "{"c, "}"c : sb.Append("\"c).Append(c)
-                        Case ChrW(9) : sb.Append("\tab ")
-                        Case ChrW(12) : sb.Append("\page ")
-                        Case Else
-                            If AscW(c) < 128 Then sb.Append(c) Else sb.Append("\u").Append(CShort(If(AscW(c) > 32767, AscW(c) - 65536, AscW(c)))).Append("?")
-                    End Select
-                Next
+            Return RtfHead & String.Join("\par" & vbCrLf, paras.Select(AddressOf RtfText)) & "}"
+        End Function
+
+        ''' <summary>Text as RTF: escapes, tabs, page breaks (form feed), line breaks (Chr(11)), Unicode.</summary>
+        Private Shared Function RtfText(text As String) As String
+            Dim sb As New StringBuilder
+            For Each c In text
+                Select Case c
+                    Case "\"c, "{"c, "}"c : sb.Append("\"c).Append(c)
+                    Case ChrW(9) : sb.Append("\tab ")
+                    Case ChrW(11) : sb.Append("\line ")
+                    Case ChrW(12) : sb.Append("\page ")
+                    Case Else
+                        If AscW(c) < 128 Then sb.Append(c) Else sb.Append("\u").Append(CShort(If(AscW(c) > 32767, AscW(c) - 65536, AscW(c)))).Append("?")
+                End Select
             Next
-            Return sb.Append("}").ToString()
+            Return sb.ToString()
         End Function
 
         Public Shared Function TextToHtml(paras As IEnumerable(Of String)) As String
