@@ -1012,11 +1012,17 @@ Namespace AxATX45Lib
             End Set
         End Property
 
-        ''' <summary>Loads HTML as plain text, raising ATXHtmlTag for each tag where it stands.</summary>
+        ''' <summary>Loads HTML as text in 12 point, bold, italic and underline where the tags say and
+        ''' headings larger, raising ATXHtmlTag for each tag where it stands.</summary>
         Private Sub LoadHtml(html As String)
-            Dim sb As New StringBuilder(), i = 0
+            Dim sb As New StringBuilder(), i = 0, bold = 0, ital = 0, under = 0, head = 0
             Dim flush = Sub()
-                            If sb.Length > 0 Then SelText = Net.WebUtility.HtmlDecode(sb.ToString()) : sb.Clear()
+                            If sb.Length = 0 Then Return
+                            Dim t = Norm(Net.WebUtility.HtmlDecode(sb.ToString())), f As New CF()
+                            sb.Clear()
+                            f.Bold = bold > 0 OrElse head > 0 : f.Italic = ital > 0 : f.Under = under > 0
+                            If head > 0 AndAlso head < 4 Then f.Size = {24, 18, 14}(head - 1)
+                            Replace(SS, SL, t, Repeat(f, t.Length))
                         End Sub
             While i < html.Length
                 Dim c = html(i)
@@ -1025,8 +1031,14 @@ Namespace AxATX45Lib
                     If j < 0 Then j = html.Length - 1
                     flush()
                     Dim tag = html.Substring(i + 1, j - i - 1).Trim()
-                    Dim name = tag.Split(" "c)(0).ToLowerInvariant()
-                    If name = "br" OrElse name = "br/" OrElse name = "/p" OrElse name = "p" OrElse name = "/div" OrElse name = "/h1" OrElse name = "/h2" OrElse name = "/h3" OrElse name = "/li" OrElse name = "/tr" Then
+                    Dim name = tag.Split(" "c)(0).ToLowerInvariant(), d = If(name.StartsWith("/"), -1, 1)
+                    Select Case name.TrimStart("/"c)
+                        Case "b", "strong" : bold = Math.Max(0, bold + d)
+                        Case "i", "em" : ital = Math.Max(0, ital + d)
+                        Case "u" : under = Math.Max(0, under + d)
+                        Case "h1", "h2", "h3", "h4", "h5", "h6" : head = If(d > 0, AscW(name(1)) - 48, 0)
+                    End Select
+                    If name = "br" OrElse name = "br/" OrElse name = "/p" OrElse name = "p" OrElse name = "/div" OrElse name = "/h1" OrElse name = "/h2" OrElse name = "/h3" OrElse name = "/li" OrElse name = "/tr" OrElse name = "/title" Then
                         If m_text.Length > 0 AndAlso Not m_text.EndsWith(vbLf) OrElse name.StartsWith("br") Then SelText = vbCrLf
                     End If
                     RaiseEvent ATXHtmlTag(Me, New _DATX45Events_ATXHtmlTagEvent(tag, CurPar, CurChar))
