@@ -984,7 +984,8 @@ Namespace ModernUI
                             ' If the banner file is missing, an Assert is raised and the previous
                             ' image stays.
                             If FileExists(strNoThumbnailBanner) Then
-                                .Image = Image.FromFile(strNoThumbnailBanner)
+                                ' Read through File: the path is built with "\", which GDI+ does not map.
+                                .Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strNoThumbnailBanner)))
                             Else
                                 Assert(False, "NoThumbnail: missing picture.")
                             End If
