@@ -427,7 +427,8 @@ Namespace OCRINTERFACELib
                 Next
                 Return 0
             End If
-            Using img = Drawing.Image.FromFile(fileName)
+            ' Read through File, as the program's "\" paths reach files only that way.
+            Using img = Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(fileName)))
                 Return img.GetFrameCount(FrameDimension.Page)
             End Using
         End Function
@@ -454,7 +455,7 @@ Namespace OCRINTERFACELib
                 File.Delete(prefix & ".png")
                 Return LoadPage
             End If
-            Using img = Drawing.Image.FromFile(fileName)
+            Using img = Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(fileName)))
                 If img.GetFrameCount(FrameDimension.Page) >= pageNumber Then img.SelectActiveFrame(FrameDimension.Page, pageNumber - 1)
                 Return New Bitmap(img)
             End Using
