@@ -68,16 +68,21 @@ Public Class KesStoreTests
             Assert.Equal({1, 2}, {b.PAGE.PageNumber, b.Position})
             Assert.Equal("First page", b.Description)
         Finally
-            For Each f In Cydeto.captureModule.Document
-                If f IsNot Nothing Then f.Dispose()
-            Next
-            Cydeto.captureModule.Document = Nothing
-            Cydeto.captureModule.DocState = Nothing
+            CloseDocuments()
             If Cydeto.varModule.gMDIParent IsNot mainWindow Then Cydeto.varModule.gMDIParent.Dispose()
             Cydeto.varModule.gMDIParent = mainWindow
             Cydeto.varModule.gDocPath = docPath
-            If Directory.Exists(dir) Then Directory.Delete(dir, True)
         End Try
+    End Sub
+
+    ''' <summary>Closes the documents a test opened and removes its files.</summary>
+    Private Sub CloseDocuments()
+        For Each f In Cydeto.captureModule.Document
+            If f IsNot Nothing Then f.Dispose()
+        Next
+        Cydeto.captureModule.Document = Nothing
+        Cydeto.captureModule.DocState = Nothing
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
     End Sub
 
     <Fact>
@@ -101,12 +106,7 @@ Public Class KesStoreTests
             Assert.True(Cydeto.fileModule.DisplayHTMLText(target, n2))
             Assert.Equal("Fish & chips", Cydeto.captureModule.Document(n2).TextBox.Text.Trim())
         Finally
-            For Each f In Cydeto.captureModule.Document
-                If f IsNot Nothing Then f.Dispose()
-            Next
-            Cydeto.captureModule.Document = Nothing
-            Cydeto.captureModule.DocState = Nothing
-            If Directory.Exists(dir) Then Directory.Delete(dir, True)
+            CloseDocuments()
         End Try
     End Sub
 
