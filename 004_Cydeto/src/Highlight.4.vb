@@ -791,8 +791,12 @@ SafeExit:
     ''' Denotes whether or not any given page has highlights.
     ''' </summary>
     Public Function PageHasHighlights(ByVal Index As Short) As Boolean
-        ' Uses the non-Temp highlight count of the document at Index.
-        PageHasHighlights = (document(Index).GetNumHighlights > 0)
+        ' Uses the non-Temp highlight count of the document at Index; a shown text page keeps its
+        ' highlights, circles and cross-outs as formats of its text.
+        With document(Index)
+            PageHasHighlights = (.GetNumHighlights > 0) OrElse (Not Imaging.GetImageControlVisible(.ImageControl) AndAlso
+                (DocumentHasHighlights(Index) OrElse .TextBox.FText Like "*\strike*" OrElse .TextBox.FText Like "*\chbrdr*"))
+        End With
     End Function
 
     Public Function PageHasHighlightsNotesOrSounds(ByVal Index As Short) As Boolean

@@ -17,7 +17,7 @@ Namespace AxATX45Lib
 
         Private Const Twips As Integer = 15
         Private Const Mixed As Integer = &HFFF000
-        Private WithEvents rtb As New RichTextBox()
+        Private WithEvents rtb As New Box()
         Private m_text As String = ""
         Private m_fmt As New List(Of CF)
         Private m_par As New List(Of PF) From {New PF()}
@@ -740,6 +740,19 @@ Namespace AxATX45Lib
             End Set
         End Property
 
+        ''' <summary>Colour of the ring drawn round the selection (a circle highlight); Color.Empty for
+        ''' none, mixed reads &amp;HFFF000.</summary>
+        Public Property FontCircle As Color
+            Get
+                Dim mx As Boolean, v = GetFmt(Function(c) c.Circle, mx)
+                Return If(mx, ColorTranslator.FromOle(Mixed), If(v < 0, Color.Empty, ColorTranslator.FromOle(v)))
+            End Get
+            Set(value As Color)
+                Dim v = If(value.IsEmpty, -1, ColorTranslator.ToOle(Color.FromArgb(value.ToArgb())))
+                SetFmt(Sub(c) c.Circle = v, 0)
+            End Set
+        End Property
+
         ''' <summary>Raise (positive) or lowering (negative) of the characters, in twips.</summary>
         Public Property FontSubSup As Integer
             Get
@@ -1322,6 +1335,46 @@ Namespace AxATX45Lib
         Public Function TableBorder(style As Integer) As Integer
             Return 0
         End Function
+
+        ''' <summary>The RichTextBox, telling when it has painted (Mono raises no Paint for it).</summary>
+        Private Class Box
+            Inherits RichTextBox
+            Public Event Painted As EventHandler
+            Protected Overrides Sub WndProc(ByRef m As Message)
+                MyBase.WndProc(m)
+                If m.Msg = &HF Then RaiseEvent Painted(Me, EventArgs.Empty)
+            End Sub
+        End Class
+
+        ''' <summary>Rings each run of circled characters and strikes struck ones through, line by
+        ''' line (Mono's RichTextBox draws neither).</summary>
+        Private Sub rtb_Painted(sender As Object, e As EventArgs) Handles rtb.Painted
+            If Not m_fmt.Exists(Function(c) c.Circle >= 0 OrElse c.Strike) Then Return
+            Using g = rtb.CreateGraphics()
+                Dim i = 0
+                While i < m_text.Length
+                    Dim c = m_fmt(i)
+                    If (c.Circle < 0 AndAlso Not c.Strike) OrElse m_text(i) = vbLf(0) Then i += 1 : Continue While
+                    Dim p = rtb.GetPositionFromCharIndex(i), j = i + 1
+                    While j < m_text.Length AndAlso m_fmt(j).Circle = c.Circle AndAlso m_fmt(j).Strike = c.Strike AndAlso m_text(j) <> vbLf(0) AndAlso rtb.GetPositionFromCharIndex(j).Y = p.Y
+                        j += 1
+                    End While
+                    Dim f = GetFont(m_fmt(j - 1)), h = f.GetHeight(g)
+                    Dim x2 = rtb.GetPositionFromCharIndex(j - 1).X + g.MeasureString(m_text(j - 1), f, 0, StringFormat.GenericTypographic).Width
+                    If c.Circle >= 0 Then
+                        Using pen As New Pen(ColorTranslator.FromOle(c.Circle), 2)
+                            g.DrawEllipse(pen, p.X - 4, p.Y - 3, x2 - p.X + 8, h + 6)
+                        End Using
+                    End If
+                    If c.Strike Then
+                        Using pen As New Pen(ColorTranslator.FromOle(c.Fore), Math.Max(1, h / 12))
+                            g.DrawLine(pen, p.X, p.Y + h * 0.55F, x2, p.Y + h * 0.55F)
+                        End Using
+                    End If
+                    i = j
+                End While
+            End Using
+        End Sub
 #End Region
 
 #Region "Events"

@@ -10,13 +10,14 @@ Namespace AxATX45Lib
         Public Bold, Italic, Under, Strike, Mark1 As Boolean
         Public Fore As Integer = 0
         Public Back As Integer = &HFFFFFF
+        Public Circle As Integer = -1 ' colour of a ring round the characters, -1 for none
         Public SubSup, HTag, NTag As Integer
         Public Function Clone() As CF
             Return DirectCast(MemberwiseClone(), CF)
         End Function
         Public Function Same(o As CF) As Boolean
             Return o IsNot Nothing AndAlso Name = o.Name AndAlso Size = o.Size AndAlso Bold = o.Bold AndAlso Italic = o.Italic AndAlso
-                Under = o.Under AndAlso Strike = o.Strike AndAlso Mark1 = o.Mark1 AndAlso Fore = o.Fore AndAlso Back = o.Back AndAlso
+                Under = o.Under AndAlso Strike = o.Strike AndAlso Mark1 = o.Mark1 AndAlso Fore = o.Fore AndAlso Back = o.Back AndAlso Circle = o.Circle AndAlso
                 SubSup = o.SubSup AndAlso HTag = o.HTag AndAlso NTag = o.NTag
         End Function
     End Class
@@ -50,6 +51,7 @@ Namespace AxATX45Lib
                 If Not fonts.Contains(fmt(i).Name) Then fonts.Add(fmt(i).Name)
                 If Not colors.Contains(fmt(i).Fore) Then colors.Add(fmt(i).Fore)
                 If Not colors.Contains(fmt(i).Back) Then colors.Add(fmt(i).Back)
+                If fmt(i).Circle >= 0 AndAlso Not colors.Contains(fmt(i).Circle) Then colors.Add(fmt(i).Circle)
             Next
             If fonts.Count = 0 Then fonts.Add("Arial")
             Dim sb As New StringBuilder("{\rtf1\ansi\ansicpg1252\deff0{\fonttbl")
@@ -87,6 +89,7 @@ Namespace AxATX45Lib
                     If f.Under Then sb.Append("\ul")
                     If f.Strike Then sb.Append("\strike")
                     If f.Fore <> 0 Then sb.Append("\cf").Append(colors.IndexOf(f.Fore))
+                    If f.Circle >= 0 Then sb.Append("\chbrdr\brdrs\brdrcf").Append(colors.IndexOf(f.Circle))
                     If f.Back <> &HFFFFFF Then sb.Append("\cb").Append(colors.IndexOf(f.Back)).Append("\highlight").Append(colors.IndexOf(f.Back))
                     If f.SubSup > 0 Then sb.Append("\up").Append(f.SubSup \ 10)
                     If f.SubSup < 0 Then sb.Append("\dn").Append(-f.SubSup \ 10)
@@ -183,6 +186,8 @@ Namespace AxATX45Lib
                             Case "super" : cf = cf.Clone() : cf.SubSup = 60
                             Case "sub" : cf = cf.Clone() : cf.SubSup = -60
                             Case "nosupersub" : cf = cf.Clone() : cf.SubSup = 0
+                            Case "chbrdr" : cf = cf.Clone() : cf.Circle = 0
+                            Case "brdrcf" : If cf.Circle >= 0 Then cf = cf.Clone() : cf.Circle = If(arg > 0 AndAlso arg < colors.Count, colors(arg), 0)
                             Case "atxh" : cf = cf.Clone() : cf.HTag = arg
                             Case "atxn" : cf = cf.Clone() : cf.NTag = arg
                             Case "atxm" : cf = cf.Clone() : cf.Mark1 = True

@@ -17,6 +17,19 @@ Public Class KesStoreTests
         Return f
     End Function
 
+    ' Closes the documents a test opened and puts the main window and the document folder back.
+    Private Sub CloseDocuments(mainWindow As Form, docPath As String)
+        For Each f In Cydeto.captureModule.Document
+            If f IsNot Nothing Then f.Dispose()
+        Next
+        Cydeto.captureModule.Document = Nothing
+        Cydeto.captureModule.DocState = Nothing
+        If Cydeto.varModule.gMDIParent IsNot mainWindow Then Cydeto.varModule.gMDIParent.Dispose()
+        Cydeto.varModule.gMDIParent = mainWindow
+        Cydeto.varModule.gDocPath = docPath
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+    End Sub
+
     <Fact>
     Public Sub SavedDocumentReadsBackWithPagesTextHighlightAndBookmark()
         ProgramState.Started()
@@ -68,15 +81,48 @@ Public Class KesStoreTests
             Assert.Equal({1, 2}, {b.PAGE.PageNumber, b.Position})
             Assert.Equal("First page", b.Description)
         Finally
-            For Each f In Cydeto.captureModule.Document
-                If f IsNot Nothing Then f.Dispose()
+            CloseDocuments(mainWindow, docPath)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TextHighlightCircleAndCrossOutComeBackAfterSaveAsKes()
+        ProgramState.Started()
+        Cydeto.varModule.bPreventGUIUpdates = True
+        Cydeto.varModule.SetTempPath()
+        Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent, mode = Cydeto.varModule.gTextHighlightMode
+        Cydeto.varModule.gDocPath = Temp("")
+        Cydeto.varModule.gTextHighlightMode = 1 ' the program's default: highlights as background colours
+        Cydeto.captureModule.Document = New Cydeto.frmChildDoc(0) {}
+        Cydeto.captureModule.DocState = New Cydeto.captureModule.FormState(0) {}
+        Try
+            ' File > Open of a plain text file (fileModule.5 OpenTextFile), marked with the highlighter
+            ' as Highlight.DoHighlight does on a selection
+            Cydeto.varModule.gMDIParent = New Cydeto.ModernUI.MainForm()
+            Dim n1 = Cydeto.captureModule.CreateNewDocument()
+            Assert.True(Cydeto.fileModule.OpenTextFile(Temp("story.txt", "one two three four"), n1, "story"))
+            Dim d = Cydeto.captureModule.Document(n1)
+            For Each m In {(0, 3, 14S, Cydeto.Highlight.HighlightType.Highlight), (4, 3, 12S, Cydeto.Highlight.HighlightType.Ellipse), (8, 5, 0S, Cydeto.Highlight.HighlightType.CrossOut)}
+                d.TextBox.SelStart = m.Item1 : d.TextBox.SelLength = m.Item2
+                Cydeto.Highlight.DoHighlight(n1, m.Item3, m.Item4, False)
             Next
-            Cydeto.captureModule.Document = Nothing
-            Cydeto.captureModule.DocState = Nothing
-            If Cydeto.varModule.gMDIParent IsNot mainWindow Then Cydeto.varModule.gMDIParent.Dispose()
-            Cydeto.varModule.gMDIParent = mainWindow
-            Cydeto.varModule.gDocPath = docPath
-            If Directory.Exists(dir) Then Directory.Delete(dir, True)
+            Dim target = Temp("marked.kes")
+            Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, target, True))
+            Dim n2 = Cydeto.captureModule.CreateNewDocument()
+            Dim tb = Cydeto.captureModule.Document(n2).TextBox
+            Dim open = GetType(Cydeto.fileModule).GetMethod("OpenDALNELIOFile", BindingFlags.NonPublic Or BindingFlags.Static)
+            Assert.True(CBool(open.Invoke(Nothing, {target, Cydeto.captureModule.Document(n2).Tag, target, ""})))
+            tb.SelStart = 0 : tb.SelLength = 3
+            Assert.NotEqual(Color.White.ToArgb(), tb.FontBackColor.ToArgb())
+            tb.SelStart = 4 : tb.SelLength = 3
+            Assert.Equal(ColorTranslator.ToOle(Color.Red), ColorTranslator.ToOle(tb.FontCircle))
+            Assert.False(tb.FontStrike)
+            tb.SelStart = 8 : tb.SelLength = 5
+            Assert.True(tb.FontStrike)
+            Assert.Equal(Color.White.ToArgb(), tb.FontBackColor.ToArgb()) ' crossed out, not painted over
+        Finally
+            Cydeto.varModule.gTextHighlightMode = mode
+            CloseDocuments(mainWindow, docPath)
         End Try
     End Sub
 
