@@ -423,6 +423,7 @@ Module Reading
     Public Sub ClearReadingHighlights()
         If Not bHighlightShown Then Exit Sub
         bHighlightShown = False
+        RestoreTextColours()
         If Not DocOpen(highlightDoc) Then Exit Sub
         On Error Resume Next
         With Document(highlightDoc)
@@ -774,13 +775,46 @@ Module Reading
             If u2 > u1 Then HighlightImage(readDoc, u1, u2 - u1 + 1, gImageSectionColor, 4, 0, True, 0)
             HighlightImage(readDoc, VirWordFromChar(pos + 1), 1, gImageWordColor, 4, 1, True, 0)
         Else
-            Dim s As Integer = 0, e As Integer = 0
+            ' The same, as colours of the text (TextBoxHighlight's mode rule); the unit's own colours
+            ' are kept first and put back by ClearReadingHighlights. The caret goes to the word.
+            Dim s As Integer = 0, e As Integer = 0, tb As AxATX45Lib.AxATX45 = Document(readDoc).TextBox
             WordBounds(pos, s, e)
-            With Document(readDoc).TextBox
-                .SelStart = s
-                .SelLength = e - s
+            If savedRuns.Count = 0 OrElse savedRuns(0)(0) <> unitStart Then
+                RestoreTextColours()
+                SaveTextColours(tb, unitStart, unitEnd)
+            End If
+            tb.SelStart = unitStart : tb.SelLength = unitEnd - unitStart
+            TextBoxHighlight(readDoc, GetColor(gSectionColor), tb)
+            tb.SelStart = s : tb.SelLength = e - s
+            TextBoxHighlight(readDoc, GetColor(gWordColor), tb)
+            tb.SelLength = 0
+        End If
+    End Sub
+
+    ' Text colour and background of positions a to b of the read text box, run by run.
+    Private savedRuns As New List(Of Object())
+
+    Private Sub SaveTextColours(ByVal tb As AxATX45Lib.AxATX45, ByVal a As Integer, ByVal b As Integer)
+        tb.SelStart = a : tb.SelLength = b - a
+        Dim fore As System.Drawing.Color = tb.FontColor, back As System.Drawing.Color = tb.FontBackColor
+        If b - a > 1 And (System.Drawing.ColorTranslator.ToOle(fore) = 16773120 Or System.Drawing.ColorTranslator.ToOle(back) = 16773120) Then
+            SaveTextColours(tb, a, (a + b) \ 2)
+            SaveTextColours(tb, (a + b) \ 2, b)
+        Else
+            savedRuns.Add(New Object() {a, b - a, fore, back})
+        End If
+    End Sub
+
+    Private Sub RestoreTextColours()
+        If savedRuns.Count > 0 And DocOpen(highlightDoc) Then
+            With Document(highlightDoc).TextBox
+                For Each r As Object() In savedRuns
+                    .SelStart = r(0) : .SelLength = r(1)
+                    .FontColor = r(2) : .FontBackColor = r(3)
+                Next
             End With
         End If
+        savedRuns.Clear()
     End Sub
 
 #End Region

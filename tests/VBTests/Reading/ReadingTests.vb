@@ -17,12 +17,15 @@ Namespace ReadingTests
 
         Private ReadOnly tts As New AxTTS()
         Private ReadOnly doc As New frmChildDoc()
+        Private ReadOnly colours As Short()
 
         Public Sub New()
             varModule.bPreventGUIUpdates = True
             varModule.gReadingUnit = varModule.READUNIT.ENUMRUNISentence
             varModule.gReadingMode = varModule.READMODE.ENUMREADContinuous
             varModule.gReadingLanguage = 1033
+            colours = {varModule.gTextHighlightMode, varModule.gSectionColor, varModule.gWordColor}
+            varModule.gTextHighlightMode = 1 : varModule.gSectionColor = 11 : varModule.gWordColor = 14
             Dim v = tts.Voices(1)
             v.Activate()
             v.Speed = 450
@@ -40,6 +43,7 @@ Namespace ReadingTests
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Reading.ExitReading()
+            varModule.gTextHighlightMode = colours(0) : varModule.gSectionColor = colours(1) : varModule.gWordColor = colours(2)
             tts.Dispose()
             doc.Dispose()
         End Sub
@@ -50,7 +54,7 @@ Namespace ReadingTests
             Dim last = ""
             While Not done() AndAlso sw.ElapsedMilliseconds < ms
                 Application.DoEvents()
-                Dim w = doc.TextBox1.SelText
+                Dim w = Reading.HighlightedReadingWord()
                 If w <> "" AndAlso w <> last Then seen.Add(w)
                 last = w
                 Threading.Thread.Sleep(5)
@@ -78,21 +82,29 @@ Namespace ReadingTests
             doc.TextBox1.SelStart = 0
             Dim seen As New List(Of String)
             Reading.PauseOrResumeReadingCommand()
-            Assert.True(Watch(Function() doc.TextBox1.SelText = "two", seen))
+            Assert.True(Watch(Function() Reading.HighlightedReadingWord() = "two", seen))
             Reading.PauseOrResumeReadingCommand()
             Assert.False(Reading.ReadingInProgress())
             Watch(Function() False, seen, 600)
-            Assert.Equal("two", doc.TextBox1.SelText)
+            Assert.Equal("two", Reading.HighlightedReadingWord())
+            ' the sentence in the unit colour, the word in the word colour (the Options colours)
+            Assert.Equal({viewerModule.GetColor(11), viewerModule.GetColor(14)}, {BackAt(0), BackAt(4)})
             seen.Clear()
             Reading.PauseOrResumeReadingCommand()
             Assert.True(Reading.ReadingInProgress())
-            Assert.True(Watch(Function() doc.TextBox1.SelText = "four", seen))
+            Assert.True(Watch(Function() Reading.HighlightedReadingWord() = "four", seen))
             Assert.Equal(New String() {"two", "three", "four"}, seen.ToArray())
             Reading.StopReadingCommand()
             Assert.False(Reading.ReadingInProgress())
             Assert.Equal(0, doc.TextBox1.SelLength)
             Assert.Equal(14, doc.TextBox1.SelStart)
+            Assert.Equal({&HFFFFFF, &HFFFFFF}, {BackAt(0), BackAt(4)}) ' the text's own colours again
         End Sub
+
+        Private Function BackAt(pos As Integer) As Integer
+            doc.TextBox1.SelStart = pos : doc.TextBox1.SelLength = 1
+            Return ColorTranslator.ToOle(doc.TextBox1.FontBackColor)
+        End Function
 
     End Class
 
