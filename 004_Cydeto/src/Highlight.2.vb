@@ -207,6 +207,12 @@ Err_Renamed:  Assert(False, ("NewHighlight"))
         With captureModule.Document(DocTag)
             NumHighlights = .GetNumHighlights()
             For HighlightIndex = 1 To NumHighlights
+                ' Each kind is drawn only while View > Annotations shows it.
+                Select Case .GetHighlightType(HighlightIndex)
+                    Case HighlightType.Ellipse : If Not .ShowCircleAnns Then Continue For
+                    Case HighlightType.CrossOut : If Not .ShowCrossOutAnns Then Continue For
+                    Case Else : If Not .ShowHighlightingAnns Then Continue For
+                End Select
                 HighlightStart = .GetHighlightStart(HighlightIndex)
                 HighlightLength = .GetHighlightLength(HighlightIndex)
                 NumOverlapped = 0

@@ -233,6 +233,7 @@ Partial Module modTopLevel
         setFlag(doc, Not getFlag(doc))
         UpdateAnnOptions(tag)
         If doc.IsDisplayingPicture Then
+            doc.CacheHSN(False) ' the page keeps its marks; RestoreImageHSNB reads them back from it
             doc.ImageControlRemoveAllAnnotations()
             RestoreImageHSNB(tag)
         Else
