@@ -31,7 +31,8 @@ Partial Module StateModule
 
     ''' <summary>
     ''' Sets the note commands for a document (0: the active one): delete needs a selected sticky or
-    ''' text note in an editable document, close-footnote an open footnote.
+    ''' text note, an open footnote or a selected note anchor in an editable document, close-footnote
+    ''' an open footnote.
     ''' </summary>
     Public Sub CheckNoteStatus(ByVal DocTag As Short)
         On Error Resume Next
@@ -42,8 +43,8 @@ Partial Module StateModule
         If DocTag > 0 Then
             If Not Document(DocTag) Is Nothing Then
                 bEditable = Document(DocTag).IsEditable() And Not Document(DocTag).bThumbView
-                bSelected = Document(DocTag).StickyOrTextNoteIsSelected()
                 bFootnoteOpen = FootnoteIsOpen(DocTag)
+                bSelected = Document(DocTag).StickyOrTextNoteIsSelected() Or bFootnoteOpen Or gSelectedFootnoteID > 0
             End If
         End If
 

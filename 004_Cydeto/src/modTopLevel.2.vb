@@ -160,7 +160,7 @@ Partial Module modTopLevel
         If tag > 0 AndAlso FootnoteIsOpen(tag) Then CloseFootnote(tag)
     End Sub
 
-    ''' <summary>Deletes the selected sticky/text note, else the open footnote, else the notes in the image selection.</summary>
+    ''' <summary>Deletes the selected sticky/text note, else the open footnote, else the selected note anchor, else the notes in the image selection.</summary>
     Public Sub DoDeleteNoteClick()
         Dim tag As Short = ActiveDocumentTag()
         If tag <= 0 Then Exit Sub
@@ -170,6 +170,8 @@ Partial Module modTopLevel
                 .DeleteSelectedStickyOrTextNote()
             ElseIf FootnoteIsOpen(tag) Then
                 DeleteFootnote(tag, .FootnoteID)
+            ElseIf gSelectedFootnoteID > 0 Then
+                DeleteFootnote(tag, gSelectedFootnoteID) ' the selected anchor, a bubble note's too
             ElseIf .IsDisplayingPicture Then
                 DeleteMultipleNotes(tag)
             End If
