@@ -921,44 +921,45 @@ ErrHandler:
 		cmdOK.Focus() 'Change focus so lose-focus codes can fire
 
 		' Starts at 1, so Document(0) is never updated. Deleted and non-editable documents keep
-		' their current note settings.
+		' their current note settings; the others take the options as their own, since a document
+		' once saved or backed up holds its note options and would no longer follow the defaults.
 		For i = 1 To UBound(Document)
 			If Not DocState(i).Deleted And Document((i)).IsEditable() Then
 				With Document((i))
-					.StickyForeColorChanged(comboStickyForeColor.SelectedIndex, True)
+					.StickyForeColorChanged(comboStickyForeColor.SelectedIndex, False)
 
-					.StickyBackColorChanged(comboStickyBackColor.SelectedIndex, True)
+					.StickyBackColorChanged(comboStickyBackColor.SelectedIndex, False)
 
-					.StickyFontChanged(comboStickyFont.Text, True)
+					.StickyFontChanged(comboStickyFont.Text, False)
 
 					' The size items are whole-number strings from BuildStickyFontSizeLists, so
 					' CShort converts them directly.
-					.StickyFontSizeChanged(CShort(comboStickyFontSize.Text), True)
+					.StickyFontSizeChanged(CShort(comboStickyFontSize.Text), False)
 
 					' CBool of a CheckState is False only for Unchecked. Checked and Indeterminate
 					' both give True.
-					.StickyFontBoldChanged(CBool(chkStickyFontBold.CheckState), True)
+					.StickyFontBoldChanged(CBool(chkStickyFontBold.CheckState), False)
 
-					.StickyFontItalicChanged(CBool(chkStickyFontItalic.CheckState), True)
+					.StickyFontItalicChanged(CBool(chkStickyFontItalic.CheckState), False)
 
 					Dim sOrder As String
 					sOrder = UnTranslateReadingOrder((comboStickyReadingOrder.Text))
-					.StickyReadingOrderChanged(sOrder, True)
+					.StickyReadingOrderChanged(sOrder, False)
 
 					'Save Text note properties
-					.TextForeColorChanged(comboTextForeColor.SelectedIndex, True)
+					.TextForeColorChanged(comboTextForeColor.SelectedIndex, False)
 
-					.TextFontChanged(comboTextFont.Text, True)
+					.TextFontChanged(comboTextFont.Text, False)
 
-					.TextFontSizeChanged(CShort(comboTextFontSize.Text), True)
+					.TextFontSizeChanged(CShort(comboTextFontSize.Text), False)
 
-					.TextFontBoldChanged(CBool(chkTextFontBold.CheckState), True)
+					.TextFontBoldChanged(CBool(chkTextFontBold.CheckState), False)
 
-					.TextFontItalicChanged(CBool(chkTextFontItalic.CheckState), True)
+					.TextFontItalicChanged(CBool(chkTextFontItalic.CheckState), False)
 
 
 					sOrder = UnTranslateReadingOrder((comboTextReadingOrder.Text))
-					.TextReadingOrderChanged(sOrder, True)
+					.TextReadingOrderChanged(sOrder, False)
 
 
 					' Called after all the sticky and text values are set on the document.
