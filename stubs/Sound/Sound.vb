@@ -2,8 +2,9 @@
 ' control (AxVOLUMECONTROLLib.AxVolumeControl). Nothing is played or recorded: MMControl takes the
 ' string commands (Open, Play, Record, Stop, Prev, Next, Save, Close), reads a WAV file's length on
 ' Open, moves Position with the clock while playing or recording, raises StatusUpdate every
-' UpdateInterval ms and, when play reaches the end with Notify set, Done. Save writes a silent WAV of
-' the recorded length. The volume control holds its value.
+' UpdateInterval ms and, when play reaches the end with Notify set, Done. Save writes the opened WAV
+' again, or once something was recorded a silent WAV of the recorded length. The volume control
+' holds its value.
 Imports System.ComponentModel
 Imports System.Diagnostics
 Imports System.IO
@@ -58,6 +59,7 @@ Namespace AxMCI
         Private m_from As Integer
         Private m_mode As MCI.ModeConstants = MCI.ModeConstants.mciModeNotOpen
         Private m_length As Integer
+        Private m_opened As String = "" ' the WAV file opened, until something is recorded
 
         Public Event Done As DmciEvents_DoneEventHandler
         Public Event StatusUpdate As EventHandler
@@ -120,6 +122,7 @@ Namespace AxMCI
                 Select Case If(value, "").Trim().ToLowerInvariant()
                     Case "open"
                         m_length = If(File.Exists(FileName), WavMilliseconds(FileName), 0)
+                        m_opened = If(m_length > 0, FileName, "")
                         MoveTo(0)
                         m_mode = MCI.ModeConstants.mciModeStop
                     Case "close"
@@ -136,6 +139,7 @@ Namespace AxMCI
                         If m_mode = MCI.ModeConstants.mciModeNotOpen Then Return
                         MoveTo(Position)
                         m_mode = MCI.ModeConstants.mciModeRecord
+                        m_opened = ""
                         Start()
                     Case "stop", "pause"
                         If m_mode = MCI.ModeConstants.mciModeRecord Then m_length = Math.Max(m_length, Position)
@@ -149,7 +153,12 @@ Namespace AxMCI
                     Case "next"
                         MoveTo(m_length)
                     Case "save"
-                        If FileName <> "" Then WriteSilentWav(FileName, Length)
+                        If FileName = "" Then Return
+                        If File.Exists(m_opened) Then
+                            If Path.GetFullPath(m_opened) <> Path.GetFullPath(FileName) Then File.Copy(m_opened, FileName, True)
+                        Else
+                            WriteSilentWav(FileName, Length)
+                        End If
                 End Select
             End Set
         End Property
