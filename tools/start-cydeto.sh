@@ -19,6 +19,9 @@ common="$(dirname "$exe")/ProgramData/DALNELIO/Welnemex 3000"
 [ -d "$common/BibliographyFormats" ] || { mkdir -p "$common" && cp -r "$(dirname "$exe")/BibliographyFormats" "$common/"; }
 # And the writing templates to the common documents folder (HOME/Documents under Mono), where the program reads them.
 [ -d "$HOME/Documents/DALNELIO/Welnemex 3000 Templates" ] || { mkdir -p "$HOME/Documents/DALNELIO" && cp -r "$(dirname "$exe")/Welnemex 3000 Templates" "$HOME/Documents/DALNELIO/"; }
+# The installer's part: the audio spooler's queue and output folders and the spooler itself (the stand-in).
+spool="${MONO_REGISTRY_PATH:-/etc/mono/registry}/LocalMachine/software/dalnelio/audiospooler/paths"
+[ -f "$spool/values.xml" ] || { mkdir -p "$spool" && printf '<values>\n<value name="PendingFilePath" type="string">%s/ProgramData/DALNELIO/Audio Spooler\\</value>\n<value name="CompletedFilePath" type="string">%s/Audio Files\\</value>\n<value name="SpoolerPath" type="string">%s/stubs/AudioSpooler/bin/Release/net48/AudioSpooler.exe</value>\n</values>\n' "$(dirname "$exe")" "${WELNEMEX_DOCUMENTS:-$HOME/Documents/Welnemex 3000}" "$top" > "$spool/values.xml"; }
 # HKCR\TypeLib is on every Windows machine; the scanner list looks for a camera's type library in it.
 mkdir -p "${MONO_REGISTRY_PATH:-/etc/mono/registry}/ClassesRoot/typelib"
 export MONO_IOMAP=all   # the program builds its paths with "\"
