@@ -17,4 +17,15 @@ Public Module ProgramState
         Dim folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "English")
         LocaleModule.InitBabelizer(Path.Combine(folder, "K3000Msg.txt"), Path.Combine(folder, "K3000UIBounds.xml"))
     End Sub
+
+    ''' <summary>Closes the documents a test opened and puts the main window back.</summary>
+    Public Sub CloseDocuments(mainWindow As Form)
+        For Each f In If(captureModule.Document, {})
+            If f IsNot Nothing Then f.Dispose()
+        Next
+        captureModule.Document = Nothing
+        captureModule.DocState = Nothing
+        If varModule.gMDIParent IsNot mainWindow Then varModule.gMDIParent.Dispose()
+        varModule.gMDIParent = mainWindow
+    End Sub
 End Module

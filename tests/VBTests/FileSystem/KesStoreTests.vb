@@ -19,13 +19,7 @@ Public Class KesStoreTests
 
     ' Closes the documents a test opened and puts the main window and the document folder back.
     Private Sub CloseDocuments(mainWindow As Form, docPath As String)
-        For Each f In Cydeto.captureModule.Document
-            If f IsNot Nothing Then f.Dispose()
-        Next
-        Cydeto.captureModule.Document = Nothing
-        Cydeto.captureModule.DocState = Nothing
-        If Cydeto.varModule.gMDIParent IsNot mainWindow Then Cydeto.varModule.gMDIParent.Dispose()
-        Cydeto.varModule.gMDIParent = mainWindow
+        ProgramState.CloseDocuments(mainWindow)
         Cydeto.varModule.gDocPath = docPath
         If Directory.Exists(dir) Then Directory.Delete(dir, True)
     End Sub
