@@ -88,18 +88,19 @@ Namespace AxSRCHREPLLib
             IsDirty = False
         End Sub
 
-        ''' <summary>Adds an entry, or replaces the one with the same find text and case flag; returns its record id.</summary>
+        ''' <summary>Adds an entry, or replaces the one with the same find text and case flag; 0 when done,
+        ''' -2 when there is no text to find (the callers' codes: -1 too long, -2 invalid, -3 not written).</summary>
         Public Function Add(ByVal strToFind As String, ByVal replacement As String, ByVal caseSensitive As Boolean) As Integer
-            If String.IsNullOrEmpty(strToFind) Then Return 0
+            If String.IsNullOrEmpty(strToFind) Then Return -2
             IsDirty = True
             Dim existing = FindItem(strToFind, caseSensitive)
             If existing IsNot Nothing Then
                 existing.Replacement = If(replacement, "")
-                Return existing.RecID
+                Return 0
             End If
             lastId += 1
             items.Add(New SRCHREPLLib.ReplItem With {.StrToFind = strToFind, .Replacement = If(replacement, ""), .CaseSensitive = caseSensitive, .RecID = lastId})
-            Return lastId
+            Return 0
         End Function
 
         Public Function Remove(ByVal strToFind As String, ByVal caseSensitive As Boolean) As Boolean
