@@ -604,7 +604,7 @@ Module Reading
             .FirstMark = unitStart
             .FinalBookmark = True
             .Ctltext = text
-            TTSspeak(.MarkedText)
+            TTSspeakCorrected(.MarkedText) ' the pronunciations and OCR spaces corrected, as the read engine gets text
         End With
     End Sub
 
@@ -868,7 +868,7 @@ ErrorHandler:
         SpeakingEpubReader = True
         ChangeGUIReading(True)
         SetSilentReadingMode()
-        TTSspeak(sb.ToString())
+        TTSspeakCorrected(sb.ToString())
     End Sub
 
     Private Sub StopEpub()
