@@ -101,6 +101,40 @@ Namespace ReadingTests
             Assert.Equal({&HFFFFFF, &HFFFFFF}, {BackAt(0), BackAt(4)}) ' the text's own colours again
         End Sub
 
+        <Fact>
+        Public Sub NewPronunciationIsKeptAndSpokenInPlaceOfTheWord()
+            Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "pron" & Guid.NewGuid().ToString("N"))
+            IO.Directory.CreateDirectory(dir)
+            Dim userDir = varModule.gUserAppDataDir
+            varModule.gUserAppDataDir = dir
+            ttsModule.ExitSrPronounce() ' the user's list is opened from the user's folder
+            Try
+                ' Tools > Pronunciations...: OK on a new entry
+                Using dlg As New frmPronounceNew()
+                    dlg.txtWord.Text = "fox" : dlg.txtPron.Text = "big red wolf"
+                    GetType(frmPronounceNew).GetMethod("cmdOK_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dlg, {Nothing, EventArgs.Empty})
+                End Using
+                ' read back from its file, as after a restart
+                ttsModule.ExitSrPronounce()
+                ttsModule.InitSrPronounce(False)
+                Assert.Equal("big red wolf", Cydeto.My.MyProject.Forms.frmInvisibleControls.srPronounce.MultiFind("fox").Replacement)
+                ' read aloud: the speech engine is given the replacement, five words for three
+                Dim spoken = 0
+                AddHandler tts.WordPosition, Sub(s, e) spoken += 1
+                doc.TextBox1.Text = "The fox ran."
+                doc.TextBox1.SelStart = 0
+                Dim seen As New List(Of String)
+                Reading.StartReadingCommand()
+                Assert.True(Watch(Function() Not Reading.ReadingInProgress(), seen))
+                Assert.Equal({"The", "fox", "ran"}, seen.ToArray())
+                Assert.Equal(5, spoken)
+            Finally
+                ttsModule.ExitSrPronounce()
+                varModule.gUserAppDataDir = userDir
+                IO.Directory.Delete(dir, True)
+            End Try
+        End Sub
+
         Private Function BackAt(pos As Integer) As Integer
             doc.TextBox1.SelStart = pos : doc.TextBox1.SelLength = 1
             Return ColorTranslator.ToOle(doc.TextBox1.FontBackColor)
