@@ -921,45 +921,44 @@ ErrHandler:
 		cmdOK.Focus() 'Change focus so lose-focus codes can fire
 
 		' Starts at 1, so Document(0) is never updated. Deleted and non-editable documents keep
-		' their current note settings; the others take the options as their own, since a document
-		' once saved or backed up holds its note options and would no longer follow the defaults.
+		' their current note settings.
 		For i = 1 To UBound(Document)
 			If Not DocState(i).Deleted And Document((i)).IsEditable() Then
 				With Document((i))
-					.StickyForeColorChanged(comboStickyForeColor.SelectedIndex, False)
+					.StickyForeColorChanged(comboStickyForeColor.SelectedIndex, True)
 
-					.StickyBackColorChanged(comboStickyBackColor.SelectedIndex, False)
+					.StickyBackColorChanged(comboStickyBackColor.SelectedIndex, True)
 
-					.StickyFontChanged(comboStickyFont.Text, False)
+					.StickyFontChanged(comboStickyFont.Text, True)
 
 					' The size items are whole-number strings from BuildStickyFontSizeLists, so
 					' CShort converts them directly.
-					.StickyFontSizeChanged(CShort(comboStickyFontSize.Text), False)
+					.StickyFontSizeChanged(CShort(comboStickyFontSize.Text), True)
 
 					' CBool of a CheckState is False only for Unchecked. Checked and Indeterminate
 					' both give True.
-					.StickyFontBoldChanged(CBool(chkStickyFontBold.CheckState), False)
+					.StickyFontBoldChanged(CBool(chkStickyFontBold.CheckState), True)
 
-					.StickyFontItalicChanged(CBool(chkStickyFontItalic.CheckState), False)
+					.StickyFontItalicChanged(CBool(chkStickyFontItalic.CheckState), True)
 
 					Dim sOrder As String
 					sOrder = UnTranslateReadingOrder((comboStickyReadingOrder.Text))
-					.StickyReadingOrderChanged(sOrder, False)
+					.StickyReadingOrderChanged(sOrder, True)
 
 					'Save Text note properties
-					.TextForeColorChanged(comboTextForeColor.SelectedIndex, False)
+					.TextForeColorChanged(comboTextForeColor.SelectedIndex, True)
 
-					.TextFontChanged(comboTextFont.Text, False)
+					.TextFontChanged(comboTextFont.Text, True)
 
-					.TextFontSizeChanged(CShort(comboTextFontSize.Text), False)
+					.TextFontSizeChanged(CShort(comboTextFontSize.Text), True)
 
-					.TextFontBoldChanged(CBool(chkTextFontBold.CheckState), False)
+					.TextFontBoldChanged(CBool(chkTextFontBold.CheckState), True)
 
-					.TextFontItalicChanged(CBool(chkTextFontItalic.CheckState), False)
+					.TextFontItalicChanged(CBool(chkTextFontItalic.CheckState), True)
 
 
 					sOrder = UnTranslateReadingOrder((comboTextReadingOrder.Text))
-					.TextReadingOrderChanged(sOrder, False)
+					.TextReadingOrderChanged(sOrder, True)
 
 
 					' Called after all the sticky and text values are set on the document.
