@@ -64,6 +64,12 @@ Namespace Resources
             ' The key mapping legends explain the marks HotKeySetting.ToString adds.
             Assert.Contains("'*'", Msg(10699))
             Assert.Contains("'#'", Msg(10704))
+            ' TopToolbar's Next Page button; Label2 stands by the Change To box and Label3 by the
+            ' suggestion list in both spelling dialogs; frmExtract's third outline style gives bullets.
+            Assert.DoesNotContain("Previous", Msg(7868))
+            Assert.StartsWith("Change", Msg(4008).Replace("&", ""))
+            Assert.StartsWith("Suggestions", Msg(4015).Replace("&", ""))
+            Assert.Equal("Bullets", Msg(4531))
             ' AskIfAddNewUser joins its fragments into one statement and one question.
             Dim ask As String = Msg(9281) & CStr(20) & Msg(9262) & Msg(9283) & "abc" & "'?"
             Assert.Contains(" 20 characters. Do you want to use 'abc'?", ask)
