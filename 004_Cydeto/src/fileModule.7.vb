@@ -401,6 +401,7 @@ DoSaveAs:
 
             FlushUserChanges(Index)
             StampFileVersion(Index)
+            .SaveNoteOptionsToCurrentFile()
 
             On Error GoTo PROC_ERR2
 

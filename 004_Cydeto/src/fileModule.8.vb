@@ -409,9 +409,10 @@ SaveAsDAISYFile_Error:
 
     ''' <summary>
     ''' The page number is stored as 0 when there is no current page. Str puts a leading space
-    ''' before non-negative numbers, so 5 is stored as " 5".
+    ''' before non-negative numbers, so 5 is stored as " 5". The note options are written only by a
+    ''' save, so a page turn does not cut the document off from the default note options.
     ''' </summary>
-    Private Sub SetDALNELIOFileTags(ByVal DocIndex As Short)
+    Private Sub SetDALNELIOFileTags(ByVal DocIndex As Short, Optional ByVal bNoteOptions As Boolean = True)
         Dim nPageNum As Short
         Dim doc As frmChildDoc = captureModule.Document(DocIndex)
         If (doc.CurrentPage IsNot Nothing) Then
@@ -423,7 +424,7 @@ SaveAsDAISYFile_Error:
         doc.DALNELIOFile.Tag = SetPropValueInTag(doc.DALNELIOFile.Tag, "CurrentPage", Str(nPageNum))
         doc.DALNELIOFile.Tag = SetPropValueInTag(doc.DALNELIOFile.Tag, "PageNumberOffset", Str(doc.nPageOffset))
 
-        doc.SaveNoteOptionsToCurrentFile()
+        If bNoteOptions Then doc.SaveNoteOptionsToCurrentFile()
         doc.saveReviewChkSetting()
     End Sub
 

@@ -55,7 +55,7 @@ Partial Module fileModule
                 .TextBox.UnDoAction = 0
             End If
             .CacheHSN(False) 'get HSN now in case user moves document to another directory
-            SetDALNELIOFileTags(Index)
+            SetDALNELIOFileTags(Index, False)
             'concept map
             If .FileHasConceptMap() = False And .ConceptMapPresent() Then
                 .SaveConceptMap()

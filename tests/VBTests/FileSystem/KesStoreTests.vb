@@ -17,6 +17,15 @@ Public Class KesStoreTests
         Return f
     End Function
 
+    ' Starts the program's state with no document open.
+    Private Sub StartWithNoDocuments()
+        ProgramState.Started()
+        Cydeto.varModule.bPreventGUIUpdates = True
+        Cydeto.varModule.SetTempPath()
+        Cydeto.captureModule.Document = New Cydeto.frmChildDoc(0) {}
+        Cydeto.captureModule.DocState = New Cydeto.captureModule.FormState(0) {}
+    End Sub
+
     ' Closes the documents a test opened and puts the main window and the document folder back.
     Private Sub CloseDocuments(mainWindow As Form, docPath As String)
         ProgramState.CloseDocuments(mainWindow)
@@ -26,13 +35,9 @@ Public Class KesStoreTests
 
     <Fact>
     Public Sub SavedDocumentReadsBackWithPagesTextHighlightAndBookmark()
-        ProgramState.Started()
-        Cydeto.varModule.bPreventGUIUpdates = True
-        Cydeto.varModule.SetTempPath()
+        StartWithNoDocuments()
         Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent
         Cydeto.varModule.gDocPath = Temp("") ' the user's document folder, where backups go
-        Cydeto.captureModule.Document = New Cydeto.frmChildDoc(0) {}
-        Cydeto.captureModule.DocState = New Cydeto.captureModule.FormState(0) {}
         Try
             ' File > New (fileModule.2): a blank KES document under a backup name, untitled
             Dim n1 = Cydeto.fileModule.NewImageFile(False)
@@ -81,12 +86,8 @@ Public Class KesStoreTests
 
     <Fact>
     Public Sub SaveAsHtmlWritesHtmlThatOpensAgainWithItsText()
-        ProgramState.Started()
-        Cydeto.varModule.bPreventGUIUpdates = True
-        Cydeto.varModule.SetTempPath()
+        StartWithNoDocuments()
         Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent
-        Cydeto.captureModule.Document = New Cydeto.frmChildDoc(0) {}
-        Cydeto.captureModule.DocState = New Cydeto.captureModule.FormState(0) {}
         Try
             ' File > New with a page of text, then File > Save As with the HTML type
             Dim n1 = Cydeto.fileModule.NewImageFile(False)
@@ -107,14 +108,10 @@ Public Class KesStoreTests
 
     <Fact>
     Public Sub TextHighlightCircleAndCrossOutComeBackAfterSaveAsKes()
-        ProgramState.Started()
-        Cydeto.varModule.bPreventGUIUpdates = True
-        Cydeto.varModule.SetTempPath()
+        StartWithNoDocuments()
         Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent, mode = Cydeto.varModule.gTextHighlightMode
         Cydeto.varModule.gDocPath = Temp("")
         Cydeto.varModule.gTextHighlightMode = 1 ' the program's default: highlights as background colours
-        Cydeto.captureModule.Document = New Cydeto.frmChildDoc(0) {}
-        Cydeto.captureModule.DocState = New Cydeto.captureModule.FormState(0) {}
         Try
             ' File > Open of a plain text file (fileModule.5 OpenTextFile), marked with the highlighter
             ' as Highlight.DoHighlight does on a selection
@@ -142,6 +139,34 @@ Public Class KesStoreTests
             Assert.Equal(Color.White.ToArgb(), tb.FontBackColor.ToArgb()) ' crossed out, not painted over
         Finally
             Cydeto.varModule.gTextHighlightMode = mode
+            CloseDocuments(mainWindow, docPath)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DefaultNoteOptionsReachADocumentUntilItIsSaved()
+        StartWithNoDocuments()
+        Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent
+        Cydeto.varModule.gDocPath = Temp("")
+        Try
+            Cydeto.Imaging.LoadNoteOptionsFromUserPrefs() ' the default note options, read at start
+            ' File > New with two pages, and a turn to page 2 (which flushes the page it leaves)
+            Dim n1 = Cydeto.fileModule.NewImageFile(False)
+            Dim d = Cydeto.captureModule.Document(n1)
+            Dim pages = d.DALNELIOFile.RootSection.Pages
+            d.CurrentPage = pages.Add
+            pages.Add.CopyASCIITextToPage(Temp("p2.txt", "Page two"), True)
+            Cydeto.fileModule.GoToPage(n1, 2)
+            ' Default Note Options' OK (frmStickyOptions.SaveChanges) passes the colour as a default
+            Dim newColor = CShort((d.GetDocStickyAnnBackColor() + 1) Mod 16)
+            d.StickyBackColorChanged(newColor, True)
+            Assert.Equal(newColor, d.GetDocStickyAnnBackColor())
+            ' once saved, the document keeps its own options and the next default no longer reaches it
+            Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, Temp("notes.kes"), True))
+            Assert.Equal(CStr(newColor), Cydeto.fileModule.GetPropValueFromTag(d.DALNELIOFile.Tag, "StickyNoteBackColor"))
+            d.StickyBackColorChanged(CShort((newColor + 1) Mod 16), True)
+            Assert.Equal(newColor, d.GetDocStickyAnnBackColor())
+        Finally
             CloseDocuments(mainWindow, docPath)
         End Try
     End Sub
