@@ -90,11 +90,15 @@ Partial Friend Class frmChildDoc
             SetBackColorCarefully()
             .Visible = True
 
-            .FontName = gFontName
-            .FontSize = gFontSize
-            .FontBold = gFontBold
-            .FontItalic = gFontItalic
-            .FontColor = ColorTranslator.FromOle(GetColor(gTextColor))
+            ' The writing font is for the text typed at the caret: text left selected (a word just
+            ' looked up) keeps its own when the window is laid out again on activation.
+            If .SelLength = 0 Then
+                .FontName = gFontName
+                .FontSize = gFontSize
+                .FontBold = gFontBold
+                .FontItalic = gFontItalic
+                .FontColor = ColorTranslator.FromOle(GetColor(gTextColor))
+            End If
             .OleCode = 32
 
             .Left = 0

@@ -43,15 +43,25 @@ Namespace WritingTests
         End Sub
 
         ''' <summary>A definition rendered from the dictionary's tokens (with their fonts and sizes)
-        ''' goes into its own page; the document whose word is looked up keeps its formats.</summary>
+        ''' goes into its own page; the document whose word is looked up keeps its formats, also
+        ''' when its window is activated again with the word still selected (its layout then sets
+        ''' the writing font, here not the document's).</summary>
         <Fact>
         Public Sub LookingUpAWordLeavesTheDocumentAsItWas()
             If EnginesTests.SpeechTests.TTSLibFind("wn") Is Nothing Then Return
+            doc.TextBox1.FText = "{\rtf1\ansi{\fonttbl{\f0 Times New Roman;}}\f0\fs40 The happy dog jumped.}"
             SelectWord("happy")
             Dim before = doc.TextBox1.FText
             Dim definition As String = ""
             Assert.True(LexicalModule.LookupWordForReadTheWeb("happy", definition, CShort(eLangEngn.SPANISH)))
             Assert.Contains("pleasure", definition)
+            Dim font = varModule.gFontName, size = varModule.gFontSize
+            varModule.gFontName = "Arial" : varModule.gFontSize = 12
+            Try
+                doc.HandleActivation()
+            Finally
+                varModule.gFontName = font : varModule.gFontSize = size
+            End Try
             Assert.Equal(before, doc.TextBox1.FText)
         End Sub
 
