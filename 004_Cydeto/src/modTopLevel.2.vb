@@ -708,8 +708,7 @@ Partial Module modTopLevel
     Public Sub ToggleScanInColor()
         ' Two-page mode refuses colour, so it is left first.
         If Not bScanningColor AndAlso GetTwoPageMode() Then SetTwoPageMode(False)
-        bScanningColor = Not bScanningColor
-        CheckFeature(ButtonFeature.UseColor, bScanningColor)
+        If bScanningColor Then SetBWScanning() Else SetColorScanning()
     End Sub
 
     Public Sub ToggleDuplexScan()
