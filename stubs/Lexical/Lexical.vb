@@ -141,7 +141,7 @@ End Namespace
 Namespace IMAGEPROCESSORLib
 
     ''' <summary>
-    ''' A filter: threshold to black and white. Parameter("Threshold") (0-255, default 128) sets the
+    ''' A filter: threshold to black and white. Parameter("Threshold") (percent of white, default 128 of 255) sets the
     ''' level; "Block" filters compare each pixel with the mean of its 15-pixel block instead.
     ''' </summary>
     Public Class AUTOMATIONFILTER
@@ -190,7 +190,7 @@ Namespace IMAGEPROCESSORLib
         ''' <summary>Black and white (1 bpp) result of the filter.</summary>
         Private Function Threshold(src As Bitmap) As Bitmap
             Dim level = 128
-            If Parameter("Threshold") IsNot Nothing Then level = CInt(Parameter("Threshold"))
+            If Parameter("Threshold") IsNot Nothing Then level = CInt(Parameter("Threshold")) * 255 \ 100
             Dim w = src.Width, h = src.Height
             Dim bmp = src.Clone(New Rectangle(0, 0, w, h), PixelFormat.Format32bppArgb)
             Dim data = bmp.LockBits(New Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
