@@ -336,7 +336,7 @@ Namespace FILESYSTEMLib
         End Sub
 
         ''' <summary>Moves page number fromIndex so that it becomes page number toIndex.</summary>
-        Public Sub MovePage(toIndex As Object, fromIndex As Object)
+        Public Sub MovePage(fromIndex As Object, toIndex As Object)
             Dim pg = List(CInt(fromIndex) - 1)
             List.RemoveAt(CInt(fromIndex) - 1)
             List.Insert(Math.Max(0, Math.Min(List.Count, CInt(toIndex) - 1)), pg)

@@ -77,7 +77,9 @@ Namespace AxTWAININTERFACELib
         Inherits Control
         Implements ISupportInitialize
 
-        Private ReadOnly m_timer As New System.Windows.Forms.Timer() With {.Interval = 20}
+        ' A sheet takes about a second to pass, as on a real feeder: the program takes in (and starts
+        ' recognising) one page before the next arrives, and counts them when the feeder is empty.
+        Private ReadOnly m_timer As New System.Windows.Forms.Timer() With {.Interval = 400}
         Private ReadOnly m_pending As New Queue(Of Action)
         Private ReadOnly m_overrides As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
         Private m_tempCount As Integer

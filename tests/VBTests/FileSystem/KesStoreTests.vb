@@ -111,7 +111,7 @@ Public Class KesStoreTests
         Dim a = pages.Add, c = pages.Add
         Dim b = pages.Insert(Nothing, 2)
         Assert.Equal({1, 2, 3}, {a.PageNumber, b.PageNumber, c.PageNumber})
-        pages.MovePage(1, 3)
+        pages.MovePage(3, 1)
         Assert.Equal({2, 3, 1}, {a.PageNumber, b.PageNumber, c.PageNumber})
         doc.Bookmarks.Add().PAGE = b
         doc.Marks("linksource").Add().PAGE = a
