@@ -147,7 +147,7 @@ Namespace OCRINTERFACELib
     ''' <summary>
     ''' One page of the engine. Recognize fills Regions (lines, words) from the image; the
     ''' Async... calls do the work away from the UI thread and raise the control's done events.
-    ''' TasksToDo bits: 1 auto-rotate, 2 deskew; any other bit asks for recognition.
+    ''' TasksToDo bits: 1 auto-rotate, 2 deskew, 8 locate the zones; any other bit asks for recognition.
     ''' </summary>
     Public Class PAGE
         Friend Owner As PAGECOLLECTION
@@ -157,6 +157,12 @@ Namespace OCRINTERFACELib
             Image = New OCRIMAGE With {.Page = Me}
         End Sub
         Public ReadOnly Property Regions As New OcrCollection(Of REGION)
+        ''' <summary>The image's width in pixels.</summary>
+        Public ReadOnly Property Width As Integer
+            Get
+                Return Image.Width
+            End Get
+        End Property
         Public ReadOnly Property Template As New OCRINTERFACELib.Template()
         Public ReadOnly Property Graphics As New OcrCollection(Of RECTANGLE)
         Public ReadOnly Property DeskewInfo As New IDeskewInfo()
@@ -275,7 +281,7 @@ Namespace OCRINTERFACELib
             Owner.Control.Run(Me, 3)
         End Sub
 
-        ''' <summary>Writes the recognition results (not the image) to the stream.</summary>
+        ''' <summary>Writes the recognition results to the stream, then the image (PNG) after the line "I length".</summary>
         Public Sub SaveToStream(stream As Object)
             Dim s = DirectCast(stream, Stream)
             Dim sb As New StringBuilder("WOCR1" & vbLf)
@@ -296,16 +302,30 @@ Namespace OCRINTERFACELib
             For Each g As RECTANGLE In Graphics
                 sb.Append("G ").Append(r4(g)).Append(vbLf)
             Next
+            Dim png As New MemoryStream()
+            If Image.Bitmap IsNot Nothing Then Image.Bitmap.Save(png, ImageFormat.Png) : sb.Append("I ").Append(png.Length).Append(vbLf)
             Dim bytes = Encoding.UTF8.GetBytes(sb.ToString())
             s.Write(bytes, 0, bytes.Length)
+            png.WriteTo(s)
             s.Flush()
         End Sub
 
         Friend Sub LoadFromStream(s As Stream)
-            Dim text As String
-            Using rd As New StreamReader(s, Encoding.UTF8, False, 4096, True)
-                text = rd.ReadToEnd()
-            End Using
+            Dim all As New MemoryStream()
+            s.CopyTo(all)
+            Dim bytes = all.ToArray(), textEnd = 0
+            Do While textEnd < bytes.Length
+                Dim nl = Array.IndexOf(bytes, CByte(10), textEnd)
+                If nl < 0 Then nl = bytes.Length - 1
+                If textEnd + 1 < bytes.Length AndAlso bytes(textEnd) = AscW("I"c) AndAlso bytes(textEnd + 1) = 32 Then
+                    Using ms As New MemoryStream(bytes, nl + 1, bytes.Length - nl - 1), img = Drawing.Image.FromStream(ms)
+                        Image.Bitmap = New Bitmap(img)
+                    End Using
+                    Exit Do
+                End If
+                textEnd = nl + 1
+            Loop
+            Dim text = Encoding.UTF8.GetString(bytes, 0, Math.Min(textEnd, bytes.Length))
             Regions.Items.Clear() : Template.Items.Clear() : Graphics.Items.Clear()
             Dim region As REGION = Nothing, line As LINE = Nothing
             For Each ln In text.Split(ChrW(10))
@@ -501,7 +521,19 @@ Namespace OCRINTERFACELib
         Friend Function Recognize(bmp As Bitmap, languages As String, page As PAGE) As Boolean
             page.Regions.Items.Clear()
             If Find("tesseract") Is Nothing OrElse bmp Is Nothing Then Return False
-            If page.Template.Count = 0 Then Return RecognizeInto(bmp, languages, page, 0, 0, 0)
+            ' Locating (task 8) lays the page out anew: tesseract's blocks become the template's zones.
+            Dim locate = (page.TasksToDo And 8) <> 0
+            If locate Then page.Template.Clear()
+            If page.Template.Count = 0 Then
+                Dim found = RecognizeInto(bmp, languages, page, 0, 0, 0)
+                If locate Then
+                    For Each r As REGION In page.Regions
+                        page.Template.Items.Add(New AREA With {.Rect = r.Rect.Copy()})
+                        r.FromArea = page.Template.Count
+                    Next
+                End If
+                Return found
+            End If
             Dim ok = True
             For i = 1 To page.Template.Count
                 Dim r = page.Template(i).Rect

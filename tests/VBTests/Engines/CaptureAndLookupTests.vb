@@ -59,6 +59,8 @@ Namespace EnginesTests
                 Assert.Equal(page.Text, again.Text)
                 Assert.Equal(page.Regions.Count, again.Regions.Count)
                 ' With a zone template, only the zones are read, in page coordinates.
+                page.TasksToDo = 4 ' recognize the zones, without locating them anew
+                page.Template.Clear()
                 page.Template.Add(1, 0, 230, 1400, 420)
                 Assert.True(page.Recognize())
                 Assert.Equal("Reading machine", page.Text.Trim())
