@@ -454,6 +454,8 @@ L2:
         OcrDonePageNumber = -1
         Call ReadingPageDone(ocrdone, OcrDoneAutoRotateAngle)
         gRotateDone = False
+        ' A test scan of Scanner Optimization is scored once its page is recognized.
+        If gOptimizingScan Then frmScanOptimization.ProcessScanOptimization()
         ' The two-page split flag makes the split run only once per recognized page.
         If GetTwoPageMode() And Not GetTwoPageSplitFlag() Then
             If OCRDocumentTag > 0 And Document(OCRDocumentTag) IsNot Nothing Then

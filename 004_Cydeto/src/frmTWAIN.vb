@@ -205,7 +205,7 @@ ErrorHandler:
             ' 2000 ms. With native duplex the scanning GUI stays on for the next transfer, and
             ' two-page mode keeps it on for the second page.
             If (Not bDuplexSupported) And _
-                                (bDuplexMode Or bADFUsed) Then
+                                (bDuplexMode Or bADFUsed) And Not gOptimizingScan Then
                 If bScanningColor Then
                     .tmrADF.Interval = 100
                 Else

@@ -735,8 +735,9 @@ Partial Module modTopLevel
         FirstScannerInit()
     End Sub
 
+    ''' <summary>Modeless: the test scans fill a document in the main window while it is up.</summary>
     Public Sub DoScanOptimization()
-        ShowModal(frmScanOptimization)
+        frmScanOptimization.Show(gMDIParent)
     End Sub
 
     ''' <summary>Shows the camera's live picture (camera sources only).</summary>
