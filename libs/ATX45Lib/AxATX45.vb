@@ -513,10 +513,16 @@ Namespace AxATX45Lib
                 Return m_text.Substring(SS, SL).Replace(vbLf, vbCrLf)
             End Get
             Set(value As String)
-                Dim s = Norm(value)
+                Dim s = Norm(value), p = SS
                 Replace(SS, SL, s, Repeat(InsertFmt(), s.Length))
+                SelectInt(p, p + s.Length) : m_anchor = p ' the new text stays selected: callers format it next
             End Set
         End Property
+
+        ''' <summary>Inserts s in place of the selection, leaving the caret after it.</summary>
+        Private Sub Insert(s As String)
+            SelText = s : SelectInt(SS + SL, SS + SL) : m_anchor = m_ss
+        End Sub
 
         ''' <summary>Selected text as RTF; setting inserts an RTF document or fragment ("a \par b").</summary>
         Public Property SelFText As String
@@ -941,7 +947,7 @@ Namespace AxATX45Lib
                             If TextFormatted AndAlso Clipboard.ContainsData(DataFormats.Rtf) Then
                                 SelFText = CStr(Clipboard.GetData(DataFormats.Rtf))
                             ElseIf Clipboard.ContainsText() Then
-                                SelText = Clipboard.GetText()
+                                Insert(Clipboard.GetText())
                             End If
                     End Select
                 Catch ex As Exception
@@ -991,7 +997,7 @@ Namespace AxATX45Lib
         Private Sub LoadHtml(html As String)
             Dim sb As New StringBuilder(), i = 0
             Dim flush = Sub()
-                            If sb.Length > 0 Then SelText = Net.WebUtility.HtmlDecode(sb.ToString()) : sb.Clear()
+                            If sb.Length > 0 Then Insert(Net.WebUtility.HtmlDecode(sb.ToString())) : sb.Clear()
                         End Sub
             While i < html.Length
                 Dim c = html(i)
@@ -1002,7 +1008,7 @@ Namespace AxATX45Lib
                     Dim tag = html.Substring(i + 1, j - i - 1).Trim()
                     Dim name = tag.Split(" "c)(0).ToLowerInvariant()
                     If name = "br" OrElse name = "br/" OrElse name = "/p" OrElse name = "p" OrElse name = "/div" OrElse name = "/h1" OrElse name = "/h2" OrElse name = "/h3" OrElse name = "/li" OrElse name = "/tr" Then
-                        If m_text.Length > 0 AndAlso Not m_text.EndsWith(vbLf) OrElse name.StartsWith("br") Then SelText = vbCrLf
+                        If m_text.Length > 0 AndAlso Not m_text.EndsWith(vbLf) OrElse name.StartsWith("br") Then Insert(vbCrLf)
                     End If
                     RaiseEvent ATXHtmlTag(Me, New _DATX45Events_ATXHtmlTagEvent(tag, CurPar, CurChar))
                     If name = "script" OrElse name = "style" Then
@@ -1213,7 +1219,7 @@ Namespace AxATX45Lib
         Public Function InsertTable(rows As Integer, cols As Integer) As Integer
             If rows < 1 OrElse cols < 1 Then Return 1
             Dim p0 = CurPar
-            If CurChar > 0 Then SelText = vbCrLf : p0 += 1
+            If CurChar > 0 Then Insert(vbCrLf) : p0 += 1
             Dim row = New String(vbTab(0), cols - 1)
             Dim sb As New StringBuilder()
             For r = 1 To rows

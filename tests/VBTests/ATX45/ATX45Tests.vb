@@ -48,7 +48,7 @@ Namespace ATX45Tests
             Assert.Equal("rld", t.SelText)
             t.SelText = "X"
             Assert.Equal("Hello" & vbCrLf & "WoX", t.Text)
-            Assert.Equal(10, t.SelStart)
+            Assert.Equal(9, t.SelStart) : Assert.Equal(1, t.SelLength) ' the new text stays selected
         End Sub
 
         <Fact>
