@@ -58,6 +58,7 @@ Friend Class frmCorrectionAdd
 
         InitSrCorrect()
         ret = frmInvisibleControls.srCorrect.Add((newReplace), (newWith), newCaseSensitive)
+        ExitSrCorrect() ' saves the list where InitSrCorrect reads it, as frmReplace does when it closes
 
         If ret = 0 Then
             TopMost = False

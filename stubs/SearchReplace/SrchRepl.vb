@@ -88,18 +88,22 @@ Namespace AxSRCHREPLLib
             IsDirty = False
         End Sub
 
-        ''' <summary>Adds an entry, or replaces the one with the same find text and case flag; returns its record id.</summary>
+        ''' <summary>
+        ''' Adds an entry, or replaces the one with the same find text and case flag. Returns 0 when
+        ''' added, -1 when that entry is there already, -2 when it cannot be added, -3 when replaced.
+        ''' </summary>
         Public Function Add(ByVal strToFind As String, ByVal replacement As String, ByVal caseSensitive As Boolean) As Integer
-            If String.IsNullOrEmpty(strToFind) Then Return 0
-            IsDirty = True
+            If String.IsNullOrEmpty(strToFind) Then Return -2
             Dim existing = FindItem(strToFind, caseSensitive)
+            If existing IsNot Nothing AndAlso existing.Replacement = If(replacement, "") Then Return -1
+            IsDirty = True
             If existing IsNot Nothing Then
                 existing.Replacement = If(replacement, "")
-                Return existing.RecID
+                Return -3
             End If
             lastId += 1
             items.Add(New SRCHREPLLib.ReplItem With {.StrToFind = strToFind, .Replacement = If(replacement, ""), .CaseSensitive = caseSensitive, .RecID = lastId})
-            Return lastId
+            Return 0
         End Function
 
         Public Function Remove(ByVal strToFind As String, ByVal caseSensitive As Boolean) As Boolean
