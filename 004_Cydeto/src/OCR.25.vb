@@ -57,6 +57,8 @@ L0:
         With OcrPage(BkgdNumOcrPage)
             .TasksToDo = SetTasksToDo(item.NoLocate, item.AllowRotate, False)
             .Image.LoadImage(picFile, 1, 1)
+            ' Zone recognition reads the zones the zone editor held on for the document; it is done with them then.
+            If item.NoLocate AndAlso item.Index = ZoneEditor.ZoneDoc Then ZoneEditor.PutZones(BkgdNumOcrPage) : ZoneEditor.ZoneEditorCleanup()
             bDoingOCR = True
             Logtime("ProcessQueue: recognizing page " & CStr(item.RdgPageNum) & " of document " & CStr(item.Index))
             .AsyncMultipleTasks()

@@ -783,7 +783,7 @@ Partial Module modTopLevel
     End Function
 
     Public Sub ShowZoneEditor()
-        DoZoneEditorClick(ZoneEditor.ZoneDoc <= 0)
+        DoZoneEditorClick(Not IsFeatureChecked(ButtonFeature.ZoneEdit)) ' as the menu item does, from its tick
     End Sub
 
     Public Sub ShowHeaderFooterEditor()
