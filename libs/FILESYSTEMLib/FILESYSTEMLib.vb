@@ -258,6 +258,9 @@ Namespace FILESYSTEMLib
             Pic = ReadIn(fileName, deleteAfter)
             PicExt = If(ext = "", ".tif", ext.ToLowerInvariant())
             Cpc = Nothing
+            ' Written through to the document's file, as a storage in direct mode is, so a backup
+            ' holds the pages put into it even when the program is stopped.
+            If Owner IsNot Nothing AndAlso Owner.Section.File IsNot Nothing Then Owner.Section.File.Flush()
         End Sub
         Public Function CopyTextPictureFromPage() As String
             If Pic Is Nothing AndAlso Cpc IsNot Nothing Then Return WriteOut(Cpc, ".png")
