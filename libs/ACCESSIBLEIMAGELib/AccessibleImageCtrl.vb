@@ -238,9 +238,7 @@ Namespace ACCESSIBLEIMAGELib
             If pic Is Nothing Then Return 0
             Dim r = Rectangle.Intersect(Rectangle.FromLTRB(Math.Min(left, right), Math.Min(top, bottom), Math.Max(left, right), Math.Max(top, bottom)), New Rectangle(0, 0, pic.Width, pic.Height))
             If r.Width <= 0 OrElse r.Height <= 0 Then Return 0
-            Using part = pic.Clone(r, pic.PixelFormat)
-                Clipboard.SetImage(part)
-            End Using
+            Clipboard.SetImage(pic.Clone(r, pic.PixelFormat)) ' the clipboard keeps the picture (Mono hands it out later): not disposed
             Return 1
         End Function
 
