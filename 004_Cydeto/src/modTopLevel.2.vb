@@ -715,8 +715,7 @@ Partial Module modTopLevel
     Public Sub ToggleScanInColor()
         ' Two-page mode refuses colour, so it is left first.
         If Not bScanningColor AndAlso GetTwoPageMode() Then SetTwoPageMode(False)
-        bScanningColor = Not bScanningColor
-        CheckFeature(ButtonFeature.UseColor, bScanningColor)
+        If bScanningColor Then SetBWScanning() Else SetColorScanning()
     End Sub
 
     Public Sub ToggleDuplexScan()
@@ -743,8 +742,9 @@ Partial Module modTopLevel
         FirstScannerInit()
     End Sub
 
+    ''' <summary>Modeless: the test scans fill a document in the main window while it is up.</summary>
     Public Sub DoScanOptimization()
-        ShowModal(frmScanOptimization)
+        frmScanOptimization.Show(gMDIParent)
     End Sub
 
     ''' <summary>Shows the camera's live picture (camera sources only).</summary>
@@ -790,7 +790,7 @@ Partial Module modTopLevel
     End Function
 
     Public Sub ShowZoneEditor()
-        DoZoneEditorClick(ZoneEditor.ZoneDoc <= 0)
+        DoZoneEditorClick(Not IsFeatureChecked(ButtonFeature.ZoneEdit)) ' as the menu item does, from its tick
     End Sub
 
     Public Sub ShowHeaderFooterEditor()

@@ -258,6 +258,9 @@ Namespace FILESYSTEMLib
             Pic = ReadIn(fileName, deleteAfter)
             PicExt = If(ext = "", ".tif", ext.ToLowerInvariant())
             Cpc = Nothing
+            ' Written through to the document's file, as a storage in direct mode is, so a backup
+            ' holds the pages put into it even when the program is stopped.
+            If Owner IsNot Nothing AndAlso Owner.Section.File IsNot Nothing Then Owner.Section.File.Flush()
         End Sub
         Public Function CopyTextPictureFromPage() As String
             If Pic Is Nothing AndAlso Cpc IsNot Nothing Then Return WriteOut(Cpc, ".png")
@@ -336,7 +339,7 @@ Namespace FILESYSTEMLib
         End Sub
 
         ''' <summary>Moves page number fromIndex so that it becomes page number toIndex.</summary>
-        Public Sub MovePage(toIndex As Object, fromIndex As Object)
+        Public Sub MovePage(fromIndex As Object, toIndex As Object)
             Dim pg = List(CInt(fromIndex) - 1)
             List.RemoveAt(CInt(fromIndex) - 1)
             List.Insert(Math.Max(0, Math.Min(List.Count, CInt(toIndex) - 1)), pg)

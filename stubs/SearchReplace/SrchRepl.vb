@@ -88,15 +88,18 @@ Namespace AxSRCHREPLLib
             IsDirty = False
         End Sub
 
-        ''' <summary>Adds an entry, or replaces the one with the same find text and case flag; 0 when done,
-        ''' -2 when there is no text to find (the callers' codes: -1 too long, -2 invalid, -3 not written).</summary>
+        ''' <summary>
+        ''' Adds an entry, or replaces the one with the same find text and case flag. Returns 0 when
+        ''' added, -1 when that entry is there already, -2 when it cannot be added, -3 when replaced.
+        ''' </summary>
         Public Function Add(ByVal strToFind As String, ByVal replacement As String, ByVal caseSensitive As Boolean) As Integer
             If String.IsNullOrEmpty(strToFind) Then Return -2
-            IsDirty = True
             Dim existing = FindItem(strToFind, caseSensitive)
+            If existing IsNot Nothing AndAlso existing.Replacement = If(replacement, "") Then Return -1
+            IsDirty = True
             If existing IsNot Nothing Then
                 existing.Replacement = If(replacement, "")
-                Return 0
+                Return -3
             End If
             lastId += 1
             items.Add(New SRCHREPLLib.ReplItem With {.StrToFind = strToFind, .Replacement = If(replacement, ""), .CaseSensitive = caseSensitive, .RecID = lastId})
