@@ -3,11 +3,17 @@ Imports System.Windows.Forms
 Imports Cydeto
 
 ''' <summary>
-''' What the program's start leaves in place before any window opens: the message table and UI
-''' bounds loaded (InitBabelizer, as InitializeCydeto does) and a main window to hang forms on.
+''' What the program's start leaves in place: before any window opens (Started: the message table
+''' and UI bounds loaded, as InitializeCydeto does, and a form to hang forms on), or with the main
+''' window up behind the sign-in and the trial dialog (MainWindow); and what a user does in the
+''' dialogs the program then shows.
 ''' </summary>
 Public Module ProgramState
     Private done As Boolean
+    Private window As ModernUI.MainForm
+
+    ''' <summary>The bridge the menus and toolbars call, started by MainWindow.</summary>
+    Public Bridge As ModernUI.O3Bridge
 
     Public Sub Started()
         ' The main window is put back whenever a test before has cleared it.
@@ -17,4 +23,107 @@ Public Module ProgramState
         Dim folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "English")
         LocaleModule.InitBabelizer(Path.Combine(folder, "K3000Msg.txt"), Path.Combine(folder, "K3000UIBounds.xml"))
     End Sub
+
+    ''' <summary>
+    ''' The program as Main leaves it once the user is past the sign-in and the trial dialog:
+    ''' InitializeCydeto's paths (the user's documents and settings in a folder of this test run),
+    ''' the main window shown, and the bridge started as RunNewUi starts it (O3Initialize: the
+    ''' hidden controls, speech, settings). Each call closes the documents a test before left open.
+    ''' </summary>
+    Public Function MainWindow() As ModernUI.MainForm
+        Started()
+        If window Is Nothing Then
+            Dim user = Path.Combine(Path.GetTempPath(), "welnemex-tests-" & Guid.NewGuid().ToString("N"))
+            varModule.gStartPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)
+            varModule.SetTempPath()
+            varModule.AppName = varModule.strThisApp
+            OCR.OcrDonePageNumber = -1
+            varModule.gSystemLocale = CShort(varModule.GetThreadLocale())
+            SpecialFolder.gCommonDocPath = SpecialFolder.GetCommonDocumentsPath()
+            SpecialFolder.gCommonSettingsFile = Path.Combine(SpecialFolder.gCommonDocPath, "DALNELIO\K3000CommonSettings.k3s")
+            varModule.gTransLanguage = "English"
+            varModule.GetProductLanguage()
+            varModule.SetFixedPaths()
+            varModule.gDocumentDirectory = Path.Combine(user, "Documents")
+            varModule.gSettingsDirectory = Path.Combine(user, "Settings")
+            varModule.gAllUserAppData = Path.Combine(user, "ProgramData")
+            ' The common files beside the program, where the start script's registry value points.
+            varModule.CommonDALNELIOFilesLoc = varModule.gStartPath & "\Common Files\"
+            varModule.gLogFileName = ""
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                                Try
+                                                                    Directory.Delete(user, True)
+                                                                Catch
+                                                                End Try
+                                                            End Sub
+            varModule.SetupNonTraditionalPaths()
+            varModule.gWindowsUserName = varModule.GetWindowsUserName()
+            ' The sign-in: the user of this machine, as a first start without other users signs in.
+            If Not varModule.LogonSplashAndStart() Then Throw New InvalidOperationException("sign-in failed")
+            window = New ModernUI.MainForm()
+            varModule.gMDIParent = window
+            captureModule.Document = Nothing
+            Bridge = New ModernUI.O3Bridge()
+            Bridge.InitO3Bridge(window.MenuBar)
+            ModernUI.SplashScreen.CloseSplashScreen()
+            window.Show()
+        End If
+        varModule.gMDIParent = window
+        varModule.bPreventGUIUpdates = False
+        fileModule.nDisabledChildTag = 0
+        ' The documents a test before left open are closed unsaved; the slots start as O3Initialize leaves them.
+        If captureModule.Document IsNot Nothing AndAlso captureModule.DocState IsNot Nothing Then
+            For i = 1 To Math.Min(captureModule.Document.Length, captureModule.DocState.Length) - 1
+                Dim d = captureModule.Document(i)
+                If d Is Nothing OrElse d.IsDisposed OrElse captureModule.DocState(i).Deleted Then Continue For
+                d.boolDirty = False
+                d.Close()
+            Next
+        End If
+        captureModule.Document = New frmChildDoc(1) {}
+        captureModule.DocState = New captureModule.FormState(1) {}
+        captureModule.DocState(1).Deleted = True
+        Application.DoEvents()
+        Return window
+    End Function
+
+    ''' <summary>
+    ''' Does what the user does in the next dialog of type T (that isIt accepts) the program shows:
+    ''' a dialog shown modally runs its own message loop, in which this timer ticks.
+    ''' </summary>
+    Public Sub WhenShown(Of T As Form)(answer As Action(Of T), Optional isIt As Func(Of T, Boolean) = Nothing)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (isIt Is Nothing OrElse isIt(x)))
+                                   If f Is Nothing Then Return
+                                   timer.Dispose()
+                                   answer(f)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Chooses the file in the next Open or Save dialog: its name typed in, then Open or Save.</summary>
+    Public Sub WhenFileDialogShown(file As String)
+        WhenShown(Of Form)(Sub(f)
+                               f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                               f.AcceptButton.PerformClick()
+                           End Sub, Function(f) f.GetType().Name = "DialogForm")
+    End Sub
+
+    ''' <summary>Pumps the message loop until done, for at most ms; returns done.</summary>
+    Public Function Pump(done As Func(Of Boolean), Optional ms As Integer = 15000) As Boolean
+        Dim sw = Diagnostics.Stopwatch.StartNew()
+        While Not done() AndAlso sw.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        End While
+        Return done()
+    End Function
+
+    ''' <summary>A file of the test run's own with the given text (a document of the user's).</summary>
+    Public Function UserFile(name As String, Optional text As String = Nothing) As String
+        Dim f = Path.Combine(varModule.gDocPath.Replace("\"c, "/"c), name)
+        If text IsNot Nothing Then File.WriteAllText(f, text)
+        Return f
+    End Function
 End Module

@@ -1,0 +1,99 @@
+Imports System.IO
+Imports Cydeto
+Imports Assert = Xunit.Assert
+
+Namespace FileSystem
+
+    ''' <summary>The File menu's jobs, through the bridge the menus call.</summary>
+    <Collection("WinForms")>
+    Public Class FileMenuTests
+
+        <Fact>
+        Public Sub OpenShowsATextFileInANewDocumentWindow()
+            Dim mf = ProgramState.MainWindow()
+            Dim child = DirectCast(ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("letter.txt", "A plain letter to read.")), frmChildDoc)
+            Assert.Same(mf, child.MdiParent)
+            Assert.Contains("A plain letter to read.", child.TextBox.Text)
+            Assert.Equal(child.Tag, fileModule.ActiveDocumentTag())
+        End Sub
+
+        <Fact>
+        Public Sub CloseAllClosesEveryDocument()
+            ProgramState.MainWindow()
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("one.txt", "one"))
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("two.txt", "two"))
+            ProgramState.Bridge.CloseAll(False)
+            Application.DoEvents()
+            Assert.Equal(0, fileModule.ActiveDocumentTag())
+            Assert.All(captureModule.DocState.Skip(1), Sub(s) Assert.True(s.Deleted))
+        End Sub
+
+        <Fact>
+        Public Sub RecentDocumentOpensAgain()
+            ProgramState.MainWindow()
+            Dim file = ProgramState.UserFile("recent.txt", "seen before")
+            ProgramState.Bridge.OpenAnyFile(file)
+            ProgramState.Bridge.CloseDoc()
+            Dim pick = DirectCast(QuickPicks.GetQuickPick(1), FileSystemQuickPick)
+            Assert.Equal(file, pick.FilePath)
+            Assert.True(pick.Open() > 0)
+            Assert.Contains("seen before", captureModule.Document(fileModule.ActiveDocumentTag()).TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub MailAsTextSendsTheDocumentsText()
+            ProgramState.MainWindow()
+            Dim outbox = ProgramState.UserFile("outbox")
+            Environment.SetEnvironmentVariable("WELNEMEX_OUTBOX", outbox)
+            Try
+                ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("note.txt", "Bring the reading list."))
+                ProgramState.WhenShown(Of frmMAPI)(Sub(f)
+                                                      f.txtTo.Text = "pupil@example.org"
+                                                      f.cmdSend.PerformClick()
+                                                  End Sub)
+                ProgramState.Bridge.MailAsText()
+                Dim mail = File.ReadAllText(Assert.Single(Directory.GetFiles(outbox, "*.eml")))
+                Assert.Contains("pupil@example.org", mail)
+                Assert.Contains("Bring the reading list.", mail)
+            Finally
+                Environment.SetEnvironmentVariable("WELNEMEX_OUTBOX", Nothing)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub PropertiesDialogMakesTheDocumentCopyProtected()
+            ProgramState.MainWindow()
+            Dim tag = modTopLevel.DoNewImageFileClick()
+            fileModule.SaveFileAs(tag, ProgramState.UserFile("props.kes"), True)
+            Dim doc = captureModule.Document(tag)
+            ' The dialog first warns (once) that note options apply only to new notes.
+            ProgramState.WhenShown(Of frmUserWarning)(Sub(w)
+                                                         w.cmdOK.PerformClick()
+                                                         ProgramState.WhenShown(Of frmDocProps)(Sub(f)
+                                                                                                   f.chkNoCopy.Checked = True
+                                                                                                   f.cmdOptionsOK.PerformClick()
+                                                                                               End Sub)
+                                                     End Sub)
+            ProgramState.Bridge.FileProps()
+            Assert.True(doc.CopyProtected)
+            Assert.Contains("CopyProtected=True", doc.DALNELIOFile.Tag)
+        End Sub
+
+        <Fact>
+        Public Sub JoinAppendsOneFileToAnother()
+            ProgramState.MainWindow()
+            Dim first = ProgramState.UserFile("first.txt", "Chapter one.")
+            Dim second = ProgramState.UserFile("second.txt", "Chapter two.")
+            ProgramState.WhenShown(Of frmFileJoin)(Sub(f)
+                                                      ProgramState.WhenFileDialogShown(second)
+                                                      f.cmdBrowseFrom.PerformClick()
+                                                      ProgramState.WhenFileDialogShown(first)
+                                                      f.cmdBrowseTo.PerformClick()
+                                                      f.cmdJoin.PerformClick()
+                                                  End Sub)
+            ProgramState.Bridge.FileJoin()
+            Assert.Equal("Chapter one." & ChrW(12) & "Chapter two.", File.ReadAllText(first))
+        End Sub
+    End Class
+
+End Namespace
