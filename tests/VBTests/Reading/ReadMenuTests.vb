@@ -1,0 +1,116 @@
+Imports Cydeto
+Imports Assert = Xunit.Assert
+
+Namespace ReadingTests
+
+    ''' <summary>The Read and Reference menus' jobs on an open document, through the bridge the menus call.</summary>
+    <Collection("WinForms")>
+    Public Class ReadMenuTests
+
+        ''' <summary>
+        ''' Opens a text document of the user's and returns its window once the program's timers
+        ''' after opening (the automatic spell check among them) have run, as they do before a user
+        ''' chooses the next command.
+        ''' </summary>
+        Private Shared Function OpenText(text As String) As frmChildDoc
+            ProgramState.MainWindow()
+            Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile(Guid.NewGuid().ToString("N") & ".txt", text)), frmChildDoc)
+            ProgramState.Pump(Function() False, 300)
+            Return doc
+        End Function
+
+        ''' <summary>Pumps messages until done, noting each new word highlighted in the document.</summary>
+        Private Shared Function Watch(doc As frmChildDoc, done As Func(Of Boolean), seen As List(Of String)) As Boolean
+            Return ProgramState.Pump(Function()
+                                         Dim w = doc.TextBox.SelText
+                                         If w <> "" AndAlso (seen.Count = 0 OrElse seen.Last() <> w) Then seen.Add(w)
+                                         Return done()
+                                     End Function)
+        End Function
+
+        <Fact>
+        Public Sub ReadAloudHighlightsEachWordInTurn()
+            Dim doc = OpenText("The cat sat. A dog ran.")
+            doc.TextBox.SelStart = 0
+            Dim seen As New List(Of String)
+            ProgramState.Bridge.StartReading()
+            Assert.True(Reading.ReadingInProgress())
+            Assert.True(Watch(doc, Function() Not Reading.ReadingInProgress(), seen))
+            Assert.Equal(New String() {"The", "cat", "sat", "A", "dog", "ran"}, seen.ToArray())
+            ' The highlight is gone; the caret stays at the last word read.
+            Assert.Equal(0, doc.TextBox.SelLength)
+            Assert.Equal(19, doc.TextBox.SelStart)
+        End Sub
+
+        <Fact>
+        Public Sub PauseHoldsTheWordAndResumeGoesOnFromIt()
+            Dim doc = OpenText("One two three four five six seven.")
+            doc.TextBox.SelStart = 0
+            Dim seen As New List(Of String)
+            Reading.PauseOrResumeReadingCommand()
+            Assert.True(Watch(doc, Function() doc.TextBox.SelText = "two", seen))
+            Reading.PauseOrResumeReadingCommand()
+            Assert.False(Reading.ReadingInProgress())
+            ProgramState.Pump(Function() False, 600)
+            Assert.Equal("two", doc.TextBox.SelText)
+            seen.Clear()
+            Reading.PauseOrResumeReadingCommand()
+            Assert.True(Watch(doc, Function() doc.TextBox.SelText = "four", seen))
+            Assert.Equal(New String() {"two", "three", "four"}, seen.ToArray())
+            ProgramState.Bridge.StopReading()
+            Assert.False(Reading.ReadingInProgress())
+            Assert.Equal(0, doc.TextBox.SelLength)
+        End Sub
+
+        <Fact>
+        Public Sub DefinitionOfTheSelectedWordOpensInADictionaryWindow()
+            Dim doc = OpenText("The dog barked.")
+            doc.TextBox.SelStart = 4
+            doc.TextBox.SelLength = 3
+            ProgramState.Bridge.GetDefinition()
+            Dim dict = captureModule.Document(fileModule.ActiveDocumentTag())
+            Assert.NotSame(doc, dict)
+            Assert.True(dict.IsDictionaryWindow)
+            Assert.Contains("domesticated", dict.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub SpellCheckCorrectsAMisspeltWord()
+            Dim doc = OpenText("I recieve letters.")
+            Dim misspelt = "", offered = ""
+            ProgramState.WhenShown(Of frmCorrectSpell)(Sub(f)
+                                                          misspelt = f.TextOrig.Text
+                                                          offered = f.TextReplace.Text
+                                                          f.ChangeButton.PerformClick()
+                                                      End Sub, Function(f) f.ReplaceList.Items.Count > 0)
+            ProgramState.Bridge.CheckSpelling()
+            Assert.Equal("recieve", misspelt)
+            Assert.Equal("receive", offered)
+            Assert.Contains("I receive letters.", doc.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub TipOfTheDayOpensATipDocument()
+            ProgramState.MainWindow()
+            ' As Help > Next Tip does: the next tip's number, then the tip opened as a document.
+            Dim id = fileModule.GetTipIDFromIncr(1)
+            Dim tip = DirectCast(ProgramState.Bridge.TipOfTheDay(1, id), frmChildDoc)
+            Dim text = fileModule.GetTextfromTipOfTheDay(id)
+            Assert.False(String.IsNullOrWhiteSpace(text))
+            Assert.Contains(text.Trim().Split(" "c)(0), tip.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub AboutShowsTheProductName()
+            ProgramState.MainWindow()
+            Dim shown = ""
+            ProgramState.WhenShown(Of frmAbout)(Sub(f)
+                                                   shown = f.Text
+                                                   f.Close()
+                                               End Sub)
+            ProgramState.Bridge.ShowK3000About()
+            Assert.Contains("Welnemex 3000", shown)
+        End Sub
+    End Class
+
+End Namespace
