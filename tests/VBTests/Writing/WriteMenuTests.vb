@@ -1,0 +1,123 @@
+Imports Cydeto
+Imports Assert = Xunit.Assert
+
+Namespace WritingTests
+
+    ''' <summary>The Write and Tools menus' jobs, through the bridge the menus call.</summary>
+    <Collection("WinForms")>
+    Public Class WriteMenuTests
+
+        ''' <summary>A new blank draft (File > New > Draft) holding the text typed.</summary>
+        Private Shared Function NewDraft(text As String) As frmChildDoc
+            ProgramState.MainWindow()
+            Dim doc = DirectCast(ProgramState.Bridge.CreateBlankDraft(), frmChildDoc)
+            doc.TextBox.Text = text
+            Return doc
+        End Function
+
+        <Fact>
+        Public Sub NewDraftIsAnUntitledEditableDocument()
+            Dim doc = NewDraft("")
+            Assert.True(doc.bIsUntitled)
+            Assert.True(doc.IsEditable())
+            Assert.Equal(frmChildDoc.DOCVIEW.normal, doc.GetDocView())
+            Assert.Equal(doc.Tag, fileModule.ActiveDocumentTag())
+        End Sub
+
+        <Fact>
+        Public Sub BrainstormViewShowsTheDraftAsADiagram()
+            Dim doc = NewDraft("Plants need light.")
+            modTopLevel.DoBrainstormViewClick()
+            Assert.True(doc.ShowingDiagram())
+            Assert.Equal(frmChildDoc.DOCVIEW.brainstorm, doc.GetDocView())
+            modTopLevel.DoOutlineViewClick()
+            Assert.True(doc.showingOutline)
+        End Sub
+
+        <Fact>
+        Public Sub CentreAlignmentAppliesToTheParagraph()
+            Dim doc = NewDraft("A title")
+            ProgramState.Bridge.ChangeAlignment(2)
+            Assert.Equal(2S, CShort(doc.TextBox.Alignment))
+            Assert.True(doc.boolDirty)
+        End Sub
+
+        <Fact>
+        Public Sub YellowHighlighterMarksTheSelection()
+            Dim doc = NewDraft("The cat sat.")
+            doc.TextBox.SelStart = 4
+            doc.TextBox.SelLength = 3
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            doc.TextBox.SelStart = 4
+            doc.TextBox.SelLength = 3
+            Assert.Equal(ColorTranslator.FromOle(viewerModule.GetColor(14)).ToArgb(), doc.TextBox.FontBackColor.ToArgb())
+            Assert.True(doc.boolDirty)
+        End Sub
+
+        <Fact>
+        Public Sub FootnoteIsAnchoredAtTheSelectedWord()
+            Dim doc = NewDraft("See the map.")
+            doc.TextBox.SelStart = 8
+            doc.TextBox.SelLength = 3
+            ProgramState.Bridge.AddFootNote()
+            Assert.Equal(1, doc.GetNumNotes())
+            Assert.Equal(8, doc.GetNotePosition(1))
+            Assert.True(Highlight.FootnoteIsOpen(doc.Tag))
+        End Sub
+
+        ''' <summary>Selects the first occurrence of word in the document's text.</summary>
+        Private Shared Sub SelectWord(doc As frmChildDoc, word As String)
+            doc.TextBox.SelStart = doc.TextBox.Text.IndexOf(word)
+            doc.TextBox.SelLength = word.Length
+        End Sub
+
+        <Fact>
+        Public Sub ExtractCopiesTheHighlightedWordsToANewDocument()
+            Dim doc = NewDraft("The cat sat on the mat.")
+            SelectWord(doc, "mat")
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            ProgramState.WhenShown(Of frmExtract)(Sub(f) f.OKButton.PerformClick())
+            Dim extract = DirectCast(ProgramState.Bridge.ExtractNotesAndHighlights(), frmChildDoc)
+            Assert.NotSame(doc, extract)
+            Assert.Contains("mat", extract.TextBox.Text)
+            Assert.DoesNotContain("cat", extract.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub HyperlinkToAWebPageIsAddedAtTheSelection()
+            Dim doc = NewDraft("Read the news today.")
+            SelectWord(doc, "news")
+            ProgramState.WhenShown(Of frmHyperLink)(Sub(f)
+                                                       f.rbLinkWebpage.Checked = True
+                                                       f.tbLinkTo.Text = "http://news.example.org/"
+                                                       f.cmdAdd.PerformClick()
+                                                   End Sub)
+            ProgramState.Bridge.AddEditHyperLink()
+            Dim links = doc.DALNELIOFile.Marks("linksource")
+            Assert.Equal(1, links.Count)
+            Assert.Equal("*http://news.example.org/", links.Item(1).Destination)
+        End Sub
+
+        <Fact>
+        Public Sub BookmarkIsAddedWithItsName()
+            Dim doc = NewDraft("Chapter one begins here.")
+            ProgramState.WhenShown(Of frmBookmarks)(Sub(f)
+                                                       f.Bookmark.Text = "Start"
+                                                       f.cmdAdd.PerformClick()
+                                                       f.OKButton.PerformClick()
+                                                   End Sub)
+            ProgramState.Bridge.HandleBookmarks()
+            Assert.Equal(1, doc.DALNELIOFile.Bookmarks.Count)
+            Assert.Equal("Start", doc.DALNELIOFile.Bookmarks(1).Description)
+        End Sub
+
+        <Fact>
+        Public Sub NewColumnNotesOpenBesideTheDocument()
+            Dim doc = NewDraft("Notes on plants.")
+            ProgramState.Bridge.CreateNewColumnNotes()
+            Assert.True(doc.gColumnNoteOpened)
+            Assert.NotNull(doc.notedata)
+        End Sub
+    End Class
+
+End Namespace
