@@ -90,6 +90,8 @@ Friend Class frmLockFeatures
     End Sub
 
     Private Sub BuildFeatureBoxes()
+        ' The form is shown again after it closes (ShowDialog hides it): the boxes are made once.
+        If featureBoxes.Count > 0 Then Exit Sub
         Dim pages() As System.Windows.Forms.TabPage = {tabReading, tabWriting, tabFiles}
         Dim rows(pages.Length - 1) As Integer
         For Each page As System.Windows.Forms.TabPage In pages
