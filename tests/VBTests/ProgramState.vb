@@ -38,8 +38,13 @@ Public Module ProgramState
             varModule.SetTempPath()
             varModule.AppName = varModule.strThisApp
             OCR.OcrDonePageNumber = -1
+            With Cydeto.My.MyProject.Forms.frmTimeLock.TimeLock
+                .Product = String.Format("Welnemex 3000 V{0}.0", 22)
+                .DaysInTrialPeriod = 30
+                ProductControlModule.encodedProductKey = "SOFTWARE\DALNELIO\" & .EncodedProduct
+            End With
             varModule.gSystemLocale = CShort(varModule.GetThreadLocale())
-            SpecialFolder.gCommonDocPath = SpecialFolder.GetCommonDocumentsPath()
+            SpecialFolder.gCommonDocPath = Path.Combine(user, "Common Documents")
             SpecialFolder.gCommonSettingsFile = Path.Combine(SpecialFolder.gCommonDocPath, "DALNELIO\K3000CommonSettings.k3s")
             varModule.gTransLanguage = "English"
             varModule.GetProductLanguage()

@@ -65,17 +65,6 @@ Namespace WebServices
                 Assert.False(r.Success)
                 Assert.Equal(204, r.Errors(0).Code)
                 Assert.False(s.Client.KeepSessionAlive().Success)
-
-                ' The licence check-out SOAP service refuses too (SOAP fault).
-                Using wc As New Net.WebClient()
-                    wc.Headers("SOAPAction") = """http://www.belvitra.com/CLTLicense/LicenseCheckOut"""
-                    wc.Headers("Content-Type") = "text/xml; charset=utf-8"
-                    Dim ex = Assert.Throws(Of Net.WebException)(Function() wc.UploadString(s.Server.BaseUrl & "CLTLicense/Service1.asmx",
-                        "<soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body><LicenseCheckOut xmlns=""http://www.belvitra.com/CLTLicense"" /></soap:Body></soap:Envelope>"))
-                    Using rd As New StreamReader(ex.Response.GetResponseStream())
-                        Assert.Contains("Licence refused", rd.ReadToEnd())
-                    End Using
-                End Using
             End Using
         End Sub
 

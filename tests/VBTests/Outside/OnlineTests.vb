@@ -1,0 +1,100 @@
+Imports Cydeto
+Imports Assert = Xunit.Assert
+
+Namespace Outside
+
+    ''' <summary>The jobs that reach outside the program (Google Drive, the library, online books, licences), with their stand-ins behind.</summary>
+    <Collection("WinForms")>
+    Public Class OnlineTests
+
+        <Fact>
+        Public Sub CopyToGoogleDriveUploadsTheDocument()
+            ProgramState.MainWindow()
+            Dim drive = ProgramState.UserFile("Google Drive")
+            Environment.SetEnvironmentVariable("WELNEMEX_GOOGLE_DRIVE", drive)
+            Try
+                ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("essay.txt", "My essay."))
+                ProgramState.WhenShown(Of frmCopyToGoogleDrive)(Sub(f)
+                                                                   f.FolderViewer.SelectedNode = f.FolderViewer.Nodes(0)
+                                                                   f.CopyButton.PerformClick()
+                                                               End Sub, Function(f) f.CopyButton.Enabled)
+                ' File > Copy to Google Drive (O3Ramp_FileIO).
+                GoogleDriveClient.CopyToGoogleDrive(fileModule.ActiveDocumentTag())
+                Assert.True(ProgramState.Pump(Function() File.Exists(Path.Combine(drive, "My Drive", "essay.txt"))))
+                Assert.Equal("My essay.", File.ReadAllText(Path.Combine(drive, "My Drive", "essay.txt")))
+            Finally
+                Environment.SetEnvironmentVariable("WELNEMEX_GOOGLE_DRIVE", Nothing)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub LibraryTakesADocumentAndGivesItBack()
+            ProgramState.MainWindow()
+            Dim library = ProgramState.UserFile("Library")
+            Directory.CreateDirectory(library)
+            ' File > Configure Library.
+            ProgramState.WhenShown(Of frmUniversalLibrary)(Sub(f)
+                                                              f.txtPath.Text = library
+                                                              f.cmdOK.PerformClick()
+                                                          End Sub)
+            Cydeto.My.MyProject.Forms.frmUniversalLibrary.ShowDialog()
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("shared.txt", "For the whole class."))
+            ProgramState.WhenFileDialogShown(Path.Combine(library, "shared.kes"))
+            ProgramState.Bridge.SaveToLibrary()
+            Assert.True(File.Exists(Path.Combine(library, "shared.kes")))
+            ProgramState.Bridge.CloseDoc()
+            ProgramState.WhenFileDialogShown(Path.Combine(library, "shared.kes"))
+            Dim doc = DirectCast(ProgramState.Bridge.OpenFromLibrary(), frmChildDoc)
+            Assert.Contains("For the whole class.", doc.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub BookSearchFindsABookAndOpensIt()
+            ProgramState.MainWindow()
+            ProgramState.WhenShown(Of frmOnlSearch)(Sub(f)
+                                                       f._titleRatioButton.Checked = True
+                                                       f._searchTermTextBox.Text = "Tortoise"
+                                                       f._conjectureIgnoreRadioButton.Checked = True
+                                                       For Each site As ListViewItem In f._sitesListView.Items
+                                                           site.Checked = True
+                                                       Next
+                                                       f._okButton.PerformClick()
+                                                   End Sub)
+            ProgramState.Bridge.BookSearch()
+            Dim results = Cydeto.My.MyProject.Forms.frmOnlStatus
+            Assert.True(ProgramState.Pump(Function() results.lvwItems.Items.Count > 0))
+            Assert.Equal(1, results.lvwItems.Items.Count)
+            ProgramState.Pump(Function() False, 300) ' the user reads the list before choosing
+            results.lvwItems.Items(0).Checked = True
+            results.cmdOK.PerformClick()
+            Assert.True(ProgramState.Pump(Function() varModule.nOnlineFilesFetched = 1))
+            ' File > Open then asks whether to open the fetched books; Yes opens them.
+            Dim opened As New List(Of Short)
+            fileModule.OpenOnlineFileList(opened)
+            Assert.Contains("The tortoise kept walking", captureModule.Document(opened.Single()).TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub OnlineRegistrationIsRefusedAndTheTrialStays()
+            ProgramState.MainWindow()
+            ProgramState.WhenShown(Of frmRegistrationAccountType)(
+                Sub(kind)
+                    kind._optAccountType_0.Checked = True
+                    ProgramState.WhenShown(Of frmRegistrationAccount)(
+                        Sub(account)
+                            account.txtUserName.Text = "ann"
+                            account.txtPassword.Text = "s3cret"
+                            account.txtVerify.Text = "s3cret"
+                            account.cmdNext.PerformClick()
+                            ' The server refuses; the dialog stays for another try, and the user gives up.
+                            account.cmdCancel.PerformClick()
+                        End Sub)
+                    kind.cmdNext.PerformClick()
+                End Sub)
+            OnlineRegModule.DoOnlineReg()
+            Assert.False(OnlineRegModule.bOnlineRegData_GotAccount)
+            Assert.True(ProductControlModule.RegistrySaysDemoVersion())
+        End Sub
+    End Class
+
+End Namespace
