@@ -1344,7 +1344,10 @@ ErrHandler:
     ''' </summary>
     Private Function SCEYEInstalled() As Boolean
         Dim k As Microsoft.Win32.RegistryKey
-        k = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("TypeLib", False).OpenSubKey("{144BDA6D-5660-4E50-98F1-787CB755A57D}", False)
+        ' A registry without type libraries (Mono's) has no camera either.
+        Dim typeLibs As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("TypeLib", False)
+        If typeLibs Is Nothing Then Return False
+        k = typeLibs.OpenSubKey("{144BDA6D-5660-4E50-98F1-787CB755A57D}", False)
         If Not k Is Nothing Then
             Return True
         Else
