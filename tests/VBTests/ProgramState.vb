@@ -52,6 +52,8 @@ Public Module ProgramState
             varModule.gDocumentDirectory = Path.Combine(user, "Documents")
             varModule.gSettingsDirectory = Path.Combine(user, "Settings")
             varModule.gAllUserAppData = Path.Combine(user, "ProgramData")
+            ' The installer's part, as the start script does it: the bibliography formats in the all-users folder.
+            FileIO.FileSystem.CopyDirectory(Path.Combine(varModule.gStartPath, "BibliographyFormats"), Path.Combine(user, "ProgramData", "DALNELIO", "Welnemex 3000", "BibliographyFormats"))
             ' The common files beside the program, where the start script's registry value points.
             varModule.CommonDALNELIOFilesLoc = varModule.gStartPath & "\Common Files\"
             varModule.gLogFileName = ""
@@ -70,6 +72,9 @@ Public Module ProgramState
             captureModule.Document = Nothing
             Bridge = New ModernUI.O3Bridge()
             Bridge.InitO3Bridge(window.MenuBar)
+            ' The rest of O3RampInit: the word lists, and past the licence check the interface state.
+            Cydeto.My.MyProject.Forms.frmVocabularyLists.VLLoadLists(True)
+            StateModule.InitGUIState()
             ModernUI.SplashScreen.CloseSplashScreen()
             window.Show()
         End If

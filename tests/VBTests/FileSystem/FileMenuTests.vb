@@ -18,6 +18,25 @@ Namespace FileSystem
         End Sub
 
         <Fact>
+        Public Sub OpenShowsAnEpubBookInTheReader()
+            ProgramState.MainWindow()
+            Dim book = ProgramState.UserFile("book.epub")
+            Using zip = IO.Compression.ZipFile.Open(book, IO.Compression.ZipArchiveMode.Create)
+                For Each part In {({"mimetype", "application/epub+zip"}),
+                                  ({"META-INF/container.xml", "<?xml version=""1.0""?><container version=""1.0"" xmlns=""urn:oasis:names:tc:opendocument:xmlns:container""><rootfiles><rootfile full-path=""OPS/book.opf"" media-type=""application/oebps-package+xml""/></rootfiles></container>"}),
+                                  ({"OPS/book.opf", "<?xml version=""1.0""?><package xmlns=""http://www.idpf.org/2007/opf"" version=""2.0""><manifest><item id=""a"" href=""a.xhtml"" media-type=""application/xhtml+xml""/></manifest><spine><itemref idref=""a""/></spine></package>"}),
+                                  ({"OPS/a.xhtml", "<html><head><title>One</title></head><body><p>Cats and dogs run.</p></body></html>"})}
+                    Using w As New StreamWriter(zip.CreateEntry(part(0)).Open())
+                        w.Write(part(1))
+                    End Using
+                Next
+            End Using
+            Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(book), frmChildDoc)
+            Assert.True(doc.IsDisplayingKePubReaderControl())
+            Assert.Contains("Cats and dogs run.", doc.kEpubReader.GetAllText)
+        End Sub
+
+        <Fact>
         Public Sub CloseAllClosesEveryDocument()
             ProgramState.MainWindow()
             ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("one.txt", "one"))

@@ -69,6 +69,34 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub GoToPageShowsThePageAsked()
+            Dim doc = Scan(2)
+            Assert.Equal(2, doc.CurrentPage.PageNumber)
+            ProgramState.WhenShown(Of frmGoToPage)(Sub(f)
+                                                      f.txtPage.Text = "1"
+                                                      f.cmdOK.PerformClick()
+                                                  End Sub)
+            ProgramState.Bridge.GoToPage()
+            Assert.Equal(1, doc.CurrentPage.PageNumber)
+        End Sub
+
+        <Fact>
+        Public Sub SelectScannerKeepsTheScannerChosen()
+            ProgramState.MainWindow()
+            Dim offered As New List(Of String)
+            ProgramState.WhenShown(Of Form)(Sub(f)
+                                                Dim list = f.Controls.OfType(Of ListBox)().Single()
+                                                offered.AddRange(list.Items.Cast(Of String)())
+                                                list.SelectedIndex = 0
+                                                f.AcceptButton.PerformClick()
+                                            End Sub, Function(f) f.GetType() Is GetType(Form)) ' the list of scanners
+            ProgramState.Bridge.SelectScanner()
+            Assert.NotEmpty(offered)
+            Assert.True(captureModule.boolScannerInitialized)
+            Assert.Equal(CStr(captureModule.intScanSource), PrefFileModule.GetFromPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\User", captureModule.ActiveScannerRegKey(), ""))
+        End Sub
+
+        <Fact>
         Public Sub ThumbnailViewShowsThePagesAndGoesBack()
             Dim doc = Scan()
             ProgramState.Bridge.ThumbNailView()

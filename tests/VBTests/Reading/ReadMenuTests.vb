@@ -75,6 +75,18 @@ Namespace ReadingTests
         End Sub
 
         <Fact>
+        Public Sub LookUpATypedWordOpensItsDefinition()
+            ProgramState.MainWindow()
+            ProgramState.WhenShown(Of frmGetWord)(Sub(f)
+                                                     f.comboWord.Text = "dog"
+                                                     f.cmdWordOK.PerformClick()
+                                                 End Sub)
+            Dim dict = DirectCast(ProgramState.Bridge.LookUpTypedWord(), frmChildDoc)
+            Assert.True(dict.IsDictionaryWindow)
+            Assert.Contains("domesticated", dict.TextBox.Text)
+        End Sub
+
+        <Fact>
         Public Sub SpellCheckCorrectsAMisspeltWord()
             Dim doc = OpenText("I recieve letters.")
             Dim misspelt = "", offered = ""

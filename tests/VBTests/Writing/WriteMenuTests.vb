@@ -118,6 +118,62 @@ Namespace WritingTests
             Assert.True(doc.gColumnNoteOpened)
             Assert.NotNull(doc.notedata)
         End Sub
+
+        <Fact>
+        Public Sub BibliographyIsGeneratedFromTheEntries()
+            Dim doc = NewDraft("My report.")
+            ProgramState.Bridge.CreateNewBibliographyNotes()
+            Assert.True(doc.gBibliographyNoteOpened)
+            ' The new-entry dialog the menu opens beside the notes.
+            ProgramState.WhenShown(Of frmBibliographyEntryDetail)(Sub(f)
+                                                                     f._authorLastNameTextBox.Text = "Lee"
+                                                                     f._authorFirstNameTextBox.Text = "Ann"
+                                                                     f._addAuthorButton.PerformClick()
+                                                                     f.Controls.Find("_resourceTitleTextBox", True).First().Text = "Growing Plants"
+                                                                     f._okButton.PerformClick()
+                                                                 End Sub)
+            doc.AddOrOpenBibliograpyNote(True)
+            ProgramState.Bridge.GenerateBibliography()
+            Dim bibliography = captureModule.Document(fileModule.ActiveDocumentTag())
+            Assert.NotSame(doc, bibliography)
+            Assert.Contains("Lee, Ann", bibliography.TextBox.Text)
+            Assert.Contains("Growing Plants", bibliography.TextBox.Text)
+            ' The notes are kept in a file of their own (Tools > Bibliography Notes > Save As).
+            doc.Activate()
+            Dim notes = ProgramState.UserFile("sources.k3b")
+            ProgramState.WhenFileDialogShown(notes)
+            modTopLevel.DoSaveBibliographyNotesAs()
+            Assert.True(File.Exists(notes))
+        End Sub
+
+
+        <Fact>
+        Public Sub FloatingWordListsShowTheListChosen()
+            NewDraft("")
+            Dim list = Path.Combine(varModule.gStartPath, "Common Files", "Academic Vocabulary.kwl")
+            ' Tools > Floating Word Lists, then its Edit button: the first list is the one named.
+            ProgramState.WhenShown(Of frmEditWordLists)(Sub(f)
+                                                            f.Controls.OfType(Of TextBox)().Single(Function(t) t.TabIndex = 0).Text = list
+                                                            f.cmdOK.PerformClick()
+                                                        End Sub)
+            ProgramState.Bridge.FloatingWordLists()
+            Dim lists = Cydeto.My.MyProject.Forms.frmFloatingWL
+            lists.cmdEditWL.PerformClick()
+            Assert.True(lists.Visible)
+            Assert.StartsWith("Academic Vocabulary", lists.floatWLTab.TabPages.Cast(Of TabPage)().Single().Text)
+            ProgramState.Bridge.FloatingWordLists()
+            Assert.False(lists.Visible)
+        End Sub
+
+        <Fact>
+        Public Sub ReviewShowsTheChecklistBesideTheDraftAndGoesBack()
+            Dim doc = NewDraft("A draft to check.")
+            modTopLevel.DoReviewChecklistClick()
+            Assert.True(doc.IsSubDocument)
+            Assert.Equal(SubDocumentType.ReviewDocument, doc.SubDocumentType)
+            modTopLevel.DoReviewChecklistClick()
+            Assert.False(doc.IsSubDocument)
+        End Sub
     End Class
 
 End Namespace
