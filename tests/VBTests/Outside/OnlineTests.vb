@@ -75,6 +75,17 @@ Namespace Outside
         End Sub
 
         <Fact>
+        Public Sub OnlineReferenceOpensTheArticleLookedUp()
+            ProgramState.MainWindow()
+            ProgramState.Bridge.OnlineReferenceLookUp()
+            Dim lookup = Cydeto.My.MyProject.Forms.frmOnlineReference
+            lookup.txtTopic.Text = "Killer whale"
+            lookup.cmdSearch.PerformClick()
+            Assert.True(ProgramState.Pump(Function() fileModule.ActiveDocumentTag() > 0))
+            Assert.Contains("orca", captureModule.Document(fileModule.ActiveDocumentTag()).TextBox.Text, StringComparison.OrdinalIgnoreCase)
+        End Sub
+
+        <Fact>
         Public Sub OnlineRegistrationIsRefusedAndTheTrialStays()
             ProgramState.MainWindow()
             ProgramState.WhenShown(Of frmRegistrationAccountType)(

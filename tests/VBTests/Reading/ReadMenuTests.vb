@@ -102,6 +102,31 @@ Namespace ReadingTests
         End Sub
 
         <Fact>
+        Public Sub ReadTheWebAnswersTheBrowsersDefinitionRequest()
+            ProgramState.MainWindow()
+            ' Read > Read the Web: the local host starts; with no browser chosen the program says so.
+            modTopLevel.ReadTheWeb()
+            Try
+                ' The browser add-on signs in, then asks for a word's definition in the program's
+                ' dictionary; one JSON line a message.
+                Dim answer = Threading.Tasks.Task.Run(Function()
+                                                          Using client As New Net.Sockets.TcpClient("127.0.0.1", ApplicationSettingsHelper.K3ServicePort)
+                                                              Dim writer As New StreamWriter(client.GetStream(), New Text.UTF8Encoding(False)) With {.AutoFlush = True}
+                                                              Dim reader As New StreamReader(client.GetStream())
+                                                              writer.WriteLine("{""messageId"":""1"",""type"":""authentication"",""data"":{}}")
+                                                              Dim dictionary = Text.RegularExpressions.Regex.Match(reader.ReadLine(), """defaultDictionary"":""([^""]*)""").Groups(1).Value
+                                                              writer.WriteLine("{""messageId"":""2"",""type"":""definition"",""data"":{""dictionary"":""" & dictionary & """,""word"":""dog""}}")
+                                                              Return reader.ReadLine()
+                                                          End Using
+                                                      End Function)
+                Assert.True(ProgramState.Pump(Function() answer.IsCompleted))
+                Assert.Contains("domesticated", answer.Result)
+            Finally
+                ReadTheWebInterfaceModule.DeactivateReadTheWebAccessor()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub TipOfTheDayOpensATipDocument()
             ProgramState.MainWindow()
             ' As Help > Next Tip does: the next tip's number, then the tip opened as a document.
