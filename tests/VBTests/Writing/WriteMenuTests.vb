@@ -84,6 +84,38 @@ Namespace WritingTests
         End Sub
 
         <Fact>
+        Public Sub NoteSnippetsShowTheColumnNotesOfAFile()
+            Dim doc = NewDraft("Roots take up water.")
+            SelectWord(doc, "Roots")
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            ' File > Extract > Highlights to Column Notes, then the notes saved under a name.
+            ProgramState.WhenShown(Of frmExtractToColNote)(Sub(f)
+                                                              ProgramState.WhenShown(Of frmNotePicker)(Sub(p) p.cmdOK.PerformClick()) ' a blank table
+                                                              f.OKButton.PerformClick()
+                                                          End Sub)
+            ProgramState.Bridge.ExtractHighlightsToColNotes()
+            Dim notes = ProgramState.UserFile("plants.k3c")
+            ProgramState.WhenFileDialogShown(notes)
+            modTopLevel.DoColumnNotesSaveAs()
+            Assert.True(File.Exists(notes))
+            ' Tools > Note Snippets on that file.
+            ProgramState.WhenFileDialogShown(notes)
+            ProgramState.Bridge.OpenNoteSnippets()
+            Dim snippets = Cydeto.My.MyProject.Forms.frmNoteSnippet
+            Assert.True(snippets.Visible)
+            Dim shown As New List(Of String)
+            Dim walk As Action(Of TreeNodeCollection) = Sub(nodes)
+                                                            For Each n As TreeNode In nodes
+                                                                shown.Add(n.Text)
+                                                                walk(n.Nodes)
+                                                            Next
+                                                        End Sub
+            walk(snippets.noteSnippetTree.Nodes)
+            Assert.Contains(shown, Function(t) t.Contains("Roots"))
+            snippets.Close()
+        End Sub
+
+        <Fact>
         Public Sub HyperlinkToAWebPageIsAddedAtTheSelection()
             Dim doc = NewDraft("Read the news today.")
             SelectWord(doc, "news")
