@@ -539,6 +539,8 @@ Namespace AxATX45Lib
             End Get
             Set(value As String)
                 Dim s = Norm(value), p = SS
+                ' In a table a paragraph is a row: text put into a cell keeps to its cell (a break there is a space).
+                If InTable() Then s = s.Replace(vbLf, " ")
                 Replace(SS, SL, s, Repeat(InsertFmt(), s.Length))
                 SelectInt(p, p + s.Length) : m_anchor = p ' the new text stays selected: callers format it next
             End Set
@@ -1268,6 +1270,7 @@ Namespace AxATX45Lib
         ' A table is a run of paragraphs, one per row, its cells separated by tabs.
         Public Function InsertTable(rows As Integer, cols As Integer) As Integer
             If rows < 1 OrElse cols < 1 Then Return 1
+            m_tbl = Nothing ' its rows go in as paragraphs, not into a cell of a table before
             Dim p0 = CurPar
             If CurChar > 0 Then Insert(vbCrLf) : p0 += 1
             Dim row = New String(vbTab(0), cols - 1)
@@ -1376,7 +1379,7 @@ Namespace AxATX45Lib
             If Not InTable() Then Return 1
             Dim p = CurPar
             SelectInt(ParEnd(p), ParEnd(p))
-            SelText = vbCrLf & New String(vbTab(0), m_tbl(2) - 1)
+            Replace(SS, 0, vbLf & New String(vbTab(0), m_tbl(2) - 1), Repeat(InsertFmt(), m_tbl(2)))
             m_tbl(1) += 1
             CurPar = p + 1
             Return 0

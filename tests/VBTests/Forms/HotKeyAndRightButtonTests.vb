@@ -27,9 +27,10 @@ Namespace Forms
             Dim savedParent = varModule.gMDIParent
             Dim savedCapture = modHotKeyConfiguration.KeyCaptureControl
             Try
-                Using form As New MainForm(), capture As New AxKEYCAPTURELib.AxKeyCapture()
+                Using form As New MainForm()
                     varModule.gMDIParent = form
-                    modHotKeyConfiguration.KeyCaptureControl = capture
+                    ' the program's own key capture once it has started (its ids are mapped already)
+                    If savedCapture Is Nothing Then modHotKeyConfiguration.KeyCaptureControl = New AxKEYCAPTURELib.AxKeyCapture()
                     Dim clicks = 0
                     AddHandler form.MenuBar.Read.ReadUnit.Sentence.Click, Sub() clicks += 1
 

@@ -25,12 +25,17 @@ Namespace Forms
             ProgramState.Started()
             varModule.gFontName = "Arial" : varModule.gFontSize = 12   ' the text boxes take the program's font
             Dim voices = GetType(ttsModule).GetField("arrVoiceProps", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            Dim installed = voices.GetValue(Nothing)
             voices.SetValue(Nothing, Array.CreateInstance(voices.FieldType.GetElementType(), 1))   ' no voice
-            Using f As New frmTranslate()
-                f.Show()
-                Xunit.Assert.Equal("I saw a red car.", TranslateAutomatic(f, "I saw a red car."))
-                Xunit.Assert.Equal("The house is big.", TranslateAutomatic(f, "La casa es grande."))
-            End Using
+            Try
+                Using f As New frmTranslate()
+                    f.Show()
+                    Xunit.Assert.Equal("I saw a red car.", TranslateAutomatic(f, "I saw a red car."))
+                    Xunit.Assert.Equal("The house is big.", TranslateAutomatic(f, "La casa es grande."))
+                End Using
+            Finally
+                voices.SetValue(Nothing, installed) ' the voices as the program found them, for reading aloud
+            End Try
         End Sub
     End Class
 

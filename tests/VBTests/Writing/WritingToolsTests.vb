@@ -48,7 +48,6 @@ Namespace WritingTests
         ''' the writing font, here not the document's).</summary>
         <Fact>
         Public Sub LookingUpAWordLeavesTheDocumentAsItWas()
-            If EnginesTests.SpeechTests.TTSLibFind("wn") Is Nothing Then Return
             doc.TextBox1.FText = "{\rtf1\ansi{\fonttbl{\f0 Times New Roman;}}\f0\fs40 The happy dog jumped.}"
             SelectWord("happy")
             Dim before = doc.TextBox1.FText

@@ -1,0 +1,194 @@
+Imports Cydeto
+Imports Assert = Xunit.Assert
+
+Namespace ReadingTests
+
+    ''' <summary>The Read and Reference menus' jobs on an open document, through the bridge the menus call.</summary>
+    <Collection("WinForms")>
+    Public Class ReadMenuTests
+
+        ''' <summary>
+        ''' Opens a text document of the user's and returns its window once the program's timers
+        ''' after opening (the automatic spell check among them) have run, as they do before a user
+        ''' chooses the next command.
+        ''' </summary>
+        Private Shared Function OpenText(text As String) As frmChildDoc
+            ProgramState.MainWindow()
+            Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile(Guid.NewGuid().ToString("N") & ".txt", text)), frmChildDoc)
+            ProgramState.Pump(Function() False, 300)
+            Return doc
+        End Function
+
+        ''' <summary>Pumps messages until done, noting each new word the reading highlights.</summary>
+        Private Shared Function Watch(done As Func(Of Boolean), seen As List(Of String)) As Boolean
+            Return ProgramState.Pump(Function()
+                                         Dim w = Reading.HighlightedReadingWord()
+                                         If w <> "" AndAlso (seen.Count = 0 OrElse seen.Last() <> w) Then seen.Add(w)
+                                         Return done()
+                                     End Function)
+        End Function
+
+        <Fact>
+        Public Sub ReadAloudHighlightsEachWordInTurn()
+            Dim doc = OpenText("The cat sat. A dog ran.")
+            doc.TextBox.SelStart = 0
+            Dim seen As New List(Of String)
+            ProgramState.Bridge.StartReading()
+            Assert.True(Reading.ReadingInProgress())
+            Assert.True(Watch(Function() Not Reading.ReadingInProgress(), seen))
+            Assert.Equal(New String() {"The", "cat", "sat", "A", "dog", "ran"}, seen.ToArray())
+            ' The highlight is gone; the caret stays at the last word read.
+            Assert.Equal(0, doc.TextBox.SelLength)
+            Assert.Equal(19, doc.TextBox.SelStart)
+        End Sub
+
+        <Fact>
+        Public Sub PauseHoldsTheWordAndResumeGoesOnFromIt()
+            Dim doc = OpenText("One two three four five six seven.")
+            doc.TextBox.SelStart = 0
+            Dim seen As New List(Of String)
+            Reading.PauseOrResumeReadingCommand()
+            Assert.True(Watch(Function() Reading.HighlightedReadingWord() = "two", seen))
+            Reading.PauseOrResumeReadingCommand()
+            Assert.False(Reading.ReadingInProgress())
+            ProgramState.Pump(Function() False, 600)
+            Assert.Equal("two", Reading.HighlightedReadingWord())
+            ' the sentence in the unit colour, the word in the word colour (the Options colours)
+            Assert.Equal({viewerModule.GetColor(varModule.gSectionColor), viewerModule.GetColor(varModule.gWordColor)}, {BackAt(doc, 0), BackAt(doc, 4)})
+            seen.Clear()
+            Reading.PauseOrResumeReadingCommand()
+            Assert.True(Watch(Function() Reading.HighlightedReadingWord() = "four", seen))
+            Assert.Equal(New String() {"two", "three", "four"}, seen.ToArray())
+            ProgramState.Bridge.StopReading()
+            Assert.False(Reading.ReadingInProgress())
+            Assert.Equal(0, doc.TextBox.SelLength)
+            Assert.Equal({&HFFFFFF, &HFFFFFF}, {BackAt(doc, 0), BackAt(doc, 4)}) ' the text's own colours again
+        End Sub
+
+        Private Shared Function BackAt(doc As frmChildDoc, pos As Integer) As Integer
+            doc.TextBox.SelStart = pos : doc.TextBox.SelLength = 1
+            Return Drawing.ColorTranslator.ToOle(doc.TextBox.FontBackColor)
+        End Function
+
+        <Fact>
+        Public Sub NewPronunciationIsKeptAndSpokenInPlaceOfTheWord()
+            ProgramState.MainWindow()
+            ttsModule.ExitSrPronounce() ' the user's list is opened from the user's folder
+            ' Tools > Pronunciations...: OK on a new entry
+            Using dlg As New frmPronounceNew()
+                dlg.txtWord.Text = "fox" : dlg.txtPron.Text = "big red wolf"
+                GetType(frmPronounceNew).GetMethod("cmdOK_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg, {Nothing, EventArgs.Empty})
+            End Using
+            ' read back from its file, as after a restart
+            ttsModule.ExitSrPronounce()
+            ttsModule.InitSrPronounce(False)
+            Assert.Equal("big red wolf", Cydeto.My.MyProject.Forms.frmInvisibleControls.srPronounce.MultiFind("fox").Replacement)
+            ' read aloud: the speech engine is given the replacement, five words for three
+            Dim tts = DirectCast(GetType(frmInvisibleControls).GetProperty("TTS1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Cydeto.My.MyProject.Forms.frmInvisibleControls), AxTTSLib.AxTTS)
+            Dim spoken = 0
+            Dim count As AxTTSLib._DTTSEvents_WordPositionEventHandler = Sub(o, e) spoken += 1
+            AddHandler tts.WordPosition, count
+            Try
+                Dim doc = OpenText("The fox ran.")
+                doc.TextBox.SelStart = 0
+                Dim seen As New List(Of String)
+                ProgramState.Bridge.StartReading()
+                Assert.True(Watch(Function() Not Reading.ReadingInProgress(), seen))
+                Assert.Equal({"The", "fox", "ran"}, seen.ToArray())
+                Assert.Equal(5, spoken)
+            Finally
+                RemoveHandler tts.WordPosition, count
+                Cydeto.My.MyProject.Forms.frmInvisibleControls.srPronounce.Remove("fox", False)
+                ttsModule.ExitSrPronounce()
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub DefinitionOfTheSelectedWordOpensInADictionaryWindow()
+            Dim doc = OpenText("The dog barked.")
+            doc.TextBox.SelStart = 4
+            doc.TextBox.SelLength = 3
+            ProgramState.Bridge.GetDefinition()
+            Dim dict = captureModule.Document(fileModule.ActiveDocumentTag())
+            Assert.NotSame(doc, dict)
+            Assert.True(dict.IsDictionaryWindow)
+            Assert.Contains("domesticated", dict.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub LookUpATypedWordOpensItsDefinition()
+            ProgramState.MainWindow()
+            ProgramState.WhenShown(Of frmGetWord)(Sub(f)
+                                                     f.comboWord.Text = "dog"
+                                                     f.cmdWordOK.PerformClick()
+                                                 End Sub)
+            Dim dict = DirectCast(ProgramState.Bridge.LookUpTypedWord(), frmChildDoc)
+            Assert.True(dict.IsDictionaryWindow)
+            Assert.Contains("domesticated", dict.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub SpellCheckCorrectsAMisspeltWord()
+            Dim doc = OpenText("I recieve letters.")
+            Dim misspelt = "", offered = ""
+            ProgramState.WhenShown(Of frmCorrectSpell)(Sub(f)
+                                                          misspelt = f.TextOrig.Text
+                                                          offered = f.TextReplace.Text
+                                                          f.ChangeButton.PerformClick()
+                                                      End Sub, Function(f) f.ReplaceList.Items.Count > 0)
+            ProgramState.Bridge.CheckSpelling()
+            Assert.Equal("recieve", misspelt)
+            Assert.Equal("receive", offered)
+            Assert.Contains("I receive letters.", doc.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub ReadTheWebAnswersTheBrowsersDefinitionRequest()
+            ProgramState.MainWindow()
+            ' Read > Read the Web: the local host starts; with no browser chosen the program says so.
+            modTopLevel.ReadTheWeb()
+            Try
+                ' The browser add-on signs in, then asks for a word's definition in the program's
+                ' dictionary; one JSON line a message.
+                Dim answer = Threading.Tasks.Task.Run(Function()
+                                                          Using client As New Net.Sockets.TcpClient("127.0.0.1", ApplicationSettingsHelper.K3ServicePort)
+                                                              Dim writer As New StreamWriter(client.GetStream(), New Text.UTF8Encoding(False)) With {.AutoFlush = True}
+                                                              Dim reader As New StreamReader(client.GetStream())
+                                                              writer.WriteLine("{""messageId"":""1"",""type"":""authentication"",""data"":{}}")
+                                                              Dim dictionary = Text.RegularExpressions.Regex.Match(reader.ReadLine(), """defaultDictionary"":""([^""]*)""").Groups(1).Value
+                                                              writer.WriteLine("{""messageId"":""2"",""type"":""definition"",""data"":{""dictionary"":""" & dictionary & """,""word"":""dog""}}")
+                                                              Return reader.ReadLine()
+                                                          End Using
+                                                      End Function)
+                Assert.True(ProgramState.Pump(Function() answer.IsCompleted))
+                Assert.Contains("domesticated", answer.Result)
+            Finally
+                ReadTheWebInterfaceModule.DeactivateReadTheWebAccessor()
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub TipOfTheDayOpensATipDocument()
+            ProgramState.MainWindow()
+            ' As Help > Next Tip does: the next tip's number, then the tip opened as a document.
+            Dim id = fileModule.GetTipIDFromIncr(1)
+            Dim tip = DirectCast(ProgramState.Bridge.TipOfTheDay(1, id), frmChildDoc)
+            Dim text = fileModule.GetTextfromTipOfTheDay(id)
+            Assert.False(String.IsNullOrWhiteSpace(text))
+            Assert.Contains(text.Trim().Split(" "c)(0), tip.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub AboutShowsTheProductName()
+            ProgramState.MainWindow()
+            Dim shown = ""
+            ProgramState.WhenShown(Of frmAbout)(Sub(f)
+                                                   shown = f.Text
+                                                   f.Close()
+                                               End Sub)
+            ProgramState.Bridge.ShowK3000About()
+            Assert.Contains("Welnemex 3000", shown)
+        End Sub
+    End Class
+
+End Namespace
