@@ -157,7 +157,8 @@ Namespace AxATX45Lib
 
 #Region "Model and display"
         Private Shared Function GetFont(c As CF) As Font
-            Dim st = If(c.Bold, FontStyle.Bold, 0) Or If(c.Italic, FontStyle.Italic, 0) Or If(c.Under, FontStyle.Underline, 0) Or If(c.Strike, FontStyle.Strikeout, 0)
+            ' No underline: libgdiplus draws it at some sizes only (none at 12 points); rtb_Painted draws it.
+            Dim st = If(c.Bold, FontStyle.Bold, 0) Or If(c.Italic, FontStyle.Italic, 0) Or If(c.Strike, FontStyle.Strikeout, 0)
             Dim key = c.Name & "|" & c.Size & "|" & CInt(st)
             Dim f As Font = Nothing
             If Not s_fonts.TryGetValue(key, f) Then
@@ -1405,29 +1406,32 @@ Namespace AxATX45Lib
             End Sub
         End Class
 
-        ''' <summary>Rings each run of circled characters and strikes struck ones through, line by
-        ''' line (Mono's RichTextBox draws neither).</summary>
+        ''' <summary>Rings each run of circled characters, strikes struck ones through and underlines
+        ''' underlined ones, line by line (Mono's RichTextBox draws none of them).</summary>
         Private Sub rtb_Painted(sender As Object, e As EventArgs) Handles rtb.Painted
-            If Not m_fmt.Exists(Function(c) c.Circle >= 0 OrElse c.Strike) Then Return
+            If Not m_fmt.Exists(Function(c) c.Circle >= 0 OrElse c.Strike OrElse c.Under) Then Return
             Using g = rtb.CreateGraphics()
                 Dim i = 0
                 While i < m_text.Length
                     Dim c = m_fmt(i)
-                    If (c.Circle < 0 AndAlso Not c.Strike) OrElse m_text(i) = vbLf(0) Then i += 1 : Continue While
+                    If (c.Circle < 0 AndAlso Not c.Strike AndAlso Not c.Under) OrElse m_text(i) = vbLf(0) Then i += 1 : Continue While
                     Dim p = rtb.GetPositionFromCharIndex(i), j = i + 1
-                    While j < m_text.Length AndAlso m_fmt(j).Circle = c.Circle AndAlso m_fmt(j).Strike = c.Strike AndAlso m_text(j) <> vbLf(0) AndAlso rtb.GetPositionFromCharIndex(j).Y = p.Y
+                    While j < m_text.Length AndAlso m_fmt(j).Circle = c.Circle AndAlso m_fmt(j).Strike = c.Strike AndAlso m_fmt(j).Under = c.Under AndAlso m_text(j) <> vbLf(0) AndAlso rtb.GetPositionFromCharIndex(j).Y = p.Y
                         j += 1
                     End While
                     Dim f = GetFont(m_fmt(j - 1)), h = f.GetHeight(g)
                     Dim x2 = rtb.GetPositionFromCharIndex(j - 1).X + g.MeasureString(m_text(j - 1), f, 0, StringFormat.GenericTypographic).Width
+                    Dim ink = If(rtb.Enabled, ColorTranslator.FromOle(c.Fore), SystemColors.GrayText) ' as Mono greys the text
                     If c.Circle >= 0 Then
                         Using pen As New Pen(ColorTranslator.FromOle(c.Circle), 2)
                             g.DrawEllipse(pen, p.X - 4, p.Y - 3, x2 - p.X + 8, h + 6)
                         End Using
                     End If
-                    If c.Strike Then
-                        Using pen As New Pen(ColorTranslator.FromOle(c.Fore), Math.Max(1, h / 12))
-                            g.DrawLine(pen, p.X, p.Y + h * 0.55F, x2, p.Y + h * 0.55F)
+                    If c.Strike OrElse c.Under Then
+                        Dim y = p.Y + h * 0.82F ' just under the baseline
+                        Using pen As New Pen(ink, Math.Max(1, h / 12))
+                            If c.Strike Then g.DrawLine(pen, p.X, p.Y + h * 0.55F, x2, p.Y + h * 0.55F)
+                            If c.Under Then g.DrawLine(pen, p.X, y, x2, y)
                         End Using
                     End If
                     i = j
