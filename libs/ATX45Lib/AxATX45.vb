@@ -1407,21 +1407,31 @@ Namespace AxATX45Lib
         End Class
 
         ''' <summary>Rings each run of circled characters, strikes struck ones through and underlines
-        ''' underlined ones, line by line (Mono's RichTextBox draws none of them).</summary>
+        ''' underlined ones, line by line (Mono's RichTextBox draws none of them), and draws raised
+        ''' and lowered characters again, smaller, at the top or low in the line.</summary>
         Private Sub rtb_Painted(sender As Object, e As EventArgs) Handles rtb.Painted
-            If Not m_fmt.Exists(Function(c) c.Circle >= 0 OrElse c.Strike OrElse c.Under) Then Return
+            If Not m_fmt.Exists(Function(c) c.Circle >= 0 OrElse c.Strike OrElse c.Under OrElse c.SubSup <> 0) Then Return
             Using g = rtb.CreateGraphics()
                 Dim i = 0
                 While i < m_text.Length
                     Dim c = m_fmt(i)
-                    If (c.Circle < 0 AndAlso Not c.Strike AndAlso Not c.Under) OrElse m_text(i) = vbLf(0) Then i += 1 : Continue While
+                    If (c.Circle < 0 AndAlso Not c.Strike AndAlso Not c.Under AndAlso c.SubSup = 0) OrElse m_text(i) = vbLf(0) Then i += 1 : Continue While
                     Dim p = rtb.GetPositionFromCharIndex(i), j = i + 1
-                    While j < m_text.Length AndAlso m_fmt(j).Circle = c.Circle AndAlso m_fmt(j).Strike = c.Strike AndAlso m_fmt(j).Under = c.Under AndAlso m_text(j) <> vbLf(0) AndAlso rtb.GetPositionFromCharIndex(j).Y = p.Y
+                    While j < m_text.Length AndAlso m_fmt(j).Circle = c.Circle AndAlso m_fmt(j).Strike = c.Strike AndAlso m_fmt(j).Under = c.Under AndAlso m_fmt(j).SubSup = c.SubSup AndAlso
+                        (c.SubSup = 0 OrElse (j <> SS AndAlso j <> SS + SL)) AndAlso m_text(j) <> vbLf(0) AndAlso rtb.GetPositionFromCharIndex(j).Y = p.Y
                         j += 1
                     End While
                     Dim f = GetFont(m_fmt(j - 1)), h = f.GetHeight(g)
                     Dim x2 = rtb.GetPositionFromCharIndex(j - 1).X + g.MeasureString(m_text(j - 1), f, 0, StringFormat.GenericTypographic).Width
                     Dim ink = If(rtb.Enabled, ColorTranslator.FromOle(c.Fore), SystemColors.GrayText) ' as Mono greys the text
+                    If c.SubSup <> 0 Then
+                        Dim sel = i >= SS AndAlso i < SS + SL, sc = c.Clone()
+                        sc.Size = c.Size * 2 / 3
+                        Using back As New SolidBrush(If(sel, SystemColors.Highlight, If(c.Back = &HFFFFFF, rtb.BackColor, ColorTranslator.FromOle(c.Back)))), fore As New SolidBrush(If(sel, SystemColors.HighlightText, ink))
+                            g.FillRectangle(back, p.X, p.Y, x2 - p.X + 1, h)
+                            g.DrawString(m_text.Substring(i, j - i), GetFont(sc), fore, p.X, p.Y + If(c.SubSup > 0, 0, h * 0.4F), StringFormat.GenericTypographic)
+                        End Using
+                    End If
                     If c.Circle >= 0 Then
                         Using pen As New Pen(ColorTranslator.FromOle(c.Circle), 2)
                             g.DrawEllipse(pen, p.X - 4, p.Y - 3, x2 - p.X + 8, h + 6)
