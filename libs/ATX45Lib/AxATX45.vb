@@ -254,8 +254,8 @@ Namespace AxATX45Lib
                 If doc IsNot Nothing AndAlso mode = 2 Then Defer(True)
                 Dim i = a
                 While i < b
-                    Dim f = m_fmt(i), j = i + 1
-                    While j < b AndAlso m_fmt(j).Same(f) : j += 1 : End While
+                    Dim f = m_fmt(i), j = i + 1, pic = PicKey(i) IsNot Nothing
+                    While Not pic AndAlso j < b AndAlso m_fmt(j).Same(f) AndAlso PicKey(j) Is Nothing : j += 1 : End While
                     If doc IsNot Nothing Then
                         Dim x1 = New Object() {i, Nothing, Nothing, 0}, x2 = New Object() {j, Nothing, Nothing, 0}
                         s_c2l.Invoke(doc, x1) : s_c2l.Invoke(doc, x2)
@@ -263,7 +263,9 @@ Namespace AxATX45Lib
                         ' Mono merges runs that differ only in background: the text colour carries a
                         ' trace of the background (alpha 247-254) to keep them apart.
                         Dim h = f.Back Xor (f.Back >> 8) Xor (f.Back >> 16)
-                        Dim fore = Color.FromArgb(If(f.Back = &HFFFFFF, 255, 254 - (h And 7)), ColorTranslator.FromOle(f.Fore))
+                        ' A picture's character is not drawn, and stays a tag of its own, which the text after it
+                        ' follows (rtb_Invalidated makes room for the picture, rtb_Painted draws it).
+                        Dim fore = Color.FromArgb(If(pic, 0, If(f.Back = &HFFFFFF, 255, 254 - (h And 7))), ColorTranslator.FromOle(f.Fore))
                         s_format.Invoke(doc, New Object() {x1(1), p1, x2(1), p2, Nothing, fore, Color.Empty, s_fs(1)})
                         ' White, the default, is left unset: Mono paints a run's background over the selection.
                         s_format.Invoke(doc, New Object() {x1(1), p1, x2(1), p2, Nothing, Color.Empty, If(f.Back = &HFFFFFF, Color.Empty, ColorTranslator.FromOle(f.Back)), s_fs(2)})
@@ -317,6 +319,7 @@ Namespace AxATX45Lib
         Private Shared s_docField As FieldInfo, s_c2l, s_format, s_suspend, s_resume, s_calc, s_getLine, s_streamline As MethodInfo, s_fs(2) As Object
         Private Shared s_lines, s_lineNo As PropertyInfo
         Private Shared s_lineText, s_widths As FieldInfo
+        Private Shared s_l2c, s_scrollBars As MethodInfo, s_lineHeight, s_lineOffset, s_docHeight As FieldInfo, s_lineY As PropertyInfo
         Private Shared ReadOnly s_mono As Boolean = InitMono()
         Private m_deferred, m_layoutDirty As Boolean
 
@@ -334,6 +337,8 @@ Namespace AxATX45Lib
                 s_getLine = t.GetMethod("GetLine", s_fl) : s_lines = t.GetProperty("Lines", s_fl)
                 s_streamline = lt.GetMethod("Streamline", s_fl) : s_lineNo = lt.GetProperty("LineNo", s_fl)
                 s_lineText = lt.GetField("text", s_fl) : s_widths = lt.GetField("widths", s_fl)
+                s_l2c = t.GetMethod("LineTagToCharIndex", s_fl) : s_scrollBars = GetType(TextBoxBase).GetMethod("CalculateScrollBars", s_fl)
+                s_lineHeight = lt.GetField("height", s_fl) : s_lineOffset = lt.GetField("offset", s_fl) : s_docHeight = t.GetField("document_y", s_fl) : s_lineY = lt.GetProperty("Y", s_fl)
                 Dim fst = t.Assembly.GetType("System.Windows.Forms.FormatSpecified")
                 s_fs(0) = [Enum].Parse(fst, "Font") : s_fs(1) = [Enum].Parse(fst, "Color") : s_fs(2) = [Enum].Parse(fst, "BackColor")
                 ' A line in a kerned font is measured from its start, tabs included, and the tabs'
@@ -342,7 +347,8 @@ Namespace AxATX45Lib
                 Dim sf = TryCast(t.Assembly.GetType("System.Windows.Forms.TextBoxTextRenderer")?.GetField("sf_nonprinting", BindingFlags.NonPublic Or BindingFlags.Static)?.GetValue(Nothing), StringFormat)
                 If sf IsNot Nothing Then sf.SetTabStops(0, New Single() {1})
                 Return s_c2l IsNot Nothing AndAlso s_format IsNot Nothing AndAlso s_suspend IsNot Nothing AndAlso s_resume IsNot Nothing AndAlso s_calc IsNot Nothing AndAlso
-                    s_getLine IsNot Nothing AndAlso s_lines IsNot Nothing AndAlso s_streamline IsNot Nothing AndAlso s_lineNo IsNot Nothing
+                    s_getLine IsNot Nothing AndAlso s_lines IsNot Nothing AndAlso s_streamline IsNot Nothing AndAlso s_lineNo IsNot Nothing AndAlso
+                    s_l2c IsNot Nothing AndAlso s_scrollBars IsNot Nothing AndAlso s_lineHeight IsNot Nothing AndAlso s_lineOffset IsNot Nothing AndAlso s_docHeight IsNot Nothing AndAlso s_lineY IsNot Nothing
             Catch ex As Exception
                 Return False
             End Try
@@ -377,27 +383,42 @@ Namespace AxATX45Lib
             rtb.Invalidate()
         End Sub
 
-        ''' <summary>Mono's RichTextBox has no tab stops: once it has laid the text out (it then
-        ''' invalidates), the text after each tab is moved on to the next stop, so a table's cells
-        ''' stand under their columns. Each line's widths are the x where its characters end.</summary>
+        ''' <summary>Mono's RichTextBox has no tab stops and shows no pictures: once it has laid the
+        ''' text out (it then invalidates), the text after each tab is moved on to the next stop, so
+        ''' a table's cells stand under their columns, and a picture's character takes the picture's
+        ''' width and its line at least the picture's height, the lines below moving down (rtb_Painted
+        ''' draws the picture). Each line's widths are the x where its characters end.</summary>
         Private Sub rtb_Invalidated(sender As Object, e As InvalidateEventArgs) Handles rtb.Invalidated
-            If Not s_mono OrElse m_deferred OrElse m_tabs.Count = 0 OrElse s_widths Is Nothing Then Return
-            Dim doc = MonoDoc()
+            If Not s_mono OrElse m_deferred OrElse (m_tabs.Count = 0 AndAlso m_pics.Count = 0) OrElse s_widths Is Nothing Then Return
+            Dim doc = MonoDoc(), y = 0, line As Object = Nothing
             For ln = 1 To CInt(s_lines.GetValue(doc))
-                Dim line = s_getLine.Invoke(doc, New Object() {ln})
+                line = s_getLine.Invoke(doc, New Object() {ln})
                 Dim s = s_lineText.GetValue(line).ToString()
-                If s.IndexOf(vbTab(0)) < 0 Then Continue For
-                Dim w = DirectCast(s_widths.GetValue(line), Single()), shift = 0.0F
-                For j = 0 To Math.Min(s.Length, w.Length - 1) - 1
-                    Dim x = w(j + 1) + shift
-                    If s(j) = vbTab(0) Then
-                        For Each t In m_tabs
-                            If t / Twips > w(j) Then shift += t / Twips - x : x = t / Twips : Exit For
-                        Next
-                    End If
-                    w(j + 1) = x
-                Next
+                If ln = 1 Then y = CInt(s_lineOffset.GetValue(line)) Else If m_pics.Count > 0 Then s_lineOffset.SetValue(line, y)
+                If s.IndexOf(vbTab(0)) >= 0 OrElse s.IndexOf(ChrW(&HFFFC)) >= 0 Then
+                    Dim w = DirectCast(s_widths.GetValue(line), Single()), shift = 0.0F
+                    For j = 0 To Math.Min(s.Length, w.Length - 1) - 1
+                        Dim x = w(j + 1) + shift
+                        If s(j) = vbTab(0) Then
+                            For Each t In m_tabs
+                                If t / Twips > w(j) Then shift += t / Twips - x : x = t / Twips : Exit For
+                            Next
+                        ElseIf s(j) = ChrW(&HFFFC) AndAlso m_pics.Count > 0 Then
+                            Dim k = PicKey(CInt(s_l2c.Invoke(doc, New Object() {line, j})))
+                            If k IsNot Nothing Then
+                                shift += w(j) + ObjTwips(k, "Width") \ Twips - x : x = w(j) + ObjTwips(k, "Width") \ Twips
+                                s_lineHeight.SetValue(line, Math.Max(CInt(s_lineHeight.GetValue(line)), ObjTwips(k, "Height") \ Twips))
+                            End If
+                        End If
+                        w(j + 1) = x
+                    Next
+                End If
+                y += CInt(s_lineHeight.GetValue(line))
             Next
+            If m_pics.Count > 0 AndAlso CInt(s_docHeight.GetValue(doc)) <> CInt(s_lineY.GetValue(line)) + CInt(s_lineHeight.GetValue(line)) Then
+                s_docHeight.SetValue(doc, CInt(s_lineY.GetValue(line)) + CInt(s_lineHeight.GetValue(line)))
+                s_scrollBars.Invoke(rtb, Nothing)
+            End If
         End Sub
 
         Private Sub ApplyPars(p0 As Integer, p1 As Integer, Optional onlySet As Boolean = False)
@@ -470,6 +491,7 @@ Namespace AxATX45Lib
                 Dim nf As CF = Nothing
                 If Not done.TryGetValue(m_fmt(i), nf) Then
                     nf = m_fmt(i).Clone() : change(nf) : done(m_fmt(i)) = nf
+                    If m_objKeys.ContainsKey(m_fmt(i)) Then m_objKeys(nf) = m_objKeys(m_fmt(i)) ' an object keeps its key
                 End If
                 m_fmt(i) = nf
             Next
@@ -553,10 +575,11 @@ Namespace AxATX45Lib
         ''' <summary>Selected text as RTF; setting inserts an RTF document or fragment ("a \par b").</summary>
         Public Property SelFText As String
             Get
-                Return RtfDoc.Write(m_text, m_fmt, m_par, SS, SL)
+                Return RtfDoc.Write(m_text, m_fmt, m_par, SS, SL, AddressOf PictRtf)
             End Get
             Set(value As String)
                 Dim d = RtfDoc.Read(If(value, ""), InsertFmt(), CurPf())
+                AddPictures(d)
                 Replace(SS, SL, d.Text.ToString(), d.Fmt, d.Par)
             End Set
         End Property
@@ -564,10 +587,11 @@ Namespace AxATX45Lib
         ''' <summary>The whole document as RTF.</summary>
         Public Property FText As String
             Get
-                Return RtfDoc.Write(m_text, m_fmt, m_par, 0, m_text.Length)
+                Return RtfDoc.Write(m_text, m_fmt, m_par, 0, m_text.Length, AddressOf PictRtf)
             End Get
             Set(value As String)
                 Dim d = RtfDoc.Read(If(value, ""), m_base, New PF())
+                AddPictures(d)
                 Replace(0, m_text.Length, d.Text.ToString(), d.Fmt, d.Par)
                 SelectInt(0, 0)
             End Set
@@ -652,7 +676,7 @@ Namespace AxATX45Lib
         Public Sub ClearAll()
             Replace(0, m_text.Length, "", New List(Of CF))
             m_par.Clear() : m_par.Add(New PF())
-            m_typing = Nothing : m_undo.Clear() : m_objProps.Clear() : m_tbl = Nothing
+            m_typing = Nothing : m_undo.Clear() : m_objProps.Clear() : m_pics.Clear() : m_tbl = Nothing
             Render()
         End Sub
 
@@ -1080,8 +1104,8 @@ Namespace AxATX45Lib
 #End Region
 
 #Region "Embedded objects"
-        ''' <summary>Setting "atxpic:file" inserts a picture object (shown as U+FFFC) at the caret;
-        ''' reading gives the object at the selection, or "".</summary>
+        ''' <summary>Setting "atxpic:file" inserts a picture object (the character U+FFFC, drawn as the
+        ''' picture) at the caret; reading gives the object at the selection, or "".</summary>
         Public Property OleObject As String
             Get
                 Dim s = SS
@@ -1091,22 +1115,63 @@ Namespace AxATX45Lib
             Set(value As String)
                 If String.IsNullOrEmpty(value) Then Return
                 Dim f = InsertFmt().Clone() : f.HTag = 0
-                Dim key = value & "#" & Guid.NewGuid().ToString("N")
-                m_objProps(key) = value
-                If value.StartsWith("atxpic:") AndAlso System.IO.File.Exists(value.Substring(7)) Then
-                    Using img = System.Drawing.Image.FromFile(value.Substring(7))
-                        m_objProps(key & "|Width") = CStr(CInt(img.Width * 1440 / img.HorizontalResolution))
-                        m_objProps(key & "|Height") = CStr(CInt(img.Height * 1440 / img.VerticalResolution))
-                    End Using
-                End If
+                Dim img As Image = Nothing
+                If value.StartsWith("atxpic:") AndAlso System.IO.File.Exists(value.Substring(7)) Then img = System.Drawing.Image.FromFile(value.Substring(7))
+                AddPicture(value, f, img, 0, 0)
+                img?.Dispose()
                 f.NTag = 0 : f.Name = f.Name
                 Dim p = SS
                 Replace(p, SL, ChrW(&HFFFC), Repeat(f, 1))
-                m_objKeys(f) = key
                 SelectInt(p, p + 1)
             End Set
         End Property
         Private m_objKeys As New Dictionary(Of CF, String)
+        Private m_pics As New Dictionary(Of String, Image)
+
+        ''' <summary>Makes f the format of an object: its key, and for a picture the picture (kept, as
+        ''' the file may go) and its size in twips (w, h, or the picture's own when 0).</summary>
+        Private Sub AddPicture(value As String, f As CF, img As Image, w As Integer, h As Integer)
+            Dim key = value & "#" & Guid.NewGuid().ToString("N")
+            m_objProps(key) = value : m_objKeys(f) = key
+            If img Is Nothing Then Return
+            m_pics(key) = New Bitmap(img)
+            m_objProps(key & "|Width") = CStr(If(w > 0, w, CInt(img.Width * 1440 / img.HorizontalResolution)))
+            m_objProps(key & "|Height") = CStr(If(h > 0, h, CInt(img.Height * 1440 / img.VerticalResolution)))
+        End Sub
+
+        ''' <summary>Takes the pictures read from RTF in as picture objects.</summary>
+        Private Sub AddPictures(d As RtfDoc)
+            For Each p In d.Pics
+                Dim img As Image = Nothing
+                Try
+                    img = Image.FromStream(New IO.MemoryStream(DirectCast(p(1), Byte())))
+                Catch ex As Exception
+                End Try
+                AddPicture("atxpic:", DirectCast(p(0), CF), img, CInt(p(2)), CInt(p(3)))
+                img?.Dispose()
+            Next
+        End Sub
+
+        ''' <summary>The picture object of format f as an RTF picture (PNG), or Nothing.</summary>
+        Private Function PictRtf(f As CF) As String
+            Dim k As String = Nothing, img As Image = Nothing
+            If Not m_objKeys.TryGetValue(f, k) OrElse Not m_pics.TryGetValue(k, img) Then Return Nothing
+            Using ms As New IO.MemoryStream()
+                img.Save(ms, Imaging.ImageFormat.Png)
+                Return "{\pict\pngblip\picwgoal" & ObjTwips(k, "Width") & "\pichgoal" & ObjTwips(k, "Height") & " " & BitConverter.ToString(ms.ToArray()).Replace("-", "") & "}"
+            End Using
+        End Function
+
+        ''' <summary>Key of the picture object at internal char i, or Nothing.</summary>
+        Private Function PicKey(i As Integer) As String
+            Dim k As String = Nothing
+            Return If(i < m_text.Length AndAlso m_text(i) = ChrW(&HFFFC) AndAlso m_objKeys.TryGetValue(m_fmt(i), k) AndAlso m_pics.ContainsKey(k), k, Nothing)
+        End Function
+
+        Private Function ObjTwips(k As String, name As String) As Integer
+            Dim v As String = Nothing
+            Return If(m_objProps.TryGetValue(k & "|" & name, v), CInt(Val(v)), 0)
+        End Function
 
         Private Function ObjOf(i As Integer) As String
             Dim k As String = Nothing
@@ -1131,6 +1196,7 @@ Namespace AxATX45Lib
             End Get
             Set(value As String)
                 m_objProps(ObjKeyAtCaret() & "|" & m_objParam) = value
+                If m_objParam = "Width" OrElse m_objParam = "Height" Then Render()
             End Set
         End Property
 
@@ -1406,13 +1472,28 @@ Namespace AxATX45Lib
             End Sub
         End Class
 
-        ''' <summary>Rings each run of circled characters, strikes struck ones through and underlines
-        ''' underlined ones, line by line (Mono's RichTextBox draws none of them), and draws raised
-        ''' and lowered characters again, smaller, at the top or low in the line.</summary>
+        ''' <summary>Draws the pictures, rings each run of circled characters, strikes struck ones
+        ''' through and underlines underlined ones, line by line (Mono's RichTextBox draws none of
+        ''' them), and draws raised and lowered characters again, smaller, at the top or low in the line.</summary>
         Private Sub rtb_Painted(sender As Object, e As EventArgs) Handles rtb.Painted
-            If Not m_fmt.Exists(Function(c) c.Circle >= 0 OrElse c.Strike OrElse c.Under OrElse c.SubSup <> 0) Then Return
+            Dim marks = m_fmt.Exists(Function(c) c.Circle >= 0 OrElse c.Strike OrElse c.Under OrElse c.SubSup <> 0)
+            If Not marks AndAlso m_pics.Count = 0 Then Return
             Using g = rtb.CreateGraphics()
-                Dim i = 0
+                Dim i = If(m_pics.Count > 0, m_text.IndexOf(ChrW(&HFFFC)), -1)
+                While i >= 0
+                    Dim k = PicKey(i)
+                    If k IsNot Nothing Then
+                        Dim r As New Rectangle(rtb.GetPositionFromCharIndex(i), New Size(ObjTwips(k, "Width") \ Twips, ObjTwips(k, "Height") \ Twips))
+                        g.DrawImage(m_pics(k), r)
+                        If i >= SS AndAlso i < SS + SL Then
+                            Using pen As New Pen(SystemColors.Highlight, 2)
+                                g.DrawRectangle(pen, r)
+                            End Using
+                        End If
+                    End If
+                    i = m_text.IndexOf(ChrW(&HFFFC), i + 1)
+                End While
+                i = If(marks, 0, m_text.Length)
                 While i < m_text.Length
                     Dim c = m_fmt(i)
                     If (c.Circle < 0 AndAlso Not c.Strike AndAlso Not c.Under AndAlso c.SubSup = 0) OrElse m_text(i) = vbLf(0) Then i += 1 : Continue While
@@ -1600,6 +1681,9 @@ Namespace AxATX45Lib
         Private Sub ShowUserText()
             Dim a = Math.Min(m_userA, m_text.Length), b = Math.Min(m_userB, m_text.Length)
             m_userA = -1 : m_userB = 0
+            ' Mono puts text typed after a picture in the picture's tag, and moves the tags after it: the paragraph is shown again
+            Dim p0 = ParStart(LfBefore(Math.Max(0, a))), p1 = ParEnd(LfBefore(Math.Max(0, a)))
+            If a >= 0 AndAlso m_pics.Count > 0 AndAlso m_text.IndexOf(ChrW(&HFFFC), p0, p1 - p0) >= 0 Then a = p0 : b = Math.Max(b, p1)
             If a >= 0 Then ApplyRange(a, b)
         End Sub
 

@@ -43,9 +43,12 @@ Namespace AxATX45Lib
         Public Text As New StringBuilder()
         Public Fmt As New List(Of CF)
         Public Par As New List(Of PF)
+        ''' <summary>Pictures read: the format of each one's character, its bytes, width and height (twips, 0 unknown).</summary>
+        Public Pics As New List(Of Object())
 
-        ''' <summary>Writes chars [start, start+len) of the model as an RTF document.</summary>
-        Public Shared Function Write(text As String, fmt As List(Of CF), par As List(Of PF), start As Integer, len As Integer) As String
+        ''' <summary>Writes chars [start, start+len) of the model as an RTF document; pict gives the
+        ''' RTF of the picture an object character (U+FFFC) of that format stands for.</summary>
+        Public Shared Function Write(text As String, fmt As List(Of CF), par As List(Of PF), start As Integer, len As Integer, Optional pict As Func(Of CF, String) = Nothing) As String
             Dim fonts As New List(Of String), colors As New List(Of Integer) From {0}
             For i = start To start + len - 1
                 If Not fonts.Contains(fmt(i).Name) Then fonts.Add(fmt(i).Name)
@@ -104,6 +107,7 @@ Namespace AxATX45Lib
                     Case vbLf(0) : sb.Append("\par" & vbCrLf) : pIdx += 1 : newPar = True
                     Case vbTab(0) : sb.Append("\tab ")
                     Case ChrW(12) : sb.Append("\page ")
+                    Case ChrW(&HFFFC) : sb.Append(If(pict?.Invoke(f), "\u-4?"))
                     Case "\"c, "{"c, "}"c : sb.Append("\"c).Append(ch)
                     Case Else
                         If AscW(ch) > 127 Then sb.Append("\u").Append(CShort(AscW(ch) - If(AscW(ch) > 32767, 65536, 0))).Append("?") Else sb.Append(ch)
@@ -121,11 +125,12 @@ Namespace AxATX45Lib
             Dim cf = baseCf.Clone(), pf = basePf.Clone()
             Dim stack As New Stack(Of Object())
             Dim skip = 0, dest = "", fontNo = 0, fontName As New StringBuilder()
-            Dim cr = 0, cg = 0, cb = 0, ucSkip = 1, pendingSkip = 0
+            Dim cr = 0, cg = 0, cb = 0, ucSkip = 1, pendingSkip = 0, picW = 0, picH = 0, hex As New StringBuilder()
             Dim i = 0, n = rtf.Length
             Dim emit = Sub(s As String)
                            If skip > 0 Then Return
                            If dest = "fonttbl" Then fontName.Append(s) : Return
+                           If dest = "pict" Then hex.Append(s) : Return
                            If dest = "colortbl" Then
                                If s.Contains(";") Then colors.Add(cr Or (cg << 8) Or (cb << 16)) : cr = 0 : cg = 0 : cb = 0
                                Return
@@ -143,7 +148,15 @@ Namespace AxATX45Lib
                 ElseIf c = "}"c Then
                     If dest = "fonttbl" AndAlso fontName.Length > 0 Then fonts(fontNo) = fontName.ToString().TrimEnd(";"c).Trim() : fontName.Clear()
                     If stack.Count > 0 Then
-                        Dim s = stack.Pop() : cf = DirectCast(s(0), CF) : skip = CInt(s(1)) : dest = CStr(s(2)) : ucSkip = CInt(s(3))
+                        Dim was = dest, s = stack.Pop() : cf = DirectCast(s(0), CF) : skip = CInt(s(1)) : dest = CStr(s(2)) : ucSkip = CInt(s(3))
+                        ' a picture's group ends: it stands in the text as an object character of a format of its own
+                        If was = "pict" AndAlso dest <> "pict" AndAlso skip = 0 Then
+                            Dim keep = cf, h = hex.ToString().Replace(" ", ""), b(h.Length \ 2 - 1) As Byte
+                            For k = 0 To b.Length - 1 : b(k) = Convert.ToByte(h.Substring(2 * k, 2), 16) : Next
+                            Dim before = d.Fmt.Count
+                            cf = cf.Clone() : emit(ChrW(&HFFFC)) : cf = keep
+                            If d.Fmt.Count > before Then d.Pics.Add(New Object() {d.Fmt(before), b, picW, picH})
+                        End If
                     End If
                     i += 1
                 ElseIf c = "\"c AndAlso i + 1 < n Then
@@ -162,7 +175,10 @@ Namespace AxATX45Lib
                         i = k
                         Select Case word
                             Case "fonttbl", "colortbl" : dest = word
-                            Case "stylesheet", "info", "pict", "object", "header", "footer", "headerl", "headerr", "footerl", "footerr", "listtable", "listoverridetable", "rsidtbl", "generator", "xmlnstbl", "themedata", "colorschememapping", "latentstyles", "datastore", "fldinst", "bkmkstart", "bkmkend"
+                            Case "pict" : dest = word : hex.Clear() : picW = 0 : picH = 0
+                            Case "picwgoal" : picW = arg
+                            Case "pichgoal" : picH = arg
+                            Case "stylesheet", "info", "nonshppict", "object", "header", "footer", "headerl", "headerr", "footerl", "footerr", "listtable", "listoverridetable", "rsidtbl", "generator", "xmlnstbl", "themedata", "colorschememapping", "latentstyles", "datastore", "fldinst", "bkmkstart", "bkmkend"
                                 skip = 1
                             Case "red" : cr = arg
                             Case "green" : cg = arg
