@@ -108,18 +108,9 @@ Namespace BabelizeCS
             End Try
         End Function
 
-        ''' <summary>Scales the form to its font's line height, as .NET does, then applies the loaded bounds of
-        ''' this form (by its Name) to the form and its named controls.</summary>
+        ''' <summary>Applies the loaded bounds of this form (by its Name) to the form and its named controls.</summary>
         Public Sub InjectBoundsIntoWinForm(ByRef frm As Form)
-            If frm Is Nothing Then Exit Sub
-            ' Mono scales a form by the height of a measured line, a few pixels under the font's line height that .NET
-            ' scales by, so labels no longer hold their line and Mono draws none. Scale the rest of the way, once.
-            Dim measured As Single = frm.CurrentAutoScaleDimensions.Height
-            If frm.AutoScaleMode = AutoScaleMode.Font AndAlso measured < frm.Font.Height Then
-                frm.Scale(New SizeF(1.0F, frm.Font.Height / measured))
-                frm.AutoScaleMode = AutoScaleMode.None
-            End If
-            If _bounds Is Nothing Then Exit Sub
+            If _bounds Is Nothing OrElse frm Is Nothing Then Exit Sub
             Dim formNode As XmlElement = Nothing
             For Each n As XmlElement In _bounds.GetElementsByTagName("FORM")
                 If String.Equals(n.GetAttribute("Name"), frm.Name, StringComparison.OrdinalIgnoreCase) Then formNode = n : Exit For

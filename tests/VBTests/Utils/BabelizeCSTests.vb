@@ -42,22 +42,6 @@ Namespace Utils
             Assert.Equal(New System.Drawing.Rectangle(12, 34, 90, 25), ok.Bounds)
             System.IO.File.Delete(file)
         End Sub
-
-        ''' <summary>Picture Properties is an Arial 8 form with 9.75 pt labels 17 high: once its bounds are applied each
-        ''' label holds a line of its text (Mono draws no line that doesn't fit), and applying them again scales no further.</summary>
-        <Fact>
-        Public Sub LabelsOfAFormScaledToItsFontHoldTheirLine()
-            ProgramState.Started()
-            Using f As New Cydeto.frmPictureProps()
-                Cydeto.LocaleModule.InjectBoundsIntoWinForm(f)
-                Dim height As Integer = f.LabelHeight.Height
-                Cydeto.LocaleModule.InjectBoundsIntoWinForm(f)
-                Assert.Equal(height, f.LabelHeight.Height)
-                For Each l In {f.LabelHeight, f.LabelWidth, f.LabelBaseline, f.LabelFrame}
-                    Assert.True(l.Height >= System.Windows.Forms.TextRenderer.MeasureText(l.Text, l.Font).Height, l.Name)
-                Next
-            End Using
-        End Sub
     End Class
 
 End Namespace
