@@ -108,8 +108,10 @@ Namespace BabelizeCS
             End Try
         End Function
 
-        ''' <summary>Applies the loaded bounds of this form (by its Name) to the form and its named controls.</summary>
+        ''' <summary>Gives each label with text at least a line of its font, then applies the loaded bounds of this
+        ''' form (by its Name) to the form and its named controls.</summary>
         Public Sub InjectBoundsIntoWinForm(ByRef frm As Form)
+            If frm IsNot Nothing Then GiveLabelsALine(frm)
             If _bounds Is Nothing OrElse frm Is Nothing Then Exit Sub
             Dim formNode As XmlElement = Nothing
             For Each n As XmlElement In _bounds.GetElementsByTagName("FORM")
@@ -123,6 +125,18 @@ Namespace BabelizeCS
                 If found.Length > 0 Then ApplyBounds(found(0), c)
             Next
             frm.ResumeLayout()
+        End Sub
+
+        ''' <summary>Mono draws a label's line only when the whole line fits, where .NET draws it clipped, so a label
+        ''' laid out lower than its font's line showed no text.</summary>
+        Private Shared Sub GiveLabelsALine(ByVal parent As Control)
+            For Each c As Control In parent.Controls
+                If TypeOf c Is Label AndAlso Not c.AutoSize AndAlso c.Text <> "" Then
+                    Dim line As Integer = TextRenderer.MeasureText("X", c.Font).Height
+                    If c.Height < line Then c.Height = line
+                End If
+                GiveLabelsALine(c)
+            Next
         End Sub
 
         Private Shared Sub ApplyBounds(ByVal ctl As Control, ByVal node As XmlElement)

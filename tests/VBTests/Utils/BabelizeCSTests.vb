@@ -42,6 +42,19 @@ Namespace Utils
             Assert.Equal(New System.Drawing.Rectangle(12, 34, 90, 25), ok.Bounds)
             System.IO.File.Delete(file)
         End Sub
+
+        ''' <summary>About's 11.25 pt labels are 17 high, less than the line that Mono draws whole or not at all: once
+        ''' the form's bounds are applied, each label with text holds a line of its font.</summary>
+        <Fact>
+        Public Sub EveryLabelWithTextHoldsALine()
+            ProgramState.Started()
+            Using f As New Cydeto.frmAbout()
+                Cydeto.LocaleModule.InjectBoundsIntoWinForm(f)
+                For Each l In f.Controls.OfType(Of System.Windows.Forms.Label)().Where(Function(c) c.Text <> "")
+                    Assert.True(l.Height >= System.Windows.Forms.TextRenderer.MeasureText(l.Text, l.Font).Height, l.Name)
+                Next
+            End Using
+        End Sub
     End Class
 
 End Namespace
