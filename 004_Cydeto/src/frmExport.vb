@@ -37,7 +37,7 @@ Partial Friend Class frmExport
 		Me.Hide()
 		
 		On Error GoTo ErrHandler
-		MyFile = GetFile.FileDialog(enumFileDialog.SaveLegacy, "dialog_export", enumPointerOption.NotExistMpcOrOcr, "", "1")
+		MyFile = GetFile.FileDialog(enumFileDialog.SaveLegacy, "", enumPointerOption.NotExistMpcOrOcr, "", "")
 		' An empty name, as from a cancelled prompt, skips straight to cleanup and closing.
 		If Len(MyFile) = 0 Then GoTo ErrHandler
 		

@@ -113,6 +113,22 @@ Namespace FileSystem
             ProgramState.Bridge.FileJoin()
             Assert.Equal("Chapter one." & ChrW(12) & "Chapter two.", File.ReadAllText(first))
         End Sub
+
+        <Fact>
+        Public Sub ExportWritesTheDocumentInTheChosenFormatAndItOpensAgain()
+            ProgramState.MainWindow()
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("essay.txt", "An essay to hand in."))
+            Dim target = ProgramState.UserFile("essay.docx")
+            ProgramState.WhenShown(Of frmExport)(Sub(f)
+                                                    f.comboExportFormats.SelectedIndex = 3 ' Word (DOCX)
+                                                    ProgramState.WhenFileDialogShown(target)
+                                                    f.cmdExportOK.PerformClick()
+                                                End Sub)
+            modTopLevel.DoExportFile()
+            Assert.True(ProgramState.Pump(Function() File.Exists(target)))
+            Dim again = DirectCast(ProgramState.Bridge.OpenAnyFile(target), frmChildDoc)
+            Assert.Contains("An essay to hand in.", again.TextBox.Text)
+        End Sub
     End Class
 
 End Namespace
