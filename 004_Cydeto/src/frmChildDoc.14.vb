@@ -572,6 +572,11 @@ Misc_Error:
 		MarkDirtyN(1)
 	End Sub
 	
+	''' <summary>A change made to the document's file itself (ModernToolbarSet) needs saving like one made here.</summary>
+	Private Sub DALNELIOFile_Dirtied() Handles DALNELIOFile.Dirtied
+		MarkDirty()
+	End Sub
+	
 	Public Sub MarkExtraDirty()
 		MarkDirtyN(5)
 	End Sub

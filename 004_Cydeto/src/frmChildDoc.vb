@@ -59,7 +59,7 @@ Partial Friend Class frmChildDoc
     Private _epubReaderDone As Boolean
     Public IsExtractedTextDocument As Boolean
     Public bThumbView As Boolean
-    Public DALNELIOFile As FILESYSTEMLib.KESIFILE
+    Public WithEvents DALNELIOFile As FILESYSTEMLib.KESIFILE
     Public CurrentSection As Object
     Public CurrentPage As Object
     Public NoteSection As Object

@@ -772,6 +772,11 @@ Namespace FILESYSTEMLib
 
     Public Class KESIFILE
         Inherits DALNELIOFile
+        ''' <summary>Raised by MarkDirty: the file was changed (its tag), so the document holding it needs saving.</summary>
+        Public Event Dirtied()
+        Public Sub MarkDirty()
+            RaiseEvent Dirtied()
+        End Sub
     End Class
 
 End Namespace

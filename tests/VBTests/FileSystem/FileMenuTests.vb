@@ -99,6 +99,23 @@ Namespace FileSystem
         End Sub
 
         <Fact>
+        Public Sub PropertiesDialogKeepsTheToolbarsWithTheDocumentAndItNeedsSaving()
+            ProgramState.MainWindow()
+            Dim tag = modTopLevel.DoNewImageFileClick()
+            fileModule.SaveFileAs(tag, ProgramState.UserFile("toolbars.kes"), True)
+            Dim doc = captureModule.Document(tag)
+            Assert.False(doc.boolDirty)
+            ProgramState.WhenShown(Of frmUserWarning)(Sub(w) w.cmdOK.PerformClick())
+            ProgramState.WhenShown(Of frmDocProps)(Sub(f)
+                                                      f.chkSaveToolbars.Checked = True
+                                                      f.cmdOptionsOK.PerformClick()
+                                                  End Sub)
+            ProgramState.Bridge.FileProps()
+            Assert.NotEmpty(fileModule.GetPropValueFromTag(doc.DALNELIOFile.Tag, "WinNewUiDocTB"))
+            Assert.True(doc.boolDirty)
+        End Sub
+
+        <Fact>
         Public Sub JoinAppendsOneFileToAnother()
             ProgramState.MainWindow()
             Dim first = ProgramState.UserFile("first.txt", "Chapter one.")
