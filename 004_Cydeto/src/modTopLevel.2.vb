@@ -642,6 +642,9 @@ Partial Module modTopLevel
         Dim strFile As String = GetFile.FileDialog(0, "Pictures (*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff)|*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff|", 0, "", gDocPath)
         If strFile = "" Then Exit Sub
         doc.TextBox.OleObject = "atxpic:" & strFile
+        ' The picture is selected, so Picture Properties acts on it.
+        doc.TextBox.SelStart -= 1
+        doc.TextBox.SelLength = 1
         doc.MarkDirty()
     End Sub
 

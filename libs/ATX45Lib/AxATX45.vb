@@ -1107,7 +1107,7 @@ Namespace AxATX45Lib
 
 #Region "Embedded objects"
         ''' <summary>Setting "atxpic:file" inserts a picture object (the character U+FFFC, drawn as the
-        ''' picture) at the caret; reading gives the object at the selection, or "".</summary>
+        ''' picture) at the caret, which goes on after it; reading gives the object at the selection, or "".</summary>
         Public Property OleObject As String
             Get
                 Dim s = SS
@@ -1118,13 +1118,14 @@ Namespace AxATX45Lib
                 If String.IsNullOrEmpty(value) Then Return
                 Dim f = InsertFmt().Clone() : f.HTag = 0
                 Dim img As Image = Nothing
-                If value.StartsWith("atxpic:") AndAlso System.IO.File.Exists(value.Substring(7)) Then img = System.Drawing.Image.FromFile(value.Substring(7))
+                ' The file is read through the framework, which takes the program's \ paths under Mono; GDI+ does not
+                If value.StartsWith("atxpic:") AndAlso System.IO.File.Exists(value.Substring(7)) Then img = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(value.Substring(7))))
                 AddPicture(value, f, img, 0, 0)
                 img?.Dispose()
                 f.NTag = 0 : f.Name = f.Name
                 Dim p = SS
                 Replace(p, SL, ChrW(&HFFFC), Repeat(f, 1))
-                SelectInt(p, p + 1)
+                SelectInt(p + 1, p + 1)
             End Set
         End Property
         Private m_objKeys As New Dictionary(Of CF, String)
@@ -1137,8 +1138,10 @@ Namespace AxATX45Lib
             m_objProps(key) = value : m_objKeys(f) = key
             If img Is Nothing Then Return
             m_pics(key) = New Bitmap(img)
-            m_objProps(key & "|Width") = CStr(If(w > 0, w, CInt(img.Width * 1440 / img.HorizontalResolution)))
-            m_objProps(key & "|Height") = CStr(If(h > 0, h, CInt(img.Height * 1440 / img.VerticalResolution)))
+            ' libgdiplus gives 0 dots per inch for a picture that names none (JPEG, BMP), where Windows gives 96
+            Dim dpiX = If(img.HorizontalResolution > 0, img.HorizontalResolution, 96), dpiY = If(img.VerticalResolution > 0, img.VerticalResolution, 96)
+            m_objProps(key & "|Width") = CStr(If(w > 0, w, CInt(img.Width * 1440 / dpiX)))
+            m_objProps(key & "|Height") = CStr(If(h > 0, h, CInt(img.Height * 1440 / dpiY)))
         End Sub
 
         ''' <summary>Takes the pictures read from RTF in as picture objects.</summary>
