@@ -23,6 +23,8 @@ Public Module ProgramState
         done = True
         ' Google Drive is a folder of this test run, named before a form can sign in to it (the stand-in reads it once).
         Environment.SetEnvironmentVariable("WELNEMEX_GOOGLE_DRIVE", Path.Combine(user, "Google Drive"))
+        ' So is the scanner's sheet feeder, which is also the camera: there before the program first looks for them (it looks once).
+        Environment.SetEnvironmentVariable("WELNEMEX_SCAN_FOLDER", Directory.CreateDirectory(Path.Combine(user, "Scanner")).FullName)
         Dim folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "English")
         LocaleModule.InitBabelizer(Path.Combine(folder, "K3000Msg.txt"), Path.Combine(folder, "K3000UIBounds.xml"))
     End Sub

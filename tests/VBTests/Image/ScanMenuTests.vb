@@ -8,25 +8,23 @@ Namespace ImageTests
     <Collection("WinForms")>
     Public Class ScanMenuTests
 
-        ''' <summary>A white page with two lines of black text, as a 300 dpi scan would hold, laid in the feeder.</summary>
-        Private Shared Function FeedPage() As String
-            Dim feeder = ProgramState.UserFile("feeder")
-            Directory.CreateDirectory(feeder)
-            Environment.SetEnvironmentVariable("WELNEMEX_SCAN_FOLDER", feeder)
+        ''' <summary>A white page with two lines of black text (the second with a blank to fill in after it), as a 300 dpi scan would hold, laid in the feeder.</summary>
+        Private Shared Sub FeedPage(Optional blank As Boolean = False)
+            Dim feeder = Environment.GetEnvironmentVariable("WELNEMEX_SCAN_FOLDER")
             Using bmp As New Bitmap(1400, 500), g = Graphics.FromImage(bmp), f As New Font(FontFamily.GenericSansSerif, 48)
                 g.Clear(Color.White)
                 g.DrawString("HELLO WORLD", f, Brushes.Black, 60, 60)
                 g.DrawString("Reading machine", f, Brushes.Black, 60, 260)
+                If blank Then g.FillRectangle(Brushes.Black, 700, 330, 500, 4)
                 bmp.Save(Path.Combine(feeder, "page" & Directory.GetFiles(feeder).Length & ".png"), ImageFormat.Png)
             End Using
-            Return feeder
-        End Function
+        End Sub
 
         ''' <summary>Scans the pages laid in the feeder (Scan > New Scan) and waits for them to be recognized; returns the document.</summary>
-        Private Shared Function Scan(Optional pages As Integer = 1) As frmChildDoc
+        Private Shared Function Scan(Optional pages As Integer = 1, Optional blank As Boolean = False) As frmChildDoc
             ProgramState.MainWindow()
             For i = 1 To pages
-                FeedPage()
+                FeedPage(blank)
             Next
             ProgramState.Bridge.NewScan()
             Assert.True(ProgramState.Pump(Function() fileModule.ActiveDocumentTag() > 0 AndAlso OCR.nVWords >= 4 AndAlso
@@ -80,20 +78,71 @@ Namespace ImageTests
             Assert.Equal(1, doc.CurrentPage.PageNumber)
         End Sub
 
-        <Fact>
-        Public Sub SelectScannerKeepsTheScannerChosen()
-            ProgramState.MainWindow()
-            Dim offered As New List(Of String)
+        ''' <summary>Scan > Select Scanner, choosing one of the sources offered; returns those offered.</summary>
+        Private Shared Function SelectSource(choose As Func(Of String(), Integer)) As String()
+            Dim offered As String() = Nothing
             ProgramState.WhenShown(Of Form)(Sub(f)
                                                 Dim list = f.Controls.OfType(Of ListBox)().Single()
-                                                offered.AddRange(list.Items.Cast(Of String)())
-                                                list.SelectedIndex = 0
+                                                offered = list.Items.Cast(Of String)().ToArray()
+                                                list.SelectedIndex = choose(offered)
                                                 f.AcceptButton.PerformClick()
                                             End Sub, Function(f) f.GetType() Is GetType(Form)) ' the list of scanners
             ProgramState.Bridge.SelectScanner()
+            Return offered
+        End Function
+
+        <Fact>
+        Public Sub SelectScannerKeepsTheScannerChosen()
+            ProgramState.MainWindow()
+            Dim offered = SelectSource(Function(o) 0)
             Assert.NotEmpty(offered)
             Assert.True(captureModule.boolScannerInitialized)
             Assert.Equal(CStr(captureModule.intScanSource), PrefFileModule.GetFromPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\User", captureModule.ActiveScannerRegKey(), ""))
+        End Sub
+
+        <Fact>
+        Public Sub CameraChosenAsTheScannerTakesThePage()
+            ProgramState.MainWindow()
+            Try
+                SelectSource(Function(o) o.Length - 1) ' the camera, listed after the scanners
+                Assert.True(captureModule.imgCapAct.Camera)
+                Assert.Equal("HELLO WORLD Reading machine", Words(Scan()))
+            Finally
+                SelectSource(Function(o) 0)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub ScanRepeatedlyScansEachPageFedUntilStopped()
+            ProgramState.MainWindow()
+            FeedPage()
+            FeedPage()
+            Dim interval = varModule.gBatchModeInterval
+            varModule.gBatchModeInterval = 2 ' seconds between scans (Options)
+            Dim pages = Function() If(fileModule.ActiveDocumentTag() > 0, captureModule.Document(fileModule.ActiveDocumentTag()).DALNELIOFile.RootSection.Pages.Count, 0)
+            Dim waited = Diagnostics.Stopwatch.StartNew()
+            Try
+                ' Scan > Scan Repeatedly, and its Stop button once both pages are in (or a minute on).
+                ProgramState.WhenShown(Of frmBatchMode)(Sub(f) f.cmdCancel.PerformClick(), Function(f) pages() = 2 OrElse waited.Elapsed.TotalMinutes > 1)
+                ProgramState.Bridge.StartScanrepeatedly()
+            Finally
+                varModule.gBatchModeInterval = interval
+            End Try
+            Assert.Equal(2, pages())
+            Assert.False(varModule.bScanningBatchMode)
+        End Sub
+
+        <Fact>
+        Public Sub ScannedPageSizeSetsTheAreaTheScannerTakes()
+            ProgramState.MainWindow()
+            ProgramState.WhenShown(Of frmScanArea)(Sub(f)
+                                                      f.txtWidth.Text = "6"
+                                                      f.txtHeight.Text = "9"
+                                                      f.cmdOK.PerformClick()
+                                                  End Sub)
+            ProgramState.Bridge.SetScannedImageSize()
+            ' The rest of the scanner's 8.5 by 11 inches is margin.
+            Assert.Equal({2.5, 2.0}, {captureModule.imgCapAct.RightMargin, captureModule.imgCapAct.BottomMargin})
         End Sub
 
         <Fact>
@@ -111,6 +160,45 @@ Namespace ImageTests
             Dim shown = doc.ShowHighlightingAnns
             ProgramState.Bridge.AnnotationShowHighlights()
             Assert.Equal(Not shown, doc.ShowHighlightingAnns)
+        End Sub
+
+        <Fact>
+        Public Sub StickyAndTextNotesArePlacedWhereThePageIsClicked()
+            Dim doc = Scan()
+            ' Each button, then the click on the page that places its note.
+            ProgramState.Bridge.AddStickyNote()
+            Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 900, 100)
+            ProgramState.Bridge.AddTextNote()
+            Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 900, 400)
+            Assert.Equal(2, doc.GetNumNotes())
+            Dim placed = Enumerable.Range(1, 2).ToDictionary(Function(i) doc.GetNoteType(i), Function(i) New Point(doc.GetNoteLeft(i), doc.GetNoteTop(i)))
+            Assert.Equal(New Point(900, 100), placed(3S)) ' the sticky note
+            Assert.Equal(New Point(900, 400), placed(2S)) ' the text note
+            Assert.True(doc.boolDirty)
+        End Sub
+
+        <Fact>
+        Public Sub VoiceNoteRecordedIsKeptOnThePage()
+            Dim doc = Scan()
+            ProgramState.Bridge.AddVoiceNote()
+            ' The click on the page opens the voice note dialog: Record, Stop, then OK.
+            ProgramState.WhenShown(Of frmWAV)(Sub(f)
+                                                 f.cmdRecord.PerformClick()
+                                                 ProgramState.Pump(Function() False, 300)
+                                                 f.cmdRecord.PerformClick()
+                                                 f.cmdOK.PerformClick()
+                                             End Sub)
+            Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 900, 400)
+            Assert.Equal(1, doc.GetNumSounds())
+            Assert.False(SoundModule.VoiceNoteIsEmpty(doc.Tag, CShort(doc.GetSoundIdent(1))))
+        End Sub
+
+        <Fact>
+        Public Sub FillInTheBlanksPutsAnAnswerBoxOnTheBlankLine()
+            Dim doc = Scan(blank:=True)
+            ProgramState.Bridge.FillInBlanks()
+            Assert.Equal(1, doc.GetNumNotes())
+            Assert.Equal(2S, doc.GetNoteType(1)) ' a text note to write the answer in
         End Sub
 
         <Fact>

@@ -81,6 +81,27 @@ Namespace Outside
         End Sub
 
         <Fact>
+        Public Sub UpdateCheckFindsAPatchForThisVersionAndAsksBeforeInstallingIt()
+            ProgramState.MainWindow()
+            ' The update site holds a patch for this version.
+            Dim updates = ProgramState.UserFile("Updates")
+            Directory.CreateDirectory(updates)
+            Dim patch = Path.Combine(updates, "K3Patch22.exe")
+            File.WriteAllText(patch, "")
+            File.WriteAllLines(patch & ".info", {"productname=" & LocaleModule.GetMsg(5519), "type=patch", "PatchID=K3Patch22.exe", "PatchVersion=1",
+                                                 "upgradableversions=" & varModule.strVersionNumber})
+            Cydeto.My.MyProject.Forms.frmOnline.onlBooks.DALNELIOSite.Location = updates
+            Dim asked = False
+            ProgramState.WhenShown(Of frmAutoUpdateQuestion)(Sub(q)
+                                                                asked = True
+                                                                q.cmdNo.PerformClick() ' not now
+                                                            End Sub)
+            ProgramState.Bridge.OnlineUpdate()
+            Assert.True(asked)
+            Assert.False(varModule.gAutoUpdate)
+        End Sub
+
+        <Fact>
         Public Sub OnlineRegistrationIsRefusedAndTheTrialStays()
             ProgramState.MainWindow()
             ProgramState.WhenShown(Of frmRegistrationAccountType)(

@@ -116,6 +116,32 @@ Namespace ReadingTests
         End Sub
 
         <Fact>
+        Public Sub PictureOfTheSelectedWordComesFromThePictureDictionarySetUp()
+            Dim doc = OpenText("The dog barked.")
+            Dim pictures = ProgramState.UserFile("My Pictures")
+            Directory.CreateDirectory(pictures)
+            Using bmp As New Drawing.Bitmap(40, 30)
+                bmp.Save(Path.Combine(pictures, "dog.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
+            ' Reference > Select Dictionary > Picture Dictionary > Setup: a new dictionary, the user's folder.
+            ProgramState.WhenShown(Of frmPictureDictionaries)(Sub(f)
+                                                                 f.cmdNew.PerformClick()
+                                                                 f.nameTextBox.Text = "My pictures"
+                                                                 f.pathTextBox.Text = pictures & "/"
+                                                                 f.cmdDetailsOK.PerformClick()
+                                                                 f.OKButton.PerformClick()
+                                                             End Sub)
+            modTopLevel.mnuPictDictSetup_Click(Nothing, EventArgs.Empty)
+            doc.TextBox.SelStart = 4
+            doc.TextBox.SelLength = 3
+            ProgramState.Bridge.GetWordPicture()
+            Dim picture = captureModule.Document(fileModule.ActiveDocumentTag())
+            Assert.NotSame(doc, picture)
+            Assert.Equal("dog", picture.Text)
+            Assert.Equal(ChrW(&HFFFC) & vbCrLf & "dog", picture.TextBox.Text.Trim())
+        End Sub
+
+        <Fact>
         Public Sub LookUpATypedWordOpensItsDefinition()
             ProgramState.MainWindow()
             ProgramState.WhenShown(Of frmGetWord)(Sub(f)

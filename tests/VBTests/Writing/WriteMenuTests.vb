@@ -25,6 +25,18 @@ Namespace WritingTests
         End Sub
 
         <Fact>
+        Public Sub NewDraftFromATemplateIsAnUntitledCopyOfIt()
+            ProgramState.MainWindow()
+            ' The installer's part, as the start script does it: the templates in the common documents folder.
+            Dim templates = Path.Combine(SpecialFolder.gCommonDocPath, "DALNELIO", "Welnemex 3000 Templates")
+            FileIO.FileSystem.CopyDirectory(Path.Combine(varModule.gStartPath, "Welnemex 3000 Templates"), templates, True)
+            ProgramState.WhenFileDialogShown(Path.Combine(templates, "Draft Templates", "Essay.kes"))
+            Dim doc = DirectCast(ProgramState.Bridge.CreateDraftFromTemplate(), frmChildDoc)
+            Assert.True(doc.bIsUntitled)
+            Assert.Contains("Introduction", doc.TextBox.Text)
+        End Sub
+
+        <Fact>
         Public Sub BrainstormViewShowsTheDraftAsADiagram()
             Dim doc = NewDraft("Plants need light.")
             modTopLevel.DoBrainstormViewClick()
@@ -195,6 +207,35 @@ Namespace WritingTests
             Assert.StartsWith("Academic Vocabulary", lists.floatWLTab.TabPages.Cast(Of TabPage)().Single().Text)
             ProgramState.Bridge.FloatingWordLists()
             Assert.False(lists.Visible)
+        End Sub
+
+        ''' <summary>A key as the keyboard delivers it to a control: its message, to the control's own handling.</summary>
+        Private Shared Sub Press(box As Control, msg As Integer, key As Integer)
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(key), IntPtr.Zero)})
+            Application.DoEvents()
+        End Sub
+
+        <Fact>
+        Public Sub WordPredictionSuggestsWordsAsTheUserTypesAndInsertsTheOneChosen()
+            Dim doc = NewDraft("")
+            ProgramState.Bridge.WordPrediction()
+            Try
+                Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
+                For Each c In "A wo"
+                    Press(box, &H102, AscW(c)) ' WM_CHAR
+                Next
+                Dim list = Application.OpenForms.OfType(Of WordPredictionSuggestionControl.WordPredictionSuggestions)().Single()
+                Dim words = list.Controls.OfType(Of ListBox)().Single()
+                Assert.True(list.Visible)
+                Assert.Equal({"word", "would", "work", "world"}, words.Items.Cast(Of String)().Take(4).ToArray())
+                ' Down moves into the list; Enter takes the word selected there.
+                Press(box, &H100, Keys.Down) ' WM_KEYDOWN
+                words.SelectedIndex = 1
+                Press(words, &H100, Keys.Enter)
+                Assert.StartsWith("A would", doc.TextBox.Text)
+            Finally
+                ProgramState.Bridge.WordPrediction()
+            End Try
         End Sub
 
         <Fact>
