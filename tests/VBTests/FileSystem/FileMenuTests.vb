@@ -146,6 +146,20 @@ Namespace FileSystem
             Dim again = DirectCast(ProgramState.Bridge.OpenAnyFile(target), frmChildDoc)
             Assert.Contains("An essay to hand in.", again.TextBox.Text)
         End Sub
+
+        <Fact>
+        Public Sub ImportConvertsTheChosenFileIntoANewDocument()
+            ProgramState.MainWindow()
+            Dim page = ProgramState.UserFile("notice.html", "<html><body><p>Library <b>closed</b> on Monday.</p></body></html>")
+            ProgramState.WhenShown(Of frmImport)(Sub(f)
+                                                    f.comboInputFormats.SelectedIndex = 0 ' the format found from the file
+                                                    ProgramState.WhenFileDialogShown(page)
+                                                    f.cmdImportOK.PerformClick()
+                                                End Sub)
+            modTopLevel.DoImportFile()
+            Assert.True(ProgramState.Pump(Function() fileModule.ActiveDocumentTag() > 0 AndAlso captureModule.Document(fileModule.ActiveDocumentTag()).TextBox.Text.Contains("Library closed on Monday.")))
+            Assert.True(captureModule.Document(fileModule.ActiveDocumentTag()).bIsUntitled)
+        End Sub
     End Class
 
 End Namespace
