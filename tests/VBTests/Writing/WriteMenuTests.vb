@@ -239,6 +239,21 @@ Namespace WritingTests
         End Sub
 
         <Fact>
+        Public Sub SpeechToTextTypesWhatIsDictatedIntoTheDraft()
+            Dim doc = NewDraft("")
+            ' The microphone is the stand-in's dictation folder; each file put there is a phrase heard.
+            Dim dictation = ProgramState.UserFile("Dictation")
+            Environment.SetEnvironmentVariable("WELNEMEX_DICTATION_FOLDER", dictation)
+            viewerModule.SttCommand(True)
+            Try
+                File.WriteAllText(Path.Combine(dictation, "phrase1.txt"), "plants need light")
+                Assert.True(ProgramState.Pump(Function() doc.TextBox.Text.Contains("lants need light")))
+            Finally
+                viewerModule.SttCommand(False)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ReviewShowsTheChecklistBesideTheDraftAndGoesBack()
             Dim doc = NewDraft("A draft to check.")
             modTopLevel.DoReviewChecklistClick()
