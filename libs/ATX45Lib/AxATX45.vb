@@ -551,8 +551,10 @@ Namespace AxATX45Lib
                 Return Ext(SS + SL) - Ext(SS)
             End Get
             Set(value As Integer)
-                Dim s = SS
-                SelectInt(s, Int(Ext(s) + value))
+                Dim s = SS, e = Ext(s) + value, i = Int(e)
+                ' An end between CR and LF leaves that break out, as a selection of the CR alone would.
+                If Ext(i) > e AndAlso i - 1 > s Then i -= 1
+                SelectInt(s, i)
             End Set
         End Property
 

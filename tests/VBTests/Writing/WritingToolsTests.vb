@@ -78,12 +78,14 @@ Namespace WritingTests
         End Sub
 
         ''' <summary>Highlights of a text document extracted to a vocabulary study guide take the
-        ''' vocabulary headers, each word on a row of its own.</summary>
+        ''' vocabulary headers, each word on a row of its own, whole where it ends its line.</summary>
         <Fact>
         Public Sub HighlightsOfTextGoToAVocabularyStudyGuide()
-            SelectWord("happy")
+            doc.TextBox1.FText = "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0\fs24 My Title Page\par Big Heading\par First paragraph with bold and italic and under text.\par Second paragraph.\par}"
+            SelectWord("Heading")
             doc.TextBox1.FontBackColor = ColorTranslator.FromOle(viewerModule.GetColor(14))
-            SelectWord("jumped")
+            doc.TextBox1.SelStart = doc.TextBox1.Text.LastIndexOf("paragraph")
+            doc.TextBox1.SelLength = 9
             doc.TextBox1.FontBackColor = ColorTranslator.FromOle(viewerModule.GetColor(14))
             doc.notedata = New ColumnnoteFiles.ColumnNoteData() With {.cNumber = 3}
             For i = 0 To 2
@@ -98,8 +100,8 @@ Namespace WritingTests
             End Try
             Assert.Equal(LocaleModule.GetMsg(10464), doc.colHeaderLabel(0).Text)
             Dim rows = doc.noteTextBox.Text.Split({vbCrLf}, StringSplitOptions.None)
-            Assert.Equal("happy", rows(0).Split(vbTab(0))(0))
-            Assert.Equal("jumped", rows(1).Split(vbTab(0))(0))
+            Assert.Equal("Heading", rows(0).Split(vbTab(0))(0))
+            Assert.Equal("paragraph", rows(1).Split(vbTab(0))(0))
         End Sub
     End Class
 
