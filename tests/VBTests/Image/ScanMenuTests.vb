@@ -194,6 +194,26 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub VoiceNoteOpenedFromAWavFileIsKept()
+            Dim doc = Scan()
+            ' One second of 8 kHz, 8-bit mono sound.
+            Dim wav = ProgramState.UserFile("said.wav")
+            Using w As New IO.BinaryWriter(IO.File.Create(wav))
+                w.Write("RIFF".ToCharArray()) : w.Write(36 + 8000) : w.Write("WAVEfmt ".ToCharArray()) : w.Write(16) : w.Write(1S) : w.Write(1S)
+                w.Write(8000) : w.Write(8000) : w.Write(1S) : w.Write(8S) : w.Write("data".ToCharArray()) : w.Write(8000) : w.Write(New Byte(7999) {})
+            End Using
+            ProgramState.Bridge.AddVoiceNote()
+            ProgramState.WhenShown(Of frmWAV)(Sub(f)
+                                                 ProgramState.WhenFileDialogShown(wav)
+                                                 f.cmdOpen.PerformClick()
+                                                 f.cmdOK.PerformClick()
+                                             End Sub)
+            Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 900, 400)
+            Assert.Equal(1, doc.GetNumSounds())
+            Assert.False(SoundModule.VoiceNoteIsEmpty(doc.Tag, CShort(doc.GetSoundIdent(1))))
+        End Sub
+
+        <Fact>
         Public Sub FillInTheBlanksPutsAnAnswerBoxOnTheBlankLine()
             Dim doc = Scan(blank:=True)
             ProgramState.Bridge.FillInBlanks()
