@@ -179,15 +179,21 @@ Namespace ImageTests
 
         <Fact>
         Public Sub VoiceNoteRecordedIsKeptOnThePage()
+            ' Record, Stop, then OK.
+            VoiceNoteIsKept(Sub(f)
+                                f.cmdRecord.PerformClick()
+                                ProgramState.Pump(Function() False, 300)
+                                f.cmdRecord.PerformClick()
+                                f.cmdOK.PerformClick()
+                            End Sub)
+        End Sub
+
+        ''' <summary>A voice note placed on a scanned page, its dialog answered so, holds a sound.</summary>
+        Private Shared Sub VoiceNoteIsKept(answer As Action(Of frmWAV))
             Dim doc = Scan()
             ProgramState.Bridge.AddVoiceNote()
-            ' The click on the page opens the voice note dialog: Record, Stop, then OK.
-            ProgramState.WhenShown(Of frmWAV)(Sub(f)
-                                                 f.cmdRecord.PerformClick()
-                                                 ProgramState.Pump(Function() False, 300)
-                                                 f.cmdRecord.PerformClick()
-                                                 f.cmdOK.PerformClick()
-                                             End Sub)
+            ' The click on the page opens the voice note dialog.
+            ProgramState.WhenShown(answer)
             Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 900, 400)
             Assert.Equal(1, doc.GetNumSounds())
             Assert.False(SoundModule.VoiceNoteIsEmpty(doc.Tag, CShort(doc.GetSoundIdent(1))))
@@ -195,22 +201,18 @@ Namespace ImageTests
 
         <Fact>
         Public Sub VoiceNoteOpenedFromAWavFileIsKept()
-            Dim doc = Scan()
+            ProgramState.MainWindow()
             ' One second of 8 kHz, 8-bit mono sound.
             Dim wav = ProgramState.UserFile("said.wav")
             Using w As New IO.BinaryWriter(IO.File.Create(wav))
                 w.Write("RIFF".ToCharArray()) : w.Write(36 + 8000) : w.Write("WAVEfmt ".ToCharArray()) : w.Write(16) : w.Write(1S) : w.Write(1S)
                 w.Write(8000) : w.Write(8000) : w.Write(1S) : w.Write(8S) : w.Write("data".ToCharArray()) : w.Write(8000) : w.Write(New Byte(7999) {})
             End Using
-            ProgramState.Bridge.AddVoiceNote()
-            ProgramState.WhenShown(Of frmWAV)(Sub(f)
-                                                 ProgramState.WhenFileDialogShown(wav)
-                                                 f.cmdOpen.PerformClick()
-                                                 f.cmdOK.PerformClick()
-                                             End Sub)
-            Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 900, 400)
-            Assert.Equal(1, doc.GetNumSounds())
-            Assert.False(SoundModule.VoiceNoteIsEmpty(doc.Tag, CShort(doc.GetSoundIdent(1))))
+            VoiceNoteIsKept(Sub(f)
+                                ProgramState.WhenFileDialogShown(wav)
+                                f.cmdOpen.PerformClick()
+                                f.cmdOK.PerformClick()
+                            End Sub)
         End Sub
 
         <Fact>
