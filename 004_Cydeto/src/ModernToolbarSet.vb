@@ -12,7 +12,7 @@ Public Class ModernToolbarSet
 
 	Public Shared ReadOnly DefaultToolbarSetName As String = GetMsg(10347) 'Default
 
-	Const DOCUMENT_MODERN_TOOLBAR_SET_TAG As String = "WinNewUiDocTB"
+	Friend Const DOCUMENT_MODERN_TOOLBAR_SET_TAG As String = "WinNewUiDocTB"
 
 	Public Property Name As String = Nothing
 

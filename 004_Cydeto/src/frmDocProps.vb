@@ -158,6 +158,8 @@ ErrHandler:
     ''' Load initial values from the toolbars pane
     ''' </summary>
     Private Sub InitToolbars()
+        ' The box shows whether the document holds a toolbar set; the form is reused, and a box left from another document would save or drop the set on OK.
+        chkSaveToolbars.Checked = Document(WorkingDoc).DALNELIOFile IsNot Nothing AndAlso GetPropValueFromTag(Document(WorkingDoc).DALNELIOFile.Tag, ModernToolbarSet.DOCUMENT_MODERN_TOOLBAR_SET_TAG) <> ""
     End Sub
 
 

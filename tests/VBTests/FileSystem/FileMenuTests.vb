@@ -113,6 +113,17 @@ Namespace FileSystem
             ProgramState.Bridge.FileProps()
             Assert.NotEmpty(fileModule.GetPropValueFromTag(doc.DALNELIOFile.Tag, "WinNewUiDocTB"))
             Assert.True(doc.boolDirty)
+            ' Shown for another document, the box is that document's (no set), not the tick left from the first.
+            Dim other = modTopLevel.DoNewImageFileClick()
+            fileModule.SaveFileAs(other, ProgramState.UserFile("plain.kes"), True)
+            Dim ticked As Boolean = True
+            ProgramState.WhenShown(Of frmUserWarning)(Sub(w) w.cmdOK.PerformClick())
+            ProgramState.WhenShown(Of frmDocProps)(Sub(f)
+                                                      ticked = f.chkSaveToolbars.Checked
+                                                      f.cmdOptionsCancel.PerformClick()
+                                                  End Sub)
+            ProgramState.Bridge.FileProps()
+            Assert.False(ticked)
         End Sub
 
         <Fact>
