@@ -82,7 +82,7 @@ Namespace Translator
                     result = "No translation from " & LanguageName(fromIso) & " into " & LanguageName(toIso) & " is installed."
                     Return False
                 End If
-                result = Run(fromIso & "-" & toIso, text, True)
+                result = Run(fromIso & "-" & toIso, text)
                 Return True
             Catch ex As Exception
                 result = ex.Message
@@ -110,8 +110,8 @@ Namespace Translator
             Return If(best Is Nothing, Nothing, best.Item1.Iso639_3)
         End Function
 
-        Private Shared Function Run(ByVal pair As String, ByVal text As String, ByVal dropUnknownMarks As Boolean) As String
-            Dim psi As New ProcessStartInfo(ApertiumCommand, If(dropUnknownMarks, "-u ", "") & pair) With {
+        Private Shared Function Run(ByVal pair As String, ByVal text As String) As String
+            Dim psi As New ProcessStartInfo(ApertiumCommand, "-u " & pair) With {
                 .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .RedirectStandardError = True,
                 .StandardOutputEncoding = Encoding.UTF8, .CreateNoWindow = True}
             Using p As Process = Process.Start(psi)
