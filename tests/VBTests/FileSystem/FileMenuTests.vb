@@ -79,12 +79,17 @@ Namespace FileSystem
             End Try
         End Sub
 
+        ''' <summary>A new picture document (File > New Image File), saved under name; it is the active one.</summary>
+        Private Shared Function SavedPictureDocument(name As String) As frmChildDoc
+            Dim tag = modTopLevel.DoNewImageFileClick()
+            fileModule.SaveFileAs(tag, ProgramState.UserFile(name), True)
+            Return captureModule.Document(tag)
+        End Function
+
         <Fact>
         Public Sub PropertiesDialogMakesTheDocumentCopyProtected()
             ProgramState.MainWindow()
-            Dim tag = modTopLevel.DoNewImageFileClick()
-            fileModule.SaveFileAs(tag, ProgramState.UserFile("props.kes"), True)
-            Dim doc = captureModule.Document(tag)
+            Dim doc = SavedPictureDocument("props.kes")
             ' The dialog first warns (once) that note options apply only to new notes.
             ProgramState.WhenShown(Of frmUserWarning)(Sub(w)
                                                          w.cmdOK.PerformClick()
@@ -101,9 +106,7 @@ Namespace FileSystem
         <Fact>
         Public Sub PropertiesDialogKeepsTheToolbarsWithTheDocumentAndItNeedsSaving()
             ProgramState.MainWindow()
-            Dim tag = modTopLevel.DoNewImageFileClick()
-            fileModule.SaveFileAs(tag, ProgramState.UserFile("toolbars.kes"), True)
-            Dim doc = captureModule.Document(tag)
+            Dim doc = SavedPictureDocument("toolbars.kes")
             Assert.False(doc.boolDirty)
             ProgramState.WhenShown(Of frmUserWarning)(Sub(w) w.cmdOK.PerformClick())
             ProgramState.WhenShown(Of frmDocProps)(Sub(f)
@@ -114,8 +117,7 @@ Namespace FileSystem
             Assert.NotEmpty(fileModule.GetPropValueFromTag(doc.DALNELIOFile.Tag, "WinNewUiDocTB"))
             Assert.True(doc.boolDirty)
             ' Shown for another document, the box is that document's (no set), not the tick left from the first.
-            Dim other = modTopLevel.DoNewImageFileClick()
-            fileModule.SaveFileAs(other, ProgramState.UserFile("plain.kes"), True)
+            SavedPictureDocument("plain.kes")
             Dim ticked As Boolean = True
             ProgramState.WhenShown(Of frmUserWarning)(Sub(w) w.cmdOK.PerformClick())
             ProgramState.WhenShown(Of frmDocProps)(Sub(f)
