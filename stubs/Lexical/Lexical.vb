@@ -141,7 +141,7 @@ End Namespace
 Namespace IMAGEPROCESSORLib
 
     ''' <summary>
-    ''' A filter: threshold to black and white. Parameter("Threshold") (percent of white, default 128 of 255) sets the
+    ''' A filter: threshold to black and white. Parameter("Threshold") (a percentage of white; without it 128 of 255) sets the
     ''' level; "Block" filters compare each pixel with the mean of its 15-pixel block instead.
     ''' </summary>
     Public Class AUTOMATIONFILTER
