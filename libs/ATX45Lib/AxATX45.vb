@@ -35,7 +35,7 @@ Namespace AxATX45Lib
         Private m_objProps As New Dictionary(Of String, String)
         Private m_objParam As String = ""
         Private m_tabs As New List(Of Integer), m_tabAlign As New List(Of Integer)
-        Private m_tbl As Integer() = Nothing ' start paragraph, rows, columns
+        Private m_tbl As Integer() = Nothing ' start paragraph, rows (its cells are counted in the text: RowCells)
         Private m_colWidths As New Dictionary(Of Integer, Integer)
         Private Shared s_fonts As New Dictionary(Of String, Font)
 
@@ -1351,9 +1351,16 @@ Namespace AxATX45Lib
                 sb.Append(row) : If r < rows OrElse p0 + rows > LfList().Count Then sb.Append(vbLf)
             Next
             SelText = sb.ToString()
-            m_tbl = {p0, rows, cols}
+            m_tbl = {p0, rows}
             CurPar = p0
             Return 0
+        End Function
+
+        ''' <summary>Cells of table row r as the text now holds them (a column deleted or split
+        ''' changes them): one more than the row's tabs.</summary>
+        Private Function RowCells(r As Integer) As Integer
+            Dim p = m_tbl(0) + r, i = ParStart(p)
+            Return m_text.Substring(i, ParEnd(p) - i).Split(vbTab(0)).Length
         End Function
 
         Private Function InTable() As Boolean
@@ -1399,7 +1406,7 @@ Namespace AxATX45Lib
         ''' column and row; 1 otherwise.</summary>
         Public Function GetCurTableInfo(ByRef cells As Integer, ByRef rows As Integer, ByRef col As Integer, ByRef row As Integer) As Integer
             If Not InTable() Then Return 1
-            cells = m_tbl(2) : rows = m_tbl(1)
+            cells = RowCells(0) : rows = m_tbl(1)
             CellAt(row, col)
             Return 0
         End Function
@@ -1408,8 +1415,8 @@ Namespace AxATX45Lib
         ''' caret's column and row.</summary>
         Public Function GetCurRowInfo(ByRef rowIndex As Integer, ByRef cells As Integer, ByRef col As Integer, ByRef row As Integer) As Integer
             If Not InTable() Then Return 1
-            cells = m_tbl(2)
             CellAt(row, col)
+            cells = RowCells(row)
             rowIndex = row
             Return 0
         End Function
@@ -1430,17 +1437,17 @@ Namespace AxATX45Lib
 
         ''' <summary>Width of column c in twips; columns start with an equal share of the text width.</summary>
         Private Function ColWidth(c As Integer) As Integer
-            Return If(m_colWidths.ContainsKey(c), m_colWidths(c), DocWidth \ Math.Max(1, If(m_tbl Is Nothing, 1, m_tbl(2))))
+            Return If(m_colWidths.ContainsKey(c), m_colWidths(c), DocWidth \ If(m_tbl Is Nothing, 1, RowCells(0)))
         End Function
 
         ''' <summary>Moves the right bound of column col (from 1) by delta twips, as dragging it does:
         ''' the column widens and the next one gives up the same width.</summary>
         Public Function ChangeTableBound(col As Integer, rows As Integer, delta As Integer) As Integer
-            If m_tbl IsNot Nothing AndAlso col < m_tbl(2) Then m_colWidths(col) = ColWidth(col) - delta
+            If m_tbl IsNot Nothing AndAlso col < RowCells(0) Then m_colWidths(col) = ColWidth(col) - delta
             m_colWidths(col - 1) = ColWidth(col - 1) + delta
             Dim pos = 0
             TabCount = 0
-            For c = 0 To If(m_tbl Is Nothing, 0, m_tbl(2) - 2)
+            For c = 0 To If(m_tbl Is Nothing, 0, RowCells(0) - 2)
                 pos += ColWidth(c)
                 TabAdd = pos
             Next
@@ -1451,7 +1458,8 @@ Namespace AxATX45Lib
             If Not InTable() Then Return 1
             Dim p = CurPar
             SelectInt(ParEnd(p), ParEnd(p))
-            Replace(SS, 0, vbLf & New String(vbTab(0), m_tbl(2) - 1), Repeat(InsertFmt(), m_tbl(2)))
+            Dim n = RowCells(p - m_tbl(0))
+            Replace(SS, 0, vbLf & New String(vbTab(0), n - 1), Repeat(InsertFmt(), n))
             m_tbl(1) += 1
             CurPar = p + 1
             Return 0

@@ -163,6 +163,27 @@ Namespace WritingTests
             Assert.NotNull(doc.notedata)
         End Sub
 
+        ''' <summary>Right click in column notes, Hide the Third Column, then Show it: the three
+        ''' columns come back with every word, and the notes saved keep them (issue 38).</summary>
+        <Fact>
+        Public Sub HidingThenShowingTheThirdColumnKeepsEveryWord()
+            Dim doc = NewDraft("Fruit.")
+            ProgramState.Bridge.CreateNewColumnNotes()
+            Dim words = {"apple", "red fruit", "sweet"}
+            For cell = 0 To 2
+                ATX45API.ATX_SETCURTABLEROW(doc.noteTextBox, 0, cell, 0)
+                doc.noteTextBox.SelText = words(cell)
+            Next
+            modContextMenus.mnuHideShowCol.PerformClick()
+            Assert.Equal("apple" & vbTab & "red fruit", doc.noteTextBox.Text.Split({vbCrLf}, StringSplitOptions.None)(0))
+            modContextMenus.mnuHideShowCol.PerformClick()
+            Assert.Equal(String.Join(vbTab, words), doc.noteTextBox.Text.Split({vbCrLf}, StringSplitOptions.None)(0))
+            Dim notes = ProgramState.UserFile("fruit.k3c")
+            ProgramState.WhenFileDialogShown(notes)
+            modTopLevel.DoColumnNotesSaveAs()
+            Assert.Contains("<MainIdea>apple</MainIdea><SubIdea>red fruit</SubIdea><Others>sweet</Others>", File.ReadAllText(notes))
+        End Sub
+
         <Fact>
         Public Sub BibliographyIsGeneratedFromTheEntries()
             Dim doc = NewDraft("My report.")
