@@ -320,8 +320,9 @@ Namespace AxATX45Lib
         Private Shared s_lines, s_lineNo As PropertyInfo
         Private Shared s_lineText, s_widths As FieldInfo
         Private Shared s_l2c, s_scrollBars As MethodInfo, s_lineHeight, s_lineOffset, s_docHeight As FieldInfo, s_lineY As PropertyInfo
+        Private Shared s_split, s_recalcLine As MethodInfo, s_ending As FieldInfo, s_wrap As Object
         Private Shared ReadOnly s_mono As Boolean = InitMono()
-        Private m_deferred, m_layoutDirty As Boolean
+        Private m_deferred, m_layoutDirty, m_relayout As Boolean
 
         Private Shared Function InitMono() As Boolean
             Try
@@ -339,6 +340,8 @@ Namespace AxATX45Lib
                 s_lineText = lt.GetField("text", s_fl) : s_widths = lt.GetField("widths", s_fl)
                 s_l2c = t.GetMethod("LineTagToCharIndex", s_fl) : s_scrollBars = GetType(TextBoxBase).GetMethod("CalculateScrollBars", s_fl)
                 s_lineHeight = lt.GetField("height", s_fl) : s_lineOffset = lt.GetField("offset", s_fl) : s_docHeight = t.GetField("document_y", s_fl) : s_lineY = lt.GetProperty("Y", s_fl)
+                s_split = t.GetMethod("Split", s_fl, Nothing, {lt, GetType(Integer)}, Nothing) : s_recalcLine = lt.GetMethod("RecalculateLine", s_fl, Nothing, {GetType(Graphics), t}, Nothing)
+                s_ending = lt.GetField("ending", s_fl) : s_wrap = [Enum].Parse(t.Assembly.GetType("System.Windows.Forms.LineEnding"), "Wrap")
                 Dim fst = t.Assembly.GetType("System.Windows.Forms.FormatSpecified")
                 s_fs(0) = [Enum].Parse(fst, "Font") : s_fs(1) = [Enum].Parse(fst, "Color") : s_fs(2) = [Enum].Parse(fst, "BackColor")
                 ' A line in a kerned font is measured from its start, tabs included, and the tabs'
@@ -348,7 +351,8 @@ Namespace AxATX45Lib
                 If sf IsNot Nothing Then sf.SetTabStops(0, New Single() {1})
                 Return s_c2l IsNot Nothing AndAlso s_format IsNot Nothing AndAlso s_suspend IsNot Nothing AndAlso s_resume IsNot Nothing AndAlso s_calc IsNot Nothing AndAlso
                     s_getLine IsNot Nothing AndAlso s_lines IsNot Nothing AndAlso s_streamline IsNot Nothing AndAlso s_lineNo IsNot Nothing AndAlso
-                    s_l2c IsNot Nothing AndAlso s_scrollBars IsNot Nothing AndAlso s_lineHeight IsNot Nothing AndAlso s_lineOffset IsNot Nothing AndAlso s_docHeight IsNot Nothing AndAlso s_lineY IsNot Nothing
+                    s_l2c IsNot Nothing AndAlso s_scrollBars IsNot Nothing AndAlso s_lineHeight IsNot Nothing AndAlso s_lineOffset IsNot Nothing AndAlso s_docHeight IsNot Nothing AndAlso s_lineY IsNot Nothing AndAlso
+                    s_split IsNot Nothing AndAlso s_recalcLine IsNot Nothing AndAlso s_ending IsNot Nothing
             Catch ex As Exception
                 Return False
             End Try
@@ -387,22 +391,43 @@ Namespace AxATX45Lib
         ''' text out (it then invalidates), the text after each tab is moved on to the next stop, so
         ''' a table's cells stand under their columns, and a picture's character takes the picture's
         ''' width and its line at least the picture's height, the lines below moving down (rtb_Painted
-        ''' draws the picture). Each line's widths are the x where its characters end.</summary>
+        ''' draws the picture). Each line's widths are the x where its characters end. A table cell's
+        ''' text wraps inside its column: the line breaks where the text would pass the column's right
+        ''' bound, and the line after it starts at the cell's left.</summary>
         Private Sub rtb_Invalidated(sender As Object, e As InvalidateEventArgs) Handles rtb.Invalidated
             If Not s_mono OrElse m_deferred OrElse (m_tabs.Count = 0 AndAlso m_pics.Count = 0) OrElse s_widths Is Nothing Then Return
-            Dim doc = MonoDoc(), y = 0, line As Object = Nothing
-            For ln = 1 To CInt(s_lines.GetValue(doc))
+            Dim doc = MonoDoc(), y = 0, line As Object = Nothing, ln = 0, wrapped = False
+            ' While a key's change is not yet in the model, its cells can't be told: they are laid out once it is.
+            Dim cells = m_tbl IsNot Nothing AndAlso rtb.TextLength = m_text.Length
+            If m_tbl IsNot Nothing AndAlso Not cells AndAlso Not m_relayout Then m_relayout = True : rtb.BeginInvoke(New MethodInvoker(AddressOf rtb.Invalidate))
+            If cells Then m_relayout = False
+            While ln < CInt(s_lines.GetValue(doc))
+                ln += 1
                 line = s_getLine.Invoke(doc, New Object() {ln})
                 Dim s = s_lineText.GetValue(line).ToString()
-                If ln = 1 Then y = CInt(s_lineOffset.GetValue(line)) Else If m_pics.Count > 0 Then s_lineOffset.SetValue(line, y)
-                If s.IndexOf(vbTab(0)) >= 0 OrElse s.IndexOf(ChrW(&HFFFC)) >= 0 Then
-                    Dim w = DirectCast(s_widths.GetValue(line), Single()), shift = 0.0F
+                If ln = 1 Then y = CInt(s_lineOffset.GetValue(line)) Else If m_pics.Count > 0 OrElse wrapped Then s_lineOffset.SetValue(line, y)
+                Dim cell = If(cells, CellOf(CInt(s_l2c.Invoke(doc, New Object() {line, 0}))), -1)
+                If cell >= 0 OrElse s.IndexOf(vbTab(0)) >= 0 OrElse s.IndexOf(ChrW(&HFFFC)) >= 0 Then
+                    Dim w = DirectCast(s_widths.GetValue(line), Single()), shift = 0.0F, seg = 0, brk = 0
+                    If cell > 0 AndAlso cell <= m_tabs.Count Then shift = m_tabs(cell - 1) / Twips - w(0) : w(0) += shift
                     For j = 0 To Math.Min(s.Length, w.Length - 1) - 1
                         Dim x = w(j + 1) + shift
                         If s(j) = vbTab(0) Then
                             For Each t In m_tabs
                                 If t / Twips > w(j) Then shift += t / Twips - x : x = t / Twips : Exit For
                             Next
+                            If cell >= 0 Then cell += 1 : seg = j + 1 : brk = seg
+                        ElseIf cell >= 0 AndAlso j > seg AndAlso s(j) <> " "c AndAlso x + 5 > If(cell < m_tabs.Count, m_tabs(cell), DocWidth) / Twips Then
+                            ' Past its column: the line breaks after the cell's last space (or here).
+                            s_split.Invoke(doc, New Object() {line, If(brk > seg, brk, j)})
+                            s_ending.SetValue(line, s_wrap)
+                            Using g = rtb.CreateGraphics()
+                                s_recalcLine.Invoke(s_getLine.Invoke(doc, New Object() {ln + 1}), New Object() {g, doc})
+                            End Using
+                            wrapped = True
+                            Exit For
+                        ElseIf s(j) = " "c Then
+                            brk = j + 1
                         ElseIf s(j) = ChrW(&HFFFC) AndAlso m_pics.Count > 0 Then
                             Dim k = PicKey(CInt(s_l2c.Invoke(doc, New Object() {line, j})))
                             If k IsNot Nothing Then
@@ -414,8 +439,8 @@ Namespace AxATX45Lib
                     Next
                 End If
                 y += CInt(s_lineHeight.GetValue(line))
-            Next
-            If m_pics.Count > 0 AndAlso CInt(s_docHeight.GetValue(doc)) <> CInt(s_lineY.GetValue(line)) + CInt(s_lineHeight.GetValue(line)) Then
+            End While
+            If (m_pics.Count > 0 OrElse wrapped) AndAlso CInt(s_docHeight.GetValue(doc)) <> CInt(s_lineY.GetValue(line)) + CInt(s_lineHeight.GetValue(line)) Then
                 s_docHeight.SetValue(doc, CInt(s_lineY.GetValue(line)) + CInt(s_lineHeight.GetValue(line)))
                 s_scrollBars.Invoke(rtb, Nothing)
             End If
@@ -1361,6 +1386,13 @@ Namespace AxATX45Lib
         Private Function RowCells(r As Integer) As Integer
             Dim p = m_tbl(0) + r, i = ParStart(p)
             Return m_text.Substring(i, ParEnd(p) - i).Split(vbTab(0)).Length
+        End Function
+
+        ''' <summary>The cell of the table row that internal index i falls in; -1 outside the table.</summary>
+        Private Function CellOf(i As Integer) As Integer
+            Dim p = LfBefore(i), a = ParStart(p)
+            If m_tbl Is Nothing OrElse p < m_tbl(0) OrElse p >= m_tbl(0) + m_tbl(1) Then Return -1
+            Return If(i > a AndAlso i <= m_text.Length, m_text.Substring(a, i - a).Split(vbTab(0)).Length - 1, 0)
         End Function
 
         Private Function InTable() As Boolean
