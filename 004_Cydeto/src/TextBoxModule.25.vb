@@ -139,8 +139,9 @@ Partial Module TextBoxModule
 
 #Region "Saving"
     ''' <summary>
-    ''' Writes the control's text to FileName: type 0 plain text, 5 HTML, anything else RTF
-    ''' (the control's own format). True when the file was written.
+    ''' Writes the control's text to FileName: type 0 plain text, 5 HTML (the control's, with its bold,
+    ''' italic and underline), anything else RTF (the control's own format), in the system's code page
+    ''' with no byte-order mark, as Windows writes it. True when the file was written.
     ''' </summary>
     Public Function TextBoxSave(ByVal TextBox As AxATX45Lib.AxATX45, ByVal FileName As String, ByVal FileType As Integer) As Boolean
         If TextBox Is Nothing OrElse String.IsNullOrEmpty(FileName) Then Return False
@@ -150,13 +151,13 @@ Partial Module TextBoxModule
                 Case 0
                     content = TextBox.Text
                 Case 5
-                    content = TextToHtml(TextBox.Text)
+                    content = TextBox.HtmlText
                 Case Else
                     content = TextBox.FText
             End Select
             Dim dir As String = IO.Path.GetDirectoryName(FileName)
             If Not String.IsNullOrEmpty(dir) AndAlso Not IO.Directory.Exists(dir) Then IO.Directory.CreateDirectory(dir)
-            IO.File.WriteAllText(FileName, content, System.Text.Encoding.Default)
+            IO.File.WriteAllBytes(FileName, System.Text.Encoding.Default.GetBytes(content))
             Return True
         Catch ex As Exception
             Assert(False, "TextBoxSave " & ex.Message)

@@ -1130,6 +1130,28 @@ Namespace AxATX45Lib
             End While
             flush()
         End Sub
+
+        ''' <summary>The whole text as an HTML page that LoadHtml reads back: a paragraph a line, a rule
+        ''' a page break, and b, i and u round bold, italic and underlined runs.</summary>
+        Public ReadOnly Property HtmlText As String
+            Get
+                Dim sb As New StringBuilder("<html><body>" & vbCrLf & "<p>"), i = 0
+                While i < m_text.Length
+                    Dim f = m_fmt(i), j = i + 1
+                    If m_text(i) = vbLf(0) Then
+                        sb.Append("</p>" & vbCrLf & "<p>")
+                    ElseIf m_text(i) = ChrW(12) Then
+                        sb.Append("</p>" & vbCrLf & "<hr/>" & vbCrLf & "<p>")
+                    Else
+                        While j < m_text.Length AndAlso m_text(j) <> vbLf(0) AndAlso m_text(j) <> ChrW(12) AndAlso m_fmt(j).Bold = f.Bold AndAlso m_fmt(j).Italic = f.Italic AndAlso m_fmt(j).Under = f.Under : j += 1 : End While
+                        sb.Append(If(f.Bold, "<b>", "")).Append(If(f.Italic, "<i>", "")).Append(If(f.Under, "<u>", "")).Append(Net.WebUtility.HtmlEncode(m_text.Substring(i, j - i)))
+                        sb.Append(If(f.Under, "</u>", "")).Append(If(f.Italic, "</i>", "")).Append(If(f.Bold, "</b>", ""))
+                    End If
+                    i = j
+                End While
+                Return sb.Append("</p>" & vbCrLf & "</body></html>").ToString()
+            End Get
+        End Property
 #End Region
 
 #Region "Embedded objects"

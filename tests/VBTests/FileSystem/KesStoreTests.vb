@@ -107,6 +107,28 @@ Public Class KesStoreTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsRtfAndHtmlWriteNoByteOrderMarkAndTheHtmlKeepsBold()
+        StartWithNoDocuments()
+        Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent
+        Cydeto.varModule.gDocPath = Temp("")
+        Try
+            ' File > Open of an RTF file with a bold word (fileModule.5 OpenTextFile), then File > Save As .rtf and .htm
+            Cydeto.varModule.gMDIParent = New Cydeto.ModernUI.MainForm()
+            Dim n1 = Cydeto.captureModule.CreateNewDocument()
+            Assert.True(Cydeto.fileModule.OpenTextFile(Temp("note.rtf", "{\rtf1\ansi Plain {\b bold} end\par}"), n1, "note"))
+            Dim rtf = Temp("again.rtf"), html = Temp("again.htm")
+            Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, rtf, True))
+            Assert.StartsWith("{\rtf1", System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(rtf)))
+            Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, html, True))
+            Dim written = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(html))
+            Assert.StartsWith("<html>", written)
+            Assert.Contains("<p>Plain <b>bold</b> end</p>", written)
+        Finally
+            CloseDocuments(mainWindow, docPath)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TextHighlightCircleAndCrossOutComeBackAfterSaveAsKes()
         StartWithNoDocuments()
         Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent, mode = Cydeto.varModule.gTextHighlightMode
