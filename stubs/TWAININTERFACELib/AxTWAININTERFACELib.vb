@@ -1,10 +1,11 @@
 ' Stands in for the TWAIN scanner ActiveX control (AxTWAININTERFACELib.AxTWAINInterface). There is
 ' no scanner: the one source is a folder on this machine that acts as a sheet feeder. Its path is
 ' the environment variable WELNEMEX_SCAN_FOLDER, or else "Welnemex Scanner" in the user's documents
-' folder. Acquire takes the first image file there (by name), writes it as a TIFF to FileName and
-' moves the original into the folder's "fed" subfolder, raising ScanStarted, ScanPercentDone and
-' ScanDone on the UI thread; with no file left there is no paper, and the scan fails (ScanFailed).
-' The settings the callers make are held and read back.
+' folder. Acquire takes the first image file there (by name), writes it as a TIFF to FileName (in
+' colour when PixelType asks for it, else in black and white, at Resolution) and moves the original
+' into the folder's "fed" subfolder, raising ScanStarted, ScanPercentDone and ScanDone on the UI
+' thread; with no file left there is no paper, and the scan fails (ScanFailed). The other settings
+' the callers make are held and read back.
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Drawing.Imaging
@@ -33,17 +34,18 @@ Namespace TWAININTERFACELib
         End Function
 
         ''' <summary>
-        ''' Takes the next sheet: writes it to target (TIFF, unless target ends in .jpg/.png/.bmp)
-        ''' and moves it to the "fed" subfolder. False when there is no sheet.
+        ''' Takes the next sheet: writes it to target (TIFF, in colour or black and white, with the
+        ''' resolution when one is given; unless target ends in .jpg/.png/.bmp) and moves it to the
+        ''' "fed" subfolder. False when there is no sheet.
         ''' </summary>
-        Public Shared Function Feed(target As String) As Boolean
+        Public Shared Function Feed(target As String, Optional color As Boolean = True, Optional resolution As Integer = 0) As Boolean
             Dim sheet = NextSheet()
             If sheet Is Nothing OrElse String.IsNullOrEmpty(target) Then Return False
             target = target.Replace("\"c, Path.DirectorySeparatorChar) ' GDI+ Save does not see MONO_IOMAP
             Using img = Image.FromFile(sheet), bmp As New Bitmap(img)
                 Dim ext = Path.GetExtension(target).ToLowerInvariant()
                 Dim fmt = If(ext = ".jpg" OrElse ext = ".jpeg", ImageFormat.Jpeg, If(ext = ".png", ImageFormat.Png, If(ext = ".bmp", ImageFormat.Bmp, ImageFormat.Tiff)))
-                bmp.Save(target, fmt)
+                If fmt.Equals(ImageFormat.Tiff) Then WriteTiff(bmp, target, color, resolution) Else bmp.Save(target, fmt)
             End Using
             Dim fed = Path.Combine(Folder, "fed")
             Directory.CreateDirectory(fed)
@@ -52,6 +54,38 @@ Namespace TWAININTERFACELib
             File.Move(sheet, dest)
             Return True
         End Function
+
+        ''' <summary>
+        ''' A scanner's TIFF: 24-bit RGB, or 1 bit with the dark pixels black, and its resolution
+        ''' (libgdiplus writes neither a 1-bit TIFF nor the resolution).
+        ''' </summary>
+        Private Shared Sub WriteTiff(bmp As Bitmap, target As String, color As Boolean, resolution As Integer)
+            Dim w = bmp.Width, h = bmp.Height
+            Dim data = bmp.LockBits(New Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
+            Dim px(data.Stride * h - 1) As Byte
+            Runtime.InteropServices.Marshal.Copy(data.Scan0, px, 0, px.Length)
+            bmp.UnlockBits(data)
+            Using t = Tiff.Open(target, "w")
+                t.SetField(TiffTag.IMAGEWIDTH, w) : t.SetField(TiffTag.IMAGELENGTH, h) : t.SetField(TiffTag.ROWSPERSTRIP, h)
+                t.SetField(TiffTag.BITSPERSAMPLE, If(color, 8, 1)) : t.SetField(TiffTag.SAMPLESPERPIXEL, If(color, 3, 1))
+                t.SetField(TiffTag.PHOTOMETRIC, If(color, Photometric.RGB, Photometric.MINISBLACK))
+                t.SetField(TiffTag.PLANARCONFIG, PlanarConfig.CONTIG)
+                If resolution > 0 Then t.SetField(TiffTag.XRESOLUTION, resolution) : t.SetField(TiffTag.YRESOLUTION, resolution) : t.SetField(TiffTag.RESOLUTIONUNIT, ResUnit.INCH)
+                Dim row(If(color, w * 3, (w + 7) \ 8) - 1) As Byte
+                For y = 0 To h - 1
+                    Array.Clear(row, 0, row.Length)
+                    For x = 0 To w - 1
+                        Dim o = y * data.Stride + x * 4
+                        If color Then
+                            row(x * 3) = px(o + 2) : row(x * 3 + 1) = px(o + 1) : row(x * 3 + 2) = px(o)
+                        ElseIf (px(o + 2) * 30 + px(o + 1) * 59 + px(o) * 11) \ 100 >= 128 Then
+                            row(x >> 3) = row(x >> 3) Or CByte(&H80 >> (x And 7))
+                        End If
+                    Next
+                    t.WriteScanline(row, y)
+                Next
+            End Using
+        End Sub
     End Class
 
 End Namespace
@@ -118,7 +152,7 @@ Namespace AxTWAININTERFACELib
             Later(Sub()
                       Dim ok As Boolean
                       Try
-                          ok = TWAININTERFACELib.SheetFeeder.Feed(FileName)
+                          ok = TWAININTERFACELib.SheetFeeder.Feed(FileName, PixelType = 2, Resolution)
                       Catch ex As Exception
                           ok = False
                       End Try
