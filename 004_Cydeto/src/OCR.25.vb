@@ -74,10 +74,15 @@ L0:
         If rdgPage IsNot Nothing AndAlso BkgdNumOcrPage > 0 AndAlso OcrPage(BkgdNumOcrPage) IsNot Nothing Then
             If autorotateangle <> 0 Then Logtime("ProcessQueue: page turned " & CStr(autorotateangle) & " degrees")
             SaveBkgdOCRPage(rdgPage)
+            ' The colour-compress task: the colour copy (at the size the colour picture is shown, half the
+            ' scan's) is kept with the page as its colour picture.
+            If item.TaskEnables(ColorCompTask) AndAlso FileExists(item.ColorFileName) AndAlso BkgdImgControlOpenFileCommand(item.ColorFileName) Then _
+                ColorProcessorCompressImage(item.Index, Nothing, frmInvisibleControls.BackgroundImageControl, Nothing, rdgPage)
             With Document(item.Index)
                 If .CurrentPage Is rdgPage Then
                     If .NumOcrPage <> 0 Then ReleaseOCRPage(item.Index)
                     LoadDocumentOCRPage(item.Index, rdgPage)
+                    If PageContainsColorInfo(rdgPage) And Not bLoadColorAsBlackAndWhite Then ImgControlLoadCompressedColorPicture(item.Index, rdgPage, OcrPage(.NumOcrPage), False)
                     .bOCRPageDirty = True
                     If item.Index = ActiveDocumentTag() Then
                         ResetReadingString(True)

@@ -87,7 +87,9 @@ Public Module ProgramState
             captureModule.Document = Nothing
             Bridge = New ModernUI.O3Bridge()
             Bridge.InitO3Bridge(window.MenuBar)
-            ' The rest of O3RampInit: the word lists, and past the licence check the interface state.
+            ' The rest of O3RampInit: the product's kind as its load actions find it (with nothing in the
+            ' registry, the demo: a colour scan station), the word lists, and past the licence check the interface state.
+            ProductControlModule.CheckProductID()
             Cydeto.My.MyProject.Forms.frmVocabularyLists.VLLoadLists(True)
             StateModule.InitGUIState()
             ModernUI.SplashScreen.CloseSplashScreen()

@@ -8,12 +8,12 @@ Namespace ImageTests
     <Collection("WinForms")>
     Public Class ScanMenuTests
 
-        ''' <summary>A white page with two lines of black text (the second with a blank to fill in after it), as a 300 dpi scan would hold, laid in the feeder.</summary>
-        Private Shared Sub FeedPage(Optional blank As Boolean = False)
+        ''' <summary>A white page with two lines of black text (the first red if asked, the second with a blank to fill in after it), as a 300 dpi scan would hold, laid in the feeder.</summary>
+        Private Shared Sub FeedPage(Optional blank As Boolean = False, Optional red As Boolean = False)
             Dim feeder = Environment.GetEnvironmentVariable("WELNEMEX_SCAN_FOLDER")
             Using bmp As New Bitmap(1400, 500), g = Graphics.FromImage(bmp), f As New Font(FontFamily.GenericSansSerif, 48)
                 g.Clear(Color.White)
-                g.DrawString("HELLO WORLD", f, Brushes.Black, 60, 60)
+                g.DrawString("HELLO WORLD", f, If(red, Brushes.Red, Brushes.Black), 60, 60)
                 g.DrawString("Reading machine", f, Brushes.Black, 60, 260)
                 If blank Then g.FillRectangle(Brushes.Black, 700, 330, 500, 4)
                 bmp.Save(Path.Combine(feeder, "page" & Directory.GetFiles(feeder).Length & ".png"), ImageFormat.Png)
@@ -21,10 +21,10 @@ Namespace ImageTests
         End Sub
 
         ''' <summary>Scans the pages laid in the feeder (Scan > New Scan) and waits for them to be recognized; returns the document.</summary>
-        Private Shared Function Scan(Optional pages As Integer = 1, Optional blank As Boolean = False) As frmChildDoc
+        Private Shared Function Scan(Optional pages As Integer = 1, Optional blank As Boolean = False, Optional red As Boolean = False) As frmChildDoc
             ProgramState.MainWindow()
             For i = 1 To pages
-                FeedPage(blank)
+                FeedPage(blank, red)
             Next
             ProgramState.Bridge.NewScan()
             Assert.True(ProgramState.Pump(Function() fileModule.ActiveDocumentTag() > 0 AndAlso OCR.nVWords >= 4 AndAlso
@@ -42,6 +42,19 @@ Namespace ImageTests
             Dim doc = Scan()
             Assert.Equal("HELLO WORLD Reading machine", Words(doc))
             Assert.True(doc.IsDisplayingPicture())
+        End Sub
+
+        <Fact>
+        Public Sub UseColorKeepsTheScannedPageInColour()
+            ProgramState.MainWindow()
+            ProgramState.Bridge.ToggleColorScan() ' Scan > Use Color
+            Try
+                Dim doc = Scan(red:=True)
+                Assert.True(doc.CurrentPage.ContainsColorJPEG) ' the colour picture is kept with the page
+                Assert.True(doc.bDisplayingColor)
+            Finally
+                ProgramState.Bridge.ToggleColorScan()
+            End Try
         End Sub
 
         <Fact>
