@@ -74,6 +74,10 @@ Namespace Resources
             Dim ask As String = Msg(9281) & CStr(20) & Msg(9262) & Msg(9283) & "abc" & "'?"
             Assert.Contains(" 20 characters. Do you want to use 'abc'?", ask)
             Assert.Equal(1, ask.Count(Function(c) c = "?"c))
+            ' frmButtonSetName asks 10357 only in load mode, where OK loads the set; DeleteFootnote asks
+            ' 8835 before a bubble note is deleted.
+            Assert.Contains("load the toolbar set", Msg(10357))
+            Assert.Contains("delete this bubble note", Msg(8835))
         End Sub
 
     End Class
