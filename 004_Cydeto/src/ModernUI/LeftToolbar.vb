@@ -425,6 +425,8 @@ Partial Public Class LeftToolbar : Inherits Panel
 
             Delete = New ToolStripMenuItem(GetMsg(2076))
             WireUpTSI(Delete)
+            AddHandler Delete.Click, AddressOf onDelete
+            Items.Add(Delete)
         End Sub
 
         Private Sub onDelete(sender As Object, args As EventArgs)

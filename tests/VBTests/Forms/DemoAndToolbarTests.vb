@@ -41,6 +41,24 @@ Namespace Forms
                 Xunit.Assert.Equal(wide, template.SpansRow)
             Next
         End Sub
+
+        ''' <summary>Delete on a tool's right-click menu takes the tool off the toolbar (and out of the set saved from it).</summary>
+        <Fact>
+        Public Sub ToolMenuDeleteTakesTheToolOff()
+            Dim mf = ProgramState.MainWindow()
+            Dim toolbar = mf.LeftReadToolbar
+            Try
+                ' A right click on the tool, as the tool's own message handling gets it (WM_CONTEXTMENU).
+                Dim tool = toolbar.GetImageButton(modToolButtons.ToolbarButtonType.Highlights)
+                Dim at = tool.PointToScreen(System.Drawing.Point.Empty)
+                GetType(System.Windows.Forms.Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tool, {System.Windows.Forms.Message.Create(tool.Handle, &H7B, tool.Handle, New IntPtr(at.X Or (at.Y << 16)))})
+                toolbar.ToolMenu.Items.OfType(Of System.Windows.Forms.ToolStripItem)().Single(Function(i) i.Text = GetMsg(2076)).PerformClick()
+                Xunit.Assert.DoesNotContain(modToolButtons.ToolbarButtonType.Highlights, toolbar.GetToolTypeList())
+            Finally
+                toolbar.ToolMenu.Close()
+                ModernToolbarSet.LoadToolbarSetFromName(mf, ModernToolbarSet.DefaultToolbarSetName)
+            End Try
+        End Sub
     End Class
 
 End Namespace
