@@ -1,12 +1,17 @@
 #!/usr/bin/env bash
 # Builds every part (Welnemex.sln) and runs all xunit tests under Mono; the last line reads "N passed, N failed".
+# Each test assembly runs in a fresh folder of its own for HOME, Mono's registry (MONO_REGISTRY_PATH) and TMPDIR,
+# so no run reads what the machine or an earlier run left there, and none leaves anything there.
 set -uo pipefail
 cd "$(dirname "$0")/.."
 dotnet build Welnemex.sln -c Release -nologo -v:q || { echo "0 passed, 1 failed"; exit 1; }
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 passed=0; failed=0
 for dll in tests/*/bin/Release/net48/*Tests.dll; do
-  out=$(cd "$(dirname "$dll")" && MONO_IOMAP=all timeout 1500 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
+  w=$(mktemp -d); mkdir "$w/home" "$w/registry" "$w/tmp"
+  out=$(cd "$(dirname "$dll")" && env -u XDG_CONFIG_HOME -u XDG_DATA_HOME HOME="$w/home" MONO_REGISTRY_PATH="$w/registry" \
+    TMPDIR="$w/tmp" MONO_IOMAP=all timeout 1500 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
+  rm -rf "$w"
   echo "$out"
   line=$(grep -E 'Total: [0-9]+' <<<"$out" | tail -1)
   if [ -z "$line" ]; then failed=$((failed + 1)); continue; fi
