@@ -63,14 +63,16 @@ Public Module ProgramState
             SpecialFolder.gCommonSettingsFile = Path.Combine(SpecialFolder.gCommonDocPath, "DALNELIO\K3000CommonSettings.k3s")
             varModule.gTransLanguage = "English"
             varModule.GetProductLanguage()
+            ' The installer's part, as the start script does it: the common files beside the program and the
+            ' all-users data folder (of this test run) in the registry, and the bibliography formats in that folder.
+            Using installed = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(varModule.strRegInstallKeyName)
+                installed.SetValue(varModule.strRegInstallKeyValueCommonFilesPath, varModule.gStartPath & "\Common Files\")
+                installed.SetValue(varModule.strRegInstallKeyValueCommonAppDataFolder, Path.Combine(user, "ProgramData"))
+            End Using
+            FileIO.FileSystem.CopyDirectory(Path.Combine(varModule.gStartPath, "BibliographyFormats"), Path.Combine(user, "ProgramData", "DALNELIO", "Welnemex 3000", "BibliographyFormats"))
             varModule.SetFixedPaths()
             varModule.gDocumentDirectory = Path.Combine(user, "Documents")
             varModule.gSettingsDirectory = Path.Combine(user, "Settings")
-            varModule.gAllUserAppData = Path.Combine(user, "ProgramData")
-            ' The installer's part, as the start script does it: the bibliography formats in the all-users folder.
-            FileIO.FileSystem.CopyDirectory(Path.Combine(varModule.gStartPath, "BibliographyFormats"), Path.Combine(user, "ProgramData", "DALNELIO", "Welnemex 3000", "BibliographyFormats"))
-            ' The common files beside the program, where the start script's registry value points.
-            varModule.CommonDALNELIOFilesLoc = varModule.gStartPath & "\Common Files\"
             varModule.gLogFileName = ""
             AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
                                                                 Try

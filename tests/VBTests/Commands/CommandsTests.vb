@@ -17,6 +17,8 @@ Namespace CommandsTests
         Private ReadOnly mainWindow As New Form()
 
         Public Sub New()
+            ' The program as started (its paths and the user's settings), with a form of the test's own as the main window.
+            ProgramState.MainWindow()
             varModule.bPreventGUIUpdates = True
             varModule.gMDIParent = mainWindow
             doc.Tag = 1
@@ -73,7 +75,6 @@ Namespace CommandsTests
 
         <Fact>
         Public Sub SavePageRangeShowsAgainAfterAReversedRangeHidItAndLeavesTheMainWindowEnabled()
-            ProgramState.Started()
             doc.TextBox1.Text = "One" & TextBoxModule.PAGE_BREAK_CHAR & "Two"
             mainWindow.Show()
             Dim showings As Integer

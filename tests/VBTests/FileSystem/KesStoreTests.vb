@@ -19,7 +19,7 @@ Public Class KesStoreTests
 
     ' Starts the program's state with no document open.
     Private Sub StartWithNoDocuments()
-        ProgramState.Started()
+        ProgramState.MainWindow()
         Cydeto.varModule.bPreventGUIUpdates = True
         Cydeto.varModule.SetTempPath()
         Cydeto.captureModule.Document = New Cydeto.frmChildDoc(0) {}

@@ -12,7 +12,7 @@ Namespace Forms
         Private ReadOnly doc As New frmChildDoc()
 
         Public Sub New()
-            ProgramState.Started()
+            ProgramState.MainWindow()
             varModule.bPreventGUIUpdates = True
             doc.Tag = 1
             doc.DALNELIOFile = New AxFILESYSTEMLib.AxPageManager().CreateNewFile()

@@ -22,7 +22,7 @@ Namespace Forms
         ''' Needs apertium-en-es and libexttextcat-data.</summary>
         <Fact>
         Public Sub AutomaticTranslatesOnlyTextInAnotherLanguage()
-            ProgramState.Started()
+            ProgramState.MainWindow()
             varModule.gFontName = "Arial" : varModule.gFontSize = 12   ' the text boxes take the program's font
             Dim voices = GetType(ttsModule).GetField("arrVoiceProps", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
             Dim installed = voices.GetValue(Nothing)

@@ -16,7 +16,7 @@ Namespace Handlers
         Private ReadOnly doc As New frmChildDoc()
 
         Public Sub New()
-            ProgramState.Started()
+            ProgramState.MainWindow()
             varModule.bPreventGUIUpdates = True
             ' Document 1 is the active one (the fallback of ActiveDocumentTag with no MDI parent).
             doc.Tag = 1
