@@ -1462,7 +1462,7 @@ namespace DALNELIO.CLTSAccessor
                         {
                             zip[0].ExtractWithPassword(fs, "ZIP_PASSWORD_PLACEHOLDER");
                         }
-                        catch (ZipException ex) when (IsWrongPassword(ex) && !string.IsNullOrEmpty(bwo.Password))
+                        catch (Exception ex) when (IsWrongPassword(ex) && !string.IsNullOrEmpty(bwo.Password))
                         {   // zipped with the file's own password
                             fs.SetLength(0);
                             fs.Position = 0;
@@ -1471,7 +1471,7 @@ namespace DALNELIO.CLTSAccessor
                     }
                 }
             }
-            catch (ZipException ex) when (IsWrongPassword(ex) && bwo.Password != null)
+            catch (Exception ex) when (IsWrongPassword(ex) && bwo.Password != null)
             {
                 m_ErrorID = "CLTFSGTFLERR";
                 m_ErrorMsg = (bwo.Password.Length == 0) ? "NEED_PASSWORD" : "INCORRECT_DALNELIO_PASSWORD";
@@ -1502,10 +1502,11 @@ namespace DALNELIO.CLTSAccessor
             Logger.LogInfo("CLTSAccessor.BgWorker_DoGet end. {0}", bwo.ToString());
         }
 
-        // A wrong ZipCrypto password passes the one-byte check 1 time in 256 and then fails the CRC.
-        private static bool IsWrongPassword(ZipException ex)
+        // A wrong ZipCrypto password passes the one-byte check 1 time in 256 and then fails the CRC,
+        // or the inflation of what it decrypted.
+        private static bool IsWrongPassword(Exception ex)
         {
-            return ex is BadPasswordException || ex is BadCrcException;
+            return ex is BadPasswordException || ex is BadCrcException || ex is Ionic.Zlib.ZlibException;
         }
 
         private void BgWorker_RunWorkerCompleted(object i_sender, RunWorkerCompletedEventArgs i_eventArg)
