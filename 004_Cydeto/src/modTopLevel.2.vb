@@ -135,22 +135,27 @@ Partial Module modTopLevel
         CreateStickyOrTextOrVoiceNote(ActiveDocumentTag(), 4)
     End Sub
 
-    ''' <summary>Writes a teacher (bubble) note on the selection; the note is stored as a footnote holding the encoded bubble note.</summary>
+    ''' <summary>Writes a teacher (bubble) note on the selection, or edits the one whose anchor is selected; the note is stored as a footnote holding the encoded bubble note.</summary>
     Public Sub DoTeacherNoteClick()
         Dim tag As Short = ActiveDocumentTag()
         If tag <= 0 OrElse Not FeatureLocks.gTTBubbleEditEnabled Then Exit Sub
         StopIfReading()
-        Dim note As New BubbleNote()
-        ' The selected word is the note's keyword (the anchor readers click).
-        If Document(tag).IsDisplayingText() Then note.strKeyword = Trim(Document(tag).TextBox.SelText)
+        Dim n As Short = If(gSelectedFootnoteID > 0, NoteIndexOfID(tag, CShort(gSelectedFootnoteID)), 0S)
+        Dim note As BubbleNote = If(n > 0, DecodeBubbleNote(Document(tag).GetNoteText(n), ""), Nothing)
+        If note Is Nothing Then
+            n = 0
+            note = New BubbleNote()
+            ' The selected word is the note's keyword (the anchor readers click).
+            If Document(tag).IsDisplayingText() Then note.strKeyword = Trim(Document(tag).TextBox.SelText)
+        End If
         Dim edit As New frmTeacherNoteEdit()
-        AddHandler edit.NoteSaved, Sub(saved As BubbleNote) SaveTeacherNote(tag, saved)
+        AddHandler edit.NoteSaved, Sub(saved As BubbleNote) SaveTeacherNote(tag, n, saved)
         edit.EditNote(note)
     End Sub
 
-    Private Sub SaveTeacherNote(ByVal tag As Short, ByVal note As BubbleNote)
+    Private Sub SaveTeacherNote(ByVal tag As Short, ByVal n As Short, ByVal note As BubbleNote)
         If tag <= 0 OrElse Document(tag) Is Nothing Then Exit Sub
-        Dim n As Short = NewNoteRecord(tag)
+        If n <= 0 Then n = NewNoteRecord(tag) Else Document(tag).MarkDirty()
         Document(tag).SetNoteText(n, EncodeBubbleNote(note))
         If Document(tag).IsDisplayingPicture Then AnnotateNotes(tag)
     End Sub

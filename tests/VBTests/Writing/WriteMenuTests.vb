@@ -77,6 +77,23 @@ Namespace WritingTests
             Assert.True(Highlight.FootnoteIsOpen(doc.Tag))
         End Sub
 
+        ''' <summary>Edit Bubble Note on a note's selected anchor opens that note and saving replaces it (issue 42).</summary>
+        <Fact>
+        Public Sub EditBubbleNoteChangesTheNoteOfTheSelectedAnchor()
+            Dim doc = NewDraft("See the map.")
+            SelectWord(doc, "map")
+            For Each said In {"A drawing of land.", "A plan."}
+                ProgramState.Bridge.AddBubbleNote()
+                Dim edit = Application.OpenForms.OfType(Of frmTeacherNoteEdit)().Single()
+                If doc.GetNumNotes() = 1 Then Assert.Equal("A drawing of land.", edit.txtMain.Text)
+                edit.txtMain.Text = said
+                edit.cmdOK.PerformClick()
+                Highlight.SelectFootnote(doc.Tag, doc.GetNoteIdent(1), True) ' a click on the note's anchor
+            Next
+            Assert.Equal(1, doc.GetNumNotes())
+            Assert.Equal("A plan.", modBubbleNote.DecodeBubbleNote(doc.GetNoteText(1), "").strHelp)
+        End Sub
+
         ''' <summary>Selects the first occurrence of word in the document's text.</summary>
         Private Shared Sub SelectWord(doc As frmChildDoc, word As String)
             doc.TextBox.SelStart = doc.TextBox.Text.IndexOf(word)
