@@ -1648,6 +1648,8 @@ Namespace AxATX45Lib
                 Dim i = Math.Min(rtb.GetCharIndexFromPosition(e.Location), m_text.Length)
                 If i < SS OrElse i > SS + SL Then SelectInt(i, i) : m_anchor = i
             End If
+            ' Mono moves the caret on the press but tells of it only on the release, after Click: it is taken now.
+            If e.Button = MouseButtons.Left Then TakeSel()
             RaiseEvent MouseDownEvent(Me, New _DATX45Events_MouseDownEvent(Btn(e.Button), ShiftState(), e.X, e.Y))
         End Sub
 

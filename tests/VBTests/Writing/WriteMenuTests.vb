@@ -94,6 +94,26 @@ Namespace WritingTests
             Assert.Equal("A plan.", modBubbleNote.DecodeBubbleNote(doc.GetNoteText(1), "").strHelp)
         End Sub
 
+        ''' <summary>One click on a bubble note's anchor selects its note, one on plain text clears it (issue 42).</summary>
+        <Fact>
+        Public Sub OneClickSelectsTheBubbleNoteOfTheAnchorClicked()
+            Dim doc = NewDraft("See the map.")
+            SelectWord(doc, "map")
+            ProgramState.Bridge.AddBubbleNote()
+            Dim edit = Application.OpenForms.OfType(Of frmTeacherNoteEdit)().Single()
+            edit.txtMain.Text = "A plan."
+            edit.cmdOK.PerformClick()
+            Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
+            For Each click In {(1, -1), (9, doc.GetNoteIdent(1)), (1, -1)} ' the character clicked, the note then selected
+                Dim at = box.GetPositionFromCharIndex(click.Item1) + New Size(2, 4)
+                For Each msg In {&H201, &H202} ' WM_LBUTTONDOWN, WM_LBUTTONUP
+                    GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(1), New IntPtr(at.X Or (at.Y << 16)))})
+                Next
+                Application.DoEvents()
+                Assert.Equal(click.Item2, varModule.gSelectedFootnoteID)
+            Next
+        End Sub
+
         ''' <summary>Selects the first occurrence of word in the document's text.</summary>
         Private Shared Sub SelectWord(doc As frmChildDoc, word As String)
             doc.TextBox.SelStart = doc.TextBox.Text.IndexOf(word)
