@@ -241,6 +241,7 @@ Namespace FILESYSTEMLib
 
         Public Sub CopyRTFTextToPage(fileName As String, Optional deleteAfter As Boolean = False)
             Rtf = ReadIn(fileName, deleteAfter)
+            Ascii = Nothing ' the page's text is now this RTF; a plain text held before it is stale
         End Sub
         Public Function CopyRTFTextFromPage() As String
             Return WriteOut(Rtf, ".rtf")

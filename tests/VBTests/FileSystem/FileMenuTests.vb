@@ -129,6 +129,21 @@ Namespace FileSystem
         End Sub
 
         <Fact>
+        Public Sub SaveAsTextOfAnEditedKesDocumentKeepsTheTypedWord()
+            ProgramState.MainWindow()
+            Dim kes = ProgramState.UserFile("story.kes"), txt = ProgramState.UserFile("story-again.txt")
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("story.txt", "Once upon a time."))
+            fileModule.SaveFileAs(fileModule.ActiveDocumentTag(), kes, True)
+            ProgramState.Bridge.CloseDoc()
+            Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(kes), frmChildDoc)
+            doc.TextBox.Text &= " Zebra"
+            ProgramState.Bridge.SaveDoc()
+            fileModule.SaveFileAs(doc.Tag, txt, True)
+            Assert.Contains("Zebra", File.ReadAllText(txt))
+            Assert.Contains("Zebra", doc.TextBox.Text)
+        End Sub
+
+        <Fact>
         Public Sub JoinAppendsOneFileToAnother()
             ProgramState.MainWindow()
             Dim first = ProgramState.UserFile("first.txt", "Chapter one.")
