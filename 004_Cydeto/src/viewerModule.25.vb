@@ -22,7 +22,9 @@ Partial Module viewerModule
                     .SubDocumentType = Mode
                     .SizeDocControls()
                     .imgClose.Visible = True
-                    .Activate()
+                    ' Mono raises Leave on the focused control of an active child activated again (the
+                    ' column notes table, which keeps the focus and gets no Enter).
+                    If .MdiParent Is Nothing OrElse .MdiParent.ActiveMdiChild IsNot Document(FirstTag) Then .Activate()
                 End With
             Case Else
                 If SecondTag <= 0 OrElse SecondTag = FirstTag OrElse Document(SecondTag) Is Nothing Then

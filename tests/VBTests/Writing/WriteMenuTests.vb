@@ -184,6 +184,17 @@ Namespace WritingTests
             Assert.Contains("<MainIdea>apple</MainIdea><SubIdea>red fruit</SubIdea><Others>sweet</Others>", File.ReadAllText(notes))
         End Sub
 
+        ''' <summary>Column notes opened from a file (Tools > Column Notes > Open) keep the focus as
+        ''' the table's own, so the first right click shows the table's items (issue 42).</summary>
+        <Fact>
+        Public Sub ColumnNotesOpenedFromAFileHaveTheTablesRightClickItems()
+            ProgramState.MainWindow()
+            ProgramState.WhenFileDialogShown(ProgramState.UserFile("opened.k3c", "<?xml version=""1.0""?><!--Welnemex 3000 Column Notes File--><ColumnNote><Colnames><Name0>Term</Name0><Name1>Definition</Name1><Name2>Notes</Name2></Colnames><Colnum>3</Colnum><ColnoteRatio>0.35</ColnoteRatio><Colwidth><Width0>0.2</Width0><Width1>0.6666666</Width1><Width2>1</Width2></Colwidth><Ideas><Idea1><MainIdea>apple</MainIdea><SubIdea>fruit</SubIdea><Others>red</Others></Idea1></Ideas></ColumnNote>"))
+            ProgramState.Bridge.OpenColumnNotes()
+            Assert.Contains("apple", captureModule.Document(fileModule.ActiveDocumentTag()).noteTextBox.Text)
+            Assert.True(varModule.gColumnNoteGetFocus AndAlso varModule.gHideShowThirdCol)
+        End Sub
+
         <Fact>
         Public Sub BibliographyIsGeneratedFromTheEntries()
             Dim doc = NewDraft("My report.")
