@@ -248,6 +248,7 @@ Namespace FILESYSTEMLib
         End Function
         Public Sub CopyASCIITextToPage(fileName As String, Optional deleteAfter As Boolean = False)
             Ascii = ReadIn(fileName, deleteAfter)
+            Rtf = Nothing ' likewise, an RTF held before this plain text is stale
         End Sub
         Public Function CopyASCIITextFromPage() As String
             Return WriteOut(Ascii, ".txt")
