@@ -161,9 +161,9 @@ Namespace ModernControls
             End If
         End Sub
 
-        ''' <summary>Raises Click only while EnableClick is True; a default/cancel button also sets the form's DialogResult.</summary>
+        ''' <summary>Raises Click only while EnableClick is True and not for a mouse button other than the left; a default/cancel button also sets the form's DialogResult.</summary>
         Protected Overrides Sub OnClick(e As EventArgs)
-            If Not _enableClick Then Return
+            If Not _enableClick OrElse (TypeOf e Is MouseEventArgs AndAlso DirectCast(e, MouseEventArgs).Button <> MouseButtons.Left) Then Return
             MyBase.OnClick(e)
             If DialogResult <> DialogResult.None Then
                 Dim f = FindForm()
