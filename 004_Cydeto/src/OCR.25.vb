@@ -47,8 +47,8 @@ L0:
         If item.TaskEnables Is Nothing OrElse Not item.TaskEnables(RecognizeTask) Then Return False
         Dim rdgPage As Object = FindReadingPage(item.Index, item.RdgPageNum)
         If rdgPage Is Nothing OrElse Not rdgPage.ContainsTextPicture Then Return False
-        Dim picFile As String = item.ColorFileName
-        If String.IsNullOrEmpty(picFile) OrElse Not FileExists(picFile) Then picFile = rdgPage.CopyTextPictureFromPage()
+        ' The page's own picture is read, not the colour copy (half its size), so the words lie where they lie on the page.
+        Dim picFile As String = rdgPage.CopyTextPictureFromPage()
         If String.IsNullOrEmpty(picFile) OrElse Not FileExists(picFile) Then Return False
         If BkgdNumOcrPage <> 0 Then ReleaseBkgdOCRPage()
         BkgdNumOcrPage = CreateOCRPage()

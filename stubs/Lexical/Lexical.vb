@@ -8,6 +8,7 @@ Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports DICTIONARYLib
+Imports BitMiracle.LibTiff.Classic
 
 Namespace LEXICALINTERFACELib
 
@@ -147,6 +148,7 @@ Namespace IMAGEPROCESSORLib
     Public Class AUTOMATIONFILTER
         Private ReadOnly m_params As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
         Private m_result As Bitmap
+        Private m_resolution As SizeF ' of the page given, which the result keeps
         Public ReadOnly Property Name As String
 
         Friend Sub New(name As String)
@@ -174,6 +176,7 @@ Namespace IMAGEPROCESSORLib
                         page.Save(colorFile, If(colorFile.ToLowerInvariant().EndsWith(".jpg"), ImageFormat.Jpeg, ImageFormat.Tiff))
                     End If
                     m_result = Threshold(page)
+                    m_resolution = New SizeF(img.HorizontalResolution, img.VerticalResolution)
                 End Using
             End Using
             Return True
@@ -182,7 +185,7 @@ Namespace IMAGEPROCESSORLib
         Public Function SaveResult(fileName As String) As Boolean
             If m_result Is Nothing Then Return False
             Using copy As New Bitmap(m_result) ' libgdiplus cannot write a 1 bpp TIFF
-                copy.Save(fileName, ImageFormat.Tiff)
+                TiffFile.Save(copy, fileName, m_resolution)
             End Using
             Return True
         End Function
@@ -258,14 +261,27 @@ Namespace IMAGEPROCESSORLib
         Public Sub CalcResult()
             If m_picture Is Nothing Then Return
             Dim x = Math.Max(1, Math.Min(m_picture.Width - 1, CInt(Parameter("x"))))
+            Dim res = New SizeF(m_picture.HorizontalResolution, m_picture.VerticalResolution)
             Using l = m_picture.Clone(New Rectangle(0, 0, x, m_picture.Height), m_picture.PixelFormat)
-                l.Save(CStr(Parameter("LeftFile")), ImageFormat.Tiff)
+                TiffFile.Save(l, CStr(Parameter("LeftFile")), res)
             End Using
             Using r = m_picture.Clone(New Rectangle(x, 0, m_picture.Width - x, m_picture.Height), m_picture.PixelFormat)
-                r.Save(CStr(Parameter("RightFile")), ImageFormat.Tiff)
+                TiffFile.Save(r, CStr(Parameter("RightFile")), res)
             End Using
         End Sub
     End Class
+
+    Friend Module TiffFile
+        ''' <summary>Saves a picture as a TIFF with the resolution given (none when 0), which libgdiplus leaves out.</summary>
+        Sub Save(picture As Image, fileName As String, resolution As SizeF)
+            picture.Save(fileName, ImageFormat.Tiff)
+            If resolution.Width <= 0 Then Return
+            Using t = Tiff.Open(fileName, "r+")
+                t.SetField(TiffTag.XRESOLUTION, resolution.Width) : t.SetField(TiffTag.YRESOLUTION, resolution.Height) : t.SetField(TiffTag.RESOLUTIONUNIT, ResUnit.INCH)
+                t.RewriteDirectory()
+            End Using
+        End Sub
+    End Module
 
 End Namespace
 

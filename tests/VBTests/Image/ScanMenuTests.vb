@@ -58,6 +58,20 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub UseColorShowsThePageAndItsWordsAsInBlackAndWhite()
+            Dim bw = Scan(red:=True)
+            Dim zoom = bw.DocZoomFactor, first = OCR.VirGetWordN(bw.Tag, Nothing, 1S).vRect
+            ProgramState.Bridge.ToggleColorScan() ' Scan > Use Color
+            Try
+                Dim doc = Scan(red:=True)
+                Assert.Equal(zoom, doc.DocZoomFactor) ' the page fits as the black-and-white one does
+                Assert.Equal(first, OCR.VirGetWordN(doc.Tag, Nothing, 1S).vRect) ' and its words lie where they lie on it
+            Finally
+                ProgramState.Bridge.ToggleColorScan()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ChangeUnderlyingWordReplacesTheRecognizedWord()
             Dim doc = Scan()
             doc.gSelectStartWord = 2
