@@ -45,25 +45,14 @@ Namespace ImageTests
         End Sub
 
         <Fact>
-        Public Sub UseColorKeepsTheScannedPageInColour()
-            ProgramState.MainWindow()
-            ProgramState.Bridge.ToggleColorScan() ' Scan > Use Color
-            Try
-                Dim doc = Scan(red:=True)
-                Assert.True(doc.CurrentPage.ContainsColorJPEG) ' the colour picture is kept with the page
-                Assert.True(doc.bDisplayingColor)
-            Finally
-                ProgramState.Bridge.ToggleColorScan()
-            End Try
-        End Sub
-
-        <Fact>
-        Public Sub UseColorShowsThePageAndItsWordsAsInBlackAndWhite()
+        Public Sub UseColorKeepsThePageInColourAndShowsItAndItsWordsAsInBlackAndWhite()
             Dim bw = Scan(red:=True)
             Dim zoom = bw.DocZoomFactor, first = OCR.VirGetWordN(bw.Tag, Nothing, 1S).vRect
             ProgramState.Bridge.ToggleColorScan() ' Scan > Use Color
             Try
                 Dim doc = Scan(red:=True)
+                Assert.True(doc.CurrentPage.ContainsColorJPEG) ' the colour picture is kept with the page
+                Assert.True(doc.bDisplayingColor)
                 Assert.Equal(zoom, doc.DocZoomFactor) ' the page fits as the black-and-white one does
                 Assert.Equal(first, OCR.VirGetWordN(doc.Tag, Nothing, 1S).vRect) ' and its words lie where they lie on it
             Finally

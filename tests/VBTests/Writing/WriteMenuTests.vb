@@ -82,27 +82,28 @@ Namespace WritingTests
         Public Sub EditBubbleNoteChangesTheNoteOfTheSelectedAnchor()
             Dim doc = NewDraft("See the map.")
             SelectWord(doc, "map")
-            For Each said In {"A drawing of land.", "A plan."}
-                ProgramState.Bridge.AddBubbleNote()
-                Dim edit = Application.OpenForms.OfType(Of frmTeacherNoteEdit)().Single()
-                If doc.GetNumNotes() = 1 Then Assert.Equal("A drawing of land.", edit.txtMain.Text)
-                edit.txtMain.Text = said
-                edit.cmdOK.PerformClick()
-                Highlight.SelectFootnote(doc.Tag, doc.GetNoteIdent(1), True) ' a click on the note's anchor
-            Next
+            WriteBubbleNote("A drawing of land.")
+            Highlight.SelectFootnote(doc.Tag, doc.GetNoteIdent(1), True) ' a click on the note's anchor
+            Assert.Equal("A drawing of land.", WriteBubbleNote("A plan."))
             Assert.Equal(1, doc.GetNumNotes())
             Assert.Equal("A plan.", modBubbleNote.DecodeBubbleNote(doc.GetNoteText(1), "").strHelp)
         End Sub
+
+        ''' <summary>Tools > Note > Edit Bubble Note, writing said in the editor; returns the text the editor opened with.</summary>
+        Private Shared Function WriteBubbleNote(said As String) As String
+            ProgramState.Bridge.AddBubbleNote()
+            Dim edit = Application.OpenForms.OfType(Of frmTeacherNoteEdit)().Single()
+            WriteBubbleNote = edit.txtMain.Text
+            edit.txtMain.Text = said
+            edit.cmdOK.PerformClick()
+        End Function
 
         ''' <summary>One click on a bubble note's anchor selects its note, one on plain text clears it (issue 42).</summary>
         <Fact>
         Public Sub OneClickSelectsTheBubbleNoteOfTheAnchorClicked()
             Dim doc = NewDraft("See the map.")
             SelectWord(doc, "map")
-            ProgramState.Bridge.AddBubbleNote()
-            Dim edit = Application.OpenForms.OfType(Of frmTeacherNoteEdit)().Single()
-            edit.txtMain.Text = "A plan."
-            edit.cmdOK.PerformClick()
+            WriteBubbleNote("A plan.")
             Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
             For Each click In {(1, -1), (9, doc.GetNoteIdent(1)), (1, -1)} ' the character clicked, the note then selected
                 Dim at = box.GetPositionFromCharIndex(click.Item1) + New Size(2, 4)
