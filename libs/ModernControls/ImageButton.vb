@@ -161,9 +161,9 @@ Namespace ModernControls
             End If
         End Sub
 
-        ''' <summary>Raises Click only while EnableClick is True and not for a mouse button other than the left; a default/cancel button also sets the form's DialogResult.</summary>
+        ''' <summary>Raises Click only while EnableClick is True; a default/cancel button also sets the form's DialogResult.</summary>
         Protected Overrides Sub OnClick(e As EventArgs)
-            If Not _enableClick OrElse (TypeOf e Is MouseEventArgs AndAlso DirectCast(e, MouseEventArgs).Button <> MouseButtons.Left) Then Return
+            If Not _enableClick Then Return
             MyBase.OnClick(e)
             If DialogResult <> DialogResult.None Then
                 Dim f = FindForm()
@@ -182,6 +182,8 @@ Namespace ModernControls
         End Sub
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            ' Only a press of the left button is followed by Click (and OnClick) on its release.
+            SetStyle(ControlStyles.StandardClick, e.Button = MouseButtons.Left)
             If e.Button = MouseButtons.Left AndAlso _enableClick Then _pressed = True : Invalidate()
             MyBase.OnMouseDown(e)
         End Sub
