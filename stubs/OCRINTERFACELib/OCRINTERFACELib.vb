@@ -281,7 +281,7 @@ Namespace OCRINTERFACELib
             Owner.Control.Run(Me, 3)
         End Sub
 
-        ''' <summary>Writes the recognition results to the stream, then the image (PNG) after the line "I length".</summary>
+        ''' <summary>Writes the recognition results to the stream, then the image (PNG) after the line "I length xdpi ydpi".</summary>
         Public Sub SaveToStream(stream As Object)
             Dim s = DirectCast(stream, Stream)
             Dim sb As New StringBuilder("WOCR1" & vbLf)
@@ -303,7 +303,7 @@ Namespace OCRINTERFACELib
                 sb.Append("G ").Append(r4(g)).Append(vbLf)
             Next
             Dim png As New MemoryStream()
-            If Image.Bitmap IsNot Nothing Then Image.Bitmap.Save(png, ImageFormat.Png) : sb.Append("I ").Append(png.Length).Append(vbLf)
+            If Image.Bitmap IsNot Nothing Then Image.Bitmap.Save(png, ImageFormat.Png) : sb.AppendFormat(CultureInfo.InvariantCulture, "I {0} {1} {2}", png.Length, Image.Bitmap.HorizontalResolution, Image.Bitmap.VerticalResolution).Append(vbLf)
             Dim bytes = Encoding.UTF8.GetBytes(sb.ToString())
             s.Write(bytes, 0, bytes.Length)
             png.WriteTo(s)
@@ -321,6 +321,8 @@ Namespace OCRINTERFACELib
                     Using ms As New MemoryStream(bytes, nl + 1, bytes.Length - nl - 1), img = Drawing.Image.FromStream(ms)
                         Image.Bitmap = New Bitmap(img)
                     End Using
+                    Dim f = Encoding.UTF8.GetString(bytes, textEnd, nl - textEnd).Split(" "c) ' the resolution, which the PNG loses under Mono
+                    If f.Length > 3 AndAlso f(2) <> "0" Then Image.Bitmap.SetResolution(Single.Parse(f(2), CultureInfo.InvariantCulture), Single.Parse(f(3), CultureInfo.InvariantCulture))
                     Exit Do
                 End If
                 textEnd = nl + 1
@@ -477,7 +479,9 @@ Namespace OCRINTERFACELib
             End If
             Using img = Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(fileName)))
                 If img.GetFrameCount(FrameDimension.Page) >= pageNumber Then img.SelectActiveFrame(FrameDimension.Page, pageNumber - 1)
-                Return New Bitmap(img)
+                LoadPage = New Bitmap(img)
+                If img.HorizontalResolution > 0 Then LoadPage.SetResolution(img.HorizontalResolution, img.VerticalResolution) ' which the copy drops under Mono
+                Return LoadPage
             End Using
         End Function
 
