@@ -344,15 +344,16 @@ Namespace ACCESSIBLEIMAGELib
             End Get
         End Property
 
+        ''' <summary>The scroll range: the zoomed picture's width, of which the view shows a part (0 when it fits).</summary>
         Public ReadOnly Property MaxXScroll As Integer
             Get
-                Return If(hBar.Visible, hBar.Maximum - hBar.LargeChange + 1, 0)
+                Return If(hBar.Visible, hBar.Maximum + 1, 0)
             End Get
         End Property
 
         Public ReadOnly Property MaxYScroll As Integer
             Get
-                Return If(vBar.Visible, vBar.Maximum - vBar.LargeChange + 1, 0)
+                Return If(vBar.Visible, vBar.Maximum + 1, 0)
             End Get
         End Property
 
@@ -361,7 +362,7 @@ Namespace ACCESSIBLEIMAGELib
                 Return If(hBar.Visible, hBar.Value, 0)
             End Get
             Set(value As Integer)
-                If hBar.Visible Then hBar.Value = Math.Max(0, Math.Min(value, MaxXScroll))
+                If hBar.Visible Then hBar.Value = Math.Max(0, Math.Min(value, hBar.Maximum - hBar.LargeChange + 1))
             End Set
         End Property
 
@@ -370,7 +371,7 @@ Namespace ACCESSIBLEIMAGELib
                 Return If(vBar.Visible, vBar.Value, 0)
             End Get
             Set(value As Integer)
-                If vBar.Visible Then vBar.Value = Math.Max(0, Math.Min(value, MaxYScroll))
+                If vBar.Visible Then vBar.Value = Math.Max(0, Math.Min(value, vBar.Maximum - vBar.LargeChange + 1))
             End Set
         End Property
 

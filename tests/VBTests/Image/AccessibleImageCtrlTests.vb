@@ -55,9 +55,9 @@ Public Class AccessibleImageCtrlTests
             Assert.Equal(1000, ctl.Ctlwidth)
             ctl.Zoom = 100
             Dim s = ctl.DisplayScale
-            Assert.True(ctl.MaxXScroll > 0 AndAlso ctl.MaxXScroll < CInt(1000 * s))
+            Assert.Equal(CInt(1000 * s), ctl.MaxXScroll)         ' the zoomed width, of which the view shows a part
             ctl.HorizontalScrollPos = 1000000                    ' held at the end
-            Assert.Equal(ctl.MaxXScroll, ctl.HorizontalScrollPos)
+            Assert.True(ctl.HorizontalScrollPos > 0 AndAlso ctl.HorizontalScrollPos < ctl.MaxXScroll)
             ctl.HorizontalScrollPos = 30
             ctl.VerticalScrollPos = 20
             Dim p = ctl.ImageToClient(New Point(500, 400))
