@@ -61,6 +61,29 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub TwoPageModeSplitsASpreadIntoHalvesAtItsResolution()
+            ProgramState.MainWindow()
+            ' Two pages of six lines each (with fewer lines tesseract reads each line straight across the gutter, one zone, which is not split).
+            Using bmp As New Bitmap(2400, 700), g = Graphics.FromImage(bmp), f As New Font(FontFamily.GenericSansSerif, 24)
+                g.Clear(Color.White)
+                For i = 1 To 6
+                    g.DrawString("This is line " & i & " of the left page", f, Brushes.Black, 60, 30 + 38 * i)
+                    g.DrawString("And this is line " & i & " of the right page", f, Brushes.Black, 1300, 30 + 38 * i)
+                Next
+                bmp.Save(Path.Combine(Environment.GetEnvironmentVariable("WELNEMEX_SCAN_FOLDER"), "spread.png"), ImageFormat.Png)
+            End Using
+            ProgramState.Bridge.ToggleTwoPageMode() ' Scan > Two-Page Mode
+            Try
+                ProgramState.Bridge.NewScan()
+                Assert.True(ProgramState.Pump(Function() fileModule.ActiveDocumentTag() > 0 AndAlso
+                                                  captureModule.Document(fileModule.ActiveDocumentTag()).DALNELIOFile.RootSection.Pages.Count = 2, 60000))
+                Assert.Equal(300, Imaging.GetImageDPI(captureModule.Document(fileModule.ActiveDocumentTag()).ImageControl)) ' the scan's, not 96
+            Finally
+                ProgramState.Bridge.ToggleTwoPageMode()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ChangeUnderlyingWordReplacesTheRecognizedWord()
             Dim doc = Scan()
             doc.gSelectStartWord = 2
