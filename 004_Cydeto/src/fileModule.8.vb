@@ -450,6 +450,8 @@ SaveAsDAISYFile_Error:
         ' HTML gets the text control's HTML output; every other name but RTF and Word gets plain text.
         Dim nPlainType As Short = If(FileName Like "*.htm" Or FileName Like "*.html", 5S, 0S)
 
+        FlushUserChanges(Index)
+
         With captureModule.Document(Index)
             If Not .CurrentSection Is Nothing Then
                 ' Only untitled documents with images on the current section's pages get this

@@ -128,16 +128,30 @@ Namespace FileSystem
             Assert.False(ticked)
         End Sub
 
-        <Fact>
-        Public Sub SaveAsTextOfAnEditedKesDocumentKeepsTheTypedWord()
+        ''' <summary>Makes a .kes from a .txt, opens it and types " Zebra" at its end.</summary>
+        Private Shared Function OpenKesAndTypeAWord() As frmChildDoc
             ProgramState.MainWindow()
-            Dim kes = ProgramState.UserFile("story.kes"), txt = ProgramState.UserFile("story-again.txt")
+            Dim kes = ProgramState.UserFile("story.kes")
             ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("story.txt", "Once upon a time."))
             fileModule.SaveFileAs(fileModule.ActiveDocumentTag(), kes, True)
             ProgramState.Bridge.CloseDoc()
             Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(kes), frmChildDoc)
             doc.TextBox.Text &= " Zebra"
+            Return doc
+        End Function
+
+        <Fact>
+        Public Sub SaveAsTextOfAnEditedKesDocumentKeepsTheTypedWord()
+            Dim doc = OpenKesAndTypeAWord(), txt = ProgramState.UserFile("story-again.txt")
             ProgramState.Bridge.SaveDoc()
+            fileModule.SaveFileAs(doc.Tag, txt, True)
+            Assert.Contains("Zebra", File.ReadAllText(txt))
+            Assert.Contains("Zebra", doc.TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub SaveAsTextOfAKesDocumentWithUnsavedEditsKeepsTheTypedWord()
+            Dim doc = OpenKesAndTypeAWord(), txt = ProgramState.UserFile("story-unsaved.txt")
             fileModule.SaveFileAs(doc.Tag, txt, True)
             Assert.Contains("Zebra", File.ReadAllText(txt))
             Assert.Contains("Zebra", doc.TextBox.Text)
