@@ -352,6 +352,10 @@ ErrorHandler:
         If bStillSettingUp Then Exit Sub
         HandleActivation()
     End Sub
+    ''' <summary>Raises Activated, for CloseFile when Mono leaves it out.</summary>
+    Public Sub RaiseActivated()
+        OnActivated(EventArgs.Empty)
+    End Sub
     Public Sub HandleActivation()
         On Error GoTo ErrorHandler
         Dim bReadableFile As Boolean

@@ -48,6 +48,19 @@ Namespace FileSystem
         End Sub
 
         <Fact>
+        Public Sub CloseActivatesTheDocumentLeftWithItsZoom()
+            Dim mf = ProgramState.MainWindow()
+            Dim left = ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("left.txt", "Still open."))
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("closed.txt", "Closed."))
+            Dim activated = 0
+            AddHandler left.Activated, Sub() activated += 1
+            ProgramState.Bridge.CloseDoc()
+            Assert.Same(left, mf.ActiveMdiChild)
+            Assert.Equal(1, activated)
+            Assert.Equal("100%", mf.TopReadToolbar.ZoomLevelChooser.Text)
+        End Sub
+
+        <Fact>
         Public Sub RecentDocumentOpensAgain()
             ProgramState.MainWindow()
             Dim file = ProgramState.UserFile("recent.txt", "seen before")
