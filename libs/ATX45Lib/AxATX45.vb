@@ -1649,7 +1649,9 @@ Namespace AxATX45Lib
                 If i < SS OrElse i > SS + SL Then SelectInt(i, i) : m_anchor = i
             End If
             ' Mono moves the caret on the press but tells of it only on the release, after Click: it is taken now.
-            If e.Button = MouseButtons.Left Then TakeSel()
+            ' Not on a double click's press: Mono's word runs on past the space or line break after it, and the
+            ' program selects the word itself (TextBoxDoubleClick).
+            If e.Button = MouseButtons.Left AndAlso e.Clicks = 1 Then TakeSel()
             RaiseEvent MouseDownEvent(Me, New _DATX45Events_MouseDownEvent(Btn(e.Button), ShiftState(), e.X, e.Y))
         End Sub
 

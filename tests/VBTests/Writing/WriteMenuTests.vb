@@ -115,6 +115,29 @@ Namespace WritingTests
             Next
         End Sub
 
+        ''' <summary>With the pen on, a word double-clicked at a line's end is coloured without the "." and line break after it (issue 45).</summary>
+        <Fact>
+        Public Sub PenColoursTheBareWordDoubleClicked()
+            Dim doc = NewDraft("They reached the summit." & vbCrLf & "From there")
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            Try
+                Application.DoEvents() ' the text laid out
+                Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
+                Dim at = box.GetPositionFromCharIndex(19) + New Size(2, 4)
+                For Each msg In {&H201, &H202, &H203, &H202} ' down, up, WM_LBUTTONDBLCLK, up
+                    Press(box, msg, 1, at.X Or (at.Y << 16))
+                Next
+                Assert.True(ProgramState.Pump(Function() doc.TextBox.SelStart = 17)) ' the word coloured, the caret left at its start
+                Dim yellow = ColorTranslator.FromOle(viewerModule.GetColor(14)).ToArgb()
+                SelectWord(doc, "summit")
+                Assert.Equal(yellow, doc.TextBox.FontBackColor.ToArgb())
+                SelectWord(doc, ".")
+                Assert.NotEqual(yellow, doc.TextBox.FontBackColor.ToArgb())
+            Finally
+                ProgramState.Bridge.HighlightCommonCode(True, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            End Try
+        End Sub
+
         ''' <summary>Selects the first occurrence of word in the document's text.</summary>
         Private Shared Sub SelectWord(doc As frmChildDoc, word As String)
             doc.TextBox.SelStart = doc.TextBox.Text.IndexOf(word)
@@ -279,9 +302,9 @@ Namespace WritingTests
             Assert.False(lists.Visible)
         End Sub
 
-        ''' <summary>A key as the keyboard delivers it to a control: its message, to the control's own handling.</summary>
-        Private Shared Sub Press(box As Control, msg As Integer, key As Integer)
-            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(key), IntPtr.Zero)})
+        ''' <summary>A key or mouse button as the device delivers it to a control (at the point packed in at): its message, to the control's own handling.</summary>
+        Private Shared Sub Press(box As Control, msg As Integer, key As Integer, Optional at As Integer = 0)
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(key), New IntPtr(at))})
             Application.DoEvents()
         End Sub
 
