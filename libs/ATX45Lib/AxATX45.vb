@@ -259,7 +259,8 @@ Namespace AxATX45Lib
                     If doc IsNot Nothing Then
                         Dim x1 = New Object() {i, Nothing, Nothing, 0}, x2 = New Object() {j, Nothing, Nothing, 0}
                         s_c2l.Invoke(doc, x1) : s_c2l.Invoke(doc, x2)
-                        Dim p1 = CInt(x1(3)) + 1, p2 = CInt(x2(3)) + 1
+                        ' Mono's end position is the first character left out on one line, the last one taken on the last of several.
+                        Dim p1 = CInt(x1(3)) + 1, p2 = CInt(x2(3)) + If(x1(1) Is x2(1), 1, 0)
                         ' Mono merges runs that differ only in background: the text colour carries a
                         ' trace of the background (alpha 247-254) to keep them apart.
                         Dim h = f.Back Xor (f.Back >> 8) Xor (f.Back >> 16)
