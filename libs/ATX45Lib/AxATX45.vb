@@ -259,7 +259,8 @@ Namespace AxATX45Lib
                     If doc IsNot Nothing Then
                         Dim x1 = New Object() {i, Nothing, Nothing, 0}, x2 = New Object() {j, Nothing, Nothing, 0}
                         s_c2l.Invoke(doc, x1) : s_c2l.Invoke(doc, x2)
-                        Dim p1 = CInt(x1(3)) + 1, p2 = CInt(x2(3)) + 1
+                        ' Mono's end position is the first character left out on one line, the last one taken on the last of several.
+                        Dim p1 = CInt(x1(3)) + 1, p2 = CInt(x2(3)) + If(x1(1) Is x2(1), 1, 0)
                         ' Mono merges runs that differ only in background: the text colour carries a
                         ' trace of the background (alpha 247-254) to keep them apart.
                         Dim h = f.Back Xor (f.Back >> 8) Xor (f.Back >> 16)
@@ -1649,7 +1650,9 @@ Namespace AxATX45Lib
                 If i < SS OrElse i > SS + SL Then SelectInt(i, i) : m_anchor = i
             End If
             ' Mono moves the caret on the press but tells of it only on the release, after Click: it is taken now.
-            If e.Button = MouseButtons.Left Then TakeSel()
+            ' Not on a double click's press: Mono's word runs on past the space or line break after it, and the
+            ' program selects the word itself (TextBoxDoubleClick).
+            If e.Button = MouseButtons.Left AndAlso e.Clicks = 1 Then TakeSel()
             RaiseEvent MouseDownEvent(Me, New _DATX45Events_MouseDownEvent(Btn(e.Button), ShiftState(), e.X, e.Y))
         End Sub
 
