@@ -89,11 +89,11 @@ Public Class KesStoreTests
         StartWithNoDocuments()
         Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent
         Try
-            ' File > New with a page of text, then File > Save As with the HTML type
+            ' File > New with a page, text typed on it, then File > Save As with the HTML type
             Dim n1 = Cydeto.fileModule.NewImageFile(False)
             Dim d = Cydeto.captureModule.Document(n1)
             d.CurrentPage = d.DALNELIOFile.RootSection.Pages.Add
-            d.CurrentPage.CopyASCIITextToPage(Temp("p1.txt", "Fish & chips"), True)
+            d.TextBox.Text = "Fish & chips"
             Dim target = Temp("saved.htm")
             Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, target, True))
             Assert.Contains("<p>Fish &amp; chips</p>", File.ReadAllText(target))
