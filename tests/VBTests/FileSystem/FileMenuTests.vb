@@ -141,30 +141,19 @@ Namespace FileSystem
             Assert.False(ticked)
         End Sub
 
-        ''' <summary>Makes a .kes from a .txt, opens it and types " Zebra" at its end.</summary>
-        Private Shared Function OpenKesAndTypeAWord() As frmChildDoc
+        ''' <summary>An edited .kes saved as .txt keeps the typed word, whether or not it was saved first.</summary>
+        <Theory>
+        <InlineData(True)>
+        <InlineData(False)>
+        Public Sub SaveAsTextOfAnEditedKesDocumentKeepsTheTypedWord(savedFirst As Boolean)
             ProgramState.MainWindow()
-            Dim kes = ProgramState.UserFile("story.kes")
+            Dim kes = ProgramState.UserFile("story.kes"), txt = ProgramState.UserFile("story-again.txt")
             ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("story.txt", "Once upon a time."))
             fileModule.SaveFileAs(fileModule.ActiveDocumentTag(), kes, True)
             ProgramState.Bridge.CloseDoc()
             Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(kes), frmChildDoc)
             doc.TextBox.Text &= " Zebra"
-            Return doc
-        End Function
-
-        <Fact>
-        Public Sub SaveAsTextOfAnEditedKesDocumentKeepsTheTypedWord()
-            Dim doc = OpenKesAndTypeAWord(), txt = ProgramState.UserFile("story-again.txt")
-            ProgramState.Bridge.SaveDoc()
-            fileModule.SaveFileAs(doc.Tag, txt, True)
-            Assert.Contains("Zebra", File.ReadAllText(txt))
-            Assert.Contains("Zebra", doc.TextBox.Text)
-        End Sub
-
-        <Fact>
-        Public Sub SaveAsTextOfAKesDocumentWithUnsavedEditsKeepsTheTypedWord()
-            Dim doc = OpenKesAndTypeAWord(), txt = ProgramState.UserFile("story-unsaved.txt")
+            If savedFirst Then ProgramState.Bridge.SaveDoc()
             fileModule.SaveFileAs(doc.Tag, txt, True)
             Assert.Contains("Zebra", File.ReadAllText(txt))
             Assert.Contains("Zebra", doc.TextBox.Text)
