@@ -9,8 +9,11 @@ runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.
 passed=0; failed=0
 for dll in tests/*/bin/Release/net48/*Tests.dll; do
   w=$(mktemp -d); mkdir "$w/home" "$w/registry" "$w/tmp"
-  out=$(cd "$(dirname "$dll")" && env -u XDG_CONFIG_HOME -u XDG_DATA_HOME HOME="$w/home" MONO_REGISTRY_PATH="$w/registry" \
-    TMPDIR="$w/tmp" MONO_IOMAP=all timeout 1500 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow 2>&1)
+  # The output goes to a file, not a pipe, and the run is killed if it outlives the time, so a hung test
+  # (or a process it left behind) ends this assembly's run instead of the whole CI run; -verbose names each test as it starts.
+  (cd "$(dirname "$dll")" && env -u XDG_CONFIG_HOME -u XDG_DATA_HOME HOME="$w/home" MONO_REGISTRY_PATH="$w/registry" \
+    TMPDIR="$w/tmp" MONO_IOMAP=all timeout -k 30 1500 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow -verbose >"$w/out" 2>&1)
+  out=$(cat "$w/out")
   rm -rf "$w"
   echo "$out"
   line=$(grep -E 'Total: [0-9]+' <<<"$out" | tail -1)
