@@ -108,9 +108,8 @@ Namespace WritingTests
             For Each click In {(1, -1), (9, doc.GetNoteIdent(1)), (1, -1)} ' the character clicked, the note then selected
                 Dim at = box.GetPositionFromCharIndex(click.Item1) + New Size(2, 4)
                 For Each msg In {&H201, &H202} ' WM_LBUTTONDOWN, WM_LBUTTONUP
-                    GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(1), New IntPtr(at.X Or (at.Y << 16)))})
+                    Press(box, msg, 1, at.X Or (at.Y << 16))
                 Next
-                Application.DoEvents()
                 Assert.Equal(click.Item2, varModule.gSelectedFootnoteID)
             Next
         End Sub
