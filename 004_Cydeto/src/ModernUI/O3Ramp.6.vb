@@ -203,7 +203,7 @@ Partial Public Class O3Ramp
         End If
     End Sub
 
-    Private Sub createBlankDraft()
+    Friend Sub createBlankDraft()
         Dim childDoc As frmChildDoc = theBridge.CreateBlankDraft()
         If childDoc IsNot Nothing Then
             AddChildDocumentHandlers(childDoc, theMainForm)
