@@ -275,7 +275,8 @@ LocalError:
     ''' Draws a highlight over NumWords words from StartWord on the page image, one shape per line,
     ''' in colour number ColorNum and annotation style Style (4 selection, 13 ellipse, 19 cross-out,
     ''' 6/14/18 printing). No words draws a caret at the start word. Overlapped highlights are
-    ''' drawn slightly smaller so each stays visible. ScrollType is not acted on here.
+    ''' drawn slightly smaller so each stays visible. A ScrollType other than 0 scrolls the words
+    ''' into view: 3 (a selection grown at its end) their last line, 1 and 2 their first.
     ''' </summary>
     Public Sub HighlightImage(ByVal DocTag As Short, ByVal StartWord As Integer, ByVal NumWords As Integer, ByVal ColorNum As Short, ByVal Style As Short, ByVal ScrollType As Short, ByVal bDraw As Boolean, ByVal NumOverlapped As Short)
         On Error GoTo LocalError
@@ -294,6 +295,14 @@ LocalError:
             If inset > 0 AndAlso r.Height > 2 * inset Then r.Inflate(0, -inset)
             Document(DocTag).ImageControlAddHighlight(r.Top, r.Left, r.Bottom, r.Right, rgb, Style)
         Next
+        If ScrollType <> 0 And rects.Count > 0 Then
+            ' Scroll positions are image pixels times gZoomFactor; the line goes an eighth of the view from its edge.
+            Dim s As System.Drawing.Rectangle = rects(If(ScrollType = 3, rects.Count - 1, 0))
+            Dim ic As AxACCESSIBLEIMAGELib.AxAccessibleImageCtrl = Document(DocTag).ImageControl
+            Dim x As Integer = GetImageControlXScroll(ic), y As Integer = GetImageControlYScroll(ic)
+            If s.Top * gZoomFactor < y Or s.Bottom * gZoomFactor > y + GetViewportHeight(ic) Then ImgControlScrollToY(DocTag, ic, CInt(s.Top * gZoomFactor - GetViewportHeight(ic) / 8))
+            If s.Left * gZoomFactor < x Or s.Right * gZoomFactor > x + GetViewportWidth(ic) Then ImgControlScrollToX(DocTag, ic, CInt(s.Left * gZoomFactor - GetViewportWidth(ic) / 8))
+        End If
         Exit Sub
 LocalError:
         Assert(False, "HighlightImage")

@@ -65,6 +65,28 @@ Namespace ReadingTests
             Assert.Equal({&HFFFFFF, &HFFFFFF}, {BackAt(doc, 0), BackAt(doc, 4)}) ' the text's own colours again
         End Sub
 
+        <Fact>
+        Public Sub ReadingAZoomedPicturePageScrollsToTheWordRead()
+            ProgramState.MainWindow()
+            Dim png = ProgramState.UserFile(Guid.NewGuid().ToString("N") & ".png")
+            Using bmp As New Drawing.Bitmap(2550, 3300), g = Drawing.Graphics.FromImage(bmp), f As New Drawing.Font(Drawing.FontFamily.GenericSansSerif, 60, Drawing.GraphicsUnit.Pixel)
+                g.Clear(Drawing.Color.White)
+                g.DrawString("The top line", f, Drawing.Brushes.Black, 150, 150)
+                g.DrawString("The last line", f, Drawing.Brushes.Black, 150, 3000)
+                bmp.SetResolution(300, 300)
+                bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(png), frmChildDoc)
+            Assert.True(ProgramState.Pump(Function() OCR.nVWords = 6, 60000))
+            doc.ZoomDocument(190)
+            Selection.SetImageSelection(doc.Tag, 4, 0) ' the caret before the last line, which is below the view
+            ProgramState.Bridge.StartReading()
+            Assert.True(ProgramState.Pump(Function() Reading.HighlightedReadingWord() = "last"))
+            Dim word = Highlight.getImageHighlightRects(doc.Tag, 5, 1)(0)
+            Assert.True(doc.ImageControl.ClientRectangle.Contains(doc.ImageControl.ImageToClient(New Drawing.Point(word.Right, word.Bottom))))
+            ProgramState.Bridge.StopReading()
+        End Sub
+
         Private Shared Function BackAt(doc As frmChildDoc, pos As Integer) As Integer
             doc.TextBox.SelStart = pos : doc.TextBox.SelLength = 1
             Return Drawing.ColorTranslator.ToOle(doc.TextBox.FontBackColor)
