@@ -735,7 +735,7 @@ Namespace ACCESSIBLEIMAGELib
 
         Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
             MyBase.OnMouseWheel(e)
-            VerticalScrollPos -= e.Delta \ 120 * Math.Max(1, vBar.SmallChange)
+            VerticalScrollPos -= (e.Delta \ 120) * Math.Max(1, vBar.SmallChange)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(e As EventArgs)

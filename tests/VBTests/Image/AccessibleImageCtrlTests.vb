@@ -5,11 +5,14 @@ Imports AxACCESSIBLEIMAGELib
 
 Public Class AccessibleImageCtrlTests
 
-    ''' <summary>Exposes the protected mouse entry so a click can be played in.</summary>
+    ''' <summary>Exposes the protected mouse entries so a click or a wheel turn can be played in.</summary>
     Private Class ClickableImageCtrl
         Inherits AxAccessibleImageCtrl
         Public Sub Click(p As Point, b As MouseButtons)
             OnMouseDown(New MouseEventArgs(b, 1, p.X, p.Y, 0))
+        End Sub
+        Public Sub Wheel(delta As Integer)
+            OnMouseWheel(New MouseEventArgs(MouseButtons.None, 0, 0, 0, delta))
         End Sub
     End Class
 
@@ -101,6 +104,8 @@ Public Class AccessibleImageCtrlTests
             Assert.Equal(2S, got.button)
             Assert.Equal(ctl.ClientToImage(New Point(40, 10)), New Point(got.x, got.y))
             Assert.Equal(CInt(Math.Floor(60 / ctl.DisplayScale)), got.y)
+            ctl.Wheel(-120)                                       ' a notch toward the user scrolls down
+            Assert.True(ctl.VerticalScrollPos > 50)
         End Using
     End Sub
 
