@@ -767,6 +767,8 @@ WrapUp2:
         Document(nChildDocIndex).bStillSettingUp = False
         Document(nChildDocIndex).HandleActivation()
         Document(nChildDocIndex).Activate()
+        ' Mono focuses no control of an activated document, and a picture may be shown only now.
+        Document(nChildDocIndex).SetFocusSomewhere()
         ' For images and PDFs (5 and 6) the next command-line operation is not started here.
         If nPrecRead <> 5 And nPrecRead <> 6 Then
 
