@@ -11,8 +11,9 @@ for dll in tests/*/bin/Release/net48/*Tests.dll; do
   w=$(mktemp -d); mkdir "$w/home" "$w/registry" "$w/tmp"
   # The output goes to a file, not a pipe, and the run is killed if it outlives the time, so a hung test
   # (or a process it left behind) ends this assembly's run instead of the whole CI run; -verbose names each test as it starts.
+  # WELNEMEX_TEST_DIALOGS: message boxes and the folder dialog (stubs/Win32) are not shown and keep their default answer.
   (cd "$(dirname "$dll")" && env -u XDG_CONFIG_HOME -u XDG_DATA_HOME HOME="$w/home" MONO_REGISTRY_PATH="$w/registry" \
-    TMPDIR="$w/tmp" MONO_IOMAP=all timeout -k 30 1500 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow -verbose >"$w/out" 2>&1)
+    TMPDIR="$w/tmp" MONO_IOMAP=all WELNEMEX_TEST_DIALOGS=1 timeout -k 30 1500 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow -verbose >"$w/out" 2>&1)
   out=$(cat "$w/out")
   rm -rf "$w"
   echo "$out"
