@@ -5,6 +5,8 @@
  * declarations, which Mono passes as UTF-8. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
+#include <errno.h>
+#include <fcntl.h>
 #include <ftw.h>
 #include <pwd.h>
 #include <spawn.h>
@@ -216,20 +218,62 @@ int SHFileOperationA(SHFILEOPSTRUCT *op)
     return nftw(op->from, remove_entry, 16, FTW_DEPTH | FTW_PHYS) == 0 ? 0 : 2;
 }
 
-/* No folder picker to show: the user "picks" the folder named by $WELNEMEX_PICK_FOLDER, and
- * "cancels" (no item, no path) when it names no folder. The item is 1; its path is read again. */
+/* Windows shows its boxes itself. Here Win32Dialogs.exe (stubs/Win32Dialogs), which lies beside this
+ * library, shows them: argv[2...] are its arguments, argv[0] and argv[1] are filled with the Mono that
+ * runs the caller and the program. The caller waits for it, as for a modal box; its exit code is the
+ * answer and what it writes (the folder chosen) goes into out. -1 where it is not run: in a test run
+ * ($WELNEMEX_TEST_DIALOGS set), where nobody can answer, or where it cannot be started. */
+__attribute__((visibility("hidden"))) int win32_dialog(char **argv, char *out, int size)
+{
+    char mono[4096], exe[4096];
+    const char *slash;
+    Dl_info self;
+    int fd[2], status, len = 0, failed;
+    ssize_t r = readlink("/proc/self/exe", mono, sizeof mono - 1);
+    pid_t pid;
+    posix_spawn_file_actions_t fa;
+    if (getenv("WELNEMEX_TEST_DIALOGS") || r <= 0 || !dladdr((void *)win32_dialog, &self)
+        || !(slash = strrchr(self.dli_fname, '/'))) return -1;
+    mono[r] = 0;
+    snprintf(exe, sizeof exe, "%.*s/Win32Dialogs.exe", (int)(slash - self.dli_fname), self.dli_fname);
+    if (access(exe, R_OK) != 0 || pipe2(fd, O_CLOEXEC) != 0) return -1;
+    argv[0] = mono; argv[1] = exe;
+    posix_spawn_file_actions_init(&fa);
+    posix_spawn_file_actions_adddup2(&fa, fd[1], 1);
+    failed = posix_spawn(&pid, mono, &fa, NULL, argv, environ);
+    posix_spawn_file_actions_destroy(&fa);
+    close(fd[1]);
+    while (!failed && ((r = read(fd[0], out + len, size - 1 - len)) > 0 || (r < 0 && errno == EINTR)))
+        if (r > 0) len += r;
+    close(fd[0]);
+    out[len] = 0;
+    while (!failed && waitpid(pid, &status, 0) < 0)
+        if (errno != EINTR) failed = 1;
+    return !failed && WIFEXITED(status) ? WEXITSTATUS(status) : -1;
+}
+
+/* The folder dialog gives the folder chosen, or nothing on Cancel; a test run "picks" the folder named
+ * by $WELNEMEX_PICK_FOLDER, and "cancels" when it names no folder. The item is 1; its path is read again. */
+typedef struct { int owner, root; char *display; const char *title; int flags, callback, param, image; } BROWSEINFO;
+static char chosen_folder[260];
 static const char *picked_folder(void)
 {
     const char *d = getenv("WELNEMEX_PICK_FOLDER");
     struct stat st;
     return d && *d && stat(d, &st) == 0 && S_ISDIR(st.st_mode) && strlen(d) < 260 ? d : NULL;
 }
-int SHBrowseForFolderA(void *info) { return picked_folder() ? 1 : 0; }
+int SHBrowseForFolderA(BROWSEINFO *info)
+{
+    char *args[] = { NULL, NULL, "folder", (char *)(info->title ? info->title : ""), NULL };
+    const char *d;
+    if (win32_dialog(args, chosen_folder, sizeof chosen_folder) < 0)
+        strcpy(chosen_folder, (d = picked_folder()) ? d : "");
+    return *chosen_folder ? 1 : 0;
+}
 int SHGetPathFromIDListA(int pidl, char *path)
 {
-    const char *d = pidl == 1 ? picked_folder() : NULL;
-    if (!d || !path) return 0;
-    strcpy(path, d);
+    if (pidl != 1 || !*chosen_folder || !path) return 0;
+    strcpy(path, chosen_folder);
     return 1;
 }
 

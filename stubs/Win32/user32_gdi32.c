@@ -50,19 +50,29 @@ int GetSystemMetrics(int index)
 
 int GetCaretBlinkTime(void) { return 530; }         /* the Windows default, in ms */
 
-/* Windows opens a modal box; here the text goes to stderr and the default button answers.
- * A lone CR breaks the line in a Windows message box, so it is written as a line break. */
+int win32_dialog(char **argv, char *out, int size);
+
+/* The box shows with the buttons, icon and default button of its type (win32_dialog, in
+ * kernel32_shell32.c), and the button chosen answers. In a test run, or where the box cannot be
+ * shown, the text goes to stderr and the default button answers; a lone CR breaks the line in a
+ * Windows message box, so it is written as a line break. */
 int MessageBoxA(int hwnd, const char *text, const char *caption, int type)
 {
     static const int buttons[6][3] = { {1}, {1, 2}, {3, 4, 5}, {6, 7, 2}, {6, 7}, {4, 2} };
+    char kind[16], out[16];
+    char *args[] = { NULL, NULL, "box", (char *)(text ? text : ""), (char *)(caption ? caption : ""), kind, NULL };
+    int set = type & 0xF, def = (type >> 8) & 0xF, chosen;
+    if (set > 5) set = 0;
+    if (def > 2 || !buttons[set][def]) def = 0;
+    snprintf(kind, sizeof kind, "%d", type);
+    chosen = win32_dialog(args, out, sizeof out);
+    for (int i = 0; i < 3; i++)
+        if (chosen > 0 && chosen == buttons[set][i]) return chosen;
     fprintf(stderr, "[MessageBox] %s: ", caption ? caption : "");
     for (const char *c = text ? text : ""; *c; c++)
         if (*c != '\r') fputc(*c, stderr);
         else if (c[1] && c[1] != '\n') fputc('\n', stderr);
     fputc('\n', stderr);
-    int set = type & 0xF, def = (type >> 8) & 0xF;
-    if (set > 5) set = 0;
-    if (def > 2 || !buttons[set][def]) def = 0;
     return buttons[set][def];
 }
 
