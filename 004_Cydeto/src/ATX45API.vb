@@ -32,13 +32,9 @@ Module ATX45API
                                  ByRef fontName As String, ByRef size As Integer, ByRef field7 As Integer,
                                  ByRef bold As Integer, ByRef italic As Integer, ByRef underline As Integer,
                                  ByRef strike As Integer, ByRef field12 As Integer, ByRef field13 As Integer) As Integer
-        If tb Is Nothing OrElse index < 0 OrElse index >= Math.Max(1, tb.FontTableSize) Then Return 0
-        fontName = tb.FontName
-        size = CInt(tb.FontSize)
-        bold = If(tb.FontBold, -1, 0)
-        italic = If(tb.FontItalic, -1, 0)
-        underline = If(tb.FontUnder, -1, 0)
-        strike = If(tb.FontStrike, -1, 0)
+        Dim sz As Single, b, it, u, st As Boolean
+        If tb Is Nothing OrElse Not tb.FontTableGet(index, fontName, sz, b, it, u, st) Then Return 0
+        size = CInt(sz) : bold = CInt(b) : italic = CInt(it) : underline = CInt(u) : strike = CInt(st)
         Return 1
     End Function
 
@@ -51,18 +47,7 @@ Module ATX45API
                                  ByVal fontName As String, ByVal size As Integer, ByVal field7 As Integer,
                                  ByVal bold As Integer, ByVal italic As Integer, ByVal underline As Integer,
                                  ByVal strike As Integer, ByVal field12 As Integer, ByVal field13 As Integer) As Integer
-        If tb Is Nothing OrElse index < 0 OrElse index >= Math.Max(1, tb.FontTableSize) Then Return 1
-        Dim ss As Integer = tb.SelStart, sl As Integer = tb.SelLength
-        tb.SelStart = 0
-        tb.SelLength = tb.TextLength
-        If Not String.IsNullOrEmpty(fontName) Then tb.FontName = fontName
-        If size > 0 Then tb.FontSize = size
-        tb.FontBold = (bold <> 0)
-        tb.FontItalic = (italic <> 0)
-        tb.FontUnder = (underline <> 0)
-        tb.FontStrike = (strike <> 0)
-        tb.SelStart = ss
-        tb.SelLength = sl
+        If tb Is Nothing OrElse Not tb.FontTablePut(index, fontName, size, bold <> 0, italic <> 0, underline <> 0, strike <> 0) Then Return 1
         Return 0
     End Function
 #End Region

@@ -880,7 +880,61 @@ Namespace AxATX45Lib
         End Property
 
         Public Property FontFamily As enumFontFamily
+        ''' <summary>Setting it makes the font table from the text: an entry for each font (name, size,
+        ''' bold, italic, underline, strike-through) in it, in order, or the box's font when it is empty.
+        ''' Reading it gives the number of entries.</summary>
         Public Property FontTableSize As Integer
+            Get
+                Return m_fonts.Count
+            End Get
+            Set(value As Integer)
+                m_fonts.Clear() : m_fontOf.Clear()
+                For Each c In If(m_fmt.Count > 0, m_fmt, New List(Of CF) From {InsertFmt()})
+                    If m_fontOf.ContainsKey(c) Then Continue For
+                    Dim e = m_fonts.FindIndex(Function(f) f.Name = c.Name AndAlso f.Size = c.Size AndAlso f.Bold = c.Bold AndAlso
+                                                  f.Italic = c.Italic AndAlso f.Under = c.Under AndAlso f.Strike = c.Strike)
+                    If e < 0 Then m_fonts.Add(c) : e = m_fonts.Count - 1
+                    m_fontOf(c) = e
+                Next
+            End Set
+        End Property
+        Private m_fonts As New List(Of CF), m_fontOf As New Dictionary(Of CF, Integer)
+
+        ''' <summary>Font of table entry index (entry 0 is the box's font before a table is made); False when there is none.</summary>
+        Public Function FontTableGet(index As Integer, ByRef name As String, ByRef size As Single, ByRef bold As Boolean,
+                                     ByRef italic As Boolean, ByRef under As Boolean, ByRef strike As Boolean) As Boolean
+            If m_fonts.Count = 0 Then FontTableSize = 0
+            If index < 0 OrElse index >= m_fonts.Count Then Return False
+            Dim f = m_fonts(index)
+            name = f.Name : size = f.Size : bold = f.Bold : italic = f.Italic : under = f.Under : strike = f.Strike
+            Return True
+        End Function
+
+        ''' <summary>Gives the text set in table entry index's font (the next typed, for the box's font when
+        ''' it is empty) the font given; its other formats stay. An empty name or a size of 0 keeps the old.</summary>
+        Public Function FontTablePut(index As Integer, name As String, size As Single, bold As Boolean,
+                                     italic As Boolean, under As Boolean, strike As Boolean) As Boolean
+            If m_fonts.Count = 0 Then FontTableSize = 0
+            If index < 0 OrElse index >= m_fonts.Count Then Return False
+            Dim done As New Dictionary(Of CF, CF), e As Integer
+            Dim conv = Function(c As CF) As CF
+                           Dim nf As CF = Nothing
+                           If done.TryGetValue(c, nf) Then Return nf
+                           nf = c.Clone() : done(c) = nf
+                           If Not String.IsNullOrEmpty(name) Then nf.Name = name
+                           If size > 0 Then nf.Size = size
+                           nf.Bold = bold : nf.Italic = italic : nf.Under = under : nf.Strike = strike
+                           If m_objKeys.ContainsKey(c) Then m_objKeys(nf) = m_objKeys(c) ' an object keeps its key
+                           Return nf
+                       End Function
+            Dim t = InsertFmt()
+            For i = 0 To m_fmt.Count - 1
+                If m_fontOf.TryGetValue(m_fmt(i), e) AndAlso e = index Then m_fmt(i) = conv(m_fmt(i))
+            Next
+            If m_fontOf.TryGetValue(t, e) AndAlso e = index Then m_typing = conv(t) : m_typingPos = SS
+            If done.Count > 0 AndAlso m_fmt.Count > 0 Then Render()
+            Return True
+        End Function
         Public Property SpaceWidthAdjustment As Integer
         Public Property TagReadSelect As Integer
 #End Region
