@@ -1073,7 +1073,13 @@ errorhandler:
     Public Sub TextBoxSaveFile(DocTag As Short, FileName As String, FileType As Short)
         gReadDocTag = DocTag
         If FileName = gUserAppDataDir & "\CvtToTiff.dat" Then boolConvertablesLoaded = False
-        If Not TextBoxSave(Document(DocTag).TextBox1, FileName, FileType) Then
+        ' A file with sizes (not plain text) takes them at 100%, as the page FlushUserChanges keeps
+        ' does, and the zoom is put back.
+        Dim nZoom As Short = If(FileType <> 0 And Document(DocTag).IsDisplayingText, Document(DocTag).DocZoomPercent, 100S)
+        If nZoom <> 100 Then Document(DocTag).ZoomDocument(100, True)
+        Dim bSaved As Boolean = TextBoxSave(Document(DocTag).TextBox1, FileName, FileType)
+        If nZoom <> 100 Then Document(DocTag).ZoomDocument(nZoom, True)
+        If Not bSaved Then
             Dim Msg As String, Caption As String, rtfH As Integer
             Dim btnHide As Integer, boolReturn As Boolean
 
