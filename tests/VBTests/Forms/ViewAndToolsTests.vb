@@ -19,6 +19,27 @@ Namespace Forms
             Assert.Equal(shown, mf.LeftToolbarHolder.Visible)
         End Sub
 
+        ''' <summary>The zoom box at 150% shows an RTF's heading and body half as large again, each in its
+        ''' font and styles; saved at 150% the file keeps the sizes of 100%, and at 100% they are back.</summary>
+        <Fact>
+        Public Sub ZoomScalesEachFontOfAnRtfAndASaveKeepsTheSizesOf100()
+            ProgramState.MainWindow()
+            Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("zoom.rtf",
+                "{\rtf1{\fonttbl{\f0 Times New Roman;}{\f1 Arial;}}\f1\fs36\b Heading\b0\par\f0\fs24 Body \i text\i0\par}")), frmChildDoc)
+            Dim t = doc.TextBox, saved = ProgramState.UserFile("zoomed.rtf")
+            For Each z In {150, 100}
+                viewerModule.SelectZoom(z & "%")                    ' the zoom box
+                t.SelStart = 0 : t.SelLength = 7                    ' Heading
+                Assert.Equal({"Arial", 18 * z / 100.0F, True}, New Object() {t.FontName, t.FontSize, t.FontBold})
+                t.SelStart = 9 : t.SelLength = 5                    ' "Body "
+                Assert.Equal({"Times New Roman", 12 * z / 100.0F, False}, New Object() {t.FontName, t.FontSize, t.FontItalic})
+                t.SelStart = 14 : t.SelLength = 4                   ' text
+                Assert.Equal({12 * z / 100.0F, True}, New Object() {t.FontSize, t.FontItalic})
+                If z = 150 Then fileModule.SaveFileAs(doc.Tag, saved, True)
+            Next
+            Assert.Matches("fs36\\b Heading.*\s.*fs24 Body", IO.File.ReadAllText(saved))
+        End Sub
+
         ''' <summary>Ticks or clears one feature's box in Tools > Lock Features and presses OK.</summary>
         Private Shared Sub LockFeature(feature As FeatureLocks.Feature, enabled As Boolean)
             ProgramState.WhenShown(Of frmLockFeatures)(Sub(f)
