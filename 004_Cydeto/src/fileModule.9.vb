@@ -295,10 +295,6 @@ errorHandler:
 
             End With
         End If
-        ' Mono raises no Activated for the maximized document that comes up in place of the closed one,
-        ' and brings it up before the closed one's FormClosed clears the page and zoom; Windows activates
-        ' it afterwards.
-        If ActiveDoc > 0 AndAlso Document(ActiveDoc) Is Nothing AndAlso ActiveDocumentTag() > 0 Then Document(ActiveDocumentTag()).RaiseActivated()
 
     End Sub
 

@@ -352,9 +352,20 @@ ErrorHandler:
         If bStillSettingUp Then Exit Sub
         HandleActivation()
     End Sub
-    ''' <summary>Raises Activated, for CloseFile when Mono leaves it out.</summary>
+    ''' <summary>Raises Activated where Mono leaves it out (MainForm.ActivateShownDocument).</summary>
     Public Sub RaiseActivated()
         OnActivated(EventArgs.Empty)
+    End Sub
+    ''' <summary>The document whose Activated was raised last, which the toolbars show; Nothing once a close cleared them.</summary>
+    Friend Shared LastActivated As frmChildDoc
+    Protected Overrides Sub OnActivated(e As EventArgs)
+        LastActivated = Me
+        MyBase.OnActivated(e)
+    End Sub
+    ''' <summary>This document's FormClosed clears the page and zoom display, whichever document is active.</summary>
+    Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+        MyBase.OnFormClosed(e)
+        LastActivated = Nothing
     End Sub
     Public Sub HandleActivation()
         On Error GoTo ErrorHandler

@@ -123,6 +123,8 @@ Namespace ModernUI
             Next
 
             MdiClient.BackColor = Color.Gray
+            ' The MDI client lays out whenever a document comes to the front, opens or closes (ActivateShownDocument).
+            AddHandler MdiClient.Layout, Sub() If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ActivateShownDocument))
 
             ' Initialize and add main menu and status strip to form.
             StatusStrip = New K3000StatusStrip() With {.SizingGrip = False, .Dock = DockStyle.Bottom}
@@ -438,6 +440,17 @@ Namespace ModernUI
             End Select
         End Function
 
+        ''' <summary>
+        ''' Mono raises a document's Activated only when its last event was not Activated, and Deactivate
+        ''' only when the document left holds the focus, so one left while a toolbar box had the focus gets
+        ''' no Activated when it comes back (Window menu, Ctrl+F6); and it brings up the document left by a
+        ''' close before the closed one's FormClosed clears the toolbars. Once Mono is done, the active
+        ''' document is activated if the toolbars do not show it.
+        ''' </summary>
+        Private Sub ActivateShownDocument()
+            Dim doc = TryCast(ActiveMdiChild, frmChildDoc)
+            If doc IsNot Nothing AndAlso doc IsNot frmChildDoc.LastActivated Then doc.RaiseActivated()
+        End Sub
         ''' <summary>
         ''' ChangeFocusGroup calls this with Nothing before activating the current child again.
         ''' </summary>

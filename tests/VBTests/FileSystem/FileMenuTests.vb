@@ -48,16 +48,29 @@ Namespace FileSystem
         End Sub
 
         <Fact>
-        Public Sub CloseActivatesTheDocumentLeftWithItsZoom()
+        Public Sub CloseOrSwitchActivatesTheDocumentThatComesUpOnce()
             Dim mf = ProgramState.MainWindow()
             Dim left = ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("left.txt", "Still open."))
+            Dim other = ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("other.txt", "Open too."))
             ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("closed.txt", "Closed."))
-            Dim activated = 0
-            AddHandler left.Activated, Sub() activated += 1
-            ProgramState.Bridge.CloseDoc()
-            Assert.Same(left, mf.ActiveMdiChild)
-            Assert.Equal(1, activated)
+            Dim activated As New List(Of Object)
+            AddHandler left.Activated, Sub(s, e) activated.Add(s)
+            AddHandler other.Activated, Sub(s, e) activated.Add(s)
+            ' The window's own close box; File > Close ends in the same Close.
+            mf.ActiveMdiChild.Close()
+            Application.DoEvents()
+            Assert.Equal({mf.ActiveMdiChild}, activated)
             Assert.Equal("100%", mf.TopReadToolbar.ZoomLevelChooser.Text)
+            ' Ctrl+F6 with the focus left in the zoom box, as after a zoom typed there.
+            For i = 1 To 3
+                Dim wasUp = mf.ActiveMdiChild
+                activated.Clear()
+                mf.ActiveControl = mf.TopReadToolbar.ZoomLevelChooser
+                viewerModule.SwitchToNextDocument()
+                Application.DoEvents()
+                Assert.NotSame(wasUp, mf.ActiveMdiChild)
+                Assert.Equal({mf.ActiveMdiChild}, activated)
+            Next
         End Sub
 
         <Fact>
