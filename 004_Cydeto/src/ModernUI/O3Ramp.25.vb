@@ -29,6 +29,9 @@ Partial Public Class O3Ramp
 
     ''' <summary>Applies the zoom typed in the zoom box of the shown top toolbar.</summary>
     Private Sub SetZoomLevel()
+        ' Mono moves the focus from this box into a document it brings up before that one is activated, so
+        ' the box still holds the zoom of the document the toolbars show; the new one is not given it.
+        If theMainForm.ActiveMdiChild IsNot frmChildDoc.LastActivated Then Exit Sub
         For Each toolbar As TopToolbar In theMainForm.TopToolbars
             If Not toolbar.Visible Then Continue For
             SelectZoom(toolbar.ZoomLevelChooser.Text)

@@ -57,7 +57,8 @@ Partial Public Class O3Ramp
     ''' <summary>Goes to the page typed in the page box of the shown top toolbar; other text is ignored.</summary>
     Private Sub GoToThisPage()
         Dim tag As Short = ActiveDocumentTag()
-        If tag <= 0 Then Exit Sub
+        ' As with the zoom box (SetZoomLevel), the box may still hold the page of the document shown before.
+        If tag <= 0 OrElse Document(tag) IsNot frmChildDoc.LastActivated Then Exit Sub
         For Each toolbar As TopToolbar In theMainForm.TopToolbars
             If Not toolbar.Visible Then Continue For
             Dim nPage As Integer
