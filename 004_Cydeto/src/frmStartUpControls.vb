@@ -362,7 +362,7 @@ ErrHandler:
 
         ' This runs before the modal-dialog and bIgnoreKeyStrokes checks, and only for Ctrl with
         ' no other modifier.
-        If eventArgs.shift = vbOldSchoolCtrlMask And eventArgs.keyCode = Asc("N") Then DirectCast(gMDIParent, Cydeto.ModernUI.MainForm).O3Ramp.createBlankDraft()
+        If eventArgs.shift = vbOldSchoolCtrlMask And eventArgs.keyCode = Asc("N") Then DirectCast(gMDIParent, Cydeto.ModernUI.MainForm).O3Ramp.createBlankDraft() : KeyCap.SuppressKey()
 
         Select Case eventArgs.keyCode
             Case vbKeyControl : Exit Sub
