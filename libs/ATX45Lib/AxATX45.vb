@@ -881,15 +881,15 @@ Namespace AxATX45Lib
 
         Public Property FontFamily As enumFontFamily
         ''' <summary>Setting it makes the font table from the text: an entry for each font (name, size,
-        ''' bold, italic, underline, strike-through) in it, in order, or the box's font when it is empty.
-        ''' Reading it gives the number of entries.</summary>
+        ''' bold, italic, underline, strike-through) in it, in order, then the format at the caret (the
+        ''' next typed, the box's font when it is empty). Reading it gives the number of entries.</summary>
         Public Property FontTableSize As Integer
             Get
                 Return m_fonts.Count
             End Get
             Set(value As Integer)
                 m_fonts.Clear() : m_fontOf.Clear()
-                For Each c In If(m_fmt.Count > 0, m_fmt, New List(Of CF) From {InsertFmt()})
+                For Each c In New List(Of CF)(m_fmt) From {InsertFmt()}
                     If m_fontOf.ContainsKey(c) Then Continue For
                     Dim e = m_fonts.FindIndex(Function(f) f.Name = c.Name AndAlso f.Size = c.Size AndAlso f.Bold = c.Bold AndAlso
                                                   f.Italic = c.Italic AndAlso f.Under = c.Under AndAlso f.Strike = c.Strike)
@@ -910,8 +910,8 @@ Namespace AxATX45Lib
             Return True
         End Function
 
-        ''' <summary>Gives the text set in table entry index's font (the next typed, for the box's font when
-        ''' it is empty) the font given; its other formats stay. An empty name or a size of 0 keeps the old.</summary>
+        ''' <summary>Gives the text set in table entry index's font (and the next typed, when it is in that
+        ''' font) the font given; its other formats stay. An empty name or a size of 0 keeps the old.</summary>
         Public Function FontTablePut(index As Integer, name As String, size As Single, bold As Boolean,
                                      italic As Boolean, under As Boolean, strike As Boolean) As Boolean
             If m_fonts.Count = 0 Then FontTableSize = 0

@@ -40,6 +40,25 @@ Namespace Forms
             Assert.Matches("fs36\\b Heading.*\s.*fs24 Body", IO.File.ReadAllText(saved))
         End Sub
 
+        ''' <summary>Words typed at 150% after a switch (Ctrl+F6) back to a draft, and into a new empty draft,
+        ''' are drawn at the zoomed size of the writing font and saved at its size.</summary>
+        <Fact>
+        Public Sub TextTypedAtAZoomAfterASwitchTakesTheZoomedSize()
+            ProgramState.MainWindow()
+            Dim saved = ProgramState.UserFile("typed.rtf"), draft = DirectCast(ProgramState.Bridge.CreateBlankDraft(), frmChildDoc)
+            draft.TextBox.Text = "Written" : draft.TextBox.SelStart = 7
+            ProgramState.Bridge.CreateBlankDraft()
+            viewerModule.SwitchToNextDocument() : Application.DoEvents()    ' Ctrl+F6 back to the draft
+            For Each empty In {False, True}
+                Dim doc = If(empty, DirectCast(ProgramState.Bridge.CreateBlankDraft(), frmChildDoc), draft)
+                viewerModule.SelectZoom("150%")
+                doc.TextBox.SelText = " typed"                             ' left selected
+                Assert.Equal(18.0F, doc.TextBox.FontSize)
+                fileModule.SaveFileAs(doc.Tag, saved, True)
+                Assert.Matches("fs24 (Written)? typed}", IO.File.ReadAllText(saved))
+            Next
+        End Sub
+
         ''' <summary>Ticks or clears one feature's box in Tools > Lock Features and presses OK.</summary>
         Private Shared Sub LockFeature(feature As FeatureLocks.Feature, enabled As Boolean)
             ProgramState.WhenShown(Of frmLockFeatures)(Sub(f)
