@@ -8,6 +8,7 @@
 #include <errno.h>
 #include <fcntl.h>
 #include <ftw.h>
+#include <poll.h>
 #include <pwd.h>
 #include <spawn.h>
 #include <stdint.h>
@@ -218,20 +219,41 @@ int SHFileOperationA(SHFILEOPSTRUCT *op)
     return nftw(op->from, remove_entry, 16, FTW_DEPTH | FTW_PHYS) == 0 ? 0 : 2;
 }
 
+/* Mono's embedding interface, from the Mono that loads this library. */
+void *mono_domain_get(void), *mono_domain_assembly_open(void *, const char *), *mono_assembly_get_image(void *),
+    *mono_class_from_name(void *, const char *, const char *), *mono_class_get_method_from_name(void *, const char *, int),
+    *mono_runtime_invoke(void *, void *, void **, void **), *mono_object_unbox(void *);
+
+/* A step of the modal loop that a Windows box runs in the program: Win32Dialogs.exe's Program.Modal, loaded into the
+ * program and run on the caller's thread (0 as the box comes up, 1 while it is up, 2 once it is answered). It gives
+ * back the owner for the next step: the one it disabled, or none. */
+static intptr_t modal(const char *exe, intptr_t owner, int step)
+{
+    static void *method;
+    void *args[] = { &owner, &step }, *exception = NULL, *result;
+    if (!method) method = mono_class_get_method_from_name(mono_class_from_name(mono_assembly_get_image(
+        mono_domain_assembly_open(mono_domain_get(), exe)), "Win32Dialogs", "Program"), "Modal", 2);
+    result = mono_runtime_invoke(method, NULL, args, &exception);
+    return result && !exception ? *(intptr_t *)mono_object_unbox(result) : 0;
+}
+
 /* Windows shows its boxes itself. Here Win32Dialogs.exe (stubs/Win32Dialogs), which lies beside this
  * library, shows them: argv[2...] are its arguments, argv[0] and argv[1] are filled with the Mono that
- * runs the caller and the program. The caller waits for it, as for a modal box; its exit code is the
- * answer and what it writes (the folder chosen) goes into out. -1 where it is not run: in a test run
- * ($WELNEMEX_TEST_DIALOGS set), where nobody can answer, or where it cannot be started. */
-__attribute__((visibility("hidden"))) int win32_dialog(char **argv, char *out, int size)
+ * runs the caller and the program. The caller waits for it, as for a modal box, and runs the box's modal
+ * loop meanwhile; its exit code is the answer and what it writes (the folder chosen) goes into out. -1
+ * where it is not run: in a test run ($WELNEMEX_TEST_DIALOGS set), where nobody can answer, or where it
+ * cannot be started. */
+__attribute__((visibility("hidden"))) int win32_dialog(char **argv, char *out, int size, int owner)
 {
     char mono[4096], exe[4096];
     const char *slash;
     Dl_info self;
     int fd[2], status, len = 0, failed;
     ssize_t r = readlink("/proc/self/exe", mono, sizeof mono - 1);
+    intptr_t disabled = 0;
     pid_t pid;
     posix_spawn_file_actions_t fa;
+    struct pollfd box = { .events = POLLIN };
     if (getenv("WELNEMEX_TEST_DIALOGS") || r <= 0 || !dladdr((void *)win32_dialog, &self)
         || !(slash = strrchr(self.dli_fname, '/'))) return -1;
     mono[r] = 0;
@@ -243,8 +265,12 @@ __attribute__((visibility("hidden"))) int win32_dialog(char **argv, char *out, i
     failed = posix_spawn(&pid, mono, &fa, NULL, argv, environ);
     posix_spawn_file_actions_destroy(&fa);
     close(fd[1]);
-    while (!failed && ((r = read(fd[0], out + len, size - 1 - len)) > 0 || (r < 0 && errno == EINTR)))
-        if (r > 0) len += r;
+    box.fd = fd[0];
+    if (!failed) disabled = modal(exe, owner, 0);
+    while (!failed && ((r = poll(&box, 1, 40)) == 0 || (r > 0 && (r = read(fd[0], out + len, size - 1 - len)) > 0)
+                       || (r < 0 && errno == EINTR)))
+        if (r > 0) len += r; else if (r == 0) modal(exe, disabled, 1);
+    if (!failed) modal(exe, disabled, 2);
     close(fd[0]);
     out[len] = 0;
     while (!failed && waitpid(pid, &status, 0) < 0)
@@ -266,7 +292,7 @@ int SHBrowseForFolderA(BROWSEINFO *info)
 {
     char *args[] = { NULL, NULL, "folder", (char *)(info->title ? info->title : ""), NULL };
     const char *d;
-    if (win32_dialog(args, chosen_folder, sizeof chosen_folder) < 0)
+    if (win32_dialog(args, chosen_folder, sizeof chosen_folder, info->owner) < 0)
         strcpy(chosen_folder, (d = picked_folder()) ? d : "");
     return *chosen_folder ? 1 : 0;
 }

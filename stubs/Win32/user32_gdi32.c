@@ -50,7 +50,7 @@ int GetSystemMetrics(int index)
 
 int GetCaretBlinkTime(void) { return 530; }         /* the Windows default, in ms */
 
-int win32_dialog(char **argv, char *out, int size);
+int win32_dialog(char **argv, char *out, int size, int owner);
 
 /* The box shows with the buttons, icon and default button of its type (win32_dialog, in
  * kernel32_shell32.c), and the button chosen answers. In a test run, or where the box cannot be
@@ -65,7 +65,7 @@ int MessageBoxA(int hwnd, const char *text, const char *caption, int type)
     if (set > 5) set = 0;
     if (def > 2 || !buttons[set][def]) def = 0;
     snprintf(kind, sizeof kind, "%d", type);
-    chosen = win32_dialog(args, out, sizeof out);
+    chosen = win32_dialog(args, out, sizeof out, hwnd);
     for (int i = 0; i < 3; i++)
         if (chosen > 0 && chosen == buttons[set][i]) return chosen;
     fprintf(stderr, "[MessageBox] %s: ", caption ? caption : "");

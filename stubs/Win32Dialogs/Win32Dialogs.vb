@@ -4,6 +4,7 @@
 '                                            the exit code is the button chosen (IDOK 1 ... IDNO 7)
 '   Win32Dialogs.exe folder TITLE            a folder dialog; writes the folder chosen and exits with 1 (IDOK),
 '                                            or exits with 2 (IDCANCEL)
+' Meanwhile it runs the box's modal loop in the program, with this file loaded there (Modal).
 Imports System.Reflection
 Imports System.Runtime.InteropServices
 
@@ -46,6 +47,30 @@ Namespace Win32Dialogs
                 If TypeOf c Is TreeView Then c.Select()
             Next
         End Sub
+
+        ''' <summary>
+        ''' The modal loop of a Windows box, in the program that raised it: the stand-in (stubs/Win32) loads this file
+        ''' there and calls it on the program's thread while it waits for the box, step 0 as the box comes up, 1 every
+        ''' 40 ms while it is up and 2 once it is answered, each with the owner that the step before gave back. As
+        ''' Mono's own modal dialogs do, step 0 closes the menus, as a click elsewhere does, and lets go the pointer,
+        ''' which Mono grabs for the menu or button clicked until its handler returns, so that the box gets the clicks;
+        ''' it disables the owner where it is enabled (or gives back no owner), and step 2 enables it again. Meanwhile
+        ''' the program's windows are drawn.
+        ''' </summary>
+        Public Function Modal(owner As IntPtr, [step] As Integer) As IntPtr
+            Const Internal = BindingFlags.NonPublic Or BindingFlags.Static
+            Dim xplatUI = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+            If [step] = 0 Then
+                GetType(ToolStripManager).GetMethod("FireAppClicked", Internal).Invoke(Nothing, Nothing)
+                Dim grab(2) As Object
+                xplatUI.GetMethod("GrabInfo", Internal).Invoke(Nothing, grab)
+                If grab(0) <> IntPtr.Zero Then xplatUI.GetMethod("UngrabWindow", Internal).Invoke(Nothing, {grab(0)})
+                If owner <> IntPtr.Zero AndAlso Not xplatUI.GetMethod("IsEnabled", Internal).Invoke(Nothing, {owner}) Then owner = IntPtr.Zero
+            End If
+            If owner <> IntPtr.Zero AndAlso [step] <> 1 Then xplatUI.GetMethod("EnableWindow", Internal).Invoke(Nothing, New Object() {owner, [step] = 2})
+            If [step] < 2 Then Application.DoEvents()
+            Return owner
+        End Function
 
         <DllImport("libX11.so.6")>
         Private Function XSetInputFocus(display As IntPtr, window As IntPtr, revertTo As Integer, time As IntPtr) As Integer
