@@ -33,9 +33,9 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' The main window is closing: a document that refused to close cancels it; otherwise reading
-    ''' stops and the remaining documents are closed (with their save questions). A document left
-    ''' open cancels the close.
+    ''' The main window is closing, after each document was asked in its own FormClosing (with its
+    ''' save question): a document that refused to close cancels it; otherwise reading stops and the
+    ''' documents close with the main window.
     ''' </summary>
     Public Sub MainForm_Closing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
         On Error Resume Next
@@ -43,11 +43,6 @@ ErrorHandler:
         StopIfReading()
         TTSshutup()
         gAppUnloading = True
-        If Not NoActiveDocument() Then CloseAllWindows(False)
-        If Not NoActiveDocument() Then
-            gAppUnloading = False
-            e.Cancel = True
-        End If
     End Sub
 
     ''' <summary>The main window has closed: the menu sound taken away at start is given back and temporary files go.</summary>

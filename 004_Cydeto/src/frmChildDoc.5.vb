@@ -367,6 +367,15 @@ ErrorHandler:
         MyBase.OnFormClosed(e)
         LastActivated = Nothing
     End Sub
+    ''' <summary>Windows closes a disabled document (OpenFile's, when the open is cancelled or fails); Mono ignores the close of a disabled form.</summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        If m.Msg = &H10 Then Enabled = True ' WM_CLOSE
+        MyBase.WndProc(m)
+    End Sub
+    ''' <summary>Windows stops asking the documents at the first that cancels the main window's close; Mono asks the rest, whose FormClosing would clear that Cancel.</summary>
+    Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
+        If Not (e.Cancel AndAlso e.CloseReason = CloseReason.MdiFormClosing) Then MyBase.OnFormClosing(e)
+    End Sub
     Public Sub HandleActivation()
         On Error GoTo ErrorHandler
         Dim bReadableFile As Boolean

@@ -48,6 +48,46 @@ Namespace FileSystem
         End Sub
 
         <Fact>
+        Public Sub AFailedOpenLeavesNoWindow()
+            Dim mf = ProgramState.MainWindow()
+            ' An empty .pdf: "The file could not be opened..."; the document made for it goes again.
+            Assert.Null(ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("empty.pdf", "")))
+            Application.DoEvents()
+            Assert.Empty(mf.MdiChildren)
+            Assert.Equal(0, fileModule.ActiveDocumentTag())
+        End Sub
+
+        <Fact>
+        Public Sub ExitAsksOnceForEachChangedDocument()
+            Dim mf = ProgramState.MainWindow()
+            Dim draft = captureModule.Document(modTopLevel.DoBlankDraftClick())
+            draft.MarkDirty()
+            Dim file = ProgramState.UserFile("kept.txt", "Kept as it was.")
+            Dim txt = DirectCast(ProgramState.Bridge.OpenAnyFile(file), frmChildDoc)
+            txt.MarkDirty()
+            Dim asked As New List(Of Object), ends As Boolean
+            AddHandler draft.FormClosing, Sub(s, e) asked.Add(s)
+            AddHandler txt.FormClosing, Sub(s, e) asked.Add(s)
+            Dim keepOpen As FormClosingEventHandler = Sub(s, e)
+                                                          ends = Not e.Cancel
+                                                          e.Cancel = True ' the test run's main window stays
+                                                      End Sub
+            AddHandler mf.FormClosing, keepOpen
+            varModule.CommandNoMsgBox = True ' No to each save question
+            Try
+                modTopLevel.ExitCommand()
+            Finally
+                varModule.CommandNoMsgBox = False
+                varModule.gAppUnloading = False
+                RemoveHandler mf.FormClosing, keepOpen
+            End Try
+            Assert.Equal(2, asked.Distinct().Count())
+            Assert.Equal(2, asked.Count)
+            Assert.True(ends)
+            Assert.Equal("Kept as it was.", IO.File.ReadAllText(file))
+        End Sub
+
+        <Fact>
         Public Sub CloseOrSwitchActivatesTheDocumentThatComesUpOnce()
             Dim mf = ProgramState.MainWindow()
             Dim left = ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("left.txt", "Still open."))
