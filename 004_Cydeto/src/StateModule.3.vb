@@ -530,6 +530,8 @@ Partial Module StateModule
         ' After the commands are set, the active document's form is activated again, if there is
         ' one.
         If Not NoActiveDocument2() Then Document(ActiveDocumentTag2()).Activate()
+        ' Mono focuses no control of an activated document: its page would miss Zoom In, the wheel and keys.
+        If Not NoActiveDocument2() Then Document(ActiveDocumentTag2()).SetFocusSomewhere()
 L0:
     End Sub
 
