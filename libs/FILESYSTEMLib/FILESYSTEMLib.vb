@@ -340,11 +340,11 @@ Namespace FILESYSTEMLib
             End If
         End Sub
 
-        ''' <summary>Moves page number fromIndex so that it becomes page number toIndex.</summary>
+        ''' <summary>Moves page number fromIndex before page number toIndex (numbered before the move).</summary>
         Public Sub MovePage(fromIndex As Object, toIndex As Object)
             Dim pg = List(CInt(fromIndex) - 1)
             List.RemoveAt(CInt(fromIndex) - 1)
-            List.Insert(Math.Max(0, Math.Min(List.Count, CInt(toIndex) - 1)), pg)
+            List.Insert(Math.Max(0, Math.Min(List.Count, CInt(toIndex) - If(CInt(toIndex) > CInt(fromIndex), 2, 1))), pg)
         End Sub
 
         Public Function DefaultPropertyItem(index As Object) As PAGE

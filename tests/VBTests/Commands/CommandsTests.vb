@@ -99,6 +99,24 @@ Namespace CommandsTests
             Xunit.Assert.False(varModule.boolSavePartialOK)
         End Sub
 
+        <Fact>
+        Public Sub MoveExistingPagePutsThePageBeforeTheCurrentPageForwardAndBackward()
+            doc.CurrentSection = New AxFILESYSTEMLib.AxPageManager().CreateNewFile().RootSection
+            Dim pages = doc.CurrentSection.Pages
+            For Each n In "ABCDE" : pages.Add.Name = n : Next
+            Dim move = Function(page As String, current As Integer)
+                           doc.CurrentPage = pages(current)
+                           Using dlg As New frmInsertPage()
+                               dlg.Show()
+                               dlg.txtPage.Text = page
+                               dlg.cmdOK.PerformClick()
+                           End Using
+                           Return String.Concat(Enumerable.Range(1, 5).Select(Function(i) pages(i).Name))
+                       End Function
+            Xunit.Assert.Equal("BCDAE", move("1", 5))
+            Xunit.Assert.Equal("BECDA", move("5", 2))
+        End Sub
+
     End Class
 
 End Namespace
