@@ -54,8 +54,10 @@ Namespace Win32Dialogs
         ''' 40 ms while it is up and 2 once it is answered, each with the owner that the step before gave back. As
         ''' Mono's own modal dialogs do, step 0 closes the menus, as a click elsewhere does, and lets go the pointer,
         ''' which Mono grabs for the menu or button clicked until its handler returns, so that the box gets the clicks;
-        ''' it disables the owner where it is enabled (or gives back no owner), and step 2 enables it again. Meanwhile
-        ''' the program's windows are drawn.
+        ''' it disables the owner where it is enabled (or gives back no owner), and step 2 enables it again; as a
+        ''' control too, as Mono's ShowDialog does, for Mono gives a click on a window inside a disabled one to the
+        ''' top-level window, which the click selects (in the main window, its first document) unless it is disabled
+        ''' as a control. Meanwhile the program's windows are drawn.
         ''' </summary>
         Public Function Modal(owner As IntPtr, [step] As Integer) As IntPtr
             Const Internal = BindingFlags.NonPublic Or BindingFlags.Static
@@ -67,7 +69,10 @@ Namespace Win32Dialogs
                 If grab(0) <> IntPtr.Zero Then xplatUI.GetMethod("UngrabWindow", Internal).Invoke(Nothing, {grab(0)})
                 If owner <> IntPtr.Zero AndAlso Not xplatUI.GetMethod("IsEnabled", Internal).Invoke(Nothing, {owner}) Then owner = IntPtr.Zero
             End If
-            If owner <> IntPtr.Zero AndAlso [step] <> 1 Then xplatUI.GetMethod("EnableWindow", Internal).Invoke(Nothing, New Object() {owner, [step] = 2})
+            If owner <> IntPtr.Zero AndAlso [step] <> 1 Then
+                xplatUI.GetMethod("EnableWindow", Internal).Invoke(Nothing, New Object() {owner, [step] = 2})
+                Control.FromHandle(owner).Enabled = [step] = 2
+            End If
             If [step] < 2 Then Application.DoEvents()
             Return owner
         End Function
