@@ -90,16 +90,16 @@ Namespace AxSRCHREPLLib
 
         ''' <summary>
         ''' Adds an entry, or replaces the one with the same find text and case flag. Returns 0 when
-        ''' added, -1 when that entry is there already, -2 when it cannot be added, -3 when replaced.
+        ''' added or replaced, -2 when the text to find is not valid; -1 (term too long) and -3 (error
+        ''' in writing), the other answers its callers read, do not arise here.
         ''' </summary>
         Public Function Add(ByVal strToFind As String, ByVal replacement As String, ByVal caseSensitive As Boolean) As Integer
             If String.IsNullOrEmpty(strToFind) Then Return -2
             Dim existing = FindItem(strToFind, caseSensitive)
-            If existing IsNot Nothing AndAlso existing.Replacement = If(replacement, "") Then Return -1
             IsDirty = True
             If existing IsNot Nothing Then
                 existing.Replacement = If(replacement, "")
-                Return -3
+                Return 0
             End If
             lastId += 1
             items.Add(New SRCHREPLLib.ReplItem With {.StrToFind = strToFind, .Replacement = If(replacement, ""), .CaseSensitive = caseSensitive, .RecID = lastId})

@@ -126,6 +126,31 @@ Namespace ReadingTests
         End Sub
 
         <Fact>
+        Public Sub EditChangesAnExistingPronunciation()
+            ProgramState.MainWindow()
+            Dim list = Cydeto.My.MyProject.Forms.frmInvisibleControls.srPronounce
+            ttsModule.InitSrPronounce(False)
+            list.Add("fox", "focks", False)
+            ' Tools > Pronunciations..., Edit on "fox": its entry, "fawks", OK
+            varModule.gPronWord = "fox"
+            Dim dlg As New frmPronounce()
+            Try
+                dlg.Show()
+                dlg.txtPronounce.Text = "fawks"
+                dlg.cmdOK.PerformClick()
+                Assert.False(dlg.Visible)
+                ' read back from its file, as after a restart
+                ttsModule.ExitSrPronounce()
+                ttsModule.InitSrPronounce(False)
+                Assert.Equal("fawks", list.MultiFind("fox").Replacement)
+            Finally
+                dlg.Dispose()
+                list.Remove("fox", False)
+                ttsModule.ExitSrPronounce()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub DefinitionOfTheSelectedWordOpensInADictionaryWindow()
             Dim doc = OpenText("The dog barked.")
             doc.TextBox.SelStart = 4
