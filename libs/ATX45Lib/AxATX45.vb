@@ -538,7 +538,7 @@ Namespace AxATX45Lib
 
         Private Sub Snapshot()
             m_undo.Add(New Object() {m_text, New List(Of CF)(m_fmt), m_par.ConvertAll(Function(p) p.Clone()), SS})
-            If m_undo.Count > 50 Then m_undo.RemoveAt(0)
+            If m_undo.Count > 99 Then m_undo.RemoveAt(0)
         End Sub
 #End Region
 
@@ -1058,11 +1058,12 @@ Namespace AxATX45Lib
             End Set
         End Property
 
-        ''' <summary>Reads 1 while there is something to undo, else 0. Setting 0 empties the undo
-        ''' list; setting any other value undoes the last user change.</summary>
+        ''' <summary>Reads the number of the current undo step (0 when there is nothing to undo; the
+        ''' list keeps the last 99). Setting 0 empties the undo list; setting any other value undoes
+        ''' the last user change.</summary>
         Public Property UnDoAction As Integer
             Get
-                Return If(m_undo.Count > 0, 1, 0)
+                Return m_undo.Count
             End Get
             Set(value As Integer)
                 If value = 0 Then m_undo.Clear() : Return

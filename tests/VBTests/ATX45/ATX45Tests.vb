@@ -105,7 +105,7 @@ Namespace ATX45Tests
             r.Select(0, 1) : r.SelectedText = ""
             Assert.Contains(19, masks)
             Assert.Equal("b" & vbCrLf & "Xcd", t.Text)
-            Assert.Equal(1, t.UnDoAction)
+            Assert.Equal(2, t.UnDoAction)
             t.UnDoAction = 1
             Assert.Equal("ab" & vbCrLf & "Xcd", t.Text)
         End Sub

@@ -202,6 +202,30 @@ Namespace WritingTests
             Assert.Equal("*http://news.example.org/", links.Item(1).Destination)
         End Sub
 
+        ''' <summary>Typed text, a link added on "two", "one" copied and pasted at the end: the first
+        ''' undo takes away the paste and keeps the link, the second takes away the link (issue 54).</summary>
+        <Fact>
+        Public Sub UndoAfterALinkTakesAwayTheLaterPasteFirst()
+            Dim doc = NewDraft("")
+            doc.TextBox.Controls.OfType(Of RichTextBox)().Single().SelectedText = "one two three" ' typed
+            SelectWord(doc, "two")
+            ProgramState.WhenShown(Of frmHyperLink)(Sub(f)
+                                                       f.rbLinkWebpage.Checked = True
+                                                       f.tbLinkTo.Text = "http://two.example.org/"
+                                                       f.cmdAdd.PerformClick()
+                                                   End Sub)
+            ProgramState.Bridge.AddEditHyperLink()
+            SelectWord(doc, "one")
+            ProgramState.Bridge.EditCopy()
+            doc.TextBox.SelStart = doc.TextBox.TextLength
+            ProgramState.Bridge.EditPaste()
+            ProgramState.Bridge.EditUndo()
+            Assert.Equal("one two three", doc.TextBox.Text)
+            Assert.Equal(1, doc.DALNELIOFile.Marks("linksource").Count)
+            ProgramState.Bridge.EditUndo()
+            Assert.Equal(0, doc.DALNELIOFile.Marks("linksource").Count)
+        End Sub
+
         <Fact>
         Public Sub BookmarkIsAddedWithItsName()
             Dim doc = NewDraft("Chapter one begins here.")
