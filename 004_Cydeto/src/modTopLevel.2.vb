@@ -498,7 +498,7 @@ Partial Module modTopLevel
         If askName OrElse String.IsNullOrEmpty(data.SourceFileName) Then
             If GetBibliographyFileNameForSave(data) = DialogResult.Cancel Then Exit Sub
         End If
-        data.SaveDataToFile()
+        data.SaveDataToFile(askName)
         Document(tag).Refresh()
     End Sub
 

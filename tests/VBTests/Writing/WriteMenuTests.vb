@@ -282,6 +282,24 @@ Namespace WritingTests
             Assert.True(File.Exists(notes))
         End Sub
 
+        ''' <summary>Save As of unchanged bibliography notes writes the new file (issue 54, item 4).</summary>
+        <Fact>
+        Public Sub BibliographyNotesSaveAsWritesTheNewFileWithNoChange()
+            Dim doc = NewDraft("")
+            ProgramState.Bridge.CreateNewBibliographyNotes()
+            ProgramState.WhenShown(Of frmBibliographyEntryDetail)(Sub(f)
+                                                                     f.Controls.Find("_resourceTitleTextBox", True).First().Text = "Growing Plants"
+                                                                     f._okButton.PerformClick()
+                                                                 End Sub)
+            doc.AddOrOpenBibliograpyNote(True)
+            ProgramState.WhenFileDialogShown(ProgramState.UserFile("first.k3b"))
+            modTopLevel.DoSaveBibliographyNotesAs()
+            Dim copy = ProgramState.UserFile("copy.k3b")
+            ProgramState.WhenFileDialogShown(copy)
+            modTopLevel.DoSaveBibliographyNotesAs()
+            Assert.Contains("Growing Plants", File.ReadAllText(copy))
+        End Sub
+
 
         <Fact>
         Public Sub FloatingWordListsShowTheListChosen()
