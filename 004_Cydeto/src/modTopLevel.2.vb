@@ -415,6 +415,7 @@ Partial Module modTopLevel
         If tag <= 0 Then tag = NewBlankDoc(frmChildDoc.DOCVIEW.normal)
         If tag <= 0 Then Exit Sub
         If Document(tag).notedata Is Nothing Then Document(tag).notedata = New ColumnnoteFiles.ColumnNoteData
+        Document(tag).blankTablePicked = True
         CreateColumnnote(tag)
     End Sub
 
