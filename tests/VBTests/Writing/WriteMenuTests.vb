@@ -187,16 +187,21 @@ Namespace WritingTests
             snippets.Close()
         End Sub
 
-        <Fact>
-        Public Sub HyperlinkToAWebPageIsAddedAtTheSelection()
-            Dim doc = NewDraft("Read the news today.")
-            SelectWord(doc, "news")
+        ''' <summary>Tools > Add or Edit Hyperlink... on word: a link to the web page url, Add.</summary>
+        Private Shared Sub AddWebLink(doc As frmChildDoc, word As String, url As String)
+            SelectWord(doc, word)
             ProgramState.WhenShown(Of frmHyperLink)(Sub(f)
                                                        f.rbLinkWebpage.Checked = True
-                                                       f.tbLinkTo.Text = "http://news.example.org/"
+                                                       f.tbLinkTo.Text = url
                                                        f.cmdAdd.PerformClick()
                                                    End Sub)
             ProgramState.Bridge.AddEditHyperLink()
+        End Sub
+
+        <Fact>
+        Public Sub HyperlinkToAWebPageIsAddedAtTheSelection()
+            Dim doc = NewDraft("Read the news today.")
+            AddWebLink(doc, "news", "http://news.example.org/")
             Dim links = doc.DALNELIOFile.Marks("linksource")
             Assert.Equal(1, links.Count)
             Assert.Equal("*http://news.example.org/", links.Item(1).Destination)
@@ -208,13 +213,7 @@ Namespace WritingTests
         Public Sub UndoAfterALinkTakesAwayTheLaterPasteFirst()
             Dim doc = NewDraft("")
             doc.TextBox.Controls.OfType(Of RichTextBox)().Single().SelectedText = "one two three" ' typed
-            SelectWord(doc, "two")
-            ProgramState.WhenShown(Of frmHyperLink)(Sub(f)
-                                                       f.rbLinkWebpage.Checked = True
-                                                       f.tbLinkTo.Text = "http://two.example.org/"
-                                                       f.cmdAdd.PerformClick()
-                                                   End Sub)
-            ProgramState.Bridge.AddEditHyperLink()
+            AddWebLink(doc, "two", "http://two.example.org/")
             SelectWord(doc, "one")
             ProgramState.Bridge.EditCopy()
             doc.TextBox.SelStart = doc.TextBox.TextLength
