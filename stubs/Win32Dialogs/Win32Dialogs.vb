@@ -25,6 +25,7 @@ Namespace Win32Dialogs
             Dim type As Integer = CInt(args(3))
             Dim buttons = CType(type And &HF, MessageBoxButtons)
             If buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.AbortRetryIgnore Then Application.AddMessageFilter(New NoEscape())
+            If buttons <> MessageBoxButtons.AbortRetryIgnore Then Application.AddMessageFilter(New NoIgnore())
             Dim answer = MessageBox.Show(args(1).Replace(vbCrLf, vbLf).Replace(vbCr, vbLf), args(2), buttons,
                                          CType(type And &HF0, MessageBoxIcon), CType(type And &HF00, MessageBoxDefaultButton))
             ' Escape answers OK in a box with OK alone.
@@ -86,6 +87,17 @@ Namespace Win32Dialogs
             Implements IMessageFilter
             Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
                 Return m.Msg = &H100 AndAlso CInt(m.WParam) = Keys.Escape ' WM_KEYDOWN
+            End Function
+        End Class
+
+        ''' <summary>
+        ''' A Windows box takes "I" (with Alt or without) for its Ignore button alone. Mono's box looks for that as its
+        ''' third button, which a box of fewer buttons has not, and its process ends on a NullReferenceException.
+        ''' </summary>
+        Private Class NoIgnore
+            Implements IMessageFilter
+            Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+                Return (m.Msg = &H102 OrElse m.Msg = &H106) AndAlso "Ii".Contains(ChrW(CInt(m.WParam))) ' WM_CHAR, WM_SYSCHAR
             End Function
         End Class
     End Module
