@@ -761,8 +761,8 @@ Partial Module modTopLevel
         If Not boolScannerInitialized Then FirstScannerInit()
         Dim cam As Form = TryCast(imgCapAct, Form)
         If cam Is Nothing OrElse Not imgCapAct.Camera Then Exit Sub
-        cam.Show()
-        cam.Activate()
+        boolScanCancelled = False
+        ShowModal(cam)
     End Sub
 
     Public Sub DoRerecognizePage()
