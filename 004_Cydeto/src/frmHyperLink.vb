@@ -962,7 +962,7 @@ L0:
                                 tb.SelStart = annstart + charIndex
                                 If tb.HTag = anncolor Then
                                     'Check next char
-                                    If tb.SelStart + charIndex < tb.TextLength Then
+                                    If tb.SelStart < tb.TextLength Then
                                         charIndex = charIndex + 1
                                     Else
                                         endOfStringFound = True
@@ -1013,7 +1013,7 @@ L0:
                             tb.SelStart = annstart + charIndex
                             If tb.HTag = anncolor Then
                                 'Check next char
-                                If tb.SelStart + charIndex < tb.TextLength Then
+                                If tb.SelStart < tb.TextLength Then
                                     charIndex = charIndex + 1
                                 Else
                                     endOfStringFound = True
@@ -1121,7 +1121,7 @@ L1:
                             tb.SelStart = annstart + charIndex
                             If tb.HTag = anncolor Then
                                 'Check next char
-                                If tb.SelStart + charIndex < tb.TextLength Then
+                                If tb.SelStart < tb.TextLength Then
                                     charIndex = charIndex + 1
                                 Else
                                     endOfStringFound = True
@@ -1164,7 +1164,7 @@ L1:
                         tb.SelStart = annstart + charIndex
                         If tb.HTag = anncolor Then
                             'Check next char
-                            If tb.SelStart + charIndex < tb.TextLength Then
+                            If tb.SelStart < tb.TextLength Then
                                 charIndex = charIndex + 1
                             Else
                                 endOfStringFound = True

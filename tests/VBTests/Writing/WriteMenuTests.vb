@@ -225,6 +225,18 @@ Namespace WritingTests
             Assert.Equal(0, doc.DALNELIOFile.Marks("linksource").Count)
         End Sub
 
+        ''' <summary>A link on the last word, then Edit > Undo: the word's last letter is plain
+        ''' again too (issue 57).</summary>
+        <Fact>
+        Public Sub UndoOfALinkOnTheLastWordTakesAwayTheWholeLink()
+            Dim doc = NewDraft("one two three")
+            AddWebLink(doc, "three", "http://three.example.org/")
+            ProgramState.Bridge.EditUndo()
+            doc.TextBox.SelStart = doc.TextBox.Text.IndexOf("three") + 4
+            doc.TextBox.SelLength = 1
+            Assert.Equal(0, doc.TextBox.HTag)
+        End Sub
+
         <Fact>
         Public Sub BookmarkIsAddedWithItsName()
             Dim doc = NewDraft("Chapter one begins here.")
