@@ -126,6 +126,7 @@ Namespace WritingTests
                 For Each msg In {&H201, &H202, &H203, &H202} ' down, up, WM_LBUTTONDBLCLK, up
                     Press(box, msg, 1, at.X Or (at.Y << 16))
                 Next
+                Assert.True(ClickTimerDone(doc))
                 Assert.True(ProgramState.Pump(Function() doc.TextBox.SelStart = 17)) ' the word coloured, the caret left at its start
                 Dim yellow = ColorTranslator.FromOle(viewerModule.GetColor(14)).ToArgb()
                 SelectWord(doc, "summit")
@@ -136,6 +137,27 @@ Namespace WritingTests
                 ProgramState.Bridge.HighlightCommonCode(True, "&Yellow", 14, Highlight.HighlightType.Highlight)
             End Try
         End Sub
+
+        ''' <summary>Copy is on at the release of a double click on a word, for Ctrl+C at once, and the word alone stays selected (issue 57).</summary>
+        <Fact>
+        Public Sub CopyIsOnForTheWordDoubleClicked()
+            Dim doc = NewDraft("red green blue")
+            Application.DoEvents()
+            Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
+            Dim at = box.GetPositionFromCharIndex(6) + New Size(2, 4)
+            For Each msg In {&H201, &H202, &H203, &H202} ' down, up, WM_LBUTTONDBLCLK, up
+                Press(box, msg, 1, at.X Or (at.Y << 16))
+            Next
+            Assert.True(StateModule.IsFeatureEnabled(ButtonFeature.EditCopy))
+            Assert.True(ClickTimerDone(doc))
+            Assert.Equal("green", doc.TextBox.SelText)
+        End Sub
+
+        ''' <summary>Waits for the program's click timer, on which it acts on a double click (its own word selection and reading).</summary>
+        Private Shared Function ClickTimerDone(doc As frmChildDoc) As Boolean
+            Dim clicks = DirectCast(GetType(frmChildDoc).GetField("_fClickTimer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(doc), Timer)
+            Return ProgramState.Pump(Function() Not clicks.Enabled)
+        End Function
 
         ''' <summary>Selects the first occurrence of word in the document's text.</summary>
         Private Shared Sub SelectWord(doc As frmChildDoc, word As String)
