@@ -120,12 +120,7 @@ Namespace WritingTests
             Dim doc = NewDraft("They reached the summit." & vbCrLf & "From there")
             ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
             Try
-                Application.DoEvents() ' the text laid out
-                Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
-                Dim at = box.GetPositionFromCharIndex(19) + New Size(2, 4)
-                For Each msg In {&H201, &H202, &H203, &H202} ' down, up, WM_LBUTTONDBLCLK, up
-                    Press(box, msg, 1, at.X Or (at.Y << 16))
-                Next
+                DoubleClick(doc, 19)
                 Assert.True(ClickTimerDone(doc))
                 Assert.True(ProgramState.Pump(Function() doc.TextBox.SelStart = 17)) ' the word coloured, the caret left at its start
                 Dim yellow = ColorTranslator.FromOle(viewerModule.GetColor(14)).ToArgb()
@@ -142,15 +137,20 @@ Namespace WritingTests
         <Fact>
         Public Sub CopyIsOnForTheWordDoubleClicked()
             Dim doc = NewDraft("red green blue")
-            Application.DoEvents()
-            Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
-            Dim at = box.GetPositionFromCharIndex(6) + New Size(2, 4)
-            For Each msg In {&H201, &H202, &H203, &H202} ' down, up, WM_LBUTTONDBLCLK, up
-                Press(box, msg, 1, at.X Or (at.Y << 16))
-            Next
+            DoubleClick(doc, 6)
             Assert.True(StateModule.IsFeatureEnabled(ButtonFeature.EditCopy))
             Assert.True(ClickTimerDone(doc))
             Assert.Equal("green", doc.TextBox.SelText)
+        End Sub
+
+        ''' <summary>Double-clicks the character at charIndex in the document's text, with the mouse.</summary>
+        Private Shared Sub DoubleClick(doc As frmChildDoc, charIndex As Integer)
+            Application.DoEvents() ' the text laid out
+            Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
+            Dim at = box.GetPositionFromCharIndex(charIndex) + New Size(2, 4)
+            For Each msg In {&H201, &H202, &H203, &H202} ' down, up, WM_LBUTTONDBLCLK, up
+                Press(box, msg, 1, at.X Or (at.Y << 16))
+            Next
         End Sub
 
         ''' <summary>Waits for the program's click timer, on which it acts on a double click (its own word selection and reading).</summary>
