@@ -808,10 +808,12 @@ Module Reading
     Private Sub RestoreTextColours()
         If savedRuns.Count > 0 And DocOpen(highlightDoc) Then
             With Document(highlightDoc).TextBox
+                Dim caret As Integer = .SelStart, selected As Integer = .SelLength
                 For Each r As Object() In savedRuns
                     .SelStart = r(0) : .SelLength = r(1)
                     .FontColor = r(2) : .FontBackColor = r(3)
                 Next
+                .SelStart = caret : .SelLength = selected ' the caret stays where it was (a click while reading)
             End With
         End If
         savedRuns.Clear()

@@ -65,6 +65,24 @@ Namespace ReadingTests
             Assert.Equal({&HFFFFFF, &HFFFFFF}, {BackAt(doc, 0), BackAt(doc, 4)}) ' the text's own colours again
         End Sub
 
+        ''' <summary>A click on another word while reading starts the reading again at the word clicked (issue 60).</summary>
+        <Fact>
+        Public Sub AClickWhileReadingMovesTheReadingToTheWordClicked()
+            Dim doc = OpenText("One two three four." & vbCrLf & "Five six seven eight.")
+            doc.TextBox.SelStart = 0
+            ProgramState.Bridge.StartReading()
+            Assert.True(ProgramState.Pump(Function() Reading.HighlightedReadingWord() = "two"))
+            Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
+            Dim at = box.GetPositionFromCharIndex(doc.TextBox.Text.IndexOf("seven")) + New Size(2, 4)
+            For Each msg In {&H201, &H202} ' WM_LBUTTONDOWN, WM_LBUTTONUP
+                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(1), New IntPtr(at.X Or (at.Y << 16)))})
+            Next
+            Dim seen As New List(Of String)
+            Assert.True(Watch(Function() Not Reading.ReadingInProgress(), seen))
+            Assert.Equal({"seven", "eight"}, seen.ToArray())
+            Assert.Equal(&HFFFFFF, BackAt(doc, 4)) ' the first sentence's own colours again
+        End Sub
+
         <Fact>
         Public Sub ReadingAZoomedPicturePageScrollsToTheWordRead()
             ProgramState.MainWindow()
