@@ -142,6 +142,11 @@ Public Class frmImgCapCam
         ' Disposes the camera object. Only initCPC builds a new one, and only when a source is
         ' selected.
         If cpc Is Nothing Then Exit Sub
+        ' A capture still waiting for the camera to settle is reported as cancelled.
+        If tmrCamReady.Enabled Then
+            tmrCamReady.Enabled = False
+            imgConsumer.ScanCanceled()
+        End If
         cpc.Dispose()
         cpc = Nothing
         bInited = False
