@@ -139,14 +139,13 @@ NoPage:
         Dim doc As frmChildDoc = ActiveDoc()
         If doc Is Nothing Then Exit Sub
         StopIfReading()
-        Dim subject As String = doc.GetMyCaptionName()
         If bAttachment Then
             ' An unsaved or changed document is saved first, so the attachment is what is shown.
             If doc.bIsUntitled OrElse doc.boolDirty OrElse doc.FullFileName = "" Then SaveCommand()
             If Not System.IO.File.Exists(doc.GetMyFileName()) Then Exit Sub
-            frmMAPI.SendMail(subject, "", doc.GetMyFileName())
+            frmMAPI.SendMail(doc.GetMyCaptionName(), "", doc.GetMyFileName())
         Else
-            frmMAPI.SendMail(subject, doc.TextBox.Text)
+            frmMAPI.SendMail(doc.GetMyCaptionName(), ExtractTextString())
         End If
     End Sub
 
