@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using System.Windows.Forms;
 
 namespace SwitchUILanguage
@@ -19,6 +20,7 @@ namespace SwitchUILanguage
 		{
 			Application.EnableVisualStyles();
 			Application.SetCompatibleTextRenderingDefault(false);
+			Application.AddMessageFilter(new NoIgnore());
 			string sInstalledLanguage = CheckInstall();
 			// An empty string means a check in CheckInstall failed.
 			if (sInstalledLanguage.Length > 0)
@@ -177,6 +179,22 @@ namespace SwitchUILanguage
 			}
 			
 			return "";
+		}
+		
+		/// <summary>
+		/// A Windows box takes "I" (with Alt or without) for its Ignore button alone. Mono's box looks for that as its
+		/// third button, which a box of fewer buttons has not, and the picker ends on a NullReferenceException; so a box
+		/// of Mono without an Ignore button does not get it.
+		/// </summary>
+		private class NoIgnore : IMessageFilter
+		{
+			public bool PreFilterMessage(ref Message m)
+			{
+				Form box = Control.FromHandle(m.HWnd)?.FindForm();
+				return (m.Msg == 0x102 || m.Msg == 0x106) && "Ii".IndexOf((char)(int)m.WParam) >= 0	// WM_CHAR, WM_SYSCHAR
+					&& box?.GetType().FullName == "System.Windows.Forms.MessageBox+MessageBoxForm"
+					&& !box.Controls.OfType<Button>().Any(b => b.Text == "Ignore");
+			}
 		}
 	}
 }
