@@ -2009,6 +2009,7 @@ ErrorHandler:                          'This page has no text.
                     CheckForSelectedWord(gReadDocTag)
                 End If
 
+                SetupReadingString(gReadDocTag, False) ' the text of the box the caret is taken from
                 WordPos = Document(SpellCheckDocTag).TextBox.SelStart
                 curBadWord = WordAt(WordPos)
                 curBadWord = RemoveCRLF(curBadWord)

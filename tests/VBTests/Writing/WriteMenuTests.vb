@@ -357,6 +357,26 @@ Namespace WritingTests
             Assert.Contains("Growing Plants", File.ReadAllText(copy))
         End Sub
 
+        ''' <summary>A right click in bibliography notes opened beside a draft already read shows the notes' menu, not suggestions for the draft's "owly" at that offset (issue 60).</summary>
+        <Fact>
+        Public Sub RightClickInTheBibliographyNotesShowsTheirMenu()
+            Dim doc = NewDraft("The big rocks move slowly downhill.")
+            Reading.AssureReadingString(doc.Tag) ' as reading the draft leaves it
+            ProgramState.WhenFileDialogShown(ProgramState.UserFile("sources.k3b", "<?xml version=""1.0""?><Entries><Entry><FormatType>MLA8</FormatType><Containers><Container><ContainerNumber>0</ContainerNumber><ResourceTitle>Growing Plants</ResourceTitle><ResourceType>BOOK</ResourceType></Container></Containers></Entry></Entries>"))
+            ProgramState.Bridge.OpenExistingBibliographyNotes()
+            Application.DoEvents()
+            Dim box = doc.bibliographyNoteTextBox.Controls.OfType(Of RichTextBox)().Single()
+            Dim at = box.GetPositionFromCharIndex(doc.TextBox1.Text.IndexOf("owly")) + New Size(2, 4)
+            For Each msg In {&H204, &H205} ' WM_RBUTTONDOWN, WM_RBUTTONUP
+                Press(box, msg, 2, at.X Or (at.Y << 16))
+            Next
+            Dim corrections = modContextMenus.cmsCorrections.Visible
+            modContextMenus.cmsCorrections.Close()
+            modContextMenus.cmsGeneral.Close()
+            Assert.False(corrections)
+            Assert.True(modContextMenus.mnuAddBibliographyRow.Available)
+        End Sub
+
 
         <Fact>
         Public Sub FloatingWordListsShowTheListChosen()
