@@ -342,6 +342,7 @@ UserBreak:
         Dim rStr As Short
 
         If Len(txtSearch.Text) > 0 Then
+            InitSrCorrect()
             If My.Forms.frmInvisibleControls.srCorrect.MultiFind(txtSearch.Text) IsNot Nothing Then
                 TopMost = False
                 rStr = 8063
@@ -376,7 +377,6 @@ UserBreak:
 				' This reads the check box directly, not CaseSensitive.
 				CaseSens = (chkCase.CheckState = System.Windows.Forms.CheckState.Checked)
 
-				InitSrCorrect()
 				Res = My.Forms.frmInvisibleControls.srCorrect.Add(txtSearch.Text, NewWord, CaseSens)
 
 				rString = ""

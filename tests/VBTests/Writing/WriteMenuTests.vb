@@ -377,6 +377,21 @@ Namespace WritingTests
             Assert.True(modContextMenus.mnuAddBibliographyRow.Available)
         End Sub
 
+        ''' <summary>Replace Permanently of a word the corrections list holds, in a newly opened Replace dialog, keeps the correction there (issue 60).</summary>
+        <Fact>
+        Public Sub ReplacePermanentlyKeepsACorrectionAlreadyInTheList()
+            NewDraft("I saw teh cat.")
+            For Each replacement In {"the", "thee"}
+                ProgramState.Bridge.ReplaceText() ' Edit > Find > Replace...
+                Dim dlg = Application.OpenForms.OfType(Of frmReplace)().Single()
+                dlg.txtSearch.Text = "teh"
+                dlg.txtReplace.Text = replacement
+                dlg.cmdReplacePerm.PerformClick()
+                dlg.Close()
+            Next
+            Assert.Contains("teh" & vbTab & "the" & vbTab, File.ReadAllText(OCR.GetCorrectionFile(varModule.gScanLanguages).Replace("\"c, "/"c)))
+        End Sub
+
 
         <Fact>
         Public Sub FloatingWordListsShowTheListChosen()
