@@ -75,7 +75,7 @@ Namespace ReadingTests
             Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
             Dim at = box.GetPositionFromCharIndex(doc.TextBox.Text.IndexOf("seven")) + New Size(2, 4)
             For Each msg In {&H201, &H202} ' WM_LBUTTONDOWN, WM_LBUTTONUP
-                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(1), New IntPtr(at.X Or (at.Y << 16)))})
+                WritingTests.WriteMenuTests.Press(box, msg, 1, at.X Or (at.Y << 16))
             Next
             Dim seen As New List(Of String)
             Assert.True(Watch(Function() Not Reading.ReadingInProgress(), seen))

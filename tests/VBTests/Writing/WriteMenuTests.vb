@@ -412,7 +412,7 @@ Namespace WritingTests
         End Sub
 
         ''' <summary>A key or mouse button as the device delivers it to a control (at the point packed in at): its message, to the control's own handling.</summary>
-        Private Shared Sub Press(box As Control, msg As Integer, key As Integer, Optional at As Integer = 0)
+        Friend Shared Sub Press(box As Control, msg As Integer, key As Integer, Optional at As Integer = 0)
             GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {Message.Create(box.Handle, msg, New IntPtr(key), New IntPtr(at))})
             Application.DoEvents()
         End Sub
