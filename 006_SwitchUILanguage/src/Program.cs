@@ -190,9 +190,10 @@ namespace SwitchUILanguage
 		{
 			public bool PreFilterMessage(ref Message m)
 			{
+				if (!((m.Msg == 0x102 || m.Msg == 0x106) && "Ii".IndexOf((char)(int)m.WParam) >= 0))	// WM_CHAR, WM_SYSCHAR
+					return false;
 				Form box = Control.FromHandle(m.HWnd)?.FindForm();
-				return (m.Msg == 0x102 || m.Msg == 0x106) && "Ii".IndexOf((char)(int)m.WParam) >= 0	// WM_CHAR, WM_SYSCHAR
-					&& box?.GetType().FullName == "System.Windows.Forms.MessageBox+MessageBoxForm"
+				return box?.GetType().FullName == "System.Windows.Forms.MessageBox+MessageBoxForm"
 					&& !box.Controls.OfType<Button>().Any(b => b.Text == "Ignore");
 			}
 		}
