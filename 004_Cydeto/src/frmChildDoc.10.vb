@@ -112,6 +112,7 @@ Partial Friend Class frmChildDoc
         ' The count is set after the timer starts. The next ClickEvent on TextBox2 is then checked
         ' as a possible triple-click.
         fClickCount = 2
+        ReadingDoubleClick() ' its release does not start the reading again; the tick reads the word
     End Sub
 
     '' Handles GotFocus event for each of the ATX45 controls.

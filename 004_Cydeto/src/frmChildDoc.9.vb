@@ -802,6 +802,7 @@ ErrHandler:
         fClickLocation = MousePosition
         fClickTimer.Start()
         fClickCount = 2
+        Call ReadingDoubleClick() ' its release does not start the reading again; the tick reads the word
     End Sub
 
 
