@@ -1706,11 +1706,12 @@ Namespace AxATX45Lib
             End If
             ' Mono moves the caret on the press but tells of it only on the release, after Click: it is taken now.
             ' Not Mono's word on a double click's press: it runs on past the space or line break after it (and from
-            ' where Mono last selected). The word at the caret is selected there, as a text control does, and the
-            ' program selects it again itself (TextBoxDoubleClick).
+            ' where Mono last selected). The word pressed is selected there, as a text control does (not the word at
+            ' the caret, which a reading restarted by the first click moves on), and the program selects it again
+            ' itself (TextBoxDoubleClick).
             If e.Button = MouseButtons.Left AndAlso e.Clicks = 1 Then TakeSel()
             If e.Button = MouseButtons.Left AndAlso e.Clicks = 2 Then
-                Dim a = SS, b = SS ' letters and digits, with an apostrophe or hyphen between two of them
+                Dim a = Math.Min(rtb.GetCharIndexFromPosition(e.Location), m_text.Length), b = a ' letters and digits, with an apostrophe or hyphen between two of them
                 Dim w = Function(i As Integer) Char.IsLetterOrDigit(m_text(i)) OrElse (i > 0 AndAlso i + 1 < m_text.Length AndAlso ("'-" & ChrW(&H2019)).IndexOf(m_text(i)) >= 0 AndAlso Char.IsLetterOrDigit(m_text(i - 1)) AndAlso Char.IsLetterOrDigit(m_text(i + 1)))
                 While a > 0 AndAlso w(a - 1) : a -= 1 : End While
                 While b < m_text.Length AndAlso w(b) : b += 1 : End While
