@@ -1990,8 +1990,9 @@ ErrorHandler:                          'This page has no text.
     ' Return TRUE if word at current selection is misspelled
     Public Function IsMisSpelledWord() As Boolean
         ' Checks the word at the caret. When it is misspelled, cmsCorrections gets the
-        ' suggestions, a separator, Ignore and Add to dictionary, and curBadWord is set for their
-        ' handlers. Otherwise the original selection is restored.
+        ' suggestions, a separator, Ignore and Add to dictionary, and curBadWord and its place
+        ' (SpellCheckErrorPosition, SpellCheckErrorLen) are set for their handlers. Otherwise the
+        ' original selection is restored.
         Dim selpos, selLen As Integer
         Dim i As Short
         Dim WordPos As Integer
@@ -2012,6 +2013,8 @@ ErrorHandler:                          'This page has no text.
                 SetupReadingString(gReadDocTag, False) ' the text of the box the caret is taken from
                 WordPos = Document(SpellCheckDocTag).TextBox.SelStart
                 curBadWord = WordAt(WordPos)
+                SpellCheckErrorPosition = WordPos
+                SpellCheckErrorLen = Len(curBadWord)
                 curBadWord = RemoveCRLF(curBadWord)
                 If Not IsWordCorrect(curBadWord) Then
                     cmsCorrections.Items.Clear()
