@@ -18,7 +18,8 @@ Partial Module SpellCheck
     End Sub
 
     ''' <summary>Puts NewWord in place of the misspelled text (SpellCheckErrorPosition,
-    ''' SpellCheckErrorLen) of the checked document and leaves the caret after it, unmarked.</summary>
+    ''' SpellCheckErrorLen) of the checked document and leaves the caret after it, unmarked. A change in
+    ''' column notes is recorded for their undo, as typing there is, so that Save writes it.</summary>
     Private Sub SpellCheckReplaceText(ByVal NewWord As String, ByVal popupMenu As Boolean)
         If SpellCheckDocTag <= 0 Then Exit Sub
         Dim tb As AxATX45Lib.AxATX45 = Document(SpellCheckDocTag).TextBox
@@ -27,6 +28,7 @@ Partial Module SpellCheck
         tb.SelStart = SpellCheckErrorPosition
         tb.SelLength = SpellCheckErrorLen
         tb.FontUserMark1 = False
+        If tb Is Document(SpellCheckDocTag).noteTextBox Then Document(SpellCheckDocTag).SaveColumnNoteStateForUndo()
         tb.SelText = NewWord
         tb.SelLength = 0
         tb.SelStart = SpellCheckErrorPosition + Len(NewWord)
