@@ -377,6 +377,21 @@ Namespace WritingTests
             Assert.True(modContextMenus.mnuAddBibliographyRow.Available)
         End Sub
 
+        ''' <summary>A suggestion chosen from the right-click spelling menu replaces the word clicked, not text at the start (issue 63).</summary>
+        <Fact>
+        Public Sub ASuggestionFromTheRightClickMenuReplacesTheWordClicked()
+            Dim doc = NewDraft("The big rokcs fell.")
+            Application.DoEvents() ' the text laid out
+            Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
+            Dim at = box.GetPositionFromCharIndex(doc.TextBox.Text.IndexOf("rokcs") + 2) + New Size(2, 4)
+            For Each msg In {&H204, &H205} ' WM_RBUTTONDOWN, WM_RBUTTONUP
+                Press(box, msg, 2, at.X Or (at.Y << 16))
+            Next
+            modContextMenus.cmsCorrections.Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text = "rocks").PerformClick()
+            modContextMenus.cmsCorrections.Close()
+            Assert.Equal("The big rocks fell.", doc.TextBox.Text)
+        End Sub
+
         ''' <summary>Replace Permanently of a word the corrections list holds, in a newly opened Replace dialog, keeps the correction there (issue 60).</summary>
         <Fact>
         Public Sub ReplacePermanentlyKeepsACorrectionAlreadyInTheList()
