@@ -54,6 +54,12 @@ NoPage:
         RemoveHandler dlg.Shown, AddressOf RaiseDialog
         ' Mono leaves the owner disabled when a dialog ends by hiding.
         gMDIParent.Enabled = True
+        ' Mono makes each message box shown over the dialog a form the dialog owns, still after the box has closed;
+        ' at exit the finalizer takes the box from the dialog, whose fonts are gone by then, and the program ends
+        ' on an exception. The dialog lets its closed boxes go here.
+        For Each box As Form In dlg.OwnedForms
+            box.Owner = Nothing
+        Next
     End Function
 
     Private Sub RaiseDialog(ByVal sender As Object, ByVal e As EventArgs)
