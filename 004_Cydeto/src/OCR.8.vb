@@ -360,6 +360,15 @@ LBL_ERROR:
         Return False
     End Function
 
+    ''' <summary>Pages of DocTag's queued files not added to it yet; a replacing page adds none.</summary>
+    Public Function PagesQueuedForDoc(ByVal DocTag As Short) As Short
+        For basict As Short = 1 To CountTIFFFileQueue()
+            With AsyncTIFFFileQueue(basict)
+                If .DocTag = DocTag And .intReplace < 0 Then PagesQueuedForDoc += .nTIFFPages - .nCurrTIFFPage
+            End With
+        Next basict
+    End Function
+
     Public Sub DiscardQueuedPagesForDoc(ByVal doctag As Short)
         If AsyncTIFFFileQueueUsed Then
             While AsyncTIFFFileQueueLocked

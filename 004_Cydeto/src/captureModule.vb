@@ -553,8 +553,9 @@ ErrHandler:
         ' so the app knows when to stop scanning homogeneously (duplex)
 
         If (DocIndex > 0) Then
-            ' Page count before scanning, so later code can tell which pages this scan added.
-            gADFStartedAtPage = Document(DocIndex).CurrentSection.pages.count
+            ' Page count before scanning, so later code can tell which pages this scan added; pages
+            ' scanned before and still waiting for recognition are added to the document first.
+            gADFStartedAtPage = Document(DocIndex).CurrentSection.pages.count + PagesQueuedForDoc(DocIndex)
         Else
             gADFStartedAtPage = 0
         End If
