@@ -172,6 +172,32 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub DoubleSidedCountsAnInsertedPageStillWaitingForRecognition()
+            Dim doc = Scan(2)
+            Dim feeder = Environment.GetEnvironmentVariable("WELNEMEX_SCAN_FOLDER")
+            OCR.bDoingOCR = True ' an earlier page is still being recognized, so the inserted page waits in the queue
+            Try
+                FeedPage()
+                ProgramState.Bridge.InsertPage() ' Scan > Insert Page
+                Assert.True(ProgramState.Pump(Function() OCR.CountTIFFFileQueue() = 1 AndAlso Not captureModule.imgCapAct.ADFReady AndAlso Not captureModule.bADFUsed))
+                ProgramState.Bridge.ToggleDoubleSided() ' Scan > Double-Sided
+                FeedPage()
+                ProgramState.Bridge.NewScan() ' Start Scanning
+                ' Collation counts this scan's pages from here: after the two pages and the inserted one.
+                Assert.Equal(3S, varModule.gADFStartedAtPage)
+            Finally
+                captureModule.CancelScanCommand()
+                ProgramState.Pump(Function() captureModule.ScanDocumentTag = 0)
+                If OCR.GetDuplexMode() Then ProgramState.Bridge.ToggleDoubleSided()
+                OCR.DiscardQueuedPagesForDoc(doc.Tag)
+                OCR.bDoingOCR = False
+                For Each f In Directory.GetFiles(feeder)
+                    File.Delete(f)
+                Next
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ScannedPageSizeSetsTheAreaTheScannerTakes()
             ProgramState.MainWindow()
             ProgramState.WhenShown(Of frmScanArea)(Sub(f)
