@@ -199,6 +199,7 @@ PageManager1_Error:
             If (bDuplexMode = False) Or (gDoubleSidedPassNumber <> 2) Then
                 bCollateAfterRecognitionDone = True
                 bADFUsed = False
+                tmrTIFQueue.Enabled = True
             End If
         End If
         Exit Sub
