@@ -198,6 +198,33 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub DoubleSidedCollatesWhenTheLastBackWasDoneBeforeTheFeederWasFoundEmpty()
+            Dim doc = Scan()
+            ' The fronts, then the backs in reverse (the stack turned over), after the page scanned before.
+            For Each n In {"F1", "F2", "B2", "B1"}
+                doc.CurrentSection.Pages.Add.Name = n
+            Next
+            Dim names = Function() Enumerable.Range(2, 4).Select(Function(i) CStr(doc.CurrentSection.Pages(i).Name)).ToArray()
+            ProgramState.Bridge.ToggleDoubleSided() ' Scan > Double-Sided
+            Try
+                ' As the second pass leaves them once its last back is in and nothing waits for recognition
+                ' (its file lost): the feeder is found empty 100 ms later.
+                captureModule.ScanDocumentTag = doc.Tag
+                varModule.gADFStartedAtPage = 1
+                varModule.gNumADFScannedPages = 4
+                varModule.gBacksidesStartAt = 4
+                varModule.gDoubleSidedPassNumber = 2
+                With Cydeto.My.MyProject.Forms.frmInvisibleControls.tmrADF
+                    .Interval = 100
+                    .Enabled = True
+                End With
+                Assert.True(ProgramState.Pump(Function() names().SequenceEqual({"F1", "B1", "F2", "B2"}), 5000), String.Join(" ", names()))
+            Finally
+                If OCR.GetDuplexMode() Then ProgramState.Bridge.ToggleDoubleSided()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ScannedPageSizeSetsTheAreaTheScannerTakes()
             ProgramState.MainWindow()
             ProgramState.WhenShown(Of frmScanArea)(Sub(f)
