@@ -57,6 +57,7 @@ L0:
         With OcrPage(BkgdNumOcrPage)
             .TasksToDo = SetTasksToDo(item.NoLocate, item.AllowRotate, False)
             .Image.LoadImage(picFile, 1, 1)
+            SafeKill(picFile)
             ' Zone recognition reads the zones the zone editor held on for the document; it is done with them then.
             If item.NoLocate AndAlso item.Index = ZoneEditor.ZoneDoc Then ZoneEditor.PutZones(BkgdNumOcrPage) : ZoneEditor.ZoneEditorCleanup()
             bDoingOCR = True

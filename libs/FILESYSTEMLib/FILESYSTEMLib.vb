@@ -21,7 +21,7 @@ Namespace FILESYSTEMLib
         End Function
 
         Function TempFile(ext As String) As String
-            Return Path.Combine(Path.GetTempPath(), "kes" & Guid.NewGuid().ToString("N").Substring(0, 16) & ext)
+            Return Path.Combine(Path.GetTempPath(), "KES" & Guid.NewGuid().ToString("N").Substring(0, 16) & ext)
         End Function
 
         Function ReadIn(file As String, deleteAfter As Boolean) As Byte()
