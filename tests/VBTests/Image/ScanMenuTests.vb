@@ -45,6 +45,18 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub RecognitionLeavesNoCopyOfThePagePictureAndExitTakesThePageStoresFiles()
+            ' The page store's temporary files: "KES" and 16 hex digits.
+            Dim storeFiles = Function() Directory.GetFiles(Path.GetTempPath()).Where(Function(f) System.Text.RegularExpressions.Regex.IsMatch(Path.GetFileName(f), "^kes[0-9a-f]{16}\.", System.Text.RegularExpressions.RegexOptions.IgnoreCase)).ToArray()
+            Dim before = storeFiles()
+            Dim doc = Scan(2)
+            Assert.Empty(storeFiles().Except(before)) ' the copies of the pictures recognition read are gone
+            Dim copy As String = doc.CurrentPage.CopyTextPictureFromPage()
+            fileModule.CleanupTempFiles() ' as File > Exit does
+            Assert.False(File.Exists(copy))
+        End Sub
+
+        <Fact>
         Public Sub UseColorKeepsThePageInColourAndShowsItAndItsWordsAsInBlackAndWhite()
             Dim bw = Scan(red:=True)
             Dim zoom = bw.DocZoomFactor, first = OCR.VirGetWordN(bw.Tag, Nothing, 1S).vRect
