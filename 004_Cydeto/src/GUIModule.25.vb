@@ -197,7 +197,7 @@ ErrorHandler:
         TTSshutup()
         TTSFinishSpeaking()
         If ChangeSpeaker(newSpeaker, gReadingLanguage) Then
-            SetSpeakerForLanguage(gReadingLanguage, newSpeaker)
+            SetVoiceInfo(newSpeaker, GetSpeedForLanguage(gReadingLanguage))
             SpeakButton(speakerName)
         End If
     End Sub

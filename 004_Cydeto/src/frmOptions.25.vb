@@ -122,15 +122,13 @@ Partial Friend Class frmOptions
     End Function
 
     ''' <summary>
-    ''' Stores every cached speaker and speed as the language's setting (the speed in the preference
-    ''' file too, where the next start reads it), then empties the cache; the toolbar shows the
+    ''' Stores every cached speaker and speed as the language's setting (in the preference file
+    ''' too, where the next start reads them), then empties the cache; the toolbar shows the
     ''' reading language's speed.
     ''' </summary>
     Private Sub OptCacheApplySpeakerChanges()
         For Each kv As KeyValuePair(Of Short, Short()) In _speakerCache
-            Language.SetSpeakerForLanguage(kv.Key, kv.Value(0))
-            Language.SetSpeedForLanguage(kv.Key, kv.Value(1))
-            SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Speech", strSpeechSpeedKey(kv.Key), CStr(kv.Value(1)))
+            SetVoiceInfo(kv.Value(0), kv.Value(1))
         Next
         _speakerCache.Clear()
         UpdateSpeedinToolbar()
