@@ -280,6 +280,22 @@ Namespace ReadingTests
             ProgramState.Bridge.ShowK3000About()
             Assert.Contains("Welnemex 3000", shown)
         End Sub
+
+        <Fact>
+        Public Sub AVoicePickedInTheAudioOptionsIsTheVoiceAtTheNextStart()
+            ProgramState.MainWindow()
+            Dim lang = varModule.gReadingLanguage
+            Dim before = Language.GetSpeakerForLanguage(lang)
+            Dim other = Enumerable.Range(1, ttsModule.TTSSpeakerCount()).Select(Function(i) CShort(i)).First(Function(i) i <> before AndAlso Language.SamePrimaryLanguage(ttsModule.TTSSpeakerLanguage(i), lang))
+            Try
+                ' as the ribbon's Voice list does; then the start reads the voice settings again
+                GUIModule.UserChangingSpeaker(other, ttsModule.TTSSpeakerName(other))
+                ttsModule.InitVoiceInfo(lang)
+                Assert.Equal(other, Language.GetSpeakerForLanguage(lang))
+            Finally
+                GUIModule.UserChangingSpeaker(before, ttsModule.TTSSpeakerName(before))
+            End Try
+        End Sub
     End Class
 
 End Namespace
