@@ -308,6 +308,13 @@ Public Class CydetoRibbon
             DropDownItems.Add(Heading)
             DropDownItems.Add(Highlight)
         End Sub
+
+        ' Mono disposes neither a menu item's drop-down nor its items; left undisposed, its host of
+        ' the speed box disposes the box on the finalizer thread at exit, as the flyouts' hosts do.
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then DropDown.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
     ''' <summary>The reading speed: a slower button, the words-per-minute box and a faster button.</summary>

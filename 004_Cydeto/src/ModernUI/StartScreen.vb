@@ -449,6 +449,18 @@ Public Class StartScreen : Inherits CompositedPanel
 
             ResumeLayout()
         End Sub
+
+        ' The flyouts stand outside the window's controls, so they go with the panel: left undisposed,
+        ' Mono's host of a flyout's pane disposes the pane on the finalizer thread at exit, which
+        ' destroys its painted children's double buffers a second time and ends the program.
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then
+                For Each flyout In {OpenExistingDocumentsFlyout, NewDraftFlyout, NewBrainstormFlyout, NewOutlineFlyout}
+                    flyout.Dispose()
+                Next
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
     ''' <summary>
