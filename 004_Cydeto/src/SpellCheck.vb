@@ -1886,7 +1886,7 @@ ErrorHandler:
     ''' <summary>
     ''' Checks one page without a dialog and records each misspelling, with its page and offset, in
     ''' frmRankSpell's accumulator. The page word count is recorded only when not cancelled.
-    ''' bSpellCheckImage is used as the last DoSpellCheck left it.
+    ''' bSpellCheckImage is used as the last DoSpellCheck or right-click spelling menu left it.
     ''' </summary>
     Public Sub AddPageToMisspellingAccumulator(ByRef intPageNum As Short)
         On Error GoTo ErrorHandler
@@ -1999,7 +1999,9 @@ ErrorHandler:                          'This page has no text.
         IsMisSpelledWord = False
 
         SpellCheckDocTag = ActiveDocumentTag()
-        ' Must be text document
+        ' Must be text document: the word is read and replaced there, not where the last Spell Check went
+        bSpellCheckImage = False
+        bSpellCheckDiagram = False
         selLen = Document(SpellCheckDocTag).TextBox.selLength
         selpos = Document(SpellCheckDocTag).TextBox.SelStart
 
