@@ -392,6 +392,34 @@ Namespace WritingTests
             Assert.Equal("The big rocks fell.", doc.TextBox.Text)
         End Sub
 
+        ''' <summary>After a Spell Check of a brainstorm, a suggestion from a draft's right-click menu replaces the draft's word, not the topic's (issue 66).</summary>
+        <Fact>
+        Public Sub ASuggestionFromTheRightClickMenuAfterABrainstormsSpellCheckGoesToTheDraft()
+            ProgramState.MainWindow()
+            Dim brainstorm = DirectCast(ProgramState.Bridge.CreateBlankBrainStorm(), frmChildDoc)
+            Dim topic = brainstorm.Diagram.conceptMap.Nodes(0)
+            topic.Caption = "Animuls"
+            Try
+                ProgramState.WhenShown(Of frmCorrectSpell)(Sub(f) f.DoneButton.PerformClick(), Function(f) f.ReplaceList.Items.Count > 0)
+                ProgramState.Bridge.CheckSpelling()
+                Dim doc = DirectCast(ProgramState.Bridge.CreateBlankDraft(), frmChildDoc)
+                doc.TextBox.Text = "The hous was red."
+                Application.DoEvents()
+                Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
+                Dim at = box.GetPositionFromCharIndex(5) + New Size(2, 4)
+                For Each msg In {&H204, &H205} ' WM_RBUTTONDOWN, WM_RBUTTONUP
+                    Press(box, msg, 2, at.X Or (at.Y << 16))
+                Next
+                modContextMenus.cmsCorrections.Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text = "house").PerformClick()
+                modContextMenus.cmsCorrections.Close()
+                Assert.Equal("The house was red.", doc.TextBox.Text)
+                Assert.Contains("Animuls", topic.Caption)
+            Finally
+                varModule.gSkipCloseWarning = True ' the check leaves the topic in edit; the brainstorm closes unasked
+                brainstorm.Close()
+            End Try
+        End Sub
+
         ''' <summary>Replace Permanently of a word the corrections list holds, in a newly opened Replace dialog, keeps the correction there (issue 60).</summary>
         <Fact>
         Public Sub ReplacePermanentlyKeepsACorrectionAlreadyInTheList()
