@@ -381,15 +381,20 @@ Namespace WritingTests
         <Fact>
         Public Sub ASuggestionFromTheRightClickMenuReplacesTheWordClicked()
             Dim doc = NewDraft("The big rokcs fell.")
+            ChooseSuggestion(doc, doc.TextBox.Text.IndexOf("rokcs") + 2, "rocks")
+            Assert.Equal("The big rocks fell.", doc.TextBox.Text)
+        End Sub
+
+        ''' <summary>Right-clicks the draft's text at the character given and chooses the suggestion from the spelling menu.</summary>
+        Private Shared Sub ChooseSuggestion(doc As frmChildDoc, index As Integer, suggestion As String)
             Application.DoEvents() ' the text laid out
             Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
-            Dim at = box.GetPositionFromCharIndex(doc.TextBox.Text.IndexOf("rokcs") + 2) + New Size(2, 4)
+            Dim at = box.GetPositionFromCharIndex(index) + New Size(2, 4)
             For Each msg In {&H204, &H205} ' WM_RBUTTONDOWN, WM_RBUTTONUP
                 Press(box, msg, 2, at.X Or (at.Y << 16))
             Next
-            modContextMenus.cmsCorrections.Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text = "rocks").PerformClick()
+            modContextMenus.cmsCorrections.Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text = suggestion).PerformClick()
             modContextMenus.cmsCorrections.Close()
-            Assert.Equal("The big rocks fell.", doc.TextBox.Text)
         End Sub
 
         ''' <summary>After a Spell Check of a brainstorm, a suggestion from a draft's right-click menu replaces the draft's word, not the topic's (issue 66).</summary>
@@ -404,14 +409,7 @@ Namespace WritingTests
                 ProgramState.Bridge.CheckSpelling()
                 Dim doc = DirectCast(ProgramState.Bridge.CreateBlankDraft(), frmChildDoc)
                 doc.TextBox.Text = "The hous was red."
-                Application.DoEvents()
-                Dim box = doc.TextBox.Controls.OfType(Of RichTextBox)().Single()
-                Dim at = box.GetPositionFromCharIndex(5) + New Size(2, 4)
-                For Each msg In {&H204, &H205} ' WM_RBUTTONDOWN, WM_RBUTTONUP
-                    Press(box, msg, 2, at.X Or (at.Y << 16))
-                Next
-                modContextMenus.cmsCorrections.Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text = "house").PerformClick()
-                modContextMenus.cmsCorrections.Close()
+                ChooseSuggestion(doc, 5, "house")
                 Assert.Equal("The house was red.", doc.TextBox.Text)
                 Assert.Contains("Animuls", topic.Caption)
             Finally
