@@ -905,22 +905,29 @@ Partial Module modTopLevel
 
 #Region "Online, help, other programs"
 
-    ''' <summary>Search for books: the search dialog, then the status window searches the book sites, or AccessText when it is chosen.</summary>
+    ''' <summary>Search for books: the search dialog, then the status window searches the book sites, or AccessText when it is chosen.
+    ''' The dialog comes back while the status window ends with Search Again (3).</summary>
     Public Sub DoBookSearch()
-        gOnlSearchReturn = 0
-        ShowModal(frmOnlSearch)
-        If gOnlSearchReturn <> 1 Then Exit Sub
-        gOnlSearchType = OnlineSearchType.onlSearchDALNELIO
-        If gOnlineSearchUseAccessTextSearch Then DoAccessTextSearch() Else frmOnlStatus.Show()
+        Do
+            gOnlSearchReturn = 0
+            ShowModal(frmOnlSearch)
+            If gOnlSearchReturn <> 1 Then Exit Sub
+            gOnlSearchType = OnlineSearchType.onlSearchDALNELIO
+            If gOnlineSearchUseAccessTextSearch Then DoAccessTextSearch() : Exit Sub
+            ShowModal(frmOnlStatus)
+        Loop While gOnlStatusReturn = 3
     End Sub
 
-    ''' <summary>Search for magazines: the search dialog, then the status window searches the magazine sites.</summary>
+    ''' <summary>Search for magazines: the search dialog, then the status window searches the magazine sites.
+    ''' The dialog comes back while the status window ends with Search Again (3).</summary>
     Public Sub DoMagazineSearch()
-        gOnlSearchReturn = 0
-        ShowModal(frmOnlMagSearch)
-        If gOnlSearchReturn <> 1 Then Exit Sub
-        gOnlSearchType = OnlineSearchType.onlSearchMagazine
-        frmOnlStatus.Show()
+        Do
+            gOnlSearchReturn = 0
+            ShowModal(frmOnlMagSearch)
+            If gOnlSearchReturn <> 1 Then Exit Sub
+            gOnlSearchType = OnlineSearchType.onlSearchMagazine
+            ShowModal(frmOnlStatus)
+        Loop While gOnlStatusReturn = 3
     End Sub
 
     Public Sub OnlineReferenceLookup()

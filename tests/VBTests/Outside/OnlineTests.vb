@@ -43,30 +43,52 @@ Namespace Outside
             Assert.Contains("For the whole class.", doc.TextBox.Text)
         End Sub
 
+        ''' <summary>Online Search: the title asked for, every site ticked, OK.</summary>
+        Private Sub SearchForTitle(f As frmOnlSearch, title As String)
+            f._titleRatioButton.Checked = True
+            f._searchTermTextBox.Text = title
+            f._conjectureIgnoreRadioButton.Checked = True
+            For Each site As ListViewItem In f._sitesListView.Items
+                site.Checked = True
+            Next
+            f._okButton.PerformClick()
+        End Sub
+
         <Fact>
         Public Sub BookSearchFindsABookAndOpensIt()
             ProgramState.MainWindow()
-            ProgramState.WhenShown(Of frmOnlSearch)(Sub(f)
-                                                       f._titleRatioButton.Checked = True
-                                                       f._searchTermTextBox.Text = "Tortoise"
-                                                       f._conjectureIgnoreRadioButton.Checked = True
-                                                       For Each site As ListViewItem In f._sitesListView.Items
-                                                           site.Checked = True
-                                                       Next
-                                                       f._okButton.PerformClick()
-                                                   End Sub)
+            ProgramState.WhenShown(Of frmOnlSearch)(Sub(f) SearchForTitle(f, "Tortoise"))
+            Dim found = 0
+            ProgramState.WhenShown(Of frmOnlStatus)(Sub(results)
+                                                       found = results.lvwItems.Items.Count
+                                                       ProgramState.Pump(Function() False, 300) ' the user reads the list before choosing
+                                                       results.lvwItems.Items(0).Checked = True
+                                                       results.cmdOK.PerformClick()
+                                                   End Sub, Function(results) results.lvwItems.Items.Count > 0)
+            ' The results window is a dialog: the search ends with it.
             ProgramState.Bridge.BookSearch()
-            Dim results = Cydeto.My.MyProject.Forms.frmOnlStatus
-            Assert.True(ProgramState.Pump(Function() results.lvwItems.Items.Count > 0))
-            Assert.Equal(1, results.lvwItems.Items.Count)
-            ProgramState.Pump(Function() False, 300) ' the user reads the list before choosing
-            results.lvwItems.Items(0).Checked = True
-            results.cmdOK.PerformClick()
+            Assert.Equal(1, found)
             Assert.True(ProgramState.Pump(Function() varModule.nOnlineFilesFetched = 1))
             ' File > Open then asks whether to open the fetched books; Yes opens them.
             Dim opened As New List(Of Short)
             fileModule.OpenOnlineFileList(opened)
             Assert.Contains("The tortoise kept walking", captureModule.Document(opened.Single()).TextBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub SearchAgainInTheResultsWindowShowsTheSearchDialogAgain()
+            ProgramState.MainWindow()
+            ProgramState.WhenShown(Of frmOnlSearch)(Sub(f) SearchForTitle(f, "Tortoise"))
+            Dim askedAgain = False
+            ProgramState.WhenShown(Of frmOnlStatus)(Sub(results)
+                                                       ProgramState.WhenShown(Of frmOnlSearch)(Sub(f)
+                                                                                                  askedAgain = True
+                                                                                                  f._cancelButton.PerformClick()
+                                                                                              End Sub)
+                                                       results.cmdResearch.PerformClick()
+                                                   End Sub, Function(results) results.lvwItems.Items.Count > 0)
+            ProgramState.Bridge.BookSearch()
+            Assert.True(ProgramState.Pump(Function() askedAgain, 5000))
         End Sub
 
         <Fact>
