@@ -20,10 +20,13 @@ for dll in tests/*/bin/Release/net48/*Tests.dll; do
     echo "$out"
     # Mono itself can abort before the runner's summary when glibc finds the native heap spoiled (once in CI, after the
     # runner's "Finished" line, in libgdiplus's GdipDeleteFont; once in 40 runs here, in the middle of the run), and its
-    # crash report can then hang until the time is out. Such a run tells nothing of the tests, so the assembly runs once more.
+    # crash report can then hang until the time is out. Once in CI, too, no test of VBTests could open xvfb-run's display,
+    # and the run ended on a timer's finalizer before the summary. Such a run tells nothing of the tests, so the assembly runs once more
+    # (with no display, even when the summary came).
     line=$(grep -E 'Total: [0-9]+' <<<"$out" | tail -1)
-    if [ -n "$line" ] || [ "$attempt" = 2 ] || ! grep -q 'Native Crash Reporting' <<<"$out"; then break; fi
-    echo "Mono crashed before the summary of $(basename "$dll"); it runs once more."
+    if [ "$attempt" = 2 ] || { { [ -n "$line" ] || ! grep -q 'Native Crash Reporting' <<<"$out"; } &&
+      ! grep -q 'Could not open display' <<<"$out"; }; then break; fi
+    echo "Mono crashed or found no display in the run of $(basename "$dll"); it runs once more."
   done
   if [ -z "$line" ]; then failed=$((failed + 1)); continue; fi
   total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$line")
