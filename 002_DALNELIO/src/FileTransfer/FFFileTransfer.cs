@@ -45,7 +45,7 @@ namespace DALNELIO.FileTransfer
 
         /// <summary>
         /// Sets m_bCancel to true.  The Download and Upload loops check m_bCancel after
-        /// every 10K block they transfer and break out of the loop when it is set.
+        /// every 10K block they transfer: Download breaks out of its loop, Upload abandons its request.
         /// </summary>
         public void CancelTransfer()
         {
@@ -195,8 +195,8 @@ namespace DALNELIO.FileTransfer
                 {
                     // The declared length must equal exactly what is written: form fields plus
                     // file header, the raw file bytes, then the closing boundary. Writing anything
-                    // more or less into stream2 makes the request fail, and a cancelled upload
-                    // sends fewer bytes than declared.
+                    // more or less into stream2 makes the request fail, so a cancelled upload
+                    // abandons the request.
                     httpWebRequest.ContentLength = memStream.Length + fileStream.Length + boundarybytes.Length;
 
                     using (Stream stream2 = httpWebRequest.GetRequestStream())
@@ -214,7 +214,15 @@ namespace DALNELIO.FileTransfer
                                 Progress();
 
                             if (m_bCancel)
-                                break;
+                            {
+                                // The declared length can no longer be met, so the request is
+                                // abandoned rather than completed.
+                                httpWebRequest.Abort();
+                                Errors.Add("Transfer cancelled at user request.");
+                                Logger.LogWarning("FFFileTransfer.Upload - Transfer cancelled at user request");
+                                Logger.LogInfo("FFFileTransfer.Upload end. Result: {0}", false);
+                                return false;
+                            }
 
                             stream2.Write(buffer, 0, bytesRead);
 
