@@ -48,6 +48,16 @@ namespace DALNELIO.Tests
         }
 
         [Fact]
+        public void UL20_UploadCancelledWhileSendingReportsTheCancel()
+        {
+            var transfer = new FileTransfer.FFFileTransfer(lib.Server.BaseUrl);
+            transfer.Progress += transfer.CancelTransfer;
+            Assert.False(transfer.Upload(UniLibFixture.Student, UniLibFixture.Student, "long.txt", "long.txt", lib.TempFile(new string('x', 50000))));
+            Assert.Equal(new[] { "Transfer cancelled at user request." }, transfer.Errors);
+            Assert.False(File.Exists(lib.Stored("42", "long.txt")));
+        }
+
+        [Fact]
         public void UL20_GetFileShowsProgressDialogUntilDone()
         {
             var ul = UL2(UniLibFixture.Student);
