@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Key and word handling of the document's text boxes (issue 18, part b2).
+' Key and word handling of the document's text boxes.
 Partial Friend Class frmChildDoc
 
     ''' <summary>
