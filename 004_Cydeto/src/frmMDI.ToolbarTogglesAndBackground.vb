@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Toolbar toggles, wiring of the classic bars and the MDI client background (issue 18, part b2).
+' Toolbar toggles, wiring of the classic bars and the MDI client background.
 Partial Friend Class frmMDI
 
     ''' <summary>A bar's toggle was clicked: the bar is shown or hidden, said, kept and laid out again.</summary>
