@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Anchors of notes, sounds and bookmarks in the text (issue 18, part b2). An anchor is a run of
+' Anchors of notes, sounds and bookmarks in the text. An anchor is a run of
 ' characters whose highlight tag (HTag) is a base plus the mark's number: notes &H20000000 + ID,
 ' sounds &H30000000 + ID, bookmarks &H40000000 + index.
 Partial Module Highlight
