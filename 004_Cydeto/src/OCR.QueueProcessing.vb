@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' The recognition queue step (issue 18, part b2). Items are queued by ReadPage; the head item is
+' The recognition queue step. Items are queued by ReadPage; the head item is
 ' recognized in the background OCR page (BkgdNumOcrPage) and, when the engine reports it done
 ' (ReadingPageDone), its results are stored in the document's page.
 Partial Module OCR
