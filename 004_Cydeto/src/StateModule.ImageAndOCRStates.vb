@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' GUI state bits, the image-file state and the OCR-in-progress state (issue 18, part b2).
+' GUI state bits, the image-file state and the OCR-in-progress state.
 Partial Module StateModule
 
     ''' <summary>Sets or clears the bits of mask in the GUI state word.</summary>
