@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Globals, constants and small setters named by the callers (issue 18, part b2).
+' Globals, constants and small setters named by the callers.
 Partial Module varModule
 
     ''' <summary>Windows TRUE, renamed in the VB6 upgrade.</summary>
