@@ -1,3 +1,0 @@
-Partial Module modContextMenus
-
-End Module

@@ -1,7 +1,0 @@
-Option Explicit On
-Option Strict On
-
-Imports System.Windows.Forms
-Partial Module modContextMenus
-
-End Module
