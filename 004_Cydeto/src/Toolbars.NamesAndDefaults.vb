@@ -2,8 +2,8 @@ Option Strict Off
 Option Explicit On
 Option Compare Text
 
-' Names, default layouts and saved state of the four customizable bars of the classic window
-' (issue 18, part b2). Bars 0 and 1 hold buttons (BUTTONID_xxx), bars 2 and 3 controls
+' Names, default layouts and saved state of the four customizable bars of the classic window.
+' Bars 0 and 1 hold buttons (BUTTONID_xxx), bars 2 and 3 controls
 ' (CONTROLID_xxx); a default gives an item's position on the bar, from 1, or -1 when it is not on it.
 Partial Module Toolbars
 
