@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Selection, page, save and font helpers of the document text control (issue 18, part b2).
+' Selection, page, save and font helpers of the document text control.
 ' Positions are those of the control's Text (lines end in CR LF); pages are separated by form
 ' feeds (Chr(12)), page numbers count from 0.
 Partial Module TextBoxModule
