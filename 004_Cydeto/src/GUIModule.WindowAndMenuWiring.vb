@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ' Main window start and close, menu wiring, and commands shared by the classic and the modern
-' main window (issue 18, part b2).
+' main window.
 Partial Module GUIModule
 
 #Region "Main window start and close"

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' White space skipping over the page text (FullPageStr) for the paragraph marks (issue 18, part b2).
+' White space skipping over the page text (FullPageStr) for the paragraph marks.
 Partial Module Paragraph
 
     ''' <summary>Space, tab, line and page breaks, other control characters and the no-break space.</summary>

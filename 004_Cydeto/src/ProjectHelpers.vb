@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Runtime.CompilerServices
 Imports System.Runtime.InteropServices
 
-' Small helpers the files name as classes or modules of their own (issue 18, part b2).
+' Small helpers the files name as classes or modules of their own.
 
 ''' <summary>Tree view helpers.</summary>
 Public Module TreeViewExtensions

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Enums and small constant holders the files use under these names (issue 18, part b2).
+' Enums and small constant holders the files use under these names.
 
 ''' <summary>Note kinds kept per note by frmChildDoc.SetNoteType/GetNoteType (1 bubble or footnote
 ''' record, 2 text note, 3 sticky note, 5 invisible note), as AddDALNELIONoteRecord,

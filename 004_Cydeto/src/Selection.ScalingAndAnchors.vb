@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Scaling between recognized-page coordinates and the shown image, and anchor selection (issue 18, part b2).
+' Scaling between recognized-page coordinates and the shown image, and anchor selection.
 ' Word and zone rectangles come from the OCR page in the pixels of the image it read; the image
 ' control may hold the page at another size. Scaling maps OCR pixels to unzoomed image pixels.
 Partial Friend Module Selection

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Sound anchors in the text and event sounds (issue 18, part b2).
+' Sound anchors in the text and event sounds.
 Partial Module SoundModule
 
     ''' <summary>Selects the anchor text of sound ID in the document's main text; False when it has none.</summary>

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Marking and replacing misspelled words in the checked document's text (issue 18, part b2).
+' Marking and replacing misspelled words in the checked document's text.
 Partial Module SpellCheck
 
     ''' <summary>Marks Length characters from Position of the checked document's text as misspelled

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Window tiling, zoom, page box, writing font combos and reading combos (issue 18, part b2).
+' Window tiling, zoom, page box, writing font combos and reading combos.
 Partial Module viewerModule
 
 #Region "Tiling"

@@ -4,7 +4,7 @@ Imports Xunit
 
 Namespace Forms
 
-    ''' <summary>Scanning jobs (issue 28), driven through 004's own forms and routines.</summary>
+    ''' <summary>Scanning jobs, driven through 004's own forms and routines.</summary>
     <Collection("WinForms")>
     Public Class ScanningTests
         Implements IDisposable

@@ -6,7 +6,7 @@ Imports Xunit
 Namespace Handlers
 
     ''' <summary>
-    ''' Events joined to their handlers (issue 22), driven through the forms: the click or the
+    ''' Events joined to their handlers, driven through the forms: the click or the
     ''' choice goes to the control, and its Handles clause does the rest.
     ''' </summary>
     <Collection("WinForms")>

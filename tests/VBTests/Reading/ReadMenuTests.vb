@@ -65,7 +65,7 @@ Namespace ReadingTests
             Assert.Equal({&HFFFFFF, &HFFFFFF}, {BackAt(doc, 0), BackAt(doc, 4)}) ' the text's own colours again
         End Sub
 
-        ''' <summary>A click on another word while reading starts the reading again at the word clicked (issue 60).</summary>
+        ''' <summary>A click on another word while reading starts the reading again at the word clicked.</summary>
         <Fact>
         Public Sub AClickWhileReadingMovesTheReadingToTheWordClicked()
             Dim doc = OpenText("One two three four." & vbCrLf & "Five six seven eight.")

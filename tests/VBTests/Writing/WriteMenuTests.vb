@@ -77,7 +77,7 @@ Namespace WritingTests
             Assert.True(Highlight.FootnoteIsOpen(doc.Tag))
         End Sub
 
-        ''' <summary>Edit Bubble Note on a note's selected anchor opens that note and saving replaces it (issue 42).</summary>
+        ''' <summary>Edit Bubble Note on a note's selected anchor opens that note and saving replaces it.</summary>
         <Fact>
         Public Sub EditBubbleNoteChangesTheNoteOfTheSelectedAnchor()
             Dim doc = NewDraft("See the map.")
@@ -98,7 +98,7 @@ Namespace WritingTests
             edit.cmdOK.PerformClick()
         End Function
 
-        ''' <summary>One click on a bubble note's anchor selects its note, one on plain text clears it (issue 42).</summary>
+        ''' <summary>One click on a bubble note's anchor selects its note, one on plain text clears it.</summary>
         <Fact>
         Public Sub OneClickSelectsTheBubbleNoteOfTheAnchorClicked()
             Dim doc = NewDraft("See the map.")
@@ -114,7 +114,7 @@ Namespace WritingTests
             Next
         End Sub
 
-        ''' <summary>With the pen on, a word double-clicked at a line's end is coloured without the "." and line break after it (issue 45).</summary>
+        ''' <summary>With the pen on, a word double-clicked at a line's end is coloured without the "." and line break after it.</summary>
         <Fact>
         Public Sub PenColoursTheBareWordDoubleClicked()
             Dim doc = NewDraft("They reached the summit." & vbCrLf & "From there")
@@ -133,7 +133,7 @@ Namespace WritingTests
             End Try
         End Sub
 
-        ''' <summary>Copy is on at the release of a double click on a word, for Ctrl+C at once, and the word alone stays selected (issue 57).</summary>
+        ''' <summary>Copy is on at the release of a double click on a word, for Ctrl+C at once, and the word alone stays selected.</summary>
         <Fact>
         Public Sub CopyIsOnForTheWordDoubleClicked()
             Dim doc = NewDraft("red green blue")
@@ -230,7 +230,7 @@ Namespace WritingTests
         End Sub
 
         ''' <summary>Typed text, a link added on "two", "one" copied and pasted at the end: the first
-        ''' undo takes away the paste and keeps the link, the second takes away the link (issue 54).</summary>
+        ''' undo takes away the paste and keeps the link, the second takes away the link.</summary>
         <Fact>
         Public Sub UndoAfterALinkTakesAwayTheLaterPasteFirst()
             Dim doc = NewDraft("")
@@ -248,7 +248,7 @@ Namespace WritingTests
         End Sub
 
         ''' <summary>A link on the last word, then Edit > Undo: the word's last letter is plain
-        ''' again too (issue 57).</summary>
+        ''' again too.</summary>
         <Fact>
         Public Sub UndoOfALinkOnTheLastWordTakesAwayTheWholeLink()
             Dim doc = NewDraft("one two three")
@@ -281,7 +281,7 @@ Namespace WritingTests
         End Sub
 
         ''' <summary>Right click in column notes, Hide the Third Column, then Show it: the three
-        ''' columns come back with every word, and the notes saved keep them (issue 38).</summary>
+        ''' columns come back with every word, and the notes saved keep them.</summary>
         <Fact>
         Public Sub HidingThenShowingTheThirdColumnKeepsEveryWord()
             Dim doc = NewDraft("Fruit.")
@@ -302,7 +302,7 @@ Namespace WritingTests
         End Sub
 
         ''' <summary>Column notes opened from a file (Tools > Column Notes > Open) keep the focus as
-        ''' the table's own, so the first right click shows the table's items (issue 42).</summary>
+        ''' the table's own, so the first right click shows the table's items.</summary>
         <Fact>
         Public Sub ColumnNotesOpenedFromAFileHaveTheTablesRightClickItems()
             ProgramState.MainWindow()
@@ -339,7 +339,7 @@ Namespace WritingTests
             Assert.True(File.Exists(notes))
         End Sub
 
-        ''' <summary>Save As of unchanged bibliography notes writes the new file (issue 54, item 4).</summary>
+        ''' <summary>Save As of unchanged bibliography notes writes the new file.</summary>
         <Fact>
         Public Sub BibliographyNotesSaveAsWritesTheNewFileWithNoChange()
             Dim doc = NewDraft("")
@@ -357,7 +357,7 @@ Namespace WritingTests
             Assert.Contains("Growing Plants", File.ReadAllText(copy))
         End Sub
 
-        ''' <summary>A right click in bibliography notes opened beside a draft already read shows the notes' menu, not suggestions for the draft's "owly" at that offset (issue 60).</summary>
+        ''' <summary>A right click in bibliography notes opened beside a draft already read shows the notes' menu, not suggestions for the draft's "owly" at that offset.</summary>
         <Fact>
         Public Sub RightClickInTheBibliographyNotesShowsTheirMenu()
             Dim doc = NewDraft("The big rocks move slowly downhill.")
@@ -377,7 +377,7 @@ Namespace WritingTests
             Assert.True(modContextMenus.mnuAddBibliographyRow.Available)
         End Sub
 
-        ''' <summary>A suggestion chosen from the right-click spelling menu replaces the word clicked, not text at the start (issue 63).</summary>
+        ''' <summary>A suggestion chosen from the right-click spelling menu replaces the word clicked, not text at the start.</summary>
         <Fact>
         Public Sub ASuggestionFromTheRightClickMenuReplacesTheWordClicked()
             Dim doc = NewDraft("The big rokcs fell.")
@@ -397,7 +397,7 @@ Namespace WritingTests
             modContextMenus.cmsCorrections.Close()
         End Sub
 
-        ''' <summary>After a Spell Check of a brainstorm, a suggestion from a draft's right-click menu replaces the draft's word, not the topic's (issue 66).</summary>
+        ''' <summary>After a Spell Check of a brainstorm, a suggestion from a draft's right-click menu replaces the draft's word, not the topic's.</summary>
         <Fact>
         Public Sub ASuggestionFromTheRightClickMenuAfterABrainstormsSpellCheckGoesToTheDraft()
             ProgramState.MainWindow()
@@ -418,7 +418,7 @@ Namespace WritingTests
             End Try
         End Sub
 
-        ''' <summary>Replace Permanently of a word the corrections list holds, in a newly opened Replace dialog, keeps the correction there (issue 60).</summary>
+        ''' <summary>Replace Permanently of a word the corrections list holds, in a newly opened Replace dialog, keeps the correction there.</summary>
         <Fact>
         Public Sub ReplacePermanentlyKeepsACorrectionAlreadyInTheList()
             NewDraft("I saw teh cat.")

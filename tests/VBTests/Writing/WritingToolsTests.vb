@@ -5,7 +5,7 @@ Imports Xunit
 Namespace WritingTests
 
     ''' <summary>
-    ''' Writing tools run through the program's own code on a text document (issue 30): a word
+    ''' Writing tools run through the program's own code on a text document: a word
     ''' look-up, superscript from the keyboard, highlights to a vocabulary study guide.
     ''' </summary>
     <Collection("WinForms")>
