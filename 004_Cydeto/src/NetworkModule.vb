@@ -384,7 +384,7 @@ ErrorHandler:
     Private Sub SetUpNetworkUserList(ByVal sUserList As String)
         Dim lCharPos As Integer
         Dim sNameString As String
-        Dim nLoopCount As Boolean
+        Dim bDone As Boolean
         Dim nPos As Integer
         Dim lUserCount As Integer
 
@@ -395,7 +395,7 @@ ErrorHandler:
         lCharPos = 0
         lUserCount = 1
 
-        While Not nLoopCount
+        While Not bDone
             sNameString = ""
 
             nPos = InStr(lCharPos + 1, sUserList, "¦", CompareMethod.Text)
@@ -422,7 +422,7 @@ ErrorHandler:
 
             lCharPos = nPos
 
-            If lCharPos < 1 Then nLoopCount = True
+            If lCharPos < 1 Then bDone = True
 
             lUserCount = lUserCount + 1
         End While

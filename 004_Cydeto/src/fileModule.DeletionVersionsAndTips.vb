@@ -414,14 +414,14 @@ count_err:
 
             ' Lockout is a bit field: 1 means a save password is set and 2 means an eContent
             ' file. Both together give 3.
-            Dim strTemp As Integer = 0
+            Dim nLockout As Integer = 0
             If Len(captureModule.Document(DocIndex).FileSavePassword) > 0 Then
-                strTemp = 1
+                nLockout = 1
             End If
             If captureModule.Document(DocIndex).eContentFile Then
-                strTemp = strTemp Or &H2
+                nLockout = nLockout Or &H2
             End If
-            .Tag = SetPropValueInTag(.Tag, "Lockout", CStr(strTemp))
+            .Tag = SetPropValueInTag(.Tag, "Lockout", CStr(nLockout))
 
             If GetPropValueFromTag(.Tag, "K1000Version") <> "" Then
                 .Tag = SetPropValueInTag(.Tag, "K1000Version", CStr(0))

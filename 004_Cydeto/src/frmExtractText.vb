@@ -75,11 +75,11 @@ Friend Class frmExtractText
 		Dim boolIncludePrimary As Boolean
 		Dim boolIncludeNotes As Boolean
 		Dim lngResult As Integer
-		Dim strButtonText As String
+		Dim strExtraSpeech As String
 		Dim strMessage As String
-		Dim intLeft As Integer
-		Dim intTop As Integer
-		Dim lngFormHandle As Boolean
+		Dim intMsgType As Integer
+		Dim intButtons As Integer
+		Dim bSilent As Boolean
 		Dim strSection As String
 		Dim strKey As String
 		
@@ -103,11 +103,11 @@ Friend Class frmExtractText
 		' the dialog open, and nothing is saved or extracted.
 		If boolIncludePrimary = False And boolIncludeSecondary = False Then
 			strMessage = LocaleModule.GetMsg(4600)
-			strButtonText = ""
-			intTop = 0
-			intLeft = 16
-			lngFormHandle = False
-			ttsModule.DALNELIOBox(strMessage, strButtonText, intTop, intLeft, lngFormHandle, Me.Handle.ToInt32)
+			strExtraSpeech = ""
+			intButtons = 0
+			intMsgType = 16
+			bSilent = False
+			ttsModule.DALNELIOBox(strMessage, strExtraSpeech, intButtons, intMsgType, bSilent, Me.Handle.ToInt32)
 		Else
 			' The form is hidden, not closed, because the message boxes below still pass
 			' Me.Handle. Close comes after them.
@@ -138,27 +138,27 @@ Friend Class frmExtractText
 			If lngResult = 0 Then
 				If boolIncludePrimary = True And boolIncludeSecondary = True Then
 					strMessage = Online.InsertAtWildCard(LocaleModule.GetMsg(4603), captureModule.Document(CInt(fileModule.ActiveDocumentTag())).Text)
-					strButtonText = ""
-					intTop = 0
-					intLeft = 16
-					lngFormHandle = False
-					ttsModule.DALNELIOBox(strMessage, strButtonText, intTop, intLeft, lngFormHandle, Me.Handle.ToInt32)
+					strExtraSpeech = ""
+					intButtons = 0
+					intMsgType = 16
+					bSilent = False
+					ttsModule.DALNELIOBox(strMessage, strExtraSpeech, intButtons, intMsgType, bSilent, Me.Handle.ToInt32)
 				ElseIf boolIncludePrimary = True Then 
 					strMessage = Online.InsertAtWildCard(LocaleModule.GetMsg(4601), captureModule.Document(CInt(fileModule.ActiveDocumentTag())).Text)
-					strButtonText = ""
-					intTop = 0
-					intLeft = 16
-					lngFormHandle = False
-					ttsModule.DALNELIOBox(strMessage, strButtonText, intTop, intLeft, lngFormHandle, Me.Handle.ToInt32)
+					strExtraSpeech = ""
+					intButtons = 0
+					intMsgType = 16
+					bSilent = False
+					ttsModule.DALNELIOBox(strMessage, strExtraSpeech, intButtons, intMsgType, bSilent, Me.Handle.ToInt32)
 				Else
 					' Reached only with secondary text alone, since the check above already rules
 					' out neither.
 					strMessage = Online.InsertAtWildCard(LocaleModule.GetMsg(4602), captureModule.Document(CInt(fileModule.ActiveDocumentTag())).Text)
-					strButtonText = ""
-					intTop = 0
-					intLeft = 16
-					lngFormHandle = False
-					ttsModule.DALNELIOBox(strMessage, strButtonText, intTop, intLeft, lngFormHandle, Me.Handle.ToInt32)
+					strExtraSpeech = ""
+					intButtons = 0
+					intMsgType = 16
+					bSilent = False
+					ttsModule.DALNELIOBox(strMessage, strExtraSpeech, intButtons, intMsgType, bSilent, Me.Handle.ToInt32)
 				End If
 			Else
 				autoSpell.autoSpellInitDoc(fileModule.ActiveDocumentTag())

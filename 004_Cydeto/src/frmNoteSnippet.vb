@@ -193,8 +193,8 @@ Public Class frmNoteSnippet
     Private Sub mnuTreeNodePartCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTreeNodePartCopy.Click
 
         If Document(DocTag).curSelectedNode Is Nothing Then
-            Dim strID As Short = 6722
-            MessageBox.Show(GetMsg(strID))
+            Dim nMsgID As Short = 6722
+            MessageBox.Show(GetMsg(nMsgID))
         Else
             ' Lays a read-only text box with the node's text, font and bounds over the node so
             ' part of the text can be selected. The flag blocks re-entry until the box loses

@@ -517,15 +517,15 @@ ErrorHandler:
         End Select
 
         Dim nButtonIndex As Short
-        Dim nButtonID As String
+        Dim sButtonKey As String
         For nButtonPosition = 1 To nMaxButton
 
             ' Each item ID is stored with its position under its own key. LoadButtonsFromSetFile
             ' reverses this into position order.
             nButtonIndex = GetCustomizedPosition(nTBID, CStr(nButtonPosition))
-            nButtonID = GetButtonRegKey(nTBID, nButtonPosition)
+            sButtonKey = GetButtonRegKey(nTBID, nButtonPosition)
 
-            SaveToNamedPrefFile(sSection, nButtonID, CStr(nButtonIndex), sSetFileName)
+            SaveToNamedPrefFile(sSection, sButtonKey, CStr(nButtonIndex), sSetFileName)
 
         Next nButtonPosition
 
