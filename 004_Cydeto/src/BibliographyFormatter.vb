@@ -1721,9 +1721,7 @@ Partial Public Class BibliographyFormatter
 
         '/ Put together the final document
         '  Replace the [DETAIL] tag in the _rtfBaseDocument with the body
-        Dim document As String = _rtfBaseDocument.Replace("[DETAIL]", body)
-
-        Return document
+        Return _rtfBaseDocument.Replace("[DETAIL]", body)
     End Function
 
     ''' <summary>

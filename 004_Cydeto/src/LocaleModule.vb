@@ -204,8 +204,7 @@ ErrorHandler:
         ' The folder name under the exe directory comes from the registry through babel. If that
         ' name is an absolute path, Path.Combine returns it unchanged and ignores baseDir.
         Dim shortFolderName As String = babel.GetLocalizationShortFolderNameFromRegistry("Welnemex 3000")
-        Dim locFolder As String = Path.Combine(baseDir, shortFolderName)
-		Return locFolder
+        Return Path.Combine(baseDir, shortFolderName)
 	End Function
 
 	''' <summary>

@@ -135,8 +135,7 @@ Public Class Voicetag
     Public Function GetGender(ByVal name As String) As String
         Dim index As Integer = _speakers.FindIndex(Function(item) item.Item1 = name)
         If index > -1 Then
-            Dim gender = _speakers(index).Item2
-            Return gender
+            Return _speakers(index).Item2
 
         End If
         Return ""
@@ -150,14 +149,12 @@ Public Class Voicetag
     ''' </summary>
     Public Function GetSpeakerId(ByVal name As String) As Short
         Dim index As Short = _speakers.FindIndex(Function(item) item.Item1 = name)
-        Dim id As Short = _speakers(index).Item4
-        Return id
+        Return _speakers(index).Item4
     End Function
 
     Public Function GetLangId(ByVal name As String) As Short
         Dim index As Short = _speakers.FindIndex(Function(item) item.Item1 = name)
-        Dim id As Short = _speakers(index).Item4
-        Return id
+        Return _speakers(index).Item4
     End Function
 
 End Class

@@ -674,9 +674,7 @@ GetMaxPages_err:
         Dim tipsFileName As String = "TipListMUI.txt"
 
         ' get the name of the tips file
-        Dim tipsFilePath As String = IO.Path.Combine(GetTipListFolder(), tipsFileName)
-
-        Return tipsFilePath
+        Return IO.Path.Combine(GetTipListFolder(), tipsFileName)
 
     End Function
 

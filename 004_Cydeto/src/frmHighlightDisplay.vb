@@ -404,8 +404,7 @@ ExitProc:
     End Function
 
     Private Function GetMagnifierHistoryLengthFromTrackBarValue(trackBarValue As Integer)
-        Dim inverse As Object = (sldHistory.Maximum + sldHistory.Minimum) - trackBarValue
-        Return inverse
+        Return (sldHistory.Maximum + sldHistory.Minimum) - trackBarValue
     End Function
 
     Private Sub ConditionallyReplacePbWordBitmap()

@@ -53,9 +53,7 @@ Public Class frmStudentAssignmentList
         Public Function GetService(ByVal serviceType As System.Type) As Object _
                         Implements System.IServiceProvider.GetService
             ' No services are offered; every request returns Nothing.
-            Dim TheService As Object = Nothing
-
-            Return TheService
+            Return Nothing
         End Function
     End Class
 

@@ -24,9 +24,7 @@ Module modKSsoAuthHelper
 			.Arguments = K3SA_PIPE_NAME
 		}
 
-		Dim newProcess As Process = Process.Start(processInfo)
-
-		Return newProcess
+		Return Process.Start(processInfo)
 
 	End Function
 

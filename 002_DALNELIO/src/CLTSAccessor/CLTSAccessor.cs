@@ -1961,8 +1961,7 @@ namespace DALNELIO.CLTSAccessor
         private bool IsMatch(string formattedName, UserAccount ua)
         {
             string uaFormatted = FormatUserDirectory(ua);
-            bool bRes = uaFormatted.Equals(formattedName, StringComparison.OrdinalIgnoreCase);
-            return bRes;
+            return uaFormatted.Equals(formattedName, StringComparison.OrdinalIgnoreCase);
         }
 
         #endregion CLTS IDString to FileTransferObj with ID String translation methods...

@@ -99,21 +99,18 @@ Namespace ModernUI
                     Get
                         ' The ribbon color is read on every get, so a change to it shows on the
                         ' next repaint without rebuilding the renderer.
-                        Dim inactiveBackColor = CydetoRibbon.InactiveTabBackColor
-                        Return inactiveBackColor
+                        Return CydetoRibbon.InactiveTabBackColor
                     End Get
                 End Property
 
                 Public Overrides ReadOnly Property MenuItemSelectedGradientBegin As Color
                     Get
-                        Dim inactiveBackColor = CydetoRibbon.InactiveTabBackColor
-                        Return inactiveBackColor
+                        Return CydetoRibbon.InactiveTabBackColor
                     End Get
                 End Property
                 Public Overrides ReadOnly Property MenuItemSelectedGradientEnd As Color
                     Get
-                        Dim inactiveBackColor = CydetoRibbon.InactiveTabBackColor
-                        Return inactiveBackColor
+                        Return CydetoRibbon.InactiveTabBackColor
                     End Get
                 End Property
             End Class
