@@ -920,11 +920,11 @@ e_Exit:
         With Document(ZoneDoc)
             For i = 1 To CType(.GetNumNotes(), Short)
                 If .IsInvisibleNote(i) = True Then
-                    top = CType(.GetNoteTop(i), Integer)
-                    bottom = CType(top + .GetNoteHeight(i), Integer)
-                    left = CType(.GetNoteLeft(i), Integer)
+                    top = .GetNoteTop(i)
+                    bottom = top + .GetNoteHeight(i)
+                    left = .GetNoteLeft(i)
                     ' The width is taken as absolute, so right is never left of left.
-                    right = CType(left + System.Math.Abs(.GetNoteWidth(i)), Integer)
+                    right = left + System.Math.Abs(.GetNoteWidth(i))
                     myText = .GetNoteText(i)
                     ZoneCount = CType(ZoneCount + 1, Short)
                     ReDim Preserve Zones(ZoneCount)
@@ -1064,7 +1064,7 @@ HandleError:
         Dim zn As Short
         For zn = 1 To ZoneCount
             If Zones(zn).type <> Z_MAJOR Then
-                Return CType(zn, Short)
+                Return zn
             End If
         Next zn
         Return ZoneCount
@@ -1196,7 +1196,7 @@ e_Exit:
                     ' number shown is the zone's reading position.
                     znc = CType(znc + 1, Short)
                     ' y is a tweaking of height so the zone number is just above a mixed column layoutzone
-                    Document(ZoneDoc).ImageControlAddZoneLabel(CType((.top - y), Integer), .left, Str(znc), 0, 10)
+                    Document(ZoneDoc).ImageControlAddZoneLabel(.top - y, .left, Str(znc), 0, 10)
                 End If
             End With
         Next i

@@ -371,7 +371,7 @@ ErrHandler:
             If curPage Is Nothing Then Exit Sub
             ' The control reports X and Y in view units. They are scaled back to page coordinates
             ' before hit-testing words.
-            word = curPage.GetWordXY(RectReverseScaleInteger(Tag, CInt(X)), RectReverseScaleInteger(Tag, CInt(Y)))
+            word = curPage.GetWordXY(RectReverseScaleInteger(Tag, X), RectReverseScaleInteger(Tag, Y))
             'disallow drag-drop over a word. We can't add a sticky note for a word
             If Not word Is Nothing Then
                 effect = vbDropEffectNone
@@ -379,7 +379,7 @@ ErrHandler:
             End If
 
             'store the clipboard info
-            strClipboard = Data.GetData(CInt(1))
+            strClipboard = Data.GetData(1)
 
             ' The note record is created before the text is prepared. Its number is then passed on
             ' to CreateStickyOrText.
@@ -498,7 +498,7 @@ ErrHandler:
             effect = vbDropEffectNone
             Exit Sub
         End If
-        word = curPage.GetWordXY(RectReverseScaleInteger(Tag, CInt(X)), RectReverseScaleInteger(Tag, CInt(Y)))
+        word = curPage.GetWordXY(RectReverseScaleInteger(Tag, X), RectReverseScaleInteger(Tag, Y))
         'allow drop only if not dropping over a word. We can only add sticky notes.
         If Not word Is Nothing Then
             effect = vbDropEffectNone
@@ -613,8 +613,8 @@ ErrHandler:
         Dim Button As Short = eventArgs.Button \ &H100000
         ' Keys.Shift, Control and Alt map to 1, 2 and 4 in the same way.
         Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-        Dim X As Integer = CInt(eventArgs.X)
-        Dim y As Integer = CInt(eventArgs.Y)
+        Dim X As Integer = eventArgs.X
+        Dim y As Integer = eventArgs.Y
 
         Dim nXBuffer As Short = 5
 

@@ -544,9 +544,9 @@ L0:
                     where = 0
                     If (x2 + Me.Width) < My.Computer.Screen.WorkingArea.Width Then
                         ' can we move to the right and avoid overlap ?
-                        If (Math.Abs((CInt(x2) - Me.Left)) < Math.Abs(disp)) Then
+                        If (Math.Abs((x2 - Me.Left)) < Math.Abs(disp)) Then
                             where = 1
-                            disp = CInt(x2) - Me.Left
+                            disp = x2 - Me.Left
                         End If
                     End If
                     ' Example: Left 400, Width 350, error from x1 600 to x2 700. Moving right
@@ -554,23 +554,23 @@ L0:
                     ' left 150 and its right edge meets x1.
                     If (x1 - Me.Width) > My.Computer.Screen.WorkingArea.Left Then
                         ' can we move the window to the left and avoid overlap ?
-                        If (Math.Abs(CInt(x1) - (Me.Width) - (Me.Left)) < Math.Abs(disp)) Then
+                        If (Math.Abs(x1 - (Me.Width) - (Me.Left)) < Math.Abs(disp)) Then
                             where = 1
-                            disp = CInt(x1) - (Me.Width) - (Me.Left)
+                            disp = x1 - (Me.Width) - (Me.Left)
                         End If
                     End If
                     If (y2 + Me.Height) < My.Computer.Screen.WorkingArea.Height Then
                         ' can we move down and avoid overlap ?
-                        If (Math.Abs(CInt(y2) - (Me.Top)) < Math.Abs(disp)) Then
+                        If (Math.Abs(y2 - (Me.Top)) < Math.Abs(disp)) Then
                             where = 2
-                            disp = CInt(y2) - (Me.Top)
+                            disp = y2 - (Me.Top)
                         End If
                     End If
                     If (y1 - Me.Height) > My.Computer.Screen.WorkingArea.Top Then
                         ' can we move up and avoid overlap ?
-                        If (Math.Abs(CInt(y1) - (Me.Height) - (Me.Top)) < Math.Abs(disp)) Then
+                        If (Math.Abs(y1 - (Me.Height) - (Me.Top)) < Math.Abs(disp)) Then
                             where = 2
-                            disp = CInt(y1) - (Me.Height) - (Me.Top)
+                            disp = y1 - (Me.Height) - (Me.Top)
                         End If
                     End If
 

@@ -282,7 +282,7 @@ ErrorHandler: ' Then ignore
                         .Text = "&" & B & " " & Document(A).Text
                         ' The Tag holds the document index that mnuWindowNN_Click activates.
                         .Tag = A
-                        CheckTool(mnuWindow.DropDownItems(strName), CBool(A = ActiveDocumentTag))
+                        CheckTool(mnuWindow.DropDownItems(strName), A = ActiveDocumentTag)
                         .Visible = True
                     End With
                 Else

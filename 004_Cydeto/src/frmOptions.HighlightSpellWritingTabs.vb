@@ -143,7 +143,7 @@ ErrorHandler:
 
     Private Sub ChangeHintIfItemFound(ByRef ts As ToolStrip, ByVal itemName As String, ByVal itemTip As String)
         Dim tsi As ToolStripItem
-        tsi = CType(ts.Items.Item(itemName), ToolStripItem)
+        tsi = ts.Items.Item(itemName)
         If tsi IsNot Nothing Then tsi.ToolTipText = itemTip
     End Sub
 

@@ -1792,7 +1792,7 @@ errHandler:
 			For idx = 0 To nLists - 1
 				If (vocabularyLists(idx).addToSearchMenu) Then
 					MenuItemName = "VLSearch_" & vocabularyLists(idx).strName
-                    searchMenu = CType(tsVocListFind.DropDownItems(MenuItemName), ToolStripItem)
+                    searchMenu = tsVocListFind.DropDownItems(MenuItemName)
                     If Not searchMenu Is Nothing Then
                         searchMenu.Enabled = Enable
                     End If
@@ -1812,7 +1812,7 @@ errHandler:
 			For idx = 0 To nLists - 1
 				If vocabularyLists(idx).addToHighlightMenu Then
 					MenuItemName = "VLHighlight_" & vocabularyLists(idx).strName
-                    highlightMenu = CType(tsVocListHL.DropDownItems(MenuItemName), ToolStripItem)
+                    highlightMenu = tsVocListHL.DropDownItems(MenuItemName)
                     If Not highlightMenu Is Nothing Then
                         highlightMenu.Enabled = Enable
                     End If
