@@ -455,8 +455,8 @@ LocalError:
 			'   the DPI override factor.
 			ImageDPIfactor = GetImageDPI(.ImageControl) / 75 '75 is default screen resolution
 			'UPGRADE_WARNING: GetSystemMetrics has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
-			DPIAdjustedHScrollVal = (GetSystemMetrics(3) + 16) * ImageDPIfactor
-			DPIAdjustedVScrollVal = (GetSystemMetrics(2) + 4) * ImageDPIfactor
+			DPIAdjustedHScrollVal = (GetSystemMetrics(SM_CYHSCROLL) + 16) * ImageDPIfactor
+			DPIAdjustedVScrollVal = (GetSystemMetrics(SM_CXVSCROLL) + 4) * ImageDPIfactor
 
 			' Zoom is taken relative to 75 DPI, so zoom factor 1 on a 300 DPI image gives 0.25.
 			currentZoom = gZoomFactor * 75 / GetImageDPI(.ImageControl)

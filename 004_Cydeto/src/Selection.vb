@@ -141,14 +141,14 @@ Friend Module Selection
             If gTBAlign = 1 Then
                 ContainerTop = gMDIParent.Top
             Else
-                ContainerTop = gMDIParent.Top + GetSystemMetrics(SM_CYCAPTION) + GetSystemMetrics(SM_CYMENU) + GetSystemMetrics(6) + GetSystemMetrics(33)
+                ContainerTop = gMDIParent.Top + GetSystemMetrics(SM_CYCAPTION) + GetSystemMetrics(SM_CYMENU) + GetSystemMetrics(SM_CYBORDER) + GetSystemMetrics(SM_CYFRAME)
             End If
 
             ' A child window in the Normal state adds its own top, caption and frame sizes; other
             ' window states use only the parent's offsets.
             If .WindowState = FormWindowState.Normal Then
-                ContainerTop = ContainerTop + Document(DocTag).Top + GetSystemMetrics(SM_CYCAPTION) + GetSystemMetrics(33)
-                ContainerLeft = ContainerLeft + GetSystemMetrics(SM_CXBORDER) + GetSystemMetrics(32)
+                ContainerTop = ContainerTop + Document(DocTag).Top + GetSystemMetrics(SM_CYCAPTION) + GetSystemMetrics(SM_CYFRAME)
+                ContainerLeft = ContainerLeft + GetSystemMetrics(SM_CXBORDER) + GetSystemMetrics(SM_CXFRAME)
             End If
 
             x1 = x1 + ContainerLeft

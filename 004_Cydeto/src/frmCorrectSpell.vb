@@ -343,10 +343,10 @@ L0:
         Me.DictionaryFrame.Visible = False
         ' Each size is the panel plus border allowances from GetSystemMetrics. For example, a
         ' 345-wide panel and a metric of 3 give 345 + 4 * 3 = 357.
-        CorrectWidth = Me.CorrectionFrame.Width + 4 * GetSystemMetrics(7)
-        CorrectHeight = Me.CorrectionFrame.Height + 2 * GetSystemMetrics(15)
-        DictionaryWidth = Me.DictionaryFrame.Width + 4 * GetSystemMetrics(7)
-        DictionaryHeight = Me.DictionaryFrame.Height + 2 * GetSystemMetrics(15)
+        CorrectWidth = Me.CorrectionFrame.Width + 4 * GetSystemMetrics(SM_CXFIXEDFRAME)
+        CorrectHeight = Me.CorrectionFrame.Height + 2 * GetSystemMetrics(SM_CYMENU)
+        DictionaryWidth = Me.DictionaryFrame.Width + 4 * GetSystemMetrics(SM_CXFIXEDFRAME)
+        DictionaryHeight = Me.DictionaryFrame.Height + 2 * GetSystemMetrics(SM_CYMENU)
         '-- Determine frame height and width based on if in Dictionary Mode.
         If bEditDictOnly Then
             Me.Height = DictionaryHeight

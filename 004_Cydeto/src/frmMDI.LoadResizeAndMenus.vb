@@ -535,7 +535,7 @@ ErrHandl:
         Dim scrSwp As Integer
 
         ' Each toolbar and splitter is made as wide as the form minus twice this system metric.
-        iVsbWid = GetSystemMetrics(32) * 2
+        iVsbWid = GetSystemMetrics(SM_CXFRAME) * 2
 
 
         SetUpRuler()

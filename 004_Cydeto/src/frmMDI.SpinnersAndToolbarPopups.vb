@@ -451,9 +451,9 @@ ERR_CLEANUP:
         ' GetSystemMetrics(33) is SM_CYSIZEFRAME (the sizing border height) and
         ' GetSystemMetrics(4) is SM_CYCAPTION (the title bar height). The caption height is reused
         ' below as the height of the main menu.
-        XPB = GetSystemMetrics(33)
+        XPB = GetSystemMetrics(SM_CYSIZEFRAME)
 
-        WBH = GetSystemMetrics(4)
+        WBH = GetSystemMetrics(SM_CYCAPTION)
         If gMainMenuVisible Then
             MMH = WBH
         Else

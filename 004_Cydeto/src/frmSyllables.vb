@@ -137,7 +137,7 @@ Friend Class frmSyllables
 		KeyShown = KeyCheckBox.CheckState
 
 		' Added on top of both fixed heights, 481 with the key and 246 without.
-		myheight = viewerModule.GetSystemMetrics(4)
+		myheight = viewerModule.GetSystemMetrics(SM_CYCAPTION)
 
 		If KeyShown Then
 			Me.Height = 481 + myheight

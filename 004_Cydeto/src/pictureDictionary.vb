@@ -628,8 +628,8 @@ L0:
                     ' GetSystemMetrics 4, 33 and 6 are the caption height, sizing frame height and
                     ' border height. 5 and 2 are the border width and vertical scroll bar width.
                     ' They are added so the window's client area fits the content.
-                    vert = vert + (GetSystemMetrics(4) + GetSystemMetrics(33) + (4 * GetSystemMetrics(6)))
-                    horz = horz + ((2 * GetSystemMetrics(5)) + GetSystemMetrics(2))
+                    vert = vert + (GetSystemMetrics(SM_CYCAPTION) + GetSystemMetrics(SM_CYFRAME) + (4 * GetSystemMetrics(SM_CYBORDER)))
+                    horz = horz + ((2 * GetSystemMetrics(SM_CXBORDER)) + GetSystemMetrics(SM_CXVSCROLL))
                     captureModule.Document(openPictureDoc).SetBounds(captureModule.Document(openPictureDoc).Left, captureModule.Document(openPictureDoc).Top, horz, vert)
                 End With
             End If
