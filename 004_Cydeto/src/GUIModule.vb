@@ -151,7 +151,7 @@ lblDefaultEditMode:
     Public Sub NoFileMenus()
         ' No FileMenus come into play when a document is selected.
         ' Instead, various menu items and toolbar buttons available.
-        ChangeGUIFileType(ActiveDocumentTag2, 0, False)
+        ChangeGUIFileType(ActiveDocumentTag2, NoFileType, False)
         ClearStatusDisplay()
         gReadingEnabled = False
         ' Match quick access toolbar

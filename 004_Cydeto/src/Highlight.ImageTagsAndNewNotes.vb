@@ -757,21 +757,21 @@ Err_Renamed:  Assert(False, ("Highlight::SelectOneWord()"))
                 i = 8804
                 DispStr = Online.InsertAtWildCard(LocaleModule.GetMsg(i), LocaleModule.GetMsg(4328)) '4328 = text note
                 UpdateStatusDisplay(DispStr)
-                SetImagePointer(ActiveTag, 3, Nothing)
+                SetImagePointer(ActiveTag, OLDVBIBEAM, Nothing)
 
             ElseIf NoteType = 3 Then
                 'Sticky note
                 i = 8804
                 DispStr = Online.InsertAtWildCard(LocaleModule.GetMsg(i), LocaleModule.GetMsg(4307)) '4307 = sticky note
                 UpdateStatusDisplay(DispStr)
-                SetImagePointer(ActiveTag, 3, Nothing)
+                SetImagePointer(ActiveTag, OLDVBIBEAM, Nothing)
 
             ElseIf NoteType = 4 Then
                 'Audio annotation
                 i = 8804
                 DispStr = Online.InsertAtWildCard(LocaleModule.GetMsg(i), LocaleModule.GetMsg(5329)) '5329 = audio annotation
                 UpdateStatusDisplay(DispStr)
-                SetImagePointer(ActiveTag, 2, Nothing)
+                SetImagePointer(ActiveTag, OLDVBCROSSHAIR, Nothing)
             End If
 
         End With

@@ -677,7 +677,7 @@ ErrHandler:
                 Dim Hicon As IntPtr = bitmap.GetHicon()
                 Dim icon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(Hicon)
                 objPicDisp = PictureDispConverter.ToIPictureDisp(icon)
-                Imaging.SetImagePointer(DocTag, 99, objPicDisp)
+                Imaging.SetImagePointer(DocTag, OLDVBCUSTOM, objPicDisp)
             End If
         End If
     End Sub
@@ -685,7 +685,7 @@ ErrHandler:
 	Public Sub HighlightModeDisable(ByVal DocTag As Short)
         ActivateHighlight(DocTag, -1, HighlightType.Highlight)
 		' After leaving highlight mode, the image pointer is reset with code 0 and no picture.
-		Imaging.SetImagePointer(DocTag, 0, Nothing)
+		Imaging.SetImagePointer(DocTag, OLDVBDEFAULT, Nothing)
 	End Sub
 	
 	Public Sub HighlightPointers(ByVal DocTag As Short)

@@ -848,7 +848,7 @@ ErrHandler:
             GetSpeedForLanguage = gEnglishSyllablesSpeed
         Else
             ' 145 is used when no speed is stored for this language.
-            GetSpeedForLanguage = GetIntFromPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Speech", strSpeechSpeedKey(nLangID), 145)
+            GetSpeedForLanguage = GetIntFromPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Speech", strSpeechSpeedKey(nLangID), DEFAULT_SPEAKER_SPEED)
         End If
     End Function
 

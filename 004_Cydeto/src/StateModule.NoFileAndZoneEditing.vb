@@ -438,7 +438,7 @@ Partial Module StateModule
         'SetStateZoneEditing - used by the zone
         '                           editor
         On Error Resume Next
-        ChangeGUIFileType(ActiveDocumentTag2(), 0, False)
+        ChangeGUIFileType(ActiveDocumentTag2(), NoFileType, False)
 
         ' An open footnote is closed before the editor state is applied.
         If FootnoteIsOpen(ActiveDocumentTag2) Then CloseFootnote(ActiveDocumentTag2)
@@ -512,7 +512,7 @@ Partial Module StateModule
         ' DE12057 - make sure document is in normal view or don't enable header/footer editor
         Dim isDocNormalView As Boolean = Document(ActiveDocumentTag()).GetDocView() = frmChildDoc.DOCVIEW.normal
 
-        ChangeGUIFileType(ActiveDocumentTag2(), 0, False)
+        ChangeGUIFileType(ActiveDocumentTag2(), NoFileType, False)
         If FootnoteIsOpen(ActiveDocumentTag2) Then CloseFootnote(ActiveDocumentTag2)
         gReadingEnabled = True
 

@@ -44,7 +44,7 @@ Module TextBoxModule
 
         For i As Short = 1 To UBound(Document)
             If Not DocState(i).Deleted Then
-                SetImagePointer(i, 0, Nothing)
+                SetImagePointer(i, OLDVBDEFAULT, Nothing)
                 UpdateCursorsInContainer(Document(i), Cursors.Default)
                 With Document(i)
                     .TextBox1.MousePointer = CType(3, ATX45Lib.enumMousePointerLTD)
@@ -1233,7 +1233,7 @@ errorhandler:
         UpdateCursorsInContainer(gMDIParent, Cursors.WaitCursor)
         For i As Short = 1 To UBound(Document)
             If Not DocState(i).Deleted Then
-                SetImagePointer(i, 11, Nothing)
+                SetImagePointer(i, OLDVBHOURGLASS, Nothing)
                 With Document(i)
                     UpdateCursorsInContainer(Document(i), Cursors.WaitCursor)
                     ' The close image stays on top with the default cursor during waits.

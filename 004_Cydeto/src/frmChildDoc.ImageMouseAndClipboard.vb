@@ -134,7 +134,7 @@ Partial Friend Class frmChildDoc
 
         If bColorPickerMode Then
             'fix 4644 - 2 is crosshairs.
-            SetImagePointer(Me.Tag, 2, Nothing)
+            SetImagePointer(Me.Tag, OLDVBCROSSHAIR, Nothing)
         Else
             SetImagePointer(Me.Tag, SelectImageMousePointer, Nothing)
         End If
@@ -313,7 +313,7 @@ Exit_MouseDown:
             ImageControlActivated()
 
             If nSelSoundID > 0 Then
-                SetImagePointer(Me.Tag, 15, Nothing)
+                SetImagePointer(Me.Tag, OLDVBSIZEALL, Nothing)
                 InitSoundDrag()
             End If
 
@@ -470,7 +470,7 @@ LocalHandler:
             If (Math.Abs(footOrBubbleNoteDragStartX - eventArgs.x) > footOrBubbleNoteDragMin) Or (Math.Abs(footOrBubbleNoteDragStartY - eventArgs.y) > footOrBubbleNoteDragMin) Then
                 footOrBubbleNoteAnimState = 2
                 'change cursor to palm here
-                SetImagePointer(Me.Tag, 15, Nothing)
+                SetImagePointer(Me.Tag, OLDVBSIZEALL, Nothing)
             End If
         End If
 

@@ -681,7 +681,7 @@ Partial Friend Class frmChildDoc
             bFocusSplitTextbox3 = True
         End If
 
-        ChangeGUIFileType(CShort(Me.Tag), 2, False)
+        ChangeGUIFileType(CShort(Me.Tag), TextFileType, False)
 
         'assume mouse selected text here. So we can turn off some toolbar items that works on keyboard navigation
         EnableStudySkills(False)

@@ -334,9 +334,9 @@ ErrorHandler:
         If EnglishSpellCheckDialectChanged Then
             ' Same mapping as when the tab is filled: index 0 is stored as 128, index 1 as 64.
             If tempEnglishSpellCheckDialect = 0 Then
-                SpellCheck.SetEnglishSpellCheckDialect(128)
+                SpellCheck.SetEnglishSpellCheckDialect(SC_US_DIALECT)
             ElseIf tempEnglishSpellCheckDialect = 1 Then
-                SpellCheck.SetEnglishSpellCheckDialect(64)
+                SpellCheck.SetEnglishSpellCheckDialect(SC_UK_DIALECT)
             End If
         End If
 

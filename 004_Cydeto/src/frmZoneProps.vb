@@ -269,10 +269,10 @@ Friend Class frmZoneProps
                 ' Only a return value of 1 continues with empty replacement text.
                 If DALNELIOBox(sMsg, "", 1, -1, False, 0) <> 1 Then Return False
             End If
-            ZoneTypeChange(ZoneSelect, 4)
+            ZoneTypeChange(ZoneSelect, Z_OVERRIDE)
             ZoneTextChange(zNum, tbAltText.Text)
         Else ' Graphic Zone
-            ZoneTypeChange(zNum, 3)
+            ZoneTypeChange(zNum, Z_GRAPHIC)
         End If
         Return True
     End Function

@@ -682,7 +682,7 @@ Partial Module modTopLevel
         Dim tag As Short = ActiveDocumentTag()
         If tag <= 0 OrElse Document(tag).objRubberBand Is Nothing Then Exit Sub
         bColorPickerMode = True
-        SetImagePointer(tag, 2, Nothing)
+        SetImagePointer(tag, OLDVBCROSSHAIR, Nothing)
     End Sub
 
     Public Sub DoEnableEditing()
