@@ -220,7 +220,7 @@ ErrHand:
             ' WordEnd returns the index just past the word's last character.
             .SelLength = 0
             .SelStart = Pos
-            .SelLength = E - lastCursor
+            .SelLength = E - Pos
             Dim strWord As String
             If .SelLength > 0 Then
                 strWord = .SelText
@@ -432,9 +432,9 @@ ErrHand:
             .SelLength = 0  'in case they put a failed char inside a bad word and we duplicateBadCharacters
             .SelStart = E
             While (True)
-                ' Unlike the other exits, this one returns one less than the probed position.
+                ' Like the other exits, this one returns the probed position.
                 If .SelStart <> E Then        '    One Character left
-                    WordEnd = E - 1
+                    WordEnd = E
                     Exit Function
                 End If
                 .SelLength = 1
