@@ -91,7 +91,7 @@ ErrorHandler:
 			If Document(nDocTag).IsDisplayingPicture() Then
 				' Image colours are kept offset from the text numbering, and ToggleBackColorButton
 				' adds 15 before choosing the button face.
-				nCurrentBackColor = CType(gImageBackgroundColor - 14, Short) 'BackColor value for images is offset
+				nCurrentBackColor = CType(gImageBackgroundColor - 15, Short) 'BackColor value for images is offset
 			Else
 				nCurrentBackColor = gBackColor
 			End If
@@ -117,10 +117,10 @@ ErrorHandler:
 		If (bText) Then
 			nCurrentBackColor = gBackColor
 		Else
-			' The image colour is passed without the offset that ToggleBackColorButton applies.
-			nCurrentBackColor = gImageBackgroundColor
+			' The image colour is stored without its offset and passed to the button with it.
+			nCurrentBackColor = CType(gImageBackgroundColor - 15, Short)
 		End If
-		SetBackColorButton(nCurrentBackColor, bText)
+		SetBackColorButton(If(bText, nCurrentBackColor, CType(nCurrentBackColor + 15, Short)), bText)
 
 
 		Exit Sub
