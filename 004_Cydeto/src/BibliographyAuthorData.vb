@@ -47,14 +47,14 @@ Public Class BibliographyAuthorData
 
     ''' <summary>
     ''' This is an Overloads, not an Overrides, so Object.Equals and default collection comparers
-    ''' still use reference equality. Every compared string must be non-Nothing, or this throws
-    ''' NullReferenceException. Comparison is ordinal and case-sensitive.
+    ''' still use reference equality. A Nothing string equals only another Nothing string.
+    ''' Comparison is ordinal and case-sensitive.
     ''' </summary>
     Public Overloads Function Equals(ByVal other As BibliographyAuthorData) As Boolean
-        Return (Me.FirstName.Equals(other.FirstName) AndAlso
-            Me.Initial.Equals(other.Initial) AndAlso
-            Me.LastName.Equals(other.LastName) AndAlso
-            Me.Suffix.Equals(other.Suffix) AndAlso
+        Return (String.Equals(Me.FirstName, other.FirstName) AndAlso
+            String.Equals(Me.Initial, other.Initial) AndAlso
+            String.Equals(Me.LastName, other.LastName) AndAlso
+            String.Equals(Me.Suffix, other.Suffix) AndAlso
             Me.IsEditor.Equals(other.IsEditor))
     End Function
 End Class
