@@ -236,9 +236,8 @@ Public Class BibliographyEntry
     ' *****************************************
     ' This is used to detect data changes between edit return trips
     Public Overloads Function Equals(ByVal other As BibliographyEntry) As Boolean
-        ' Editors are compared by count only; FormatType, AuthorsAreEditors and
-        ' MaxAllowedContainers are not compared. This is an overload, not an override, so
-        ' Object.Equals and GetHashCode are unchanged. other must not be Nothing.
+        ' AuthorsAreEditors and MaxAllowedContainers are not compared. This is an overload, not an
+        ' override, so Object.Equals and GetHashCode are unchanged. other must not be Nothing.
         If Not Me.EntryIndex = other.EntryIndex Then
             Return False
         ElseIf Not Me.IncludeEntryInBibliographyGeneration = other.IncludeEntryInBibliographyGeneration Then
@@ -246,6 +245,8 @@ Public Class BibliographyEntry
         ElseIf Not Me.UseEtAlForMultipleAuthors = other.UseEtAlForMultipleAuthors Then
             Return False
         ElseIf Not Me.AuthorsAreGroups = other.AuthorsAreGroups Then
+            Return False
+        ElseIf Not Me.FormatType = other.FormatType Then
             Return False
         ElseIf Not Me.Authors.Count = other.Authors.Count Then
             Return False
@@ -257,6 +258,12 @@ Public Class BibliographyEntry
 
             For index As Integer = 0 To Me.Authors.Count - 1
                 If Not Me.Authors(index).Equals(other.Authors(index)) Then
+                    Return False
+                End If
+            Next
+
+            For index As Integer = 0 To Me.Editors.Count - 1
+                If Not Me.Editors(index).Equals(other.Editors(index)) Then
                     Return False
                 End If
             Next
@@ -328,8 +335,7 @@ Public Class BibliographyEntry
 
         ' Blank source containers are dropped. The rest are added as the source's own objects with
         ' ContainerNumber unchanged, so numbers may no longer match list positions.
-        ' _currentContainerNumber keeps its value and must still fit the new list before
-        ' CurrentContainer is read.
+        ' _currentContainerNumber is reset to 0 when it no longer fits the new list.
         _containers.Clear()
         For Each sourceContainer As BibliographyResourceContainer In source.Containers
             If sourceContainer.IsBlankRecord Then
@@ -341,6 +347,7 @@ Public Class BibliographyEntry
                 _containers.Add(sourceContainer)
             End If
         Next
+        If _currentContainerNumber >= _containers.Count Then _currentContainerNumber = 0
     End Sub
 
     ' *****************************************
@@ -367,6 +374,7 @@ Public Class BibliographyEntry
             ' container leaves the entry blank.
             If _containers(index).IsBlankRecord Then _containers.RemoveAt(index)
         Next
+        If _currentContainerNumber >= _containers.Count Then _currentContainerNumber = 0
     End Sub
 
     ' ******************************************************************************

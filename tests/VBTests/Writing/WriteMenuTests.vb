@@ -357,6 +357,19 @@ Namespace WritingTests
             Assert.Contains("Growing Plants", File.ReadAllText(copy))
         End Sub
 
+        ''' <summary>In the entry dialog an editor is changed by removing the name and adding
+        ''' another; the edited copy then differs from the entry, so closing asks to keep it.</summary>
+        <Fact>
+        Public Sub ChangingAnEditorOfABibliographyEntryIsAChange()
+            Dim entry As New BibliographyEntry()
+            entry.AddAuthor("Ann", "", "Lee", "", True)
+            Dim working = DirectCast(entry.Clone(), BibliographyEntry)
+            Assert.True(entry.Equals(working))
+            working.RemoveAuthor(working.Editors(0).Display)
+            working.AddAuthor("Bea", "", "Lee", "", True)
+            Assert.False(entry.Equals(working))
+        End Sub
+
         ''' <summary>A right click in bibliography notes opened beside a draft already read shows the notes' menu, not suggestions for the draft's "owly" at that offset.</summary>
         <Fact>
         Public Sub RightClickInTheBibliographyNotesShowsTheirMenu()
