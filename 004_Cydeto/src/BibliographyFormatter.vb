@@ -402,7 +402,7 @@ Partial Public Class BibliographyFormatter
                 End If
             End If
 
-            Return "NO CONTAINER LAYOUT FOUND"
+            Return String.Empty
         End Function
 
         ''' <summary>
@@ -472,7 +472,7 @@ Partial Public Class BibliographyFormatter
             ' node. {0} is the first formatted name.
             _etAlLayout = "{0}, et al."
             _editorsLayout = String.Empty
-            _collectionLayoutSpecifier = "{0}"
+            _collectionLayoutSpecifier = "{0}~{#}~[, |, & ]"
             _collectionLayoutFormat = String.Empty
         End Sub
 #End Region
@@ -1779,6 +1779,7 @@ Partial Public Class BibliographyFormatter
 
         If Not _dateFormats Is Nothing Then _dateFormats.Clear()
         _dateFormats = Nothing
+        _monthAbbreviations = String.Empty
 
         _rtfBaseDocument = String.Empty
         _entryPreableCode = String.Empty
