@@ -227,7 +227,8 @@ Module BibliographyNoteModule
             ' Only FileNotFoundException and ArgumentException are caught inside this call, and
             ' the latter includes an unknown enum name. A malformed file (XmlException), a bad
             ' Boolean (FormatException) or a bad ContainerNumber propagate out of this method. In
-            ' every failure case, any entries added before the failure stay in Entries.
+            ' those cases, any entries added before the failure stay in Entries. An
+            ' ArgumentException clears them instead.
             LoadDataFromXmlFile(fileName)
 
             ' If we have stuff, then save off the file name and make sure we can handle the format
@@ -279,10 +280,10 @@ Module BibliographyNoteModule
                 Return
             End If
 
-            ' The entry is looked up by its stored EntryIndex, not its position, because after
-            ' removals the two no longer match. When two entries share an EntryIndex, FindIndex
-            ' returns the first one.
-            Dim indexTarget As Integer = _entries.FindIndex(Function(entry) entry.EntryIndex = target.EntryIndex)
+            ' The entry is looked up by reference first, because EntryIndex values can repeat
+            ' after removals. Only when the target is not in the list is its stored EntryIndex used.
+            Dim indexTarget As Integer = _entries.FindIndex(Function(entry) entry Is target)
+            If indexTarget < 0 Then indexTarget = _entries.FindIndex(Function(entry) entry.EntryIndex = target.EntryIndex)
             If _entries(indexTarget).Summary.Equals(" (ERROR-NO DATE FOUND)") Then
                 Return
             End If
@@ -409,6 +410,7 @@ Module BibliographyNoteModule
             Catch ex As FileNotFoundException
                 DALNELIOBox(String.Format(GetMsg(10621), fileName), String.Empty, 0, 48, False, 0) ' "An error ocurred trying to load the file" {0} ". The file was not found."
             Catch ex As ArgumentException
+                _entries.Clear()
                 DALNELIOBox(String.Format(GetMsg(10622), fileName, ex.Message), String.Empty, 0, 48, False, 0) ' "An error ocurred trying to load the file" {0} ". The error that occurred was:" {1}
             End Try
             xmlDoc = Nothing
@@ -822,6 +824,7 @@ Module BibliographyNoteModule
             End If
 
         Catch ex As Exception
+            bPreventGUIUpdates = False
             DALNELIOBox(String.Format(GetMsg(10633), ex.Message), String.Empty, 0, 48, False, 0)
         End Try
 
