@@ -168,9 +168,9 @@ ErrHandler:
 
         '11.  Do what the user has indicated for the remaining conflicts
         If (nRet = OCR_EDITS_ALL_OLD) Or (nRet = OCR_EDITS_ALL_NEW) Then
-            ' The bulk choice is applied to every conflict from the first. Words already answered
-            ' one at a time are set again to the chosen side.
-            For c = 1 To nUB
+            ' The bulk choice is applied from the conflict where the loop stopped. Words already
+            ' answered one at a time keep their answers.
+            For c = c To nUB
                 With Conflicts(c)
                     If nRet = OCR_EDITS_ALL_OLD Then
                         VirSetWordNTextAndOCR(DocTag, CShort(.WordNum), .oldText)
