@@ -15,24 +15,27 @@ Module ColumnnoteFiles
     Public Function IsValidNoteFile(ByVal fileName As String) As Boolean
         Dim xmlTR As Xml.XmlTextReader = New Xml.XmlTextReader(fileName)
         Dim TestContent As String
-        While xmlTR.Read
-            ' Only the first comment node decides the result. WriteFile puts the GetMsg(1310)
-            ' marker right after the XML declaration, so in a note file that marker is always the
-            ' first comment.
-            If xmlTR.NodeType = Xml.XmlNodeType.Comment Then
-                TestContent = xmlTR.Value.Trim
-                If TestContent.Contains(GetMsg(1310)) Then
-                    xmlTR.Close()
-                    Return True
-                Else
-                    xmlTR.Close()
-                    Return False
+        Try
+            While xmlTR.Read
+                ' Only the first comment node decides the result. WriteFile puts the GetMsg(1310)
+                ' marker right after the XML declaration, so in a note file that marker is always the
+                ' first comment.
+                If xmlTR.NodeType = Xml.XmlNodeType.Comment Then
+                    TestContent = xmlTR.Value.Trim
+                    If TestContent.Contains(GetMsg(1310)) Then
+                        xmlTR.Close()
+                        Return True
+                    Else
+                        xmlTR.Close()
+                        Return False
+                    End If
                 End If
-            End If
-        End While
-        ' Reached only when the file has no comment at all; the function then returns the Boolean
-        ' default, False. A missing file or malformed XML raises from Read and is not caught here.
-        xmlTR.Close()
+            End While
+            ' Reached only when the file has no comment at all; the function then returns the Boolean
+            ' default, False. A missing file or malformed XML raises from Read and is not caught here.
+        Finally
+            xmlTR.Close()
+        End Try
     End Function
 
     ''' <summary>save the column note file regardless it is dirty or not</summary>
@@ -301,16 +304,21 @@ ErrorHandler:
             ' added a check to be sure the file is a column note file
             Dim xmlTR As Xml.XmlTextReader = New Xml.XmlTextReader(NoteFile.FullName)
             Dim TestContent As String
-            While xmlTR.Read
-                If xmlTR.NodeType = Xml.XmlNodeType.Comment Then
-                    TestContent = xmlTR.Value.Trim
-                    ' The same first-comment rule as IsValidNoteFile applies. A malformed .xml
-                    ' file makes Read throw, which ends the whole scan with that exception.
-                    If TestContent.Contains(GetMsg(1310)) Then FileList.Add(NoteFile.FullName)
-                    Exit While
-                End If
-            End While
-            xmlTR.Close()
+            Try
+                While xmlTR.Read
+                    If xmlTR.NodeType = Xml.XmlNodeType.Comment Then
+                        TestContent = xmlTR.Value.Trim
+                        ' The same first-comment rule as IsValidNoteFile applies. A malformed .xml
+                        ' file makes Read throw; that file is skipped and the scan goes on.
+                        If TestContent.Contains(GetMsg(1310)) Then FileList.Add(NoteFile.FullName)
+                        Exit While
+                    End If
+                End While
+            Catch ex As Xml.XmlException
+                ' Not well-formed XML, so not a column note file.
+            Finally
+                xmlTR.Close()
+            End Try
         Next
 
         Return FileList
@@ -655,8 +663,8 @@ ErrorHandler:
                         xmlNodFirstColItem = xmlNode.ChildNodes
                         For p As Int16 = 0 To 2
                             ' Exactly three Colnames children are expected; with fewer, the
-                            ' indexer returns Nothing and InnerXml throws.
-                            HeaderNames(p) = xmlNodFirstColItem(p).InnerXml
+                            ' indexer returns Nothing and InnerText throws.
+                            HeaderNames(p) = xmlNodFirstColItem(p).InnerText
                         Next
                     End If
 
@@ -719,81 +727,84 @@ ErrorHandler:
             ' A Nothing encoding writes UTF-8 and leaves the encoding attribute out of the
             ' declaration. The file is created or truncated here.
             Dim xmlTW As New Xml.XmlTextWriter(FileName, Nothing)
+            Try
 
-            ' The marker comment written next must stay the first comment in the file, because
-            ' IsValidNoteFile and FoundValidNoteFile look only at the first one.
-            xmlTW.WriteStartDocument()
-            'Write a Comment
-            xmlTW.WriteComment(GetMsg(1310))
-            ' Write Start Element For Column Note
-            xmlTW.WriteStartElement(GetMsg(10119))
+                ' The marker comment written next must stay the first comment in the file, because
+                ' IsValidNoteFile and FoundValidNoteFile look only at the first one.
+                xmlTW.WriteStartDocument()
+                'Write a Comment
+                xmlTW.WriteComment(GetMsg(1310))
+                ' Write Start Element For Column Note
+                xmlTW.WriteStartElement(GetMsg(10119))
 
-            'Write Column Header Names
-            xmlTW.WriteStartElement("Colnames")
-            For count = 0 To 2
-                Dim ColName As String = "Name"
-                ColName = ColName & count.ToString()
-                xmlTW.WriteStartElement(ColName)
-                xmlTW.WriteString(HeaderNames(count))
-                xmlTW.WriteEndElement()
-            Next
-            xmlTW.WriteEndElement()
-
-            'Write Number of Columns
-            xmlTW.WriteStartElement("Colnum")
-            ' This uses an implicit current-culture conversion to text, the counterpart of the
-            ' CType reads in readFile.
-            xmlTW.WriteString(ColumnNumber)
-            xmlTW.WriteEndElement()
-
-            ' Write Columnote Ratio
-            xmlTW.WriteStartElement("ColnoteRatio")
-            xmlTW.WriteString(ColnoteRatio)
-            xmlTW.WriteEndElement()
-
-
-            xmlTW.WriteStartElement("Colwidth")
-            For count = 0 To 2
-                Dim ColWidth As String = "Width"
-                ColWidth = ColWidth & count.ToString()
-                xmlTW.WriteStartElement(ColWidth)
-                xmlTW.WriteString(CWidth(count))
-                xmlTW.WriteEndElement()
-            Next
-
-            xmlTW.WriteEndElement()
-
-            xmlTW.WriteStartElement("Ideas")
-            ' Rows are numbered from 1 (Idea1, Idea2 and so on) in list order, which is the
-            ' position rule readFile and setDataFromFile check.
-            For p As Integer = 0 To Ideas.Count - 1
-                Dim IdeaNumber As String = "Idea" & (p + 1)
-                xmlTW.WriteStartElement(IdeaNumber)
-
-                xmlTW.WriteStartElement("MainIdea")
-                ' Each row needs at least three entries. A Nothing entry writes an empty element,
-                ' which reads back as "".
-                xmlTW.WriteString(Ideas(p)(0))
+                'Write Column Header Names
+                xmlTW.WriteStartElement("Colnames")
+                For count = 0 To 2
+                    Dim ColName As String = "Name"
+                    ColName = ColName & count.ToString()
+                    xmlTW.WriteStartElement(ColName)
+                    xmlTW.WriteString(HeaderNames(count))
+                    xmlTW.WriteEndElement()
+                Next
                 xmlTW.WriteEndElement()
 
-                xmlTW.WriteStartElement("SubIdea")
-                xmlTW.WriteString(Ideas(p)(1))
+                'Write Number of Columns
+                xmlTW.WriteStartElement("Colnum")
+                ' This uses an implicit current-culture conversion to text, the counterpart of the
+                ' CType reads in readFile.
+                xmlTW.WriteString(ColumnNumber)
                 xmlTW.WriteEndElement()
 
-                xmlTW.WriteStartElement("Others")
-                xmlTW.WriteString(Ideas(p)(2))
+                ' Write Columnote Ratio
+                xmlTW.WriteStartElement("ColnoteRatio")
+                xmlTW.WriteString(ColnoteRatio)
                 xmlTW.WriteEndElement()
+
+
+                xmlTW.WriteStartElement("Colwidth")
+                For count = 0 To 2
+                    Dim ColWidth As String = "Width"
+                    ColWidth = ColWidth & count.ToString()
+                    xmlTW.WriteStartElement(ColWidth)
+                    xmlTW.WriteString(CWidth(count))
+                    xmlTW.WriteEndElement()
+                Next
 
                 xmlTW.WriteEndElement()
 
-            Next
-            xmlTW.WriteEndElement()
+                xmlTW.WriteStartElement("Ideas")
+                ' Rows are numbered from 1 (Idea1, Idea2 and so on) in list order, which is the
+                ' position rule readFile and setDataFromFile check.
+                For p As Integer = 0 To Ideas.Count - 1
+                    Dim IdeaNumber As String = "Idea" & (p + 1)
+                    xmlTW.WriteStartElement(IdeaNumber)
 
-            xmlTW.WriteEndElement()
+                    xmlTW.WriteStartElement("MainIdea")
+                    ' Each row needs at least three entries. A Nothing entry writes an empty element,
+                    ' which reads back as "".
+                    xmlTW.WriteString(Ideas(p)(0))
+                    xmlTW.WriteEndElement()
 
-            xmlTW.WriteEndDocument()
+                    xmlTW.WriteStartElement("SubIdea")
+                    xmlTW.WriteString(Ideas(p)(1))
+                    xmlTW.WriteEndElement()
 
-            xmlTW.Close()
+                    xmlTW.WriteStartElement("Others")
+                    xmlTW.WriteString(Ideas(p)(2))
+                    xmlTW.WriteEndElement()
+
+                    xmlTW.WriteEndElement()
+
+                Next
+                xmlTW.WriteEndElement()
+
+                xmlTW.WriteEndElement()
+
+                xmlTW.WriteEndDocument()
+
+            Finally
+                xmlTW.Close()
+            End Try
 
         End Sub
 

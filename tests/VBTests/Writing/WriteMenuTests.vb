@@ -312,6 +312,20 @@ Namespace WritingTests
             Assert.True(varModule.gColumnNoteGetFocus AndAlso varModule.gHideShowThirdCol)
         End Sub
 
+        ''' <summary>A column header holding "&amp;" is saved and read back as typed, not as the
+        ''' escaped text of the file.</summary>
+        <Fact>
+        Public Sub ColumnNoteHeaderWithAnAmpersandReadsBackAsTyped()
+            ProgramState.MainWindow()
+            Dim notes = ProgramState.UserFile("terms.k3c")
+            Dim saved As New ColumnnoteFiles.ColumnNoteData()
+            saved.HNames = {"Terms & Words", "Meaning", "Notes"}
+            saved.WriteFile(notes)
+            Dim opened As New ColumnnoteFiles.ColumnNoteData()
+            opened.readFile(notes)
+            Assert.Equal("Terms & Words", opened.HNames(0))
+        End Sub
+
         <Fact>
         Public Sub BibliographyIsGeneratedFromTheEntries()
             Dim doc = NewDraft("My report.")
