@@ -207,7 +207,7 @@ ErrHandler:
             End If
         End If
 
-        System.Console.WriteLine("NextCmdLinePiece: piece {0}, remainder {1}", LCase(Trim(NextCmdLinePiece)), Trim(ParseString))
+        System.Console.WriteLine("NextCmdLinePiece: piece length {0}, remainder length {1}", Len(Trim(NextCmdLinePiece)), Len(Trim(ParseString)))
         ParseString = Trim(ParseString)
 
         ' Only -ir, -pwd, -in and a bare input file name read strOldCase to keep their case.
@@ -273,9 +273,9 @@ ErrHandler:
             CommandLine = Trim(CommandLine)
 
             'hacky filename only case
-            If ((Left(CommandLine, 1) = """") And (Right(CommandLine, 1) = """")) Then
-                ' A line that starts and ends with a quote is taken whole as the input file,
-                ' quotes kept, and nothing else is parsed or logged.
+            If ((Left(CommandLine, 1) = """") And (Right(CommandLine, 1) = """") And (InStr(2, CommandLine, """") = Len(CommandLine))) Then
+                ' A line whose only quotes are its first and last characters is taken whole as the
+                ' input file, quotes kept, and nothing else is parsed or logged.
                 CommandLineInFile = CommandLine
                 Exit Sub
             End If
