@@ -179,7 +179,7 @@ Module EditOCR
                     Cword = Cword & "\cf11\b"
                     ShowMe = True
                 ElseIf IsAllBlanks(current_line) Then
-                    Cword = Cword & "\hightlight09"
+                    Cword = Cword & "\highlight09"
                     EndWordTag = True
                 End If
                 ' The word is first passed through FixOCRSpaces, the same step SaveChanges and the
