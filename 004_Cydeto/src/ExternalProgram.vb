@@ -4,10 +4,12 @@ Module ExternalProgram
 
         ' Get exe settings
         Dim thrThread As System.Threading.Thread
-        m_sExeName = sApplication
-        m_sExePath = sExePath
 
-        thrThread = New System.Threading.Thread(AddressOf LaunchProgram)
+        thrThread = New System.Threading.Thread(Sub()
+                                                    m_sExeName = sApplication
+                                                    m_sExePath = sExePath
+                                                    LaunchProgram()
+                                                End Sub)
         thrThread.Start()
 
     End Sub
@@ -31,6 +33,7 @@ Module ExternalProgram
         Try
             proc = System.Diagnostics.Process.Start(sExePath)
             If proc IsNot Nothing Then lHwnd = proc.Id Else lHwnd = 0
+            If proc IsNot Nothing Then proc.Dispose()
         Catch ex As Exception
             lHwnd = 0
         End Try
@@ -44,8 +47,8 @@ Module ExternalProgram
 
 #Region "Module Level Variables"
 
-    Dim m_sExePath As String
-    Dim m_sExeName As String
+    <ThreadStatic> Dim m_sExePath As String
+    <ThreadStatic> Dim m_sExeName As String
 
 #End Region
 
