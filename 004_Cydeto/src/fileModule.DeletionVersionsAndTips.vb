@@ -544,7 +544,7 @@ GetMaxPages_err:
 
         If tipID < 0 Then
             tipID = GetTipIDFromIncr(Incr)
-            If tipID < 0 Then Return 0 ' no file
+            If tipID <= 0 Then Return 0 ' no file
         End If
         SetText(TextFeature.TipOfTheDay, GetTextfromTipOfTheDay(tipID))
         LastTipChosen = tipID
@@ -561,7 +561,8 @@ GetMaxPages_err:
             Else
                 'we may be wrong, but this will only occur if we pass an invalid tip ID and there are valid tips.  Alternatively if we can't get tip 1, we're screwed anyway
                 'If they ask for tip 1 then we're currently set because tip 1 became 0 as in default, bumped to tip 1 again
-                tipID = CShort(LastTipChosen = 1)
+                LastTipChosen = 1
+                tipID = 1
             End If
         End If
 
@@ -708,6 +709,7 @@ GetMaxPages_err:
                         tipCount += 1
                         If tipCount = tipID Then
                             'get out of here because you've gotten your tip
+                            fs.Close()
                             Return returnString
                         Else
                             returnString = ""
