@@ -199,9 +199,9 @@ lblDefaultEditMode:
             If frm.InvokeRequired Then
             Else
                 If frm.Modal AndAlso frm.Visible Then
-                    ' Returns at the first visible modal form. With a type given, only that first
-                    ' form is compared, so a later matching form is not found.
-                    Return formType Is Nothing OrElse (formType IsNot Nothing AndAlso frm.[GetType]() Is formType)
+                    ' Returns at the first visible modal form. With a type given, modal forms of
+                    ' other types are skipped until a matching form is found.
+                    If formType Is Nothing OrElse frm.[GetType]() Is formType Then Return True
                 End If
             End If
         Next
