@@ -111,7 +111,7 @@ Module GetFile
                         frmInvisibleControls.FileDialogPreloadState.FileName = frmInvisibleControls.CommonDialogOpen.FileName
                     Else
                         ShowCommonDialog = True
-                        Exit Function
+                        GoTo DialogDone
                     End If
                 End With
             Case 1
@@ -132,12 +132,13 @@ Module GetFile
                         .FileDialogPreloadState.FileName = .CommonDialogSave.FileName
                     Else
                         ShowCommonDialog = True
-                        Exit Function
+                        GoTo DialogDone
                     End If
                 End With
             Case 2
                 If frmInvisibleControls.CommonDialogPrint.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then GoTo ExitPoint
         End Select
+DialogDone:
         On Error GoTo ErrHandler
 
         frmStartupControls1.AccessibleDialog.EnableDialogEnlargement = False
