@@ -218,13 +218,14 @@ Public Module GoogleDriveClient
         End If
 
         If Not String.IsNullOrEmpty(sourceFilename) Then
-            sourceFilenameExtension = IO.Path.GetExtension(sourceFilename).Replace(".", String.Empty)
-            ' The extension is compared without its dot and case-sensitively. For example,
-            ' "Report.PDF" gives "PDF" and is rejected.
+            sourceFilenameExtension = IO.Path.GetExtension(sourceFilename).ToLower().Replace(".", String.Empty)
+            ' The extension is compared without its dot and in lower case. For example,
+            ' "Report.PDF" gives "pdf" and is accepted.
             If Not SupportedFileExtensions.Contains(sourceFilenameExtension) Then
                 ' The following should never happen since the Copy To Google Drive feature won't be available 
                 ' If the current doc is not of the right type.
                 DALNELIOBox(GetMsg(1466), "", 0, MB_OK + MB_ICONEXCLAMATION)    ' 1466	File type is not supported when copying a file to Google Drive.
+                If killFile AndAlso IO.File.Exists(sourceFilename) Then SafeKill(sourceFilename)
                 Return
             End If
         End If
@@ -232,7 +233,10 @@ Public Module GoogleDriveClient
         Dim copyDialog As New frmCopyToGoogleDrive With {.FileToBeCopied = destFilename}
         copyDialog.ShowDialog()
 
-        If copyDialog.DialogResult <> DialogResult.OK Then Return
+        If copyDialog.DialogResult <> DialogResult.OK Then
+            If killFile AndAlso IO.File.Exists(sourceFilename) Then SafeKill(sourceFilename)
+            Return
+        End If
 
         destFilename = copyDialog.FileNameTextBox.Text
         ' With no file on disk, the name typed in the dialog becomes the source and bSaveToUniLib
@@ -264,6 +268,7 @@ Public Module GoogleDriveClient
         Catch
             ' User wasn't authorized probably
             DALNELIOBox(GetMsg(10302), "", 0, MB_OK + MB_ICONEXCLAMATION)   ' 10302	There was a problem trying to access Google Drive. Check your Internet connection to resolve the issue.
+            If killFile AndAlso IO.File.Exists(sourceFilename) Then SafeKill(sourceFilename)
             Return
         End Try
 
@@ -300,7 +305,8 @@ Public Module GoogleDriveClient
         Finally
             ' This runs after success and after failure. The temporary copy is deleted, and if the
             ' document's own filename pointed at it, the name is switched to the Drive name. The
-            ' document is marked clean and a result message is shown either way.
+            ' document is marked clean only after a successful upload, and a result message is shown
+            ' either way.
             If killFile Then
                 If IO.File.Exists(sourceFilename) Then
                     SafeKill(sourceFilename)
@@ -309,7 +315,7 @@ Public Module GoogleDriveClient
                     End If
                 End If
             End If
-            doc.MarkClean()
+            If driveResource IsNot Nothing Then doc.MarkClean()
             Cursor.Current = oldcursor
 
             Dim strReportMessage As String = IIf(driveResource IsNot Nothing, GetMsg(10493), GetMsg(10494)).ToString()
@@ -407,10 +413,12 @@ Public Module GoogleDriveClient
                     Else
                         downloadProgress = service.Files().Get(fileId).DownloadWithStatus(os)
                     End If
-                    ' On Failed the Using block still closes the stream before returning.
+                    ' On Failed the stream is closed and the partial file deleted before returning.
                     If downloadProgress.Status = Google.Apis.Download.DownloadStatus.Failed Then
                         ' File wasn't downloaded doesn't exist or something.
                         DALNELIOBox(String.Format(GetMsg(10766), fileData.Name), "", 0, MB_OK + MB_ICONEXCLAMATION) ' 10766	The document "{0}", was not found for opening.
+                        os.Close()
+                        SafeKill(fileName)
                         Return False
                     End If
                 End Using
@@ -424,10 +432,10 @@ Public Module GoogleDriveClient
                     ' Flag the document window with bIsUntitled so that MsgBoxes will appear
                     If Document(ActiveDocumentTag).gColumnNoteOpened Then
                         ' Provide name for this document
-                        Document(ActiveDocumentTag).noteFileName = Path.GetFileNameWithoutExtension(fileData.Name) & "." & fileData.FileExtension
+                        Document(ActiveDocumentTag).noteFileName = Path.GetFileNameWithoutExtension(fileData.Name) & Path.GetExtension(fileName)
                     Else ' Provide name for this document
                         Document(ActiveDocumentTag).bIsUntitled = True
-                        Document(ActiveDocumentTag).DALNELIOFile.filename = Path.GetFileNameWithoutExtension(fileData.Name) & "." & fileData.FileExtension
+                        Document(ActiveDocumentTag).DALNELIOFile.filename = Path.GetFileNameWithoutExtension(fileData.Name) & Path.GetExtension(fileName)
                     End If
                 End If
 
