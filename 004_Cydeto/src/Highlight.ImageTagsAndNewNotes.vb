@@ -69,7 +69,8 @@ Partial Module Highlight
 
         '----- Remove highlight from the document
         With captureModule.Document(DocTag)
-            For i = 1 To .GetNumHighlights()
+            i = 1
+            Do While i <= .GetNumHighlights()
                 currentHighlightType = .GetHighlightType(i)
                 conditional = (type = currentHighlightType)
                 conditional = If(type Is Nothing, True, conditional)
@@ -106,7 +107,8 @@ Partial Module Highlight
                         End If
                     End If
                 End If
-            Next i
+                i = i + 1
+            Loop
         End With
         ' Highlights cut to length 0 are compacted out here.
         CleanupHighlightRemoval(DocTag)
@@ -201,7 +203,7 @@ Err_Renamed:  Assert(False, ("NewHighlight"))
 
         Dim HighlightStart, HighlightLength, HighlightEnd, HighlightIndex, NumHighlights, OverlapIndex As Integer
         Dim NumOverlapped As Short
-        Dim OverlapStart As Short
+        Dim OverlapStart As Integer
         Dim Color As Short
 
         With captureModule.Document(DocTag)
@@ -221,7 +223,7 @@ Err_Renamed:  Assert(False, ("NewHighlight"))
                     Color = 12
                     If HighlightIndex > 1 Then
                         For OverlapIndex = 1 To HighlightIndex - 1
-                            OverlapStart = CShort(.GetHighlightStart(OverlapIndex))
+                            OverlapStart = CInt(.GetHighlightStart(OverlapIndex))
                             If .GetHighlightType(OverlapIndex) = HighlightType.Ellipse And _
                                 OverlapStart <= HighlightStart And HighlightStart < OverlapStart + .GetHighlightLength(OverlapIndex) Then
                                 ' Each earlier ellipse whose range contains this start adds 6 to
@@ -342,14 +344,16 @@ Err_Renamed:  Assert(False, ("AddImageLangTags"))
         j = 1
         With captureModule.Document(DocTag)
             For i = 2 To .GetNumLangTags()
-                ' A tag that starts before the end of the last kept tag j takes over slot j;
-                ' otherwise it moves to the next slot. Only start and length are copied in this
-                ' pass.
+                ' A tag that starts before the end of the last kept tag j is folded into slot j;
+                ' otherwise it moves to the next slot with its start, length and language.
                 If .GetLangTagStart(i) >= .GetLangTagStart(j) + .GetLangTagLength(j) Then
                     j = j + 1
+                    .SetLangTagStart(j, .GetLangTagStart(i))
+                    .SetLangTagLength(j, .GetLangTagLength(i))
+                    .SetLangTagLanguage(j, .GetLangTagLanguage(i))
+                ElseIf .GetLangTagStart(i) + .GetLangTagLength(i) > .GetLangTagStart(j) + .GetLangTagLength(j) Then
+                    .SetLangTagLength(j, .GetLangTagStart(i) + .GetLangTagLength(i) - .GetLangTagStart(j))
                 End If
-                .SetLangTagStart(j, .GetLangTagStart(i))
-                .SetLangTagLength(j, .GetLangTagLength(i))
             Next i
             .SetNumLangTags(j)
         End With
@@ -1012,7 +1016,7 @@ Err_Renamed:  Assert(False, ("AddFIBTextNote"))
 
         With captureModule.Document(DocTag)
             IsBubbleNote = modBubbleNote.noteIsBubbleNote(.GetNoteText(n))
-            Reading.TextPositionInImage(DocTag, OCR.VirIndexFromOCRIndex(.GetNotePosition(n), 0), ImgLoc, ImgLine)
+            Reading.TextPositionInImage(DocTag, OCR.VirIndexFromOCRIndex(.GetNotePosition(n), DocTag), ImgLoc, ImgLine)
             Dim ImgWidth As Short = 8
             Dim ImgHeight As Short = 8
             Dim Anchor As Short = 12

@@ -103,6 +103,19 @@ Namespace WritingTests
             Assert.Equal("Heading", rows(0).Split(vbTab(0))(0))
             Assert.Equal("paragraph", rows(1).Split(vbTab(0))(0))
         End Sub
+
+        ''' <summary>On a picture, a language tagged inside a longer tag folds into it; the outer
+        ''' tag and the tag after it keep their places and languages.</summary>
+        <Fact>
+        Public Sub ALanguageTagInsideAnotherKeepsTheTagsAroundIt()
+            OCR.VirInvalidate()
+            Highlight.AddImageLangTags(1S, 1, 10, 9S)
+            Highlight.AddImageLangTags(1S, 20, 5, 12S)
+            Highlight.AddImageLangTags(1S, 4, 3, 10S)
+            Assert.Equal(2, doc.GetNumLangTags())
+            Assert.Equal({1, 10, 9}, {doc.GetLangTagStart(1), doc.GetLangTagLength(1), doc.GetLangTagLanguage(1)})
+            Assert.Equal({20, 5, 12}, {doc.GetLangTagStart(2), doc.GetLangTagLength(2), doc.GetLangTagLanguage(2)})
+        End Sub
     End Class
 
 End Namespace
