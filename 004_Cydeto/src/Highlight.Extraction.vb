@@ -247,6 +247,7 @@ FirstPage As Integer, ByRef LastPage As Integer, ByVal DoInserts As Boolean) As 
         savedOCRPage = False
         initRomanConvert()
         doingExtract = True
+        extractSourceTag = SourceTag
         With Document(SourceTag)
             For Each pg In .CurrentSection.Pages
                 ' DoEvents lets extractInterrupt clear doingExtract during the loop. The flag is
@@ -348,7 +349,7 @@ FirstPage As Integer, ByRef LastPage As Integer, ByVal DoInserts As Boolean) As 
                                     ' Drops a trailing line break when the second-to-last
                                     ' character is a carriage return, so the cell does not end
                                     ' with an empty line.
-                                    If Asc(Right(HiText, 2)) = 13 Then 'vbCr
+                                    If Len(HiText) >= 2 AndAlso Asc(Right(HiText, 2)) = 13 Then 'vbCr
                                         HiText = Left(HiText, Len(HiText) - 2)
                                     End If
                                 End With
@@ -433,6 +434,7 @@ NoError:
         ExtractImageHighlightsColumnNote = highlightCount
         ' Marks the extraction idle so extractInterrupt reports False.
         doingExtract = False
+        extractSourceTag = -1
         ' When zoning is active the current OCR page was never swapped, so nothing is reloaded.
         If HasZoneSimulateOCR2(SourceTag) Then
             Return ExtractImageHighlightsColumnNote ' this is a zoning - just return
@@ -567,6 +569,8 @@ NoError:
 
     End Sub
 
+    Private extractSourceTag As Short = -1
+
     Private Sub insertExtractedHighlightToColumnNote(ByVal HighlightString As String,
                                                      ByRef HiClr As Integer,
                                                      ByVal Row As Integer,
@@ -574,7 +578,7 @@ NoError:
         Dim HiColorIdx As Short
         Dim tag As Short
 
-        tag = ActiveDocumentTag()
+        If extractSourceTag >= 0 Then tag = extractSourceTag Else tag = ActiveDocumentTag()
         HiColorIdx = extractIndexForColor(HiClr)
 
         If highlightExtractSpec(HiColorIdx).Order < 0 Then
