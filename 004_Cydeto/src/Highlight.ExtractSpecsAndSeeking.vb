@@ -448,7 +448,7 @@ L2:
 					sTemp = Chr(64 + alphaChar1 - 1) & "Z"
 				End If
 			Else
-				formatAutoNumber = Str(n)
+				sTemp = Str(n)
 			End If
 			If fmtStr = "a" Then
 				formatAutoNumber = LCase(sTemp)
