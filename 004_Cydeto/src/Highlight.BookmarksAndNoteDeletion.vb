@@ -282,23 +282,6 @@ LocalError:
 				If Document(ActiveTag).GetBookmarkPage(BmNum) = IocrIndex Then
 					Call TextPositionInImage(ActiveTag, VirIndexFromOCRIndex(Document(ActiveTag).GetBookmarkPosition(BmNum), 0), ImageX, ImageY)
 
-					' The hit box starts 15 above and 10 left of the bookmark's text position,
-					' matching where the anchor is drawn. It is one footnote-anchor size wide and
-					' high. With ImageX 100, ImageY 200 and size 20 it spans X 90-110 and Y
-					' 185-205.
-					Ibottom = ImageY - Iheight
-					ILeft = ImageX - AnchorX
-					Iright = ILeft + Width
-					Itop = Ibottom + Height
-					' When the anchor size setting is 0, the box shifts half its size left and up,
-					' giving X 80-100 and Y 175-195 in the example above.
-					If (YAdhustForCenter) Then
-						Ibottom = Ibottom - (Height / 2)
-						ILeft = ILeft - (Width / 2)
-						Itop = Itop - (Height / 2)
-						Iright = Iright - (Width / 2)
-					End If
-
 					If GetImageControlVisible(.ImageControl) Then
 						If (ImageY - Iheight) < 0 Then
 							ImageY = Iheight
@@ -312,6 +295,23 @@ LocalError:
 							'mimic textbox behavior
 							ImageX = Imaging.ImageWidth(.ImageControl) - AnchorY
 						End If
+					End If
+
+					' The hit box starts 15 above and 10 left of the bookmark's text position,
+					' kept inside the image as above, matching where the anchor is drawn. It is one
+					' footnote-anchor size wide and high. With ImageX 100, ImageY 200 and size 20
+					' it spans X 90-110 and Y 185-205.
+					Ibottom = ImageY - Iheight
+					ILeft = ImageX - AnchorX
+					Iright = ILeft + Width
+					Itop = Ibottom + Height
+					' When the anchor size setting is 0, the box shifts half its size left and up,
+					' giving X 80-100 and Y 175-195 in the example above.
+					If (YAdhustForCenter) Then
+						Ibottom = Ibottom - (Height / 2)
+						ILeft = ILeft - (Width / 2)
+						Itop = Itop - (Height / 2)
+						Iright = Iright - (Width / 2)
 					End If
 
 					If (ILeft <= TargetX And TargetX <= (ILeft + Width)) Then
