@@ -83,6 +83,7 @@ ErrHandler:
         Dim hlrect As Rectangle
         Dim arrHighlightRects As List(Of Rectangle)
         Dim imageindex As Short
+        Dim markFailed As Boolean
 
         HyperlinkAtXY = -1
         TargetDoc = Document(ActiveTag)
@@ -97,11 +98,13 @@ ErrHandler:
         HyperlinkCount = TargetDoc.DALNELIOFile.Marks("linksource").count
         For hlidx = 1 To HyperlinkCount
 
+            markFailed = False
             bkmark = TargetDoc.DALNELIOFile.Marks("linksource").item(hlidx)
             If bkmark.PAGE.PageNumber <> currpage Then GoTo SkipMark
 
             anchorlength = getLengthFrombkDescription(bkmark.Description)
             arrHighlightRects = getImageHighlightRects(ActiveTag, VirIndexFromOCRIndex(bkmark.Position, imageindex), anchorlength)
+            If markFailed Then GoTo SkipMark
 
             For Each hlrect In arrHighlightRects
                 ' Both bounds are inclusive, so a click exactly on a rectangle edge counts as a
@@ -124,8 +127,9 @@ SkipMark:
 
 ErrHandler:
         Assert(False, "HyperlinkAtXY")
-        ' Errors go to Assert and then resume at the next statement, so the scan continues past
-        ' the failing step.
+        ' Errors go to Assert, mark the current link as failed and then resume at the next
+        ' statement, so the scan skips that link and continues.
+        markFailed = True
         Resume Next
 
     End Function
@@ -147,7 +151,7 @@ ErrHandler:
         ' per-word highlight rectangles.
         If (length = 0) Then
             Call TextPositionInImage(DocTag, Position, Left, top, right, bottom)
-            arrHighlightRects.Add(New Rectangle(Left, top, right, bottom))
+            arrHighlightRects.Add(Rectangle.FromLTRB(Left, top, right, bottom))
         Else
 
             arrHighlightRects = getImageHighlightRects(DocTag, Position, length)
