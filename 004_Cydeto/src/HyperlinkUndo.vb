@@ -115,6 +115,7 @@ Public Class HyperlinkUndo
             Return False
         Else
             RemoveStateForUndo()
+            Return True
         End If
     End Function
 
