@@ -3119,6 +3119,8 @@ ErrProc:
         Dim tmpOutFile As String = CreateTempFileName("tif")
         HalveColorFile(tmpInFile, tmpOutFile)
         ImageControl.SetPictureFromFile(tmpOutFile)
+        SafeKill(tmpInFile)
+        SafeKill(tmpOutFile)
         Exit Sub
 
 ErrProc:
@@ -3175,7 +3177,7 @@ ErrProc:
                 msg = GetMsg(8857)  '"Some versions of Welnemex 3000 REQUIRE annotated image images be converted to a new format in order to work." &
                 '"If you do not convert them, you will not see the annotations."
                 msgStyle = vbQuestion
-                If DALNELIOBox(title, msg, vbYesNo, msgStyle, False) <> vbYes Then
+                If DALNELIOBox(msg, title, vbYesNo, msgStyle, False) <> vbYes Then
                     Exit Sub
                 End If
             End If
@@ -3193,7 +3195,7 @@ ErrProc:
                     GoToPage(DocIndex, i, False, False)
                     frmInvisibleControls.BackgroundImageControl.Clear()
                     If .CurrentPage.TextPictureIsCPC Then
-                        On Error GoTo 0
+                        On Error Resume Next
                         frmInvisibleControls.BackgroundImageControl.ComPict = .CurrentPage.DecompressCPCTextBitmapToPicture
                         If Err.Number <> 0 Then
                             DALNELIOBox(GetMsg(8863), "NADANADA", 0, -1, False)      '"Error reading a picture file."
@@ -3504,7 +3506,7 @@ ErrProc:
                         bSwapped = True
                     End If
                     wordIdx = wordIdx + 1
-                    If wordIdx >= wordCount Then
+                    If wordIdx > wordCount Then
                         bOverlap = True
                     End If
                 Loop
@@ -3516,7 +3518,7 @@ ErrProc:
         If bSwapped Then
             title = LocaleModule.GetMsg(8840)
             pgMsg = LocaleModule.GetMsg(8856)
-            If DALNELIOBox(title, pgMsg, vbYesNo, vbQuestion, False) = vbYes Then
+            If DALNELIOBox(pgMsg, title, vbYesNo, vbQuestion, False) = vbYes Then
                 Document(DocTag).ReRecognizeCurrentPage()
             End If
         End If
@@ -3541,15 +3543,17 @@ ErrProc:
 
         If nColorDepth <> 1 Then
             strOutName = GetUniqueTempFileName("KESBW", "jpg")
+            Dim bmp As Bitmap = Nothing
+            Dim newImage As Bitmap = Nothing
             Try
-                Dim bmp As Bitmap = DirectCast(Bitmap.FromFile(strFName), Bitmap)
+                bmp = DirectCast(Bitmap.FromFile(strFName), Bitmap)
                 ' Figure out the ratio
                 Dim ratioX As Double = CDbl(bmp.Width) / 2.0
                 Dim ratioY As Double = CDbl(bmp.Height) / 2.0
                 ' New width and height based on aspect ratio
                 Dim newWidth As Integer = CInt(ratioX)
                 Dim newHeight As Integer = CInt(ratioY)
-                Dim newImage = New Bitmap(newWidth, newHeight)
+                newImage = New Bitmap(newWidth, newHeight)
 
                 ' Draws the image in the specified size with quality mode set to HighQuality
                 Dim g = Graphics.FromImage(newImage)
@@ -3564,6 +3568,8 @@ ErrProc:
                 newImage.Dispose()
                 bmp.Dispose()
             Catch ex As Exception
+                If newImage IsNot Nothing Then newImage.Dispose()
+                If bmp IsNot Nothing Then bmp.Dispose()
             End Try
         End If
 
@@ -3722,13 +3728,17 @@ LoopAgain:
         Try
             Using bmpClr As Bitmap = CType(Bitmap.FromFile(strclrFileIn), Bitmap)
                 Using bmpBW As New Bitmap(bmpClr.Width, bmpClr.Height, _
-                System.Drawing.Imaging.PixelFormat.Format1bppIndexed)
+                System.Drawing.Imaging.PixelFormat.Format24bppRgb)
                     Dim gfx As Graphics = Graphics.FromImage(bmpBW)
                     gfx.DrawImage(bmpClr, New Rectangle(0, 0, bmpClr.Width, bmpClr.Height), _
                     0, 0, bmpClr.Width, bmpClr.Height, GraphicsUnit.Pixel)
                     bmpBW.SetResolution(bmpClr.HorizontalResolution, bmpClr.VerticalResolution)
                     bmpClr.Dispose()
-                    bmpBW.Save(strBWFileOut, System.Drawing.Imaging.ImageFormat.Tiff)
+                    Using bmp1bpp As Bitmap = bmpBW.Clone(New Rectangle(0, 0, bmpBW.Width, bmpBW.Height), _
+                    System.Drawing.Imaging.PixelFormat.Format1bppIndexed)
+                        bmp1bpp.SetResolution(bmpBW.HorizontalResolution, bmpBW.VerticalResolution)
+                        bmp1bpp.Save(strBWFileOut, System.Drawing.Imaging.ImageFormat.Tiff)
+                    End Using
                     bmpBW.Dispose()
                     gfx.Dispose()
                 End Using
@@ -4033,15 +4043,16 @@ SetPrintResolution:
 
             'ensure origin so that image is printed within printable area
             nXMargin = 1
-            ' Margins.Top is in hundredths of an inch; 100 at 600 DPI gives 16.
-            nYMargin = e.PageSettings.Margins.Top * 100 / nYRes
+            ' Margins.Top is in hundredths of an inch; 100 at 600 DPI gives 600 printer dots. The
+            ' header is drawn in e.Graphics units, which are hundredths of an inch already.
+            nYMargin = e.PageSettings.Margins.Top * nYRes / 100
 
             '* Draw the header of the page if required
             If ImgPrintSizeToPaper Then
                 PageString = varModule.AppName & " - [" & .Text & "]"
                 Dim drawFont As New System.Drawing.Font("Arial", 8, System.Drawing.FontStyle.Regular)
                 Dim drawBrush As New System.Drawing.SolidBrush(Color.Black)
-                e.Graphics.DrawString(PageString, drawFont, drawBrush, nXMargin, nYMargin)
+                e.Graphics.DrawString(PageString, drawFont, drawBrush, nXMargin, e.PageSettings.Margins.Top)
                 drawFont.Dispose()
                 drawBrush.Dispose()
             Else
@@ -4093,7 +4104,7 @@ ErrProc:
         Else
             ClearStatusDisplay()
             ImgPrintNextDocCopy = ImgPrintNextDocCopy + 1
-            RetVal = ImgPrintNextDocCopy < ImgPrintDocCopies
+            RetVal = ImgPrintNextDocCopy <= ImgPrintDocCopies
         End If
         If RetVal = False Then
             With Document(ImgPrintDocTag)

@@ -257,6 +257,15 @@ Namespace FileSystem
             Assert.True(ProgramState.Pump(Function() fileModule.ActiveDocumentTag() > 0 AndAlso captureModule.Document(fileModule.ActiveDocumentTag()).TextBox.Text.Contains("Library closed on Monday.")))
             Assert.True(captureModule.Document(fileModule.ActiveDocumentTag()).bIsUntitled)
         End Sub
+
+        ''' <summary>A collated print of a picture in two copies starts the second copy once the
+        ''' first is printed.</summary>
+        <Fact>
+        Public Sub ACollatedPrintOfTwoCopiesPrintsBoth()
+            ProgramState.MainWindow()
+            Imaging.ImgControlPrintCommand(1S, False, False, 1, 1, 2S, True, Nothing, True)
+            Assert.True(Imaging.ImageEndPrintHandler())
+        End Sub
     End Class
 
 End Namespace
