@@ -11,7 +11,7 @@ Module LastFileReadModule
 	Private openingFromLastRead As Boolean = False
 	Private lastReadDescription As String = String.Empty
 
-	Private loadedFiles As List(Of LoadedFileInfo)
+	Private loadedFiles As List(Of LoadedFileInfo) = New List(Of LoadedFileInfo)()
 
 	Public Event LastReadFileLoadedStartReading()
 
@@ -61,9 +61,14 @@ Module LastFileReadModule
 		If Not autoReadingRestartEnabled Then Return
 		If lastReadFile IsNot Nothing AndAlso lastReadFile.Exists() Then
 			' The event is raised only when the open succeeds.
-			If lastReadFile.Open() Then
-				RaiseEvent LastReadFileLoadedStartReading()
-			End If
+			openingFromLastRead = True
+			Try
+				If lastReadFile.Open() Then
+					RaiseEvent LastReadFileLoadedStartReading()
+				End If
+			Finally
+				openingFromLastRead = False
+			End Try
 		End If
 	End Sub
 
