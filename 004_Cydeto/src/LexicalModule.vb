@@ -62,7 +62,7 @@ Module LexicalModule
     Public NPronunciations As Short
     ''' <summary>
     ''' ProncSize is the allocated bound that FillPronunciationTable grows. PronunciationLookup
-    ''' redimensions Pronunciation without changing it.
+    ''' sets it when it redimensions Pronunciation.
     ''' </summary>
     Private ProncSize As Short
     Public Pronunciation() As String
@@ -675,6 +675,9 @@ ErrorHandler:
         Dim nDictTag As Short = NewTextFile()
 
         If nDictTag <= 0 Then
+            bPreventGUIUpdates = False
+            gShowRuler = oldRulerSetting
+            gMDIParent.Cursor = Cursors.Default
             Exit Sub
         End If
         gShowRuler = oldRulerSetting
@@ -782,10 +785,12 @@ ErrorHandler:
 
             If DisplayDefinition(word, page.TextBox, dictId) Then
                 definition = page.HTMLString(True)
+                page.Dispose()
                 page = Nothing
                 Return True
             Else
                 ' On a miss, definition keeps the value the caller passed in.
+                page.Dispose()
                 Return False
             End If
         End If
@@ -1499,6 +1504,7 @@ ErrorHandler:
                 ' gives entries 1 and 2.
                 NPronunciations = UBound(pronunciations) + 1
                 ReDim Pronunciation(NPronunciations)
+                ProncSize = NPronunciations
                 For ndxPron = 1 To NPronunciations
                     Pronunciation(ndxPron) = Trim(pronunciations(ndxPron - 1))
                 Next
