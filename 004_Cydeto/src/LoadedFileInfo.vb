@@ -123,10 +123,18 @@ Public Class UniversalLibraryLoadedFileInfo
 		' Summing in a Long avoids overflow. Mod keeps the magnitude below Integer.MaxValue, so
 		' CInt cannot fail. Negative results are possible.
 		Dim hash As Long = 13
-		hash += 23L * Path.GetHashCode()
-		hash += 23L * StudentName.GetHashCode()
+		hash += 23L * TextHash(Path)
+		hash += 23L * TextHash(StudentName)
 		hash += 23L * IsReadOnly.GetHashCode()
 		Return CInt(hash Mod Integer.MaxValue)
+	End Function
+
+	' Hashes text the same way Option Compare Text compares it.
+	Private Shared Function TextHash(text As String) As Integer
+		Return System.Globalization.CultureInfo.CurrentCulture.CompareInfo.GetSortKey(text,
+			System.Globalization.CompareOptions.IgnoreCase Or
+			System.Globalization.CompareOptions.IgnoreKanaType Or
+			System.Globalization.CompareOptions.IgnoreWidth).GetHashCode()
 	End Function
 
 	Protected Overrides Function OpenInternal() As Boolean
