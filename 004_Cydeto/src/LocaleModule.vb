@@ -93,7 +93,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         ' Keeps the low 16 bits of the LCID, which form the language ID.
-        GetLanguageIDFromLocale = nLocaleID And LANG_MASK
+        GetLanguageIDFromLocale = nLocaleID And (CInt(LANG_MASK) And &HFFFF)
         Exit Function
 
 ErrorHandler: 
