@@ -275,6 +275,8 @@ ErrHandler:
 		'Finally, call the Audio Spooler and whistle dixie!
 		If (audioFmt = AUDIOFORMAT.AFMT_DAISY2) Then
 			If Not SetUpNCC(QueueName, NewFile, smilFileName) Then
+				frmMP3Working.Close()
+				ActivePointers()
 				Exit Sub
 			End If
 		End If
