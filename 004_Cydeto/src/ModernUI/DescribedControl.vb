@@ -105,10 +105,10 @@ Public Class DescribedControl
                 holder.m_TextPanel.Left = holder.Padding.Left + holder.m_LeftControl.Width + holder.Spacing
 
                 ' The text panel gets the width left after padding, the left control and Spacing.
-                ' Its height is the full control height.
+                ' Its height is the padded control height.
                 Dim proposedSizeForText As Size =
                     New Size(holder.Width - holder.Padding.Horizontal - holder.m_LeftControl.Width - holder.Spacing,
-                             holder.Height)
+                             holder.Height - holder.Padding.Vertical)
 
                 holder.m_TextPanel.Top = holder.Padding.Top
                 holder.m_TextPanel.Width = proposedSizeForText.Width
