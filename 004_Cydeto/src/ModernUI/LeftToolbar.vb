@@ -101,7 +101,11 @@ Partial Public Class LeftToolbar : Inherits Panel
         TableLayout.SuspendLayout()
 
         ' The layout is rebuilt from toolList every time; toolList alone decides the order.
+        Dim staleControls = TableLayout.Controls.Cast(Of Control)().Where(Function(c) Not toolList.Contains(c)).ToList()
         TableLayout.Controls.Clear()
+        For Each stale In staleControls
+            stale.Dispose()
+        Next
         TableLayout.ColumnStyles.Clear()
         TableLayout.RowStyles.Clear()
 
