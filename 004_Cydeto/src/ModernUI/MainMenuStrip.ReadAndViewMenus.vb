@@ -211,7 +211,7 @@ Namespace ModernUI
 				ToggleLeftToolbar = New ToolStripMenuItem() With {.Text = GetMsg(10671)}
 				ToggleTopToolbar = New ToolStripMenuItem() With {.Text = GetMsg(10672)}
 				ToggleTopRibbon = New ToolStripMenuItem() With {.Text = GetMsg(10673)}
-				Me.DropDownItems.Add(Separator1)
+				Me.DropDownItems.Add(New ToolStripSeparator())
 
 				' These toolbar shortcuts are fixed here and no UpdateHotKey in this class changes
 				' them.
