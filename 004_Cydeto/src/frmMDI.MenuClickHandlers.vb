@@ -183,10 +183,11 @@ Partial Friend Class frmMDI
 	''' Tags the selection with the language picked in the dialog, as the new UI's Tag Language does.
 	''' </summary>
 	Private Sub mnuLanguageTagging_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLanguageTagging.Click
-		Dim frmTagLanguage1 As New frmTagLanguage()
-		If frmTagLanguage1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-			TagTextWithLanguage(frmTagLanguage1.strTagLanguage)
-		End If
+		Using frmTagLanguage1 As New frmTagLanguage()
+			If frmTagLanguage1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+				TagTextWithLanguage(frmTagLanguage1.strTagLanguage)
+			End If
+		End Using
 	End Sub
 
 	''' <summary>

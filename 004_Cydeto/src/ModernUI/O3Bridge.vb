@@ -651,12 +651,13 @@ Public Class O3Bridge
         DoImageFillPickColor()
     End Sub
     Sub DoTagLanguageClick() Implements IO3Bridge.DoTagLanguageClick
-        Dim frmTagLanguage1 As New frmTagLanguage()
-        ' The language tag is applied only when the dialog closes with OK.
-        If frmTagLanguage1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            Dim strTL = frmTagLanguage1.strTagLanguage
-            TagTextWithLanguage(strTL)
-        End If
+        Using frmTagLanguage1 As New frmTagLanguage()
+            ' The language tag is applied only when the dialog closes with OK.
+            If frmTagLanguage1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                Dim strTL = frmTagLanguage1.strTagLanguage
+                TagTextWithLanguage(strTL)
+            End If
+        End Using
     End Sub
     ''' <summary>
     ''' Returns whatever DoZoneEditorClick reports for the requested state.
