@@ -194,7 +194,7 @@ Namespace ModernUI
                     HookupLeftToolbarButton(button, AddressOf theBridge.ToggleColorScan, ButtonFeature.UseColor)
 
                 Case ToolbarButtonType.DoubleSided
-                    HookupLeftToolbarButton(toolbar.GetImageButton(buttonType), AddressOf ToggleDuplexScan, ButtonFeature.SpellCheck)
+                    HookupLeftToolbarButton(toolbar.GetImageButton(buttonType), AddressOf ToggleDuplexScan, ButtonFeature.ScanDoubleSided)
 
                 Case ToolbarButtonType.TwoPages
                     HookupLeftToolbarButton(toolbar.GetImageButton(buttonType), AddressOf ToggleTwoPageMode, ButtonFeature.TwoPageMode)
