@@ -13,6 +13,8 @@ Imports KWSClasses
 Namespace ModernUI
 Partial Public Class O3Ramp
 
+    Private bRefreshingLanguageList As Boolean = False
+
     ''' <summary>
     ''' This adds navigational handlers to a frmChildDoc.
     ''' Setting these handlers during document creation, or when the document is
@@ -275,9 +277,11 @@ Partial Public Class O3Ramp
         End If
 
         ' This runs whether or not a new document was created. It acts on whatever document is
-        ' active at that moment.
+        ' active at that moment, and only when its bibliography notes are open.
         Dim tag As Short = ActiveDocumentTag()
-        Document(tag).AddOrOpenBibliograpyNote(True)
+        If tag > 0 AndAlso Document(tag).gBibliographyNoteOpened Then
+            Document(tag).AddOrOpenBibliograpyNote(True)
+        End If
     End Sub
 
     Private Sub CreateNewColumnNotes()
@@ -509,6 +513,7 @@ Partial Public Class O3Ramp
                     Dim fileIcon As Drawing.Icon = New Drawing.Icon(SystemIcons.WinLogo, 40, 40)
                     If fi.FullName.StartsWith("\\") Then
                         If fi.Extension.EndsWith("KES", StringComparison.OrdinalIgnoreCase) Then
+                            fileIcon.Dispose()
                             fileIcon = My.Resources.ModernUI.k3000
                         End If
                         ' otherwise, leave generic icon
@@ -516,6 +521,7 @@ Partial Public Class O3Ramp
                         ' Icon.ExtractAssociatedIcon does not accept UNC paths in .NET Framework,
                         ' so only local paths reach it. Network files get the generic icon, or the
                         ' k3000 icon when the extension ends in KES.
+                        fileIcon.Dispose()
                         fileIcon = Drawing.Icon.ExtractAssociatedIcon(fsQuickPick.FilePath)
                     End If
 
@@ -530,16 +536,19 @@ Partial Public Class O3Ramp
                                                                                                                       New RecentDocumentsList.LineDescriptor(fileDirectory, dateFont, Color.Gray),
                                                                                                                       New RecentDocumentsList.LineDescriptor(String.Format("Last Modified {0:g}", fi.LastWriteTime), dateFont, Color.Gray)
                                                                                                                       }})
+                    fileIcon.Dispose()
                 End If
             ElseIf TypeOf quickPick Is UniversalLibraryQuickPick AndAlso FeatureLocks.gTTOpenLibEnabled Then
                 Dim universalQuickPick = DirectCast(quickPick, UniversalLibraryQuickPick)
+                Dim libraryIcon As Drawing.Icon = My.Resources.ModernUI.k3000
                 listOfDesiredDocuments.Add(New RecentDocumentsList.RecentDocumentDescriptor With {.QuickPick = universalQuickPick,
-                                                                                                         .Image = My.Resources.ModernUI.k3000.ToBitmap(),
+                                                                                                         .Image = libraryIcon.ToBitmap(),
                                                                                                          .Lines = {
                                                                                                                   New RecentDocumentsList.LineDescriptor(IO.Path.GetFileName(universalQuickPick.Path), fileNameFont, Color.Black),
                                                                                                                   New RecentDocumentsList.LineDescriptor(IO.Path.GetDirectoryName(universalQuickPick.Path), dateFont, Color.Gray),
                                                                                                                   New RecentDocumentsList.LineDescriptor("Universal Library Document", dateFont, Color.Gray)
                                                                                                                   }})
+                libraryIcon.Dispose()
             End If
         Next
 
@@ -608,6 +617,7 @@ Partial Public Class O3Ramp
                                  Font,
                                  New Size(Width, 0),
                                  FormatFlags Or TextFormatFlags.ModifyString)
+        CompactString = CompactString.Split(ChrW(0))(0)
 
     End Function
 #End Region
@@ -720,6 +730,7 @@ Partial Public Class O3Ramp
                         .TextBox = tb
                         SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Colors", "BackgroundColorNumber", CStr(gBackColor))
                     Else
+                        .TextBox = tb
                         If .IsDisplayingPicture Then
                             gImageBackgroundColor = backgroundColorId
                             UpdateImageBackgroundColor(gImageBackgroundColor)
@@ -773,7 +784,7 @@ Partial Public Class O3Ramp
 
     Private Sub language_SelectedIndexChanged(sender As Object, e As EventArgs)
         Dim candidate As Short = arrLangIDS(theMainForm.Ribbon.Menu.AudioOptions.Language.SelectedIndex)
-        If candidate <> gReadingLanguage Then
+        If candidate <> gReadingLanguage AndAlso Not bRefreshingLanguageList Then
             DoChangeReadingLanguage(candidate)
 
             ' This is not quite right.  The active sections should not simply be the recently read, but the ones about
@@ -860,17 +871,22 @@ Partial Public Class O3Ramp
             ' The source lists are 1-based and arrLangIDS is 0-based. With count 3, items 1 to 3
             ' go to arrLangIDS(0) to arrLangIDS(2), matching combo positions 0 to 2.
             ReDim arrLangIDS(count - 1)
-            For i As Short = 1 To count
-                Dim sName = sSpeakerLanguageListItem(i)
-                .Language.Items.Add(TranslateLanguageName(sName))
-                Dim val As Short = nSpeakerLanguageListItem(i)
-                arrLangIDS(i - 1) = val
-                ' Matching is on the primary language only, so a regional variant still selects
-                ' its family. If several entries match, the last one stays selected.
-                If SamePrimaryLanguage(val, gReadingLanguage) Then
-                    .Language.SelectedIndex = .Language.Items.Count - 1
-                End If
-            Next
+            bRefreshingLanguageList = True
+            Try
+                For i As Short = 1 To count
+                    Dim sName = sSpeakerLanguageListItem(i)
+                    .Language.Items.Add(TranslateLanguageName(sName))
+                    Dim val As Short = nSpeakerLanguageListItem(i)
+                    arrLangIDS(i - 1) = val
+                    ' Matching is on the primary language only, so a regional variant still selects
+                    ' its family. If several entries match, the last one stays selected.
+                    If SamePrimaryLanguage(val, gReadingLanguage) Then
+                        .Language.SelectedIndex = .Language.Items.Count - 1
+                    End If
+                Next
+            Finally
+                bRefreshingLanguageList = False
+            End Try
         End With
     End Sub
 
