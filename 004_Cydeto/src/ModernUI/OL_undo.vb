@@ -83,6 +83,7 @@ Public Class OutlinerUndo
             Exit Function
         Else
             RemoveStateForUndo()
+            Undo = True
         End If
     End Function
 
