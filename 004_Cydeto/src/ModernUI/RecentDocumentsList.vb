@@ -31,6 +31,11 @@ Public Class RecentDocumentsList
     Public Sub SetRecentDocuments(recentDocuments As IEnumerable(Of RecentDocumentDescriptor))
         Me.SuspendLayout()
         Me.Controls.Clear()
+        If m_ListItems IsNot Nothing Then
+            For Each oldItem As RecentDocumentItem In m_ListItems
+                oldItem.Dispose()
+            Next
+        End If
 
         Dim listItems As New List(Of RecentDocumentItem)
         For Each recentDoc As RecentDocumentDescriptor In recentDocuments
