@@ -23,13 +23,16 @@ Public Class RoundedPanel
             .RoundedCorners = RoundedCorners
         End With
 
-        Dim p = rr.GetPath
+        Using p = rr.GetPath
 
-        e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-        ' Clearing to the parent's colour first makes the corners cut off by the path match the
-        ' parent.
-        e.Graphics.Clear(Parent.BackColor)
-        e.Graphics.FillPath(New SolidBrush(BackColor), p)
+            e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+            ' Clearing to the parent's colour first makes the corners cut off by the path match the
+            ' parent.
+            e.Graphics.Clear(Parent.BackColor)
+            Using b As New SolidBrush(BackColor)
+                e.Graphics.FillPath(b, p)
+            End Using
+        End Using
     End Sub
 
 End Class
