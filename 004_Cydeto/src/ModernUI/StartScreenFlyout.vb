@@ -87,6 +87,9 @@ Public Class StartScreenFlyout
                                      Me.Close()
                                  End Sub
         Pane.Controls.Add(button)
+        If Pane.Controls.ContainsKey("SINGLESHIM") Then
+            Pane.Controls.SetChildIndex(Pane.Controls("SINGLESHIM"), Pane.Controls.Count - 1)
+        End If
         Me.buttonVisibility.Add(True)
     End Sub
 
@@ -143,7 +146,7 @@ Public Class StartScreenFlyout
             End If
             If Pane.Controls(i).Name = "SINGLESHIM" Then foundFakeDivider = True
 
-            If (i Mod 2) = 1 Then
+            If (i Mod 2) = 1 AndAlso Pane.Controls(i).Name <> "SINGLESHIM" Then
                 ' A divider shows only when the buttons on both sides of it are visible.
                 Pane.Controls(i).Visible = (IsButtonVisible(i - 1) AndAlso (IsButtonVisible(i + 1)))
             End If

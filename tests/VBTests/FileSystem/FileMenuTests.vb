@@ -125,6 +125,22 @@ Namespace FileSystem
             Assert.Contains("seen before", captureModule.Document(fileModule.ActiveDocumentTag()).TextBox.Text)
         End Sub
 
+        ''' <summary>With the library and Google Drive hidden from the start screen's Open flyout, the library shows again once it is set up.</summary>
+        <Fact>
+        Public Sub OpenFlyoutShowsTheLibraryAgainAfterAllButOneWereHidden()
+            ProgramState.MainWindow()
+            Dim library = StateModule.IsFeatureVisible(ButtonFeature.OpenFromLibrary)
+            Dim drive = StateModule.IsFeatureVisible(ButtonFeature.OpenFromGoogleDrive)
+            Try
+                StateModule.ShowFeature(ButtonFeature.OpenFromLibrary, False)
+                StateModule.ShowFeature(ButtonFeature.OpenFromGoogleDrive, False)
+                StateModule.ShowFeature(ButtonFeature.OpenFromLibrary, True)
+            Finally
+                StateModule.ShowFeature(ButtonFeature.OpenFromGoogleDrive, drive)
+                StateModule.ShowFeature(ButtonFeature.OpenFromLibrary, library)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub MailAsTextSendsTheDocumentsText()
             ProgramState.MainWindow()
