@@ -205,11 +205,13 @@ Public Class frmDgmPalNew
         ' Applying or setting defaults can change the default shape, so the shape buttons' checked
         ' states are refreshed.
         Me.SetShapeButtonStates()
+        Me.Diagram_SelectionChanged()
     End Sub
 
     Private Sub SetDefault_Click(sender As System.Object, e As System.EventArgs)
         Me.Diagram.SetAllDefaults()
         Me.SetShapeButtonStates()
+        Me.Diagram_SelectionChanged()
     End Sub
 
     Private Sub BtnRapidFire_Click(sender As System.Object, e As System.EventArgs)
@@ -266,13 +268,13 @@ Public Class frmDgmPalNew
             End If
         End With
 
-        ' The union can cover gaps between screens of different sizes, so the top-left corner is
-        ' then clamped to the screen that contains it or is nearest to it.
+        ' The union can cover gaps between screens of different sizes, so a top-left corner that
+        ' lies in no screen is then moved onto the nearest one, far enough for the whole window.
         intScreen = Screen.FromPoint(objPoint)
 
         With objPoint
             If .X > intScreen.Bounds.Right Then
-                .X = intScreen.Bounds.Right
+                .X = intScreen.Bounds.Right - Me.Width
             ElseIf .X < intScreen.Bounds.Left Then
                 .X = intScreen.Bounds.Left
             End If
@@ -280,7 +282,7 @@ Public Class frmDgmPalNew
             If .Y < intScreen.Bounds.Top Then
                 .Y = intScreen.Bounds.Top
             ElseIf .Y > intScreen.Bounds.Bottom Then
-                .Y = intScreen.Bounds.Bottom
+                .Y = intScreen.Bounds.Bottom - Me.Height
             End If
         End With
 
