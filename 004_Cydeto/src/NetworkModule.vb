@@ -478,7 +478,7 @@ ErrorHandler:
 
         If Not NetworkIsAvailable() Then Exit Function
 
-        SetUpAckLoop()
+        If WaitForResponse Then SetUpAckLoop()
 
         Message = Message & "»"
         Message = Message & vbLf
@@ -934,7 +934,7 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
-        If Not bConnectedToServer Then Exit Sub
+        If Not bConnectedToServer AndAlso (clientTcpSocket Is Nothing OrElse Not clientTcpSocket.IsConnected) Then Exit Sub
 
         SendString = CStr(LOGOFFOFSERVER_MESS) & "§" & sMyNetworkName & "§" & sMyNetworkUserName & "§"
 
@@ -1023,7 +1023,20 @@ ErrorHandler:
             If Not NewLine = "" Then
                 If Piece(NewLine, "§", 1) = LOGCMD_MESS Then
                     If Not Send(NewLine, True) Then
+                        Dim Remaining As New List(Of String)
+                        Remaining.Add(NewLine)
+                        While Not EOF(FileNum)
+                            Input(FileNum, NewLine)
+                            If Not NewLine = "" Then Remaining.Add(NewLine)
+                        End While
                         FileClose(FileNum)
+                        If (GetAttr(FullName) And FileAttribute.ReadOnly) <> 0 Then
+                            SetAttr(FullName, FileAttribute.Normal)
+                        End If
+                        SafeKill(FullName)
+                        For Each sEntry As String In Remaining
+                            LocalLogEvent(sEntry)
+                        Next
                         Exit Sub
                     End If
                 End If
@@ -1610,6 +1623,7 @@ ErrorHandler:
                 End If
             Else
                 GetNetworkUserName = True
+                Exit Function
             End If
         End If
 
