@@ -270,7 +270,7 @@ PROC_EXIT:
         Exit Sub
 
 PROC_ERR:
-        Dim lngErr As Short
+        Dim lngErr As Integer
         ' Err is read before Assert because calls made inside the handler can reset Err.Number.
         lngErr = Err.Number
         Assert(False, "ReleaseOCRPage")
