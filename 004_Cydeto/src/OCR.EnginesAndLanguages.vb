@@ -15,7 +15,7 @@ Partial Module OCR
     Private Sub LoadSplitPages(ByVal DocTag As Short)
         Dim Image As Object
 
-        On Error GoTo ErrHandler 'ErrHandler
+        On Error GoTo SplitError
         ' A divide column of zero means no split point was found, and the page is left as it is.
         If intPageDivide = 0 Then
             Exit Sub
@@ -37,6 +37,7 @@ Partial Module OCR
             .CalcResult()    'You can call calcresult method outside of process function, then the OCREngine.RegionResult is not updated
         End With
 
+        On Error GoTo ErrHandler 'ErrHandler
         Image = Nothing
 
         PageSplitter = Nothing
@@ -79,6 +80,10 @@ ErrHandler:
         ' Resume Next continues after a failed step, so the splitting flag further down is still
         ' cleared.
         Resume Next
+
+SplitError:
+        Assert(False, "LoadSplitPages")
+        gSplittingPage = False
     End Sub
 
     Public Sub SplitPages()
