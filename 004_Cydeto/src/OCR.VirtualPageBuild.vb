@@ -114,6 +114,7 @@ Partial Module OCR
                             Dim zLine As Object = region.Lines(line)
 
                             foundZone = False
+                            overlapFound = False
 
                             With zones(zone)
                                 ' Whole-line test with the tolerance on every side. Example: a
