@@ -301,7 +301,7 @@ CatchAll:
                                     .SetNotePosition(nCount, -131071)
                                 Else
                                     ' With LastPrimry 5, this stores -9 and "Before Secondary
-                                    ' Text" stores -10. VirMergeNotes turns them into 4 and 5
+                                    ' Text" stores -8. VirMergeNotes turns both into 4
                                     ' preceding OCR words.
                                     .SetNotePosition(nCount, -((2 * LastPrimry) - 1))
                                 End If
@@ -315,7 +315,7 @@ CatchAll:
                                 End If
 
                                 If LastPrimry > 0 Then
-                                    .SetNotePosition(nCount, -(2 * LastPrimry))
+                                    .SetNotePosition(nCount, -(2 * (LastPrimry - 1)))
                                 Else
                                     .SetNotePosition(nCount, -131071)
                                 End If
@@ -388,6 +388,7 @@ CatchAll:
         Dim nIndex As Integer      ' the index of a word ...
         Dim i As Integer
         Dim bOnValidWord As Boolean
+        Dim bThisNoteEmpty As Boolean
 
         With Document(DocIndex)
             'get the note's coordiates, its line spacing, adjust it for 150dpi scans
@@ -404,7 +405,7 @@ CatchAll:
                 ' An invisible note counts as one line, so its search height is the middle of the
                 ' whole note.
                 nLine = 1
-                bLastNoteEmpty = False
+                bThisNoteEmpty = False
             Else
 
                 objNote = .GetNoteObject(nNote)
@@ -419,7 +420,7 @@ CatchAll:
 
                 objNote.GetImagePosition(nLeft, nTop, nRight, nBottom)
                 nLine = CountLines(GetEditAnnText(objNote))
-                bLastNoteEmpty = AllWhiteSpace(GetEditAnnText(objNote))
+                bThisNoteEmpty = AllWhiteSpace(GetEditAnnText(objNote))
             End If
 
             ' The search point is the vertical middle of the note's first text line. For example,
@@ -441,7 +442,9 @@ CatchAll:
 
             If .IsInvisibleNote(nNote) Then
                 'the invisible notes are usually at the top, make sure they end up there and not at next line
-                If nLeft < vWords(1).vRect.left And nTop < vWords(1).vRect.top Then
+                Dim nScale As Integer = 1
+                If Imaging.GetImageDPI(.ImageControl) = 150 Then nScale = 2
+                If nLeft * nScale < vWords(1).vRect.left And nTop * nScale < vWords(1).vRect.top Then
                     objwordClose = Nothing
                 End If
             End If
@@ -511,6 +514,7 @@ CatchAll:
         End With
         ' This is stored even when nothing was found, so the next note compares against Nothing.
         objVirLastCloseWord = objwordClose
+        bLastNoteEmpty = bThisNoteEmpty
         Exit Sub
 EH:
         Assert(False, sSUBNAME)
