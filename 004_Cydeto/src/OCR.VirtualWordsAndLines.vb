@@ -349,7 +349,7 @@ VirError:
                         NextPos = l + 1
                     Else
                         CurWord = Mid(OrigText, a)
-                        NextPos = wLen
+                        NextPos = wLen + 1
                     End If
                     If Not AllWhiteSpace(CurWord) Then
                         b = b + 1
@@ -361,7 +361,7 @@ VirError:
                         End If
                     End If
                     a = NextPos
-                Loop Until a >= wLen
+                Loop Until a > wLen
                 Document(DocIndex).SetNoteAnnotationText(CShort(NoteIndex), OrigText)
             End If
         End With
