@@ -134,15 +134,16 @@ Partial Module OCR
 
                     ' pageNum - 1 is the page started on the previous call. Progress and bookmarks
                     ' are recorded for it only when it lies beyond the document's nPageOffset.
-                    If pageNum - 1 > Document(docTemp).nPageOffset Then 'OP-107 as well
+                    If pageNum - 1 > Document(docTemp).nPageOffset And Not bSuspendRecognition Then 'OP-107 as well
                         Call UpdateImageRecInfo(docTemp, pageNum - 1)    'Updates the progress bar and txt message
                         AddOriginalBookmarks(docTemp, strFileName, pageNum - 1)
                     End If
 
 
-                    ' The entry stays at the head with its page already advanced, and the function
+                    ' The entry stays at the head with its page number restored, and the function
                     ' returns False.
                     If bSuspendRecognition Then
+                        AsyncTIFFFileQueue(1).nCurrTIFFPage = pageNum - 1
                         AsyncTIFFFileQueueLocked = False
                         Exit Function
                     End If
@@ -538,7 +539,7 @@ LBL_ERROR:
         End If
         ' For example, 3.7 gives Fix 3 and fraction 0.7, which rounds to 4, and (4 + 45) Mod 90 -
         ' 45 = 4. 91.2 gives 91, and 136 Mod 90 - 45 = 1.
-        Return (deltaAngle + 45) Mod 90 - 45
+        Return ((deltaAngle + 45) Mod 90 + 90) Mod 90 - 45
 
     End Function
 
