@@ -205,7 +205,7 @@ Module Online
                 GetFetchStatus = InsertAtWildCard(InsertAtWildCard(GetMsg(8951), CStr(lngTransferred)), strTitleBeingFetched)
             Else
                 ' Integer percentage, e.g. 512 of 2048 gives 25.
-                i = (lngTransferred * 100) \ lngDownloadSize
+                i = CInt((CLng(lngTransferred) * 100) \ lngDownloadSize)
                 GetFetchStatus = InsertAtWildCard(InsertAtWildCard(GetMsg(8952), CStr(i)), strTitleBeingFetched)
             End If
         End If
@@ -292,6 +292,7 @@ Module Online
 
 
     Public bSiteInfoLoaded As Boolean
+    Private bMagSiteInfoLoaded As Boolean
 
     Public Sub LoadSiteInfo()
         On Error GoTo ErrHndlr
@@ -375,8 +376,8 @@ Module Online
         Dim strID, strSite, strPassword, strLine As String
 
 
-        If bSiteInfoLoaded Then Exit Sub
-        bSiteInfoLoaded = True
+        If bMagSiteInfoLoaded Then Exit Sub
+        bMagSiteInfoLoaded = True
 
         strLine = GetFromPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Online", "MagSiteInfo", "")
 
@@ -407,7 +408,7 @@ Module Online
             If intLast = 0 Then Exit Sub
             strPassword = Mid(strLine, i, intLast - i)
 
-            j = CountSiteInfo()
+            j = CountMagSiteInfo()
             For intCnt = 0 To j
                 If arrOnlMagSites(intCnt).strSiteName = strSite Then Exit For
             Next intCnt
@@ -566,9 +567,9 @@ Module Online
             On Error GoTo ErrHndlr
 
 
-            ' The original is deleted first so the decrypted file can take its name.
+            ' The encrypted original is deleted. The decrypted file keeps its ".zip" name, which is
+            ' handed back, so the caller unzips it.
             SafeKill(strName)
-            My.Computer.FileSystem.RenameFile(strTmpNm, strName)
             strName = strTmpNm
 
         End If

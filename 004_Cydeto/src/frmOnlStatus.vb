@@ -584,7 +584,7 @@ SetError:
             'complete.  In the case where we download a book, we know the total download size and so we
             'can compute a percentage.  The "bookSite" has its "siteName", and that's all the info we have
             'in this situation.
-            percentComplete = (transferred * 100) \ downloadSize
+            percentComplete = CInt((CLng(transferred) * 100) \ downloadSize)
             txtStatus.Text = InsertAtWildCard(InsertAtWildCard(GetMsg(6912), bookSite.SiteName), percentComplete.ToString)
         End If
 

@@ -75,6 +75,23 @@ Namespace Outside
             Assert.Contains("The tortoise kept walking", captureModule.Document(opened.Single()).TextBox.Text)
         End Sub
 
+        ''' <summary>While a 40 MB book is fetched, 30 MB received shows as 75 percent.</summary>
+        <Fact>
+        Public Sub FetchStatusOfALargeBookShowsItsPercentage()
+            ProgramState.Started()
+            Online.strTitleBeingFetched = "Big Book"
+            Online.lngDownloadSize = 40000000
+            Online.lngTransferred = 30000000
+            Online.boolFetchInProgress = True
+            Try
+                Assert.StartsWith("75 percent of Big Book", Online.GetFetchStatus())
+            Finally
+                Online.boolFetchInProgress = False
+                Online.lngDownloadSize = 0
+                Online.lngTransferred = 0
+            End Try
+        End Sub
+
         <Fact>
         Public Sub SearchAgainInTheResultsWindowShowsTheSearchDialogAgain()
             ProgramState.MainWindow()
