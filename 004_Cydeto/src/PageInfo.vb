@@ -152,7 +152,7 @@ Module PageInfo
                 If iPgCount > 1 Then
                     ' An unchanged last entry returns before the dirty flag is set, so no save
                     ' follows.
-                    If PageInfoList(LastIndex).pageCount = item.pageCount AndAlso PageInfoList(LastIndex).currentPage = item.currentPage AndAlso PageInfoList(LastIndex).pagePosition = item.pagePosition Then
+                    If PageInfoList(LastIndex).pageCount = item.pageCount AndAlso PageInfoList(LastIndex).currentPage = item.currentPage AndAlso PageInfoList(LastIndex).pagePosition = item.pagePosition AndAlso PageInfoList(LastIndex).pageOffset = item.pageOffset Then
                         Exit Sub
                     End If
                     PageInfoList(LastIndex) = item
@@ -283,8 +283,8 @@ Module PageInfo
 
 
     Private Sub SavePageInfoListToFile(ByRef saveList As List(Of FilePageInfo), fileName As String)
-        ' An empty list leaves any existing file as it was instead of emptying it.
-        If saveList.Count = 0 Then
+        ' An empty list writes nothing when no file exists yet; an existing file is emptied.
+        If saveList.Count = 0 AndAlso Not FileExists(fileName) Then
             Exit Sub
         End If
 
