@@ -180,6 +180,7 @@ Public Class PageThumbNail
                 ' image width 120, frame width 40, Wid 2 gives 78.
                 MaxX = imgShrink.Width - (lsTNRectTop.X2 - lsTNRectTop.X1) - CInt(lsTNRectRight.Wid)
             End If
+            gLastThumbX = X
         End If
 
         If Math.Abs(gLastThumbY - Y) > 2 Then
@@ -192,6 +193,7 @@ Public Class PageThumbNail
             Else
                 MaxY = imgShrink.Height - (lsTNRectLeft.Y2 - lsTNRectLeft.Y1) - CInt(lsTNRectBot.Wid)
             End If
+            gLastThumbY = Y
         End If
         If MaxY <> -1 Or MaxX <> -1 Then
             ' If only one axis moved, the other keeps its current position.

@@ -586,6 +586,7 @@ Partial Friend Class frmMDI
             Else
                 newRectX = imgShrink.Width - (lsTNRectTop.X2 - lsTNRectTop.X1) - lsTNRectRight.Wid
             End If
+            gLastThumbX = X
 
         End If
         If Math.Abs(gLastThumbY - Y) > 2 Then
@@ -598,6 +599,7 @@ Partial Friend Class frmMDI
             Else
                 newRectY = imgShrink.Height - (lsTNRectLeft.Y2 - lsTNRectLeft.Y1) - lsTNRectBot.Wid
             End If
+            gLastThumbY = Y
         End If
 
         ' All four lines are redrawn from one corner and the frame's unchanged width and height,
