@@ -198,8 +198,9 @@ Module Paragraph
             If (lenLine > 0) And (indent >= 0) Then   'Line is not blank, and has char.
                 MarkParaTextEOL()
             End If
-            ' LineInPara > 1 still closes the last paragraph when the page ends in blank lines.
-            If ((lenLine > 0) And (indent >= 0)) Or (LineInPara > 1) Then 'Last line is not blank, represents a paragraph
+            ' LineInPara > 1 still closes the last paragraph when the page ends in blank lines, and
+            ' a marked paragraph is closed too when it is a single line before the final break.
+            If ((lenLine > 0) And (indent >= 0)) Or (LineInPara > 1) Or (NumParagraphs > 0) Then 'Last line is not blank, represents a paragraph
                 NumParagraphs = NumParagraphs + 1        'There is one more paragraph
                 'Also capture last group of non blank lines    *****
                 ReDim Preserve Paragraphs(NumParagraphs)
