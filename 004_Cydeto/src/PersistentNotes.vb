@@ -297,88 +297,89 @@ Module PersistentNotes
         ' docIdx MUST be visible
         '
         Try
-            Dim xWriter As New Xml.XmlTextWriter(xmlFileName, Nothing)
+            Using xWriter As New Xml.XmlTextWriter(xmlFileName, Nothing)
 
-            ' Use automatic indenting for more readable output
-            With xWriter
-                .WriteStartDocument()
-                .Formatting = Xml.Formatting.Indented
-                .WriteComment("DALNELIO Answer File")
-                ' PageNum elements are written flat, as siblings just before the Answer elements
-                ' of their page, not as their parents. LoadAnswersFromXML relies on this order to
-                ' move to each page before applying its answers. A page with no scoreable notes
-                ' gets no PageNum element.
-                .WriteStartElement("Answers")
-            End With
+                ' Use automatic indenting for more readable output
+                With xWriter
+                    .WriteStartDocument()
+                    .Formatting = Xml.Formatting.Indented
+                    .WriteComment("DALNELIO Answer File")
+                    ' PageNum elements are written flat, as siblings just before the Answer elements
+                    ' of their page, not as their parents. LoadAnswersFromXML relies on this order to
+                    ' move to each page before applying its answers. A page with no scoreable notes
+                    ' gets no PageNum element.
+                    .WriteStartElement("Answers")
+                End With
 
-            Dim thisDoc As frmChildDoc = Document(docIdx)
-            Dim firstPage As Short = CShort(thisDoc.CurrentPage.pageNumber) ' remember user's page, restore when done
-            Dim lastPageIdx As Short = CShort(thisDoc.CurrentSection.Pages.Count)
-            Dim pageIdx As Short
-            For pageIdx = 1 To lastPageIdx
-                ' Each page is shown in turn so the getters below read its notes.
-                Call GoToPage(docIdx, pageIdx, False, False)
-                Dim pageElementWritten As Boolean = False
-                Dim nnotes As Short = CShort(thisDoc.GetNumNotes())
-                Dim noteIdx As Short
-                For noteIdx = 1 To nnotes
-                    If IsScoreable(docIdx, noteIdx, bTextToo, False) Then
-                        ' Write page element if not already written
-                        If Not pageElementWritten Then
-                            xWriter.WriteElementString("PageNum", pageIdx.ToString())
-                            pageElementWritten = True
+                Dim thisDoc As frmChildDoc = Document(docIdx)
+                Dim firstPage As Short = CShort(thisDoc.CurrentPage.pageNumber) ' remember user's page, restore when done
+                Dim lastPageIdx As Short = CShort(thisDoc.CurrentSection.Pages.Count)
+                Dim pageIdx As Short
+                For pageIdx = 1 To lastPageIdx
+                    ' Each page is shown in turn so the getters below read its notes.
+                    Call GoToPage(docIdx, pageIdx, False, False)
+                    Dim pageElementWritten As Boolean = False
+                    Dim nnotes As Short = CShort(thisDoc.GetNumNotes())
+                    Dim noteIdx As Short
+                    For noteIdx = 1 To nnotes
+                        If IsScoreable(docIdx, noteIdx, bTextToo, False) Then
+                            ' Write page element if not already written
+                            If Not pageElementWritten Then
+                                xWriter.WriteElementString("PageNum", pageIdx.ToString())
+                                pageElementWritten = True
+                            End If
+                            xWriter.WriteStartElement("Answer")
+                            ' Write fields to XML output
+                            xWriter.WriteElementString("ID", noteIdx.ToString())
+                            If thisDoc.GetNoteType(noteIdx) = NoteType.BubbleNote Then
+                                Dim contextString As String = ""
+                                Dim bNote As BubbleNote = DecodeBubbleNote(thisDoc.GetNoteText(noteIdx), contextString)
+                                WriteBBLNoteType(xWriter, bNote)
+                                If bNote.questFlag = 1 Or bNote.questFlag = 2 Or bNote.questFlag = 5 Then
+                                    ' NChoices lets LoadAnswersFromXML reject the answer when the
+                                    ' question has a different number of choices.
+                                    xWriter.WriteElementString("NChoices", bNote.nChoices.ToString())
+                                    xWriter.WriteElementString("Response", bNote.strAnswer)
+                                ElseIf bNote.questFlag <> 0 Then
+                                    xWriter.WriteElementString("Response", bNote.strAnswer)
+                                End If
+
+                                ' Clear out answer if that is what was asked for
+                                If bClearAnswers Then
+                                    bNote.strAnswer = ""
+                                    thisDoc.SetNoteText(noteIdx, EncodeBubbleNote(bNote))
+                                End If
+
+                            ElseIf thisDoc.GetNoteType(noteIdx) = NoteType.NoteText Then
+                                xWriter.WriteElementString("NoteType", "TextNote")
+                                xWriter.WriteElementString("Response", thisDoc.GetNoteText(noteIdx))
+
+                                ' Clear out answer if that is what was asked for
+                                If bClearAnswers Then
+                                    thisDoc.SetNoteAnnotationText(noteIdx, "")
+                                End If
+                            End If
+                            xWriter.WriteEndElement()
+
                         End If
-                        xWriter.WriteStartElement("Answer")
-                        ' Write fields to XML output
-                        xWriter.WriteElementString("ID", noteIdx.ToString())
-                        If thisDoc.GetNoteType(noteIdx) = NoteType.BubbleNote Then
-                            Dim contextString As String = ""
-                            Dim bNote As BubbleNote = DecodeBubbleNote(thisDoc.GetNoteText(noteIdx), contextString)
-                            WriteBBLNoteType(xWriter, bNote)
-                            If bNote.questFlag = 1 Or bNote.questFlag = 2 Or bNote.questFlag = 5 Then
-                                ' NChoices lets LoadAnswersFromXML reject the answer when the
-                                ' question has a different number of choices.
-                                xWriter.WriteElementString("NChoices", bNote.nChoices.ToString())
-                                xWriter.WriteElementString("Response", bNote.strAnswer)
-                            ElseIf bNote.questFlag <> 0 Then
-                                xWriter.WriteElementString("Response", bNote.strAnswer)
-                            End If
+                    Next
 
-                            ' Clear out answer if that is what was asked for
-                            If bClearAnswers Then
-                                bNote.strAnswer = ""
-                                thisDoc.SetNoteText(noteIdx, EncodeBubbleNote(bNote))
-                            End If
-
-                        ElseIf thisDoc.GetNoteType(noteIdx) = NoteType.NoteText Then
-                            xWriter.WriteElementString("NoteType", "TextNote")
-                            xWriter.WriteElementString("Response", thisDoc.GetNoteText(noteIdx))
-
-                            ' Clear out answer if that is what was asked for
-                            If bClearAnswers Then
-                                thisDoc.SetNoteAnnotationText(noteIdx, "")
-                            End If
-                        End If
-                        xWriter.WriteEndElement()
-
+                    ' Clear out answers from page only after all answers are saved
+                    If bClearAnswers Then
+                        thisDoc.MarkVeryDirty() ' seems to be a side effect of clearing text  - does not happen with bubble note
                     End If
-                Next
 
-                ' Clear out answers from page only after all answers are saved
-                If bClearAnswers Then
-                    thisDoc.MarkVeryDirty() ' seems to be a side effect of clearing text  - does not happen with bubble note
+                Next pageIdx
+                ' Restore original page
+                If pageIdx <> firstPage Then
+                    Call GoToPage(docIdx, firstPage, False, False)
                 End If
+                thisDoc = Nothing
 
-            Next pageIdx
-            ' Restore original page
-            If pageIdx <> firstPage Then
-                Call GoToPage(docIdx, firstPage, False, False)
-            End If
-            thisDoc = Nothing
-
-            ' Close root element and all open elements
-            xWriter.WriteEndElement()
-            xWriter.Close()
+                ' Close root element and all open elements
+                xWriter.WriteEndElement()
+                xWriter.Close()
+            End Using
         Catch ex As Exception
             DALNELIOBox(ex.Message, "NADANADA", 0, 48, False, 0)
             Assert(False, "Failure in SaveAnswersAsXML - " + ex.Message)
@@ -521,74 +522,75 @@ Module PersistentNotes
         ' docIdx MUST be visible
         '
         Try
-            Dim xWriter As New Xml.XmlTextWriter(xmlFileName, Nothing)
+            Using xWriter As New Xml.XmlTextWriter(xmlFileName, Nothing)
 
-            ' Use automatic indenting for more readable output
-            With xWriter
-                .WriteStartDocument()
-                .Formatting = Xml.Formatting.Indented
-                .WriteComment("DALNELIO Answer Context File")
-                .WriteStartElement("AnswerCtxs")
-            End With
+                ' Use automatic indenting for more readable output
+                With xWriter
+                    .WriteStartDocument()
+                    .Formatting = Xml.Formatting.Indented
+                    .WriteComment("DALNELIO Answer Context File")
+                    .WriteStartElement("AnswerCtxs")
+                End With
 
-            Dim thisDoc As frmChildDoc = Document(docIdx)
-            Dim firstPage As Short = CShort(thisDoc.CurrentPage.pageNumber) ' remember user's page, restore when done
-            Dim lastPageIdx As Short = CShort(thisDoc.CurrentSection.Pages.Count)
-            Dim pageIdx As Short
-            Dim tmp As Short
-            For pageIdx = 1 To lastPageIdx
-                Call GoToPage(docIdx, pageIdx, False, False)
-                Dim nnotes As Short = CShort(thisDoc.GetNumNotes())
-                Dim noteIdx As Short
-                For noteIdx = 1 To nnotes
-                    If IsScoreable(docIdx, noteIdx, bTextToo, False) Then
-                        xWriter.WriteStartElement("AnswerCtx")
-                        ' Write fields to XML output
-                        xWriter.WriteElementString("ID", thisDoc.GetNoteIdent(noteIdx).ToString())
-                        xWriter.WriteElementString("PageNum", pageIdx.ToString())
-                        If thisDoc.GetNoteType(noteIdx) = NoteType.BubbleNote Then
-                            Dim contextString As String = ""
-                            Dim bNote As BubbleNote = DecodeBubbleNote(thisDoc.GetNoteText(noteIdx), contextString)
-                            WriteBBLNoteType(xWriter, bNote)
-                            xWriter.WriteElementString("KeyWord", bNote.strKeyword)
-                            xWriter.WriteElementString("Instructions", bNote.strHelp)
-                            If bNote.questFlag = 1 Or bNote.questFlag = 2 Or bNote.questFlag = 5 Then
-                                ' Radio, Checkbox, Match quetion
-                                xWriter.WriteElementString("NChoices", bNote.nChoices.ToString())
-                                Dim ix As Short
-                                Dim fieldName As String
-                                For ix = 0 To bNote.nChoices - 1
-                                    ' Captions are numbered from 1: Choice1 to ChoiceN, and for
-                                    ' match questions MatchRight1 to MatchRightN.
-                                    fieldName = "Choice" & (ix + 1).ToString()
-                                    xWriter.WriteElementString(fieldName, removeBblNoteAmpersands(bNote.strChoiceCaptions(ix), tmp))
-                                Next
-                                If bNote.questFlag = 5 Then ' Match question
+                Dim thisDoc As frmChildDoc = Document(docIdx)
+                Dim firstPage As Short = CShort(thisDoc.CurrentPage.pageNumber) ' remember user's page, restore when done
+                Dim lastPageIdx As Short = CShort(thisDoc.CurrentSection.Pages.Count)
+                Dim pageIdx As Short
+                Dim tmp As Short
+                For pageIdx = 1 To lastPageIdx
+                    Call GoToPage(docIdx, pageIdx, False, False)
+                    Dim nnotes As Short = CShort(thisDoc.GetNumNotes())
+                    Dim noteIdx As Short
+                    For noteIdx = 1 To nnotes
+                        If IsScoreable(docIdx, noteIdx, bTextToo, False) Then
+                            xWriter.WriteStartElement("AnswerCtx")
+                            ' Write fields to XML output
+                            xWriter.WriteElementString("ID", thisDoc.GetNoteIdent(noteIdx).ToString())
+                            xWriter.WriteElementString("PageNum", pageIdx.ToString())
+                            If thisDoc.GetNoteType(noteIdx) = NoteType.BubbleNote Then
+                                Dim contextString As String = ""
+                                Dim bNote As BubbleNote = DecodeBubbleNote(thisDoc.GetNoteText(noteIdx), contextString)
+                                WriteBBLNoteType(xWriter, bNote)
+                                xWriter.WriteElementString("KeyWord", bNote.strKeyword)
+                                xWriter.WriteElementString("Instructions", bNote.strHelp)
+                                If bNote.questFlag = 1 Or bNote.questFlag = 2 Or bNote.questFlag = 5 Then
+                                    ' Radio, Checkbox, Match quetion
+                                    xWriter.WriteElementString("NChoices", bNote.nChoices.ToString())
+                                    Dim ix As Short
+                                    Dim fieldName As String
                                     For ix = 0 To bNote.nChoices - 1
-                                        fieldName = "MatchRight" & (ix + 1).ToString()
-                                        xWriter.WriteElementString(fieldName, removeBblNoteAmpersands(bNote.strMatchRHSCaptions(ix), tmp))
+                                        ' Captions are numbered from 1: Choice1 to ChoiceN, and for
+                                        ' match questions MatchRight1 to MatchRightN.
+                                        fieldName = "Choice" & (ix + 1).ToString()
+                                        xWriter.WriteElementString(fieldName, removeBblNoteAmpersands(bNote.strChoiceCaptions(ix), tmp))
                                     Next
+                                    If bNote.questFlag = 5 Then ' Match question
+                                        For ix = 0 To bNote.nChoices - 1
+                                            fieldName = "MatchRight" & (ix + 1).ToString()
+                                            xWriter.WriteElementString(fieldName, removeBblNoteAmpersands(bNote.strMatchRHSCaptions(ix), tmp))
+                                        Next
+                                    End If
                                 End If
+
+                            ElseIf thisDoc.GetNoteType(noteIdx) = NoteType.NoteText Then
+                                xWriter.WriteElementString("NoteType", "TextNote")
+                                xWriter.WriteElementString("Context", GetAnswerContext(docIdx, noteIdx))
                             End If
-
-                        ElseIf thisDoc.GetNoteType(noteIdx) = NoteType.NoteText Then
-                            xWriter.WriteElementString("NoteType", "TextNote")
-                            xWriter.WriteElementString("Context", GetAnswerContext(docIdx, noteIdx))
+                            xWriter.WriteEndElement()
                         End If
-                        xWriter.WriteEndElement()
-                    End If
-                Next
+                    Next
 
-            Next pageIdx
-            ' Restore original page
-            If pageIdx <> firstPage Then
-                Call GoToPage(docIdx, firstPage, False, False)
-            End If
-            thisDoc = Nothing
+                Next pageIdx
+                ' Restore original page
+                If pageIdx <> firstPage Then
+                    Call GoToPage(docIdx, firstPage, False, False)
+                End If
+                thisDoc = Nothing
 
-            ' Close root element and all open elements
-            xWriter.WriteEndElement()
-            xWriter.Close()
+                ' Close root element and all open elements
+                xWriter.WriteEndElement()
+                xWriter.Close()
+            End Using
         Catch ex As Exception
             DALNELIOBox(ex.Message, "NADANADA", 0, 48, False, 0)
             Assert(False, "Failure in SaveAnswerCtxAsXML - " + ex.Message)
@@ -823,7 +825,7 @@ Module PersistentNotes
         Dim vw As VWord = vWords(wIdx)
         Dim vl As VLine = vLines(vw.nLine)
         Dim ii As Short
-        For ii = 1 To vl.NWords
+        For ii = 0 To vl.NWords - 1
             If vWords(ii + vl.nFirst).WordID > 0 Then Return True
         Next
         Return False
@@ -981,6 +983,7 @@ Module PersistentNotes
                                                 Exit Do
                                             End If
                                         Else
+                                            matchingOpenFlags = getBubbleNoteOpenOptions(DocIndex, CShort(noteIdx))
                                             openOption = matchingOpenFlags
                                             nextBubbleNoteInText = nextFootPos
                                             noteNum = CShort(noteIdx)
