@@ -119,8 +119,7 @@ Bad:
 		If PrefFilename <> gCommonSettingsFile Then
 			If NetworkIsAvailable() = True Then
 				'don't try to get pref on server for Common Settings
-				PrefFilename = StripFilePath(PrefFilename)
-				strKeyValue = GetNetworkPref(keyname, SectionName, CStr(DefaultValue), PrefFilename)
+				strKeyValue = GetNetworkPref(keyname, SectionName, CStr(DefaultValue), StripFilePath(PrefFilename))
 				If strKeyValue <> "~" Then	'  "~" is code for value not found in network prefs
 					GetFromNamedPrefFile = strKeyValue
 					Exit Function
@@ -165,9 +164,8 @@ Bad:
 		SectionName = StripRegFormatting(SectionName)
 		If (NetworkIsAvailable()) And (PrefFilename <> gCommonSettingsFile) Then
 			'don't try to save pref to server for Common Settings
-			PrefFilename = StripFilePath(PrefFilename)
 			' A failed network save falls through and writes the local file instead.
-			If SaveNetworkPref(keyname, SectionName, KeyValue, PrefFilename) Then Exit Sub
+			If SaveNetworkPref(keyname, SectionName, KeyValue, StripFilePath(PrefFilename)) Then Exit Sub
 		End If
 		If PrefFilename = "" Then
 			strCompletePrefFN = FindPrefFile()
@@ -181,7 +179,7 @@ Bad:
 		' BadValue is passed as the default so a missing key never matches KeyValue and is always
 		' written. The file is written only when the stored value differs, e.g. saving "5" over an
 		' existing "5" changes nothing.
-		If GetFromNamedPrefFile(SectionName, keyname, BadValue, strCompletePrefFN) <> KeyValue Then
+		If Not String.Equals(GetFromNamedPrefFile(SectionName, keyname, BadValue, strCompletePrefFN), KeyValue) Then
 			If Not iniIO.SetProfileItem(SectionName, keyname, KeyValue) Then
 				bBadValue = False
 				strBadValue = "SaveToNamedPrefFile: SetValue failed"
