@@ -46,6 +46,9 @@ Friend Module QuickPicks
             If str <> "" Then
                 Try
                     quickPick = QuickPick.Deserialize(str)
+                    If quickPick Is Nothing Then
+                        Continue For
+                    End If
                     If bOfflineMode Then
                         If TypeOf quickPick Is UniversalLibraryQuickPick Then
                             ' Only the in-memory list omits these; their stored entries are not
@@ -114,17 +117,33 @@ Friend Module QuickPicks
     Public Sub DeleteFromQuickPickList(ByVal index As Integer)
         ' Callers pass 1-based positions, matching the numbering of the preference keys.
         quickPickItems.RemoveAt(index - 1)
+        SaveQuickPickList()
         RaiseEvent QuickPicksChanged()
     End Sub
 
     Public Sub DeleteFromQuickPickList(ByVal item As QuickPick)
         quickPickItems.Remove(item)
+        SaveQuickPickList()
         RaiseEvent QuickPicksChanged()
+    End Sub
+
+    Private Sub SaveQuickPickList()
+        On Error Resume Next
+        Dim i As Integer
+        For i = 1 To quickPickItems.Count
+            SaveToPrefFile(strRegQPKeyName, QP_REG_VALUE_PREFIX & CStr(i), quickPickItems(i - 1).Serialize())
+        Next
+        For i = quickPickItems.Count + 1 To myMaxNumQuickPicks
+            Call DelFromPrefFile(strRegQPKeyName, QP_REG_VALUE_PREFIX & CStr(i))
+        Next
     End Sub
 
 
     Private Sub AddNewQuickPick(ByVal item As QuickPick)
         On Error Resume Next
+        If myMaxNumQuickPicks < 1 Then
+            Exit Sub
+        End If
         Dim oldlist As List(Of QuickPick) = quickPickItems
         ' The list never grows past myMaxNumQuickPicks. Example: with a maximum of 10 and 10
         ' stored items, the new item plus the 9 newest old ones are kept, and the oldest is

@@ -142,6 +142,20 @@ Namespace FileSystem
         End Sub
 
         <Fact>
+        Public Sub RecentDocumentTakenOffTheListStaysOffAfterRestart()
+            ProgramState.MainWindow()
+            Dim gone = ProgramState.UserFile("gone.txt", "taken off")
+            ProgramState.Bridge.OpenAnyFile(gone)
+            ProgramState.Bridge.CloseDoc()
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("kept.txt", "kept"))
+            ProgramState.Bridge.CloseDoc()
+            QuickPicks.DeleteFromQuickPickList(New FileSystemQuickPick(gone))
+            QuickPicks.InitQuickPicks() ' reads the list from the settings, as a new start does
+            Dim picks = Enumerable.Range(1, QuickPicks.UsedQuickPickCount()).Select(Function(i) QuickPicks.GetQuickPick(i))
+            Assert.DoesNotContain(gone, picks.OfType(Of FileSystemQuickPick)().Select(Function(p) p.FilePath))
+        End Sub
+
+        <Fact>
         Public Sub MailAsTextSendsTheDocumentsText()
             ProgramState.MainWindow()
             Dim outbox = ProgramState.UserFile("outbox")
