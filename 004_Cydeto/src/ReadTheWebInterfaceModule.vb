@@ -27,6 +27,7 @@ Module ReadTheWebInterfaceModule
     Private _disableRtw As Boolean = False
 
     Private _runningSpeechRequest As Boolean = False
+    Private ReadOnly _speechRequestLock As New Object
 
 #Region " Cache K3000 program data needed by K3LocalReadTheWebHost "
     ''' <summary>
@@ -411,8 +412,8 @@ Module ReadTheWebInterfaceModule
         Log("PerformSpeechRequest - Entry")
 
         Dim attemptCount As Short = 0
-        ' Waits at most 10 x 250 ms = 2.5 seconds, then goes ahead even if the previous request is
-        ' still running.
+        ' Polls at most 10 x 250 ms = 2.5 seconds, then waits on the lock below until the previous
+        ' request has finished.
         Do While _runningSpeechRequest And attemptCount < 10
             Log("PerformSpeechRequest - Waiting on previous request to complete.")
             Thread.Sleep(250)
@@ -420,104 +421,106 @@ Module ReadTheWebInterfaceModule
         Loop
         Log("PerformSpeechRequest - Start processing request.")
 
-        _runningSpeechRequest = True
-        ClearAudioCuepointData()
+        SyncLock _speechRequestLock
+            _runningSpeechRequest = True
+            ClearAudioCuepointData()
 
-        ' Named from the time down to milliseconds, for example Rtw134501123.wav.
-        Dim saveFile As String = IO.Path.Combine(Application.CommonAppDataPath, String.Format("{0}{1}.{2}", "Rtw", DateTime.Now.ToString("HHmmssfff"), "wav"))
+            ' Named from the time down to milliseconds, for example Rtw134501123.wav.
+            Dim saveFile As String = IO.Path.Combine(Application.CommonAppDataPath, String.Format("{0}{1}.{2}", "Rtw", DateTime.Now.ToString("HHmmssfff"), "wav"))
 
-        Dim response As String = String.Empty
-        Dim responseMessage As String = String.Empty
-        Dim responseErrorCode As Integer = 0
+            Dim response As String = String.Empty
+            Dim responseMessage As String = String.Empty
+            Dim responseErrorCode As Integer = 0
 
-        Dim readableText As Boolean = True
+            Dim readableText As Boolean = True
 
-        Dim voice As String = msg.GetRequestDataField("voice").ToString
-        Dim text As String = msg.GetRequestDataField("text").ToString
-        Dim requestFormat As String = msg.GetRequestDataField("format").ToString
-        Dim requestSpeed As String = msg.GetRequestDataField("speed").ToString
+            Dim voice As String = msg.GetRequestDataField("voice").ToString
+            Dim text As String = msg.GetRequestDataField("text").ToString
+            Dim requestFormat As String = msg.GetRequestDataField("format").ToString
+            Dim requestSpeed As String = msg.GetRequestDataField("speed").ToString
 
-        Dim speedMod As Short = 0
-        ' A missing or non-numeric speed leaves speedMod at 0, so only the speaker is changed.
-        Short.TryParse(requestSpeed, speedMod)
+            Dim speedMod As Short = 0
+            ' A missing or non-numeric speed leaves speedMod at 0, so only the speaker is changed.
+            Short.TryParse(requestSpeed, speedMod)
 
 
-        'check to see if the text has numbers or letters before submitting a speak request...
-        'this is to eliminate "." or ";" errors
-        Dim numletFilter As New Regex("[A-Z\d]+", RegexOptions.IgnoreCase Or RegexOptions.Multiline)
-        'strip linebreaks out of checkText
-        If numletFilter.Matches(Regex.Replace(text, "\\n", String.Empty)).Count = 0 Then
-            readableText = False
-            text = String.Empty
-        End If
-
-        'add a space after "3." and "34." and "3,000,000,000." and "3.000.000.000,"
-        text = Regex.Replace(text, "\d+\b", Function(m) String.Format(" {0}", m.Value))
-
-        'set the speaker and speed
-        If _voiceData.ContainsKey(voice) Then
-
-            ' The second argument is the reading language, or the product language when none is
-            ' set.
-            Dim speakerId As Short = IIf(gReadingLanguage > 0, gReadingLanguage, gProductLanguage)
-
-            If speedMod <> 0 Then
-
-                Dim defaultSpeed As Short = Language.GetSpeedForLanguage(gProductLanguage)
-                ' Each speed step is 7.5% of the product language's default speed. Example:
-                ' default 200 and speedMod 2 give 0.075 x 2 x 200 = 30, so the speed is 230.
-                ' speedMod -10 gives 50.
-                Dim dSpeed As Decimal = Decimal.Multiply(75 * 0.001D, speedMod) * defaultSpeed
-
-                defaultSpeed += CShort(dSpeed)
-                ttsModule.ChangeSpeakerAndSpeed(_voiceData(voice).Id, speakerId, defaultSpeed)
-            Else
-                ttsModule.ChangeSpeaker(_voiceData(voice).Id, speakerId)
+            'check to see if the text has numbers or letters before submitting a speak request...
+            'this is to eliminate "." or ";" errors
+            Dim numletFilter As New Regex("[A-Z\d]+", RegexOptions.IgnoreCase Or RegexOptions.Multiline)
+            'strip linebreaks out of checkText
+            If numletFilter.Matches(Regex.Replace(text, "\\n", String.Empty)).Count = 0 Then
+                readableText = False
+                text = String.Empty
             End If
 
-            Try
-                frmReadTheWebMain.GetSpeechForText(text, saveFile)
-                ' If no file was written, the audio data is sent empty without an error code.
-                If File.Exists(saveFile) Then
-                    Dim data As Byte() = File.ReadAllBytes(saveFile)
-                    response = System.Convert.ToBase64String(data)
+            'add a space after "3." and "34." and "3,000,000,000." and "3.000.000.000,"
+            text = Regex.Replace(text, "\d+\b", Function(m) String.Format(" {0}", m.Value))
+
+            'set the speaker and speed
+            If _voiceData.ContainsKey(voice) Then
+
+                ' The second argument is the reading language, or the product language when none is
+                ' set.
+                Dim speakerId As Short = IIf(gReadingLanguage > 0, gReadingLanguage, gProductLanguage)
+
+                If speedMod <> 0 Then
+
+                    Dim defaultSpeed As Short = Language.GetSpeedForLanguage(gProductLanguage)
+                    ' Each speed step is 7.5% of the product language's default speed. Example:
+                    ' default 200 and speedMod 2 give 0.075 x 2 x 200 = 30, so the speed is 230.
+                    ' speedMod -10 gives 50.
+                    Dim dSpeed As Decimal = Decimal.Multiply(75 * 0.001D, speedMod) * defaultSpeed
+
+                    defaultSpeed += CShort(dSpeed)
+                    ttsModule.ChangeSpeakerAndSpeed(_voiceData(voice).Id, speakerId, defaultSpeed)
+                Else
+                    ttsModule.ChangeSpeaker(_voiceData(voice).Id, speakerId)
                 End If
-                If readableText = True Then
 
-                    AssembleAudioCuepointData()
-                    For Each cp In m_AudioCuepoints
-                        msg.AddAudioCuepoint(cp.timeMs, cp.position, cp.count)
-                    Next
+                Try
+                    frmReadTheWebMain.GetSpeechForText(text, saveFile)
+                    ' If no file was written, the audio data is sent empty without an error code.
+                    If File.Exists(saveFile) Then
+                        Dim data As Byte() = File.ReadAllBytes(saveFile)
+                        response = System.Convert.ToBase64String(data)
+                    End If
+                    If readableText = True Then
 
-                End If
-            Catch ex As Exception
-                ' Any failure, including a rejected cuepoint, gives 410, but audio and cuepoints
-                ' already gathered are still sent.
-                responseErrorCode = 410
-                responseMessage = "Failed to convert audio"
-            End Try
+                        AssembleAudioCuepointData()
+                        For Each cp In m_AudioCuepoints
+                            msg.AddAudioCuepoint(cp.timeMs, cp.position, cp.count)
+                        Next
+
+                    End If
+                Catch ex As Exception
+                    ' Any failure, including a rejected cuepoint, gives 410, but audio and cuepoints
+                    ' already gathered are still sent.
+                    responseErrorCode = 410
+                    responseMessage = "Failed to convert audio"
+                End Try
 
 
-            msg.SetAudioData(response, requestFormat)
-        Else
-            ' No audio is set for an unknown voice, only error 400.
-            responseErrorCode = 400
-            responseMessage = "Unknown voice"
-        End If
+                msg.SetAudioData(response, requestFormat)
+            Else
+                ' No audio is set for an unknown voice, only error 400.
+                responseErrorCode = 400
+                responseMessage = "Unknown voice"
+            End If
 
-        'if we return an error response then add error code and description
-        If responseErrorCode <> 0 Then
-            msg.SetError(responseErrorCode, responseMessage)
-        End If
+            'if we return an error response then add error code and description
+            If responseErrorCode <> 0 Then
+                msg.SetError(responseErrorCode, responseMessage)
+            End If
 
-        Log("PerformSpeechRequest - sending data to K3RTWHost.")
-        _rtwAccessor.SendRequestResponseToReadTheWebHost(msg)
+            Log("PerformSpeechRequest - sending data to K3RTWHost.")
+            _rtwAccessor.SendRequestResponseToReadTheWebHost(msg)
 
-        ' The file is deleted only after the response is sent, and File.Delete does nothing if the
-        ' file was never created.
-        File.Delete(saveFile)
+            ' The file is deleted only after the response is sent, and File.Delete does nothing if the
+            ' file was never created.
+            File.Delete(saveFile)
 
-        _runningSpeechRequest = False
+            _runningSpeechRequest = False
+        End SyncLock
         Log("PerformSpeechRequest - processing complete.")
 
     End Sub
