@@ -85,7 +85,7 @@ Public Class ReferenceDateEntryControl
         ' The stored form starts with the 4-digit year, then the 2-digit parts, e.g. "20200315"
         ' becomes 03/15/2020; a year span "20052001" puts 2005 in the year box and 2001 in the
         ' start box.
-        Dim dt As String = dateString.PadRight(YYYYMMDDLength)
+        Dim dt As String = dateString.PadRight(If(Equals(format, DAY_SPAN_DATE_FORMAT), YYYYMMDDLength + 2, YYYYMMDDLength))
 
         Me._yearMaskedTextBox.Text = dt.Substring(0, 4)
         If Equals(format, YEAR_SPAN_DATE_FORMAT) Then
@@ -158,9 +158,9 @@ Public Class ReferenceDateEntryControl
 
             month = dateString.StartsWith("00/")
             day = dateString.Contains("/00/")
-            ' True when the third box is empty or "00"; such parts are left out of the stored
-            ' string.
-            year = Equals(edit3Str, "00")
+            ' True when the format is not the day span or the third box is empty or "00"; such
+            ' parts are left out of the stored string.
+            year = Not Equals(formatStore, DAY_SPAN_DATE_FORMAT) OrElse Equals(edit3Str, "00")
 
             ' Commence processing. If the date string is zero-width then change the 0's to valid'ish' numbers
             ' (Note - If '00' is in the year field then clobbering the month and day with 01 will still result in an "Incorrectly formed year" error. It can't be avoided...!)

@@ -384,6 +384,20 @@ Namespace WritingTests
             Assert.False(entry.Equals(working))
         End Sub
 
+        ''' <summary>A date entered as a day span and then switched to the standard format is stored without the end day.</summary>
+        <Fact>
+        Public Sub BibliographyDateSwitchedFromADaySpanIsStoredWithoutTheEndDay()
+            ProgramState.MainWindow()
+            Using dateControl As New ReferenceDateEntryControl()
+                dateControl.SetDate("2020031015", ReferenceDateEntryControl.DAY_SPAN_DATE_FORMAT)
+                dateControl._entryFormatComboBox.SelectedItem = ReferenceDateEntryControl.STANDARD_DATE_FORMAT
+                Dim stored = "", format = ""
+                Assert.Equal("True", dateControl.ValidateAndGetControlValue(stored, format))
+                Assert.Equal(ReferenceDateEntryControl.STANDARD_DATE_FORMAT, format)
+                Assert.Equal("20200310", stored)
+            End Using
+        End Sub
+
         ''' <summary>A right click in bibliography notes opened beside a draft already read shows the notes' menu, not suggestions for the draft's "owly" at that offset.</summary>
         <Fact>
         Public Sub RightClickInTheBibliographyNotesShowsTheirMenu()
