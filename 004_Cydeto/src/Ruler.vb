@@ -59,6 +59,7 @@ Document1:
                         For Idx = 0 To .arrRulerLabels.Length - 1
                             If (Not .arrRulerLabels(Idx) Is Nothing) Then
                                 .pctRuler.Controls.Remove(.arrRulerLabels(Idx))
+                                .arrRulerLabels(Idx).Dispose()
                             End If
                         Next
                     End If
@@ -231,7 +232,7 @@ Document1:
                             .arrRulerVert(I).Y1 = 2
                             .arrRulerVert(I).Y2 = .pctRuler.Height - 2
                         End If
-                        .arrRulerVert(I).X1 = .arrRulerVert(I - 1).X1 + CentimeterSize
+                        .arrRulerVert(I).X1 = CInt(I * CentimeterSize)
                         .arrRulerVert(I).X2 = .arrRulerVert(I).X1
                         .arrRulerVert(I).Wid = 1
                         .arrRulerVert(I).Visible = True
@@ -401,6 +402,7 @@ ErrHandler:
         ' updated position on the ruler.
         ' indentation is updated through AVOCR Internals
         UpdateRulerMarkers()
+        bSetUpInProgress = False
 
         ' we just finished setting up rulers for ALL documents
         ' so we need to call a respective show/ hide function
@@ -454,13 +456,13 @@ ErrHandler:
             ChangeLineStructVisibility(.pctRuler, .arrLines(0), False)
             ChangeLineStructVisibility(.pctRuler, .arrLines(1), False)
 
-            For Idx = 0 To .NumVertLines - 1
+            For Idx = 1 To .NumVertLines
                 If Not (.arrRulerLabels(Idx) Is Nothing) Then
                     .arrRulerLabels(Idx).ForeColor = System.Drawing.Color.LightGray
                     ChangeLineStructColor(.pctRuler, .arrRulerVert(Idx), System.Drawing.Color.LightGray)
                 End If
             Next
-            For Idx = 0 To .NumTabStops - 1
+            For Idx = 1 To .NumTabStops
                 .arrTabStopLabels(Idx).BackColor = System.Drawing.Color.Gray
             Next
         End With
@@ -485,14 +487,14 @@ ErrHandler:
             ChangeLineStructVisibility(.pctRuler, .arrLines(0), True)
             ChangeLineStructVisibility(.pctRuler, .arrLines(1), True)
 
-            For Idx = 0 To .NumVertLines - 1
+            For Idx = 1 To .NumVertLines
                 If Not (.arrRulerLabels(Idx) Is Nothing) Then
                     ' The high bit makes FromOle return a system colour, so enabled labels follow
                     ' the Windows colour scheme rather than a fixed colour.
                     .arrRulerLabels(Idx).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
                 End If
             Next
-            For Idx = 0 To .NumTabStops - 1
+            For Idx = 1 To .NumTabStops
                 If Not (.arrTabStopLabels(Idx) Is Nothing) Then
                     .arrTabStopLabels(Idx).BackColor = System.Drawing.Color.Red
                 End If
@@ -549,6 +551,7 @@ ErrHandler:
                 ' Old tab labels are removed and their slots cleared so AddTabStopLabel builds
                 ' fresh ones. Tab labels use slots 1 to NumTabStops, and slot 0 stays empty.
                 .pctRuler.Controls.Remove(.arrTabStopLabels(Idx))
+                If Not .arrTabStopLabels(Idx) Is Nothing Then .arrTabStopLabels(Idx).Dispose()
                 .arrTabStopLabels(Idx) = Nothing
             Next
 
@@ -728,6 +731,7 @@ ErrHandler:
 
                 ' Only the file name is shown, without its folder.
                 g.DrawString(System.IO.Path.GetFileName(textboxText), fonta, System.Drawing.Brushes.White, ls.X1 + 10, Document(DocTag).imgClose.Top)
+                fonta.Dispose()
 
 
             End If
