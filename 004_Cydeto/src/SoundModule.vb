@@ -738,8 +738,8 @@ ErrHandler:
 			PageHasSounds = .GetNumSounds > 0
 			If PageHasSounds Then
 				For n = 1 To .GetNumSounds
-					' Any record not marked -1 counts as a sound on this page.
-					If .GetSoundIdent(n) >= 0 Then Exit Function
+					' Any record with an ident above zero counts as a sound on this page.
+					If .GetSoundIdent(n) > 0 Then Exit Function
 				Next 
 				PageHasSounds = False
 			End If
