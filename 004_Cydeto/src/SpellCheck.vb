@@ -564,7 +564,11 @@ ErrorHandler:
             End If
             ' A word in another language reloads the checker mid-scan, and that language stays
             ' loaded until the next switch.
-            If Not Language.SamePrimaryLanguage(Lang, SpellCheckLangInitialized) Then SpellCheckInit(Lang)
+            If Not Language.SamePrimaryLanguage(Lang, SpellCheckLangInitialized) Then
+                Dim wasRunning As Boolean = spellcheckRunning
+                SpellCheckInit(Lang)
+                spellcheckRunning = wasRunning
+            End If
             'BUG 3079 - remove CR controls from words with hyphenation 
             Word = RemoveCRLF(Word)
 
@@ -920,7 +924,7 @@ ErrorHandler:
                     End If
                 End If
             Loop
-            rv = p
+            rv = NextWordPosition(p)
             SpellCheckFirstWordPosition = rv
             Exit Function
 
