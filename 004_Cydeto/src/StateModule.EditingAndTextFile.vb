@@ -244,7 +244,7 @@ Partial Module StateModule
                 Call EnableFeature(ButtonFeature.ScanRepeatedly, bScannerAvailable And Not bThumbView)
                 Call EnableFeature(ButtonFeature.StartScan, bScannerAvailable And Not bThumbView And Not ProductExpired And Not bScanningColor)
                 ' StartScan and StartColorScan are mutually exclusive on bScanningColor.
-                Call EnableFeature(ButtonFeature.StartColorScan, Not bThumbView And Not ProductExpired And bScanningColor)
+                Call EnableFeature(ButtonFeature.StartColorScan, bScannerAvailable And Not bThumbView And Not ProductExpired And bScanningColor)
                 Call EnableFeature(ButtonFeature.RescanPage, bScannerAvailable And Not bThumbView And Not ProductExpired)
                 Call EnableFeature(ButtonFeature.PreviewScan, bScannerAvailable And Not bThumbView)
                 Call EnableFeature(ButtonFeature.RerecognizePage, Not bThumbView And Not ProductExpired)
