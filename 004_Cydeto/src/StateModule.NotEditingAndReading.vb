@@ -207,7 +207,7 @@ Partial Module StateModule
         EnableFeature(ButtonFeature.SpellWord, True)
         EnableFeature(ButtonFeature.HumanPronunciation, False)
         EnableFeature(ButtonFeature.SpellCheck, False)
-        EnableFeature(ButtonFeature.SpellWord, False)
+        EnableFeature(ButtonFeature.SpellWordRMB, True)
         EnableFeature(ButtonFeature.WordPrediction, False)
         EnableFeature(ButtonFeature.TrainWordPredictionRMB, False)
         EnableFeature(ButtonFeature.RankedSpelling, False)
