@@ -695,7 +695,7 @@ Partial Module StateModule
         End If
 
         If (GUIState And GUIOCRMask) <> 0 Then
-            Call ChangeGUIOCRInProgress()
+            SetOCRState(True)
         End If
     End Sub
 
