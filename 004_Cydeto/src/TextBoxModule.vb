@@ -725,17 +725,17 @@ errorhandler:
 
         UpdateStatusDisplay(LocaleModule.GetMsg(1106)) 'Printing document
         If printManyDocPages Then
-            TextBoxPrintBox(gReadDocTag, BWOnly, nCopies, bCollate, printDoc, bSetupOnly, FirstPage, LastPage)
+            TextBoxPrintBox(DocTag, BWOnly, nCopies, bCollate, printDoc, bSetupOnly, FirstPage, LastPage)
         Else
             If CopyContentsForPrinting(DocTag) Then
-                TextBoxPrintBox(gReadDocTag, BWOnly, nCopies, bCollate, printDoc, bSetupOnly, FirstPage, LastPage)
+                TextBoxPrintBox(DocTag, BWOnly, nCopies, bCollate, printDoc, bSetupOnly, FirstPage, LastPage)
             End If
         End If
         ' Runs on every path, including setup only, so the clipboard is always empty afterwards.
         My.Computer.Clipboard.Clear()
         ' With bSetupOnly the copied content stays in TextBoxPrint for a later print;
         ' TextEndPrintHandler clears it.
-        If Not bSetupOnly Then Document(gReadDocTag).TextBoxPrint.ClearAll()
+        If Not bSetupOnly Then Document(DocTag).TextBoxPrint.ClearAll()
 
         ActivePointers()
         ClearStatusDisplay()
@@ -848,6 +848,7 @@ errorhandler:
                 e.HasMorePages = True
             Else
                 CopiesToPrint = CopiesToPrint - 1
+                printNextPage = printFirstPage
             End If
         Else
             ' The next page continues from where this one stopped.
@@ -856,6 +857,10 @@ errorhandler:
                 e.HasMorePages = True
             Else
                 CopiesToPrint = CopiesToPrint - 1
+                printNextPage = printFirstPage
+                printNextPos = 0
+                If printFirstPage Then printNextPos = TextBoxPageStart(Document(printDocTag).TextBoxPrint, CType(printFirstPage - 1, Short))
+                If printNextPos = -1 Then printNextPos = 0
             End If
         End If
         ' Remaining copies keep HasMorePages True after the last page of a copy.
@@ -989,6 +994,7 @@ errorhandler:
         With Document(DocTag)
             .TextBox1.WriteProtect = 0
             .TextBox2.WriteProtect = 0
+            .TextBox3.WriteProtect = 0
             .noteTextBox.WriteProtect = 0
         End With
 
