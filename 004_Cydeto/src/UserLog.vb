@@ -186,6 +186,9 @@ Private Function version1To2(ByRef v1Path As String, ByRef v2Path As String) As 
 errorHandler:
     version1To2 = False
     OCR.Assert(False, "version1To2Error")
+    On Error Resume Next
+    FileClose(logFile1)
+    FileClose(logFile2)
     Exit Function
 
 End Function
@@ -421,6 +424,8 @@ Private Sub rmDaysInLog(ByVal daysToRemove As Short, ByVal totalDaysInLog As Sho
 
                 WriteLine(log2File, LOGMAGICNUMBER, LOGMAGICSTRING, LOGVERSION)
                 WriteLine(log2File, logtime, magicnumber, magicstring, str1)
+                daysRemoved = daysRemoved + 1
+                lastDay = DatePart(DateInterval.DayOfYear, logtime)
                 Do While Not EOF(logFile)
                     Input(logFile, logtime)
                     Input(logFile, magicnumber)
@@ -743,6 +748,118 @@ Public Function openUserWordHelpLog(Optional ByRef parenthWnd As Integer = Nothi
             currentDay = DatePart(DateInterval.DayOfYear, logTime)
         End If
 
+        If currentDay <> DatePart(DateInterval.DayOfYear, logTime) Then
+
+            If (count307 > 0 Or count308 > 0 Or count339 > 0 Or _
+            count341 > 0 Or count310 > 0 Or count343 > 0) Then
+                paragraphCount = 0
+                If count307 > 0 Then
+                    paragraphCount = paragraphCount + 1
+                End If
+                If count308 > 0 Then
+                    paragraphCount = paragraphCount + 1
+                End If
+                If count339 > 0 Then
+                    paragraphCount = paragraphCount + 1
+                End If
+                If count341 > 0 Then
+                    paragraphCount = paragraphCount + 1
+                End If
+                If count310 > 0 Then
+                    paragraphCount = paragraphCount + 1
+                End If
+                If count343 > 0 Then
+                    paragraphCount = paragraphCount + 1
+                End If
+                ' rowspan must equal the number of category lines written below, so the date cell
+                ' spans all of them.
+                If paragraphCount > 1 Then
+                    PrintLine(resultsFile, "<tr><td valign=top align=right rowspan=" & paragraphCount & _
+                    "><b>" & lastDay.ToString("dddd, ") & FormatDateTime(lastDay, DateFormat.ShortDate) & _
+                    "</b></td>")
+                Else
+                    PrintLine(resultsFile, "<tr><td valign=top align=right><b>" & lastDay.ToString("dddd, ") & FormatDateTime(lastDay, DateFormat.ShortDate) & _
+                    "</b></td>")
+                End If
+                ' The first category line shares the date cell's row, and each later one opens its
+                ' own row.
+                firstPara = False
+
+                ' Categories are printed in this order, not the order they are counted.
+                ' paragraphCount must count the same set.
+                If count307 > 0 Then
+                    If firstPara Then
+                        PrintLine(resultsFile, "<tr>")
+                    End If
+                    firstPara = True
+                    tmpStr = GetMsg(9192)
+                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count307 & "</td><td>" & text307 & "</td></tr>")
+                End If
+                If count339 > 0 Then
+                    If firstPara Then
+                        PrintLine(resultsFile, "<tr>")
+                    End If
+                    firstPara = True
+                    tmpStr = GetMsg(9213)
+                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count339 & "</td><td>" & text339 & _
+                    "</td></tr>")
+                End If
+                If count343 > 0 Then
+                    If firstPara Then
+                        PrintLine(resultsFile, "<tr>")
+                    End If
+                    firstPara = True
+                    tmpStr = GetMsg(9214)
+                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count343 & "</td><td>" & text343 & _
+                    "</td></tr>")
+                End If
+                If count310 > 0 Then
+                    If firstPara Then
+                        PrintLine(resultsFile, "<tr>")
+                    End If
+                    firstPara = True
+                    tmpStr = GetMsg(9220)
+                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count310 & "</td><td>" & text310 & _
+                    "</td></tr>")
+                End If
+                If count341 > 0 Then
+                    If firstPara Then
+                        PrintLine(resultsFile, "<tr>")
+                    End If
+                    firstPara = True
+                    tmpStr = GetMsg(9227)
+                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count341 & "</td><td>" & text341 & _
+                    "</td></tr>")
+                End If
+                If count308 > 0 Then
+                    If firstPara Then
+                        PrintLine(resultsFile, "<tr>")
+                    End If
+                    firstPara = True
+                    tmpStr = GetMsg(9228)
+                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count308 & "</td><td>" & text308 & _
+                    "</td></tr>")
+                End If
+            End If
+            count307 = 0
+            text307 = ""
+            count308 = 0
+            text308 = ""
+            count339 = 0
+            text339 = ""
+            count341 = 0
+            text341 = ""
+            count310 = 0
+            text310 = ""
+            count343 = 0
+            text343 = ""
+
+            lastDay = logTime
+            currentDay = DatePart(DateInterval.DayOfYear, logTime)
+        End If
+
+        errMsg = Replace(Replace(errMsg, "&", "&amp;"), "<", "&lt;")
+
         Select Case errNum
             Case 307
                 count307 = count307 + 1
@@ -896,116 +1013,6 @@ Public Function openUserWordHelpLog(Optional ByRef parenthWnd As Integer = Nothi
                 End If
             Case 309
         End Select
-
-        If currentDay <> DatePart(DateInterval.DayOfYear, logTime) Then
-
-            If (count307 > 0 Or count308 > 0 Or count339 > 0 Or _
-            count341 > 0 Or count310 > 0 Or count343 > 0) Then
-                paragraphCount = 0
-                If count307 > 0 Then
-                    paragraphCount = paragraphCount + 1
-                End If
-                If count308 > 0 Then
-                    paragraphCount = paragraphCount + 1
-                End If
-                If count339 > 0 Then
-                    paragraphCount = paragraphCount + 1
-                End If
-                If count341 > 0 Then
-                    paragraphCount = paragraphCount + 1
-                End If
-                If count310 > 0 Then
-                    paragraphCount = paragraphCount + 1
-                End If
-                If count343 > 0 Then
-                    paragraphCount = paragraphCount + 1
-                End If
-                ' rowspan must equal the number of category lines written below, so the date cell
-                ' spans all of them.
-                If paragraphCount > 1 Then
-                    PrintLine(resultsFile, "<tr><td valign=top align=right rowspan=" & paragraphCount & _
-                    "><b>" & lastDay.ToString("dddd, ") & FormatDateTime(lastDay, DateFormat.ShortDate) & _
-                    "</b></td>")
-                Else
-                    PrintLine(resultsFile, "<tr><td valign=top align=right><b>" & lastDay.ToString("dddd, ") & FormatDateTime(lastDay, DateFormat.ShortDate) & _
-                    "</b></td>")
-                End If
-                ' The first category line shares the date cell's row, and each later one opens its
-                ' own row.
-                firstPara = False
-
-                ' Categories are printed in this order, not the order they are counted.
-                ' paragraphCount must count the same set.
-                If count307 > 0 Then
-                    If firstPara Then
-                        PrintLine(resultsFile, "<tr>")
-                    End If
-                    firstPara = True
-                    tmpStr = GetMsg(9192)
-                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count307 & "</td><td>" & text307 & "</td></tr>")
-                End If
-                If count339 > 0 Then
-                    If firstPara Then
-                        PrintLine(resultsFile, "<tr>")
-                    End If
-                    firstPara = True
-                    tmpStr = GetMsg(9213)
-                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count339 & "</td><td>" & text339 & _
-                    "</td></tr>")
-                End If
-                If count343 > 0 Then
-                    If firstPara Then
-                        PrintLine(resultsFile, "<tr>")
-                    End If
-                    firstPara = True
-                    tmpStr = GetMsg(9214)
-                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count343 & "</td><td>" & text343 & _
-                    "</td></tr>")
-                End If
-                If count310 > 0 Then
-                    If firstPara Then
-                        PrintLine(resultsFile, "<tr>")
-                    End If
-                    firstPara = True
-                    tmpStr = GetMsg(9220)
-                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count310 & "</td><td>" & text310 & _
-                    "</td></tr>")
-                End If
-                If count341 > 0 Then
-                    If firstPara Then
-                        PrintLine(resultsFile, "<tr>")
-                    End If
-                    firstPara = True
-                    tmpStr = GetMsg(9227)
-                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count341 & "</td><td>" & text341 & _
-                    "</td></tr>")
-                End If
-                If count308 > 0 Then
-                    If firstPara Then
-                        PrintLine(resultsFile, "<tr>")
-                    End If
-                    firstPara = True
-                    tmpStr = GetMsg(9228)
-                    PrintLine(resultsFile, "<td align=right>" & tmpStr & count308 & "</td><td>" & text308 & _
-                    "</td></tr>")
-                End If
-            End If
-            count307 = 0
-            text307 = ""
-            count308 = 0
-            text308 = ""
-            count339 = 0
-            text339 = ""
-            count341 = 0
-            text341 = ""
-            count310 = 0
-            text310 = ""
-            count343 = 0
-            text343 = ""
-
-            lastDay = logTime
-            currentDay = DatePart(DateInterval.DayOfYear, logTime)
-        End If
     Loop
     ' The last day has no following day change, so it is written after the loop.
     If (count307 > 0 Or count308 > 0 Or count339 > 0 Or _
