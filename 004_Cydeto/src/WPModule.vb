@@ -267,15 +267,15 @@ ERR_LABEL:
         Using process As New System.Diagnostics.Process
             process.StartInfo = proc
             process.Start()
-            process.WaitForExit()
             results = process.StandardOutput.ReadToEnd
+            process.WaitForExit()
         End Using
 
         ' A report is written only when the patcher output says an update happened. The report
         ' holds a timestamp, a line break and the output.
         If results.Contains("No update required") = False Then
             Dim reportPath As Object = System.IO.Path.Combine(GetAllUserAppDataK3000(), "K3WPUpdate.log")
-            Using sw As New System.IO.StreamWriter(System.IO.File.Open(reportPath, System.IO.FileMode.OpenOrCreate))
+            Using sw As New System.IO.StreamWriter(System.IO.File.Open(reportPath, System.IO.FileMode.Create))
                 sw.WriteLine(String.Format("{1}{0}{2}", Environment.NewLine, Date.Now.ToString("yyyyMMdd - HH:mm:ss"), results))
             End Using
         End If
@@ -571,6 +571,8 @@ ERR_LABEL:
 
             If KWPSavedOK = True Then WPDirty = False : Exit Sub
 
+        Else
+            Exit Sub
         End If
 
 Err_Label:
@@ -1336,7 +1338,7 @@ ERR_LABEL:
 
         bInWPCM = True
 
-        If Len(Word) < 1 Or WPEndSel <= 0 Then Exit Function
+        If Len(Word) < 1 Or WPEndSel <= 0 Then bInWPCM = False : Exit Function
 
         If gSpeakTypedWords Then
             SwitchSpeakerLanguage(gReadingLanguage, False)
@@ -1344,6 +1346,7 @@ ERR_LABEL:
         End If
 
         If NoActiveDocument() = True Then
+            bInWPCM = False
             Exit Function
         End If
 
