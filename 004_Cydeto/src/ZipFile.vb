@@ -353,7 +353,7 @@ L0:
         If Not InZipFile(strName, strZipName, strZipMember) Then Return FileLen(strName)
         Using archive As New Ionic.Zip.ZipFile(strZipName)
             For Each Entry In archive.Entries
-                If String.Compare(Entry.FileName, strZipMember, True) = 0 Then
+                If String.Compare(FixZipName(Entry.FileName), strZipMember, True) = 0 Then
                     Return Entry.UncompressedSize
                 End If
             Next
@@ -373,9 +373,9 @@ L0:
         Else
             Using archive As New Ionic.Zip.ZipFile(strZipName)
                 For Each Entry In archive.Entries
-                    If String.Compare(Entry.FileName, strZipMember, True) = 0 Then
+                    If String.Compare(FixZipName(Entry.FileName), strZipMember, True) = 0 Then
                         datBack = Entry.LastModified
-                        Exit For
+                        Return datBack.ToLongDateString & " " & Format(datBack, "Medium Time")
                     End If
                 Next
                 Return ""
@@ -393,7 +393,7 @@ L0:
         If Not InZipFile(strName, strZipName, strZipMember) Then Return GetAttr(strName)
         Using archive As New Ionic.Zip.ZipFile(strZipName)
             For Each Entry In archive.Entries
-                If String.Compare(Entry.FileName, strZipMember, True) = 0 Then
+                If String.Compare(FixZipName(Entry.FileName), strZipMember, True) = 0 Then
                     Return Entry.Attributes
                 End If
             Next
@@ -638,7 +638,7 @@ L0:     Assert(False, "CopyOneFile")
                     MoveOneFile = CopyToZip(strWorkFileName, strTo)
                     ZipSafeKill(strWorkFileName)
                 End If
-                ZipSafeKill(strFrom)
+                If MoveOneFile Then ZipSafeKill(strFrom)
             End If
         End If
         Exit Function
