@@ -132,6 +132,7 @@ Module ZoneEditor
             .ImageControlRemoveNoteAnnotations()
             .UpdateEditingDisabledCaption()
 
+            mblnAllZonesDeleted = False
             ZonesInit()
 
             ChangeGUIZoneEdit(True)
@@ -1995,11 +1996,11 @@ e_Exit:
                         End If
 
                         ' A word belongs to a zone when it lies inside it with a 25 pixel margin.
-                        ' The zone's left, top and bottom are scaled by dpiMultiplierInteger, and
-                        ' its right edge is always doubled. At 150 DPI the multiplier is 2, so a
+                        ' The zone's left, top, right and bottom are scaled by dpiMultiplierInteger.
+                        ' At 150 DPI the multiplier is 2, so a
                         ' zone with left 100 takes words whose left is at least 175.
                         If ((vWords(vi).vRect.left + textReductionAdjustment >= (Zones(zi).left * dpiMultiplierInteger)) And _
-                            (vWords(vi).vRect.right <= (Zones(zi).right * 2) + textReductionAdjustment) And _
+                            (vWords(vi).vRect.right <= (Zones(zi).right * dpiMultiplierInteger) + textReductionAdjustment) And _
                             (vWords(vi).vRect.top + textReductionAdjustment >= (Zones(zi).top * dpiMultiplierInteger)) And _
                             (vWords(vi).vRect.bottom <= ((Zones(zi).bottom * dpiMultiplierInteger) + textReductionAdjustment))) Then
 
