@@ -15,7 +15,7 @@ Module asrModule
   Sub ActivateASR()
     If Not myGrammar Is Nothing Then
       Dim result As Integer
-      result = myGrammar.Deactivate("Commands")
+      result = myGrammar.Activate((frmMDI.Handle.ToInt32), False, "Commands")
     End If
   End Sub
   Sub ActivateGrammar()
@@ -77,13 +77,13 @@ Module asrModule
 
   End Sub
   Sub EnableSpokenHelp(ByVal hWnd As Integer)
-    If gVoiceCommands Then
+    If gVoiceCommands And Not (myGrammar Is Nothing) Then
       Dim result As Integer
       result = myGrammar.Activate(hWnd, False, "HelpCommands")
     End If
   End Sub
   Sub DisableSpokenHelp()
-    If (gVoiceCommands) Then
+    If gVoiceCommands And Not (myGrammar Is Nothing) Then
       Dim result As Integer
       result = myGrammar.Deactivate("HelpCommands")
     End If
