@@ -213,17 +213,21 @@ Public Class clsImgCapTIO
 
     Public ReadOnly Property ScannerReady() As Boolean Implements IImgCapture.ScannerReady
         Get
-            ' Retry until the control answers without throwing; any exception is caught, so this
-            ' getter never fails and returns only a real ready state. If the control keeps
-            ' throwing, the loop never ends. Application.DoEvents keeps the UI thread pumping
+            ' Retry until the control answers without throwing, pausing briefly between attempts,
+            ' so the getter returns only a real ready state. If the control keeps throwing for
+            ' a second, the last exception is rethrown; InitScanner retries the getter until
+            ' ScannerTimeout. Application.DoEvents keeps the UI thread pumping
             ' messages while the device is busy, so other UI event handlers, including ones that
             ' use this adapter, can run inside this getter.
+            Dim waited As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
             While True
                 Try
                     ' Return inside Try exits the loop on the first call that succeeds.
                     Return ti.ScannerReady
                 Catch ex As Exception
+                    If waited.Elapsed.TotalSeconds >= 1 Then Throw
                     Application.DoEvents()
+                    Threading.Thread.Sleep(50)
                 End Try
             End While
         End Get
