@@ -198,7 +198,7 @@ HandleError:
             tKES.Copy(d.DALNELIOFile)
             EmbedAllImages(d.DALNELIOFile, tKES)
             idx = FirstPage + d.nPageOffset - 1
-            d.DALNELIOFile.Tag = SetPropValueInTag(d.DALNELIOFile.Tag, "PageNumberOffset", Str(idx))
+            tKES.Tag = SetPropValueInTag(tKES.Tag, "PageNumberOffset", Str(idx))
             tKES.SaveFile()
             'need to flush this guy out of the collection, or later operations will
             'fail on the same filename.  This could happen if the user selects a few
@@ -262,6 +262,10 @@ HandleError:
 
 LaunchCatch:
         Assert(False, "fileModule::SavePartialKesFiles()")
+        If Not d Is Nothing AndAlso Len(strSavedPath) > 0 Then
+            d.DALNELIOFile.TempFileName = strSavedTempFileName
+            d.DALNELIOFile.filename = strSavedPath
+        End If
         SavePartialKESFile = False
         ActivePointers()
     End Function
