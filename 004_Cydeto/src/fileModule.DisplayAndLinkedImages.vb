@@ -517,7 +517,7 @@ CleanupAndExit:
 
                                 'Relative paths: if the path starts with "./" or ".\" remove those characters;
                                 'a path that is not rooted is taken as relative to the folder of the file
-                                If strLinkDest.Substring(0, 2) = "./" Or strLinkDest.Substring(0, 2) = ".\" Then
+                                If strLinkDest.StartsWith("./") Or strLinkDest.StartsWith(".\") Then
                                     strLinkDest = strFullName & "\" & strLinkDest.Substring(2)
                                 Else
                                     If Not Path.IsPathRooted(strLinkDest) Then
@@ -642,7 +642,7 @@ InsertLinkedImagesError:
                 End If
 
                 'set Ole link with correct destination path
-                If strLinkDest.Substring(0, 2) = "./" Or strLinkDest.Substring(0, 2) = ".\" Then
+                If strLinkDest.StartsWith("./") Or strLinkDest.StartsWith(".\") Then
                     strLinkSrc = strFullName & "\" & strLinkDest.Substring(2)
                 Else
                     If Not Path.IsPathRooted(strLinkDest) Then

@@ -138,14 +138,14 @@ Err_Handler:
         For i = 1 To nCount
             objBookMark = objFromBookMarks.Item(i)
             strFileName = objBookMark.Destination
-            ' Deduplication is by destination name. A name already in the target, or an empty one,
-            ' adds no image and no bookmark.
+            ' Deduplication is by destination name. A name already in the target adds no image
+            ' but still gets a bookmark. An empty one adds no image and no bookmark.
             nImageIndex = objToFile.GetNamedImageIndex(strFileName)
-            If nImageIndex < 0 AndAlso strFileName.Length > 0 Then
-                ' The image has not yet been added to the new file
+            If strFileName.Length > 0 Then
+                ' The image may not yet have been added to the new file
                 ' The image may be in a different order on the page from the bookmark
 
-                If strFileName.Substring(0, 2) = "./" Or strFileName.Substring(0, 2) = ".\" Then
+                If strFileName.StartsWith("./") Or strFileName.StartsWith(".\") Then
                     ' For example, "./fig1.jpg" becomes strDir & "\fig1.jpg".
                     strName = strDir & "\" & strFileName.Substring(2)
                 ElseIf Not Path.IsPathRooted(strFileName) Then
@@ -156,7 +156,7 @@ Err_Handler:
 
                 ' The image is registered under the unresolved destination name, so later
                 ' GetNamedImageIndex lookups of the same name find it.
-                If AddImageAsNamedImage(objToFile, strFileName, strName) = True Then
+                If nImageIndex >= 0 OrElse AddImageAsNamedImage(objToFile, strFileName, strName) = True Then
                     ' succeed, add a bookmark
                     objNewBookMark = objToBookMarks.Add()
                     objPage = objBookMark.PAGE
@@ -184,9 +184,10 @@ Err_Handler:
         Dim sCompressedPath As String = ""
         ' JPEG is judged by the name's extension only, not by the file content.
         Dim bJPEG As Boolean = ZipFile.ExtensionIs(sImageName, "jpg")
+        Dim imgFromFile As Bitmap = Nothing
         Try
             ' Make a DPI-normalized image.
-            Dim imgFromFile As Bitmap = Bitmap.FromFile(sImagePath)
+            imgFromFile = Bitmap.FromFile(sImagePath)
             ' A .jpg at 96 dpi or less is added unchanged. Anything else is re-encoded as JPEG.
             If imgFromFile.HorizontalResolution > 96 Or imgFromFile.VerticalResolution > 96 Or bJPEG = False Then
                 Try
@@ -224,10 +225,11 @@ Err_Handler:
             Else
                 objFile.AddNamedImage(sImageName, sImagePath)
             End If
-            imgFromFile.Dispose()
         Catch ex As Exception
             ' False means no image was added, and the caller then adds no bookmark.
             Return False
+        Finally
+            If imgFromFile IsNot Nothing Then imgFromFile.Dispose()
         End Try
         Return True
     End Function
@@ -278,8 +280,9 @@ Err_Handler:
 
     ' ****************************************************************
     Private Function OPFIsNIMAS(ByVal sFileName As String) As Boolean
+        Dim reader As StreamReader = Nothing
         Try
-            Dim reader As New StreamReader(sFileName)
+            reader = New StreamReader(sFileName)
             Dim xmlIn As New Xml.XmlTextReader(reader)
             ' External DTDs and entities are not fetched while loading.
             xmlIn.XmlResolver = Nothing  ' disable the default behavior
@@ -324,6 +327,8 @@ Err_Handler:
             Next
         Catch Ex As Exception
             O.Assert(False, "Failure in OPFIsNIMAS - " & Ex.Message)
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
         ' Reached with no dc:Format and no .smil item, or after a load failure. Both cases count
