@@ -298,6 +298,7 @@ HandleErr:
         ' A read-only flag left from an earlier open must not carry into the new document.
         OpenAsReadOnly = False
         nNew = NewTextFile()
+        If nNew = 0 Then Exit Sub
         formDoc = Document(nNew)
         With formDoc
             .SetCaption(GetMsg(1386)) 'New Text
