@@ -200,6 +200,9 @@ Partial Module fileModule
                 ' *** restore and display bibliography notes
                 If Not .bibliographyData.LoadDataFromFile(strExt) Then
                     DoCloseBibliographyNotes()
+                    If bAlreadyWaiting = False Then
+                        ActivePointers()
+                    End If
                     Exit Function
                 End If
                 .SetBibliographyNoteFromData()
