@@ -85,7 +85,7 @@ SearchError:
             Dim strDirs As String() = GetSortedFoldersFromZipFile(strZIPFldr + "\", strFilter)
             If UBound(strDirs) = 1 Then
                 strResult = "\" + strDirs(1)
-                strFiles = GetSortedFilesFromZipFile(strResult + "\", 1, strFilter)
+                strFiles = GetSortedFilesFromZipFile(strZIPFldr + strResult + "\", 1, strFilter)
             End If
         End If
 
@@ -179,6 +179,7 @@ ConvertError:
         If Not DocumentTagIsValid(DocIndex) Then 'user switched to another doc while we were trying to convert this one so get out
             msg = GetMsg(1383) 'Cannot open the active image in the conversion process.
             DALNELIOBox(msg, "NADANADA", 0, -1, False, 0)
+            If FileExists(strFile) Then SafeKill(strFile)
             Exit Function
         End If
 
@@ -334,8 +335,7 @@ ErrorHandler:
         End With
 
         Dim frmChild As frmChildDoc
-        If frm.ShowDialog = DialogResult.OK Then
-            OpenFileFromNetLibrary(frm.FileName, frm.UserName, frm.bReadOnly, False, False)
+        If frm.ShowDialog = DialogResult.OK AndAlso OpenFileFromNetLibrary(frm.FileName, frm.UserName, frm.bReadOnly, False, False) Then
 
             frmChild = Document(ActiveDocumentTag)
 
@@ -344,6 +344,7 @@ ErrorHandler:
             KWSLogDataPoint(KWSDataPointID.OpenFromUniLibrary, "\\UNINETPATH" & frm.FileName)
             frmChild = Nothing
         End If
+        frm.Dispose()
         Exit Sub
 
 ErrorHandler:
@@ -565,6 +566,7 @@ ErrorHandler:
         ' Save current file to a path on the University's file server.
         Dim iActiveDocIndex As Short
         Dim strSaveAsFileName As String = ""
+        Dim strStagingFolder As String = ""
         Dim strPathToSave As String
         Dim strStudentName As String
 
@@ -610,12 +612,16 @@ ErrorHandler:
                 ' The document is staged in a new temp folder under its current file name, so the
                 ' later loop can upload the whole folder.
                 strSaveAsFileName = CreateTempFolder("DALNELIOUniNet")
+                strStagingFolder = strSaveAsFileName
                 strSaveAsFileName = Path.Combine(strSaveAsFileName, strStudentName)
             End If
         End If
 
         ' This call to SaveFileAs will use temporary directory created above
-        If SaveFileAs(iActiveDocIndex, strSaveAsFileName, False, UNINETPATHHACK, True) <> 1 Then Return False
+        If SaveFileAs(iActiveDocIndex, strSaveAsFileName, False, UNINETPATHHACK, True) <> 1 Then
+            If strStagingFolder <> "" AndAlso DirExists(strStagingFolder) Then My.Computer.FileSystem.DeleteDirectory(strStagingFolder, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+            Return False
+        End If
 
         ' Every file in the staging folder is uploaded, not just the document, so anything
         ' SaveFileAs wrote beside it goes too. Each uploaded file becomes strFormFile in turn, so

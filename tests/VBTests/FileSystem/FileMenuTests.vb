@@ -296,6 +296,17 @@ Namespace FileSystem
             Imaging.ImgControlPrintCommand(1S, False, False, 1, 1, 2S, True, Nothing, True)
             Assert.True(Imaging.ImageEndPrintHandler())
         End Sub
+
+        <Fact>
+        Public Sub BookArchiveWithItsPackageInASubfolderFindsThePackage()
+            Dim book = ProgramState.UserFile("story.bks")
+            Using zip = IO.Compression.ZipFile.Open(book, IO.Compression.ZipArchiveMode.Create)
+                Using w As New StreamWriter(zip.CreateEntry("OEBPS/story.opf").Open())
+                    w.Write("<package/>")
+                End Using
+            End Using
+            Assert.EndsWith("\OEBPS\story.opf", fileModule.FindOPFPath(book))
+        End Sub
     End Class
 
 End Namespace
