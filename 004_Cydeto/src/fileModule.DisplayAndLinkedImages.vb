@@ -162,6 +162,7 @@ AddFileError:
         If bDeleteTemporary Then
             SafeKill(FileName)
         End If
+        GoTo CleanupAndExit
 
     End Function
 
@@ -360,7 +361,7 @@ CleanupAndExit:
         DisplayRTFText = False
         ExitReading()
 
-        Dim TextFile As String
+        Dim TextFile As String = ""
         Dim currentTextBox As AxATX45Lib.AxATX45
 
         With Document(Index)
@@ -421,6 +422,7 @@ CleanupAndExit:
         ' Runs on both success and failure, so a temporary input file is deleted whenever
         ' bDeleteTemporary is set.
         If bDeleteTemporary Then SafeKill(strFile)
+        If TextFile <> "" Then SafeKill(TextFile)
 
     End Function
 
@@ -527,6 +529,7 @@ CleanupAndExit:
                             End If
 
                             If strLinkDest.Length > 0 AndAlso FileExists(strLinkDest) Then
+                                Dim strNamedImage As String = If(bIsTempImage, strLinkDest, "")
                                 strLinkDest = ConvertToJPGIfNeeded(strLinkDest, bNewImage, False)
                                 If bIsTempImage = False Then bIsTempImage = bNewImage
                                 'Insert link pic
@@ -543,13 +546,14 @@ CleanupAndExit:
                                 .TextBox.OleObject = "atxpic:" & strLinkDest
                                 If Err.Number <> 0 Then
                                     strLinkDest = ConvertToJPGIfNeeded(strLinkDest, bNewImage, True)
-                                    bIsTempImage = True
+                                    If bNewImage Then bIsTempImage = True
                                     .TextBox.SelLength = 0
                                     .TextBox.SelStart = OleLink.Position + nOtherObjs
                                     Err.Clear()
                                     On Error GoTo InsertLinkedImagesError
                                     .TextBox.OleObject = "atxpic:" & strLinkDest
                                 End If
+                                On Error GoTo InsertLinkedImagesError
 
                                 'associate OleLink to ExtObj
                                 .TextBox.SelLength = 0
@@ -568,6 +572,9 @@ CleanupAndExit:
 
                                 If bIsTempImage Then
                                     SafeKill(strLinkDest)
+                                End If
+                                If strNamedImage <> "" AndAlso strNamedImage <> strLinkDest Then
+                                    SafeKill(strNamedImage)
                                 End If
 
                             End If
@@ -674,8 +681,9 @@ SaveDAISYLinkedImagesError:
 
 
     ''' <summary>
-    ''' Returns the input path unchanged, with bNewImage False, in three cases: the path is empty,
-    ''' it already has a jpg extension and bForce is False, or it cannot be loaded as an image.
+    ''' Returns the input path unchanged, with bNewImage False, in four cases: the path is empty,
+    ''' it already has a jpg extension and bForce is False, it cannot be loaded as an image, or
+    ''' the JPEG copy cannot be saved.
     ''' Otherwise it returns a JPEG path in the temp folder and sets bNewImage to True.
     ''' </summary>
     Private Function ConvertToJPGIfNeeded(ByVal strImagePath As String, ByRef bNewImage As Boolean, ByVal bForce As Boolean) As String
@@ -704,7 +712,8 @@ SaveDAISYLinkedImagesError:
                 strSaveImagePath = System.IO.Path.Combine(System.IO.Path.GetTempPath, strFileName)
                 SaveCompressedJPEG(bitm, strSaveImagePath)
             Catch ex1 As Exception
-
+                bitm.Dispose()
+                Return strImagePath
             End Try
             bitm.Dispose()
         Catch ex2 As Exception
@@ -785,7 +794,7 @@ SaveDAISYLinkedImagesError:
 
                 .TextBox.SelLength = 0
                 ' Moves the caret past the selected object so the next search starts after it.
-                .TextBox.SelStart = .TextBox.SelStart + 2
+                .TextBox.SelStart = .TextBox.SelStart + 1
 
                 currentOleStartLoc = .TextBox.CurPar
                 objExtStartPos = .TextBox.CurChar

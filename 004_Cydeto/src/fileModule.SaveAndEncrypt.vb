@@ -37,7 +37,7 @@ Partial Module fileModule
                     .TextBox.SelText = "" 'this is a Welnemex image. Do not remove
                 Else
                     .TextBox.SelLength = 0
-                    .TextBox.SelStart = .TextBox.SelStart + 2 'slide past linked picture link.
+                    .TextBox.SelStart = .TextBox.SelStart + 1 'slide past linked picture link.
                     par = .TextBox.CurPar
                     chr = .TextBox.CurChar
                 End If
