@@ -349,7 +349,7 @@ DoSaveAs:
                 If Not FileS Like "*.kes" Then
                     'Copy protect and PW protect security is incompatible with some file types
                     If Not IsCopyAllowed(Index) Then
-                        DALNELIOBox("This file is copy protected. It can be saved only in KES format.", 0, 48, -1, False, 0)
+                        DALNELIOBox("This file is copy protected. It can be saved only in KES format.", "", 0, 48, False, 0)
                         ActivePointers()
                         SaveFile = 2 ' cannot save this file
                         Exit Function
@@ -545,8 +545,9 @@ PROC_ERR:
                         Return True
                     Else
 PROC_ERR2:
-                        On Error GoTo PROC_ERR
                         Assert(False, "EncryptSaveFile: OLE Structured Storage error " & Err.Number)
+                        On Error GoTo -1
+                        On Error GoTo PROC_ERR
                         ' failed SaveFile. Must fix the error and try again.
                         'must reread the original files before using either to write the next changes
                         ' try three time before quitting. Stop before deleting the TMP file, so the user can recover it. 
