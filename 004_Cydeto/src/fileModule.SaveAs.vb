@@ -17,6 +17,8 @@ Imports NativeHelpers
 
 Partial Module fileModule
 
+    Private bTextSaveDeclined As Boolean
+
     ''' <summary>
     ''' Returns 1 when saved, 2 when refused, cancelled or failed, and 0 for content files. FileName
     ''' and FilePath are ByRef, so a name picked in the dialog is passed back to the caller.
@@ -29,6 +31,7 @@ Partial Module fileModule
         Dim TheStyle, TheTitle As Integer
         Dim bMuteVoice As Boolean
         Dim msgKey As Short
+        Dim bMadeReadOnly As Boolean
 
         ' Errors are ignored through the checks below. Error trapping only starts just before the
         ' save itself.
@@ -117,6 +120,7 @@ Partial Module fileModule
 
         ' Save file.
         On Error GoTo SaveFileAs_Error
+        bTextSaveDeclined = False
         With captureModule.Document(Index)
             ' The caption is read before saving because the KES and text paths change it. This
             ' keeps the old name on the left of the "old -> new" log entries.
@@ -133,6 +137,7 @@ Partial Module fileModule
                 ' their caption gets a read-only suffix.
                 If (InStr(FileName, GetMsg(1504)) <> 0) Or (InStr(FileName, GetMsg(1505)) <> 0) Then
                     .FileReadOnly = True
+                    bMadeReadOnly = True
                     SetAttr(FileName, vbReadOnly)
                     .SetCaption(.GetMyCaptionName & GetMsg(1202))
                 End If
@@ -158,12 +163,18 @@ Partial Module fileModule
                     My.Computer.FileSystem.CreateDirectory(aTempFolder)
                     Dim aDaisyName As String = System.IO.Path.GetFileNameWithoutExtension(FileName) & ".opf"
                     Call StampFileVersion(Index)
-                    If Not SaveAsDAISYFile(aTempFolder & aDaisyName, Index) Then GoTo SaveFileAs_Error
+                    If Not SaveAsDAISYFile(aTempFolder & aDaisyName, Index) Then
+                        SafeFolderKill(aTempFolder, True)
+                        GoTo SaveFileAs_Error
+                    End If
 
                     ' The old target is deleted so the zip is built fresh instead of being added
                     ' to an existing archive.
                     SafeKill(FileName)
-                    If Not ZipFile.ZipAll(FileName, aTempFolder) Then GoTo SaveFileAs_Error
+                    If Not ZipFile.ZipAll(FileName, aTempFolder) Then
+                        SafeFolderKill(aTempFolder, True)
+                        GoTo SaveFileAs_Error
+                    End If
 
                     SafeFolderKill(aTempFolder, True)
 
@@ -224,12 +235,19 @@ Partial Module fileModule
                 Return 2
             End If
 
+            If bTextSaveDeclined Then
+                bTextSaveDeclined = False
+                Call ClearStatusDisplay()
+                Call ActivePointers()
+                Return 2
+            End If
+
             ' The file is already written at this point, so errors during UI and list cleanup do
             ' not report a save failure.
             On Error Resume Next
 
-            .FileReadOnly = False
-            .DocEditingEnabled = True
+            .FileReadOnly = bMadeReadOnly
+            .DocEditingEnabled = Not bMadeReadOnly
             .UpdateEditingDisabledCaption()
             Call ChangeGUIEditing(Index)
 
@@ -299,7 +317,10 @@ SaveFileAs_Error:
                     .filename = FileName
                     TmpFileName = .TempFileName
                     .TempFileName = ""
-                    If Not EncryptSaveFile(Index) Then GoTo SaveAsDALNELIOFile_Error
+                    If Not EncryptSaveFile(Index) Then
+                        .TempFileName = TmpFileName
+                        GoTo SaveAsDALNELIOFile_Error
+                    End If
                     .TempFileName = TmpFileName
                 End With
 
@@ -459,6 +480,7 @@ SaveAsDAISYFile_Error:
                 If (.bIsUntitled And .ContainsImages(.CurrentSection.Pages)) Then
                     varModule.msgRet = DALNELIOBox(GetMsg(1373), "", MsgBoxStyle.YesNo, MsgBoxStyle.Exclamation, False, 0)
                     If varModule.msgRet <> MsgBoxResult.Yes Then
+                        bTextSaveDeclined = True
                         Exit Sub
                     End If
                 End If

@@ -307,6 +307,17 @@ Namespace FileSystem
             End Using
             Assert.EndsWith("\OEBPS\story.opf", fileModule.FindOPFPath(book))
         End Sub
+
+        <Fact>
+        Public Sub SavingIntoTheDraftTemplatesFolderLeavesTheDocumentReadOnly()
+            ProgramState.MainWindow()
+            Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("plan.txt", "A plan.")), frmChildDoc)
+            Dim folder = ProgramState.UserFile(LocaleModule.GetMsg(1504))
+            Directory.CreateDirectory(folder)
+            Assert.Equal(1, fileModule.SaveFileAs(doc.Tag, Path.Combine(folder, "Plan.kes"), True))
+            Assert.True(doc.FileReadOnly)
+            Assert.False(doc.DocEditingEnabled)
+        End Sub
     End Class
 
 End Namespace
