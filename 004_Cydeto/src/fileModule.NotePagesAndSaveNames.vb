@@ -186,7 +186,7 @@ errorHandler:
 
 errorHandler:
         ' No assert is raised while TextBox1 is hidden.
-        If Not Document(Index).TextBox1.Visible Then 'sounds have their own dummy document - do not assert
+        If Document(Index).TextBox1.Visible Then 'sounds have their own dummy document - do not assert
             Assert(CBool(0), "DeleteNotePage")
         End If
         Resume Next
