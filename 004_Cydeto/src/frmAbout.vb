@@ -74,7 +74,7 @@ PROC_ERR:
 					lblAbout1.Text = lblAbout1.Text & GetMsg(1553) 'WebLic
 				End If
 			Else
-                lblAbout1.Text = GetMsg(5519) & GetMsg(5177) 'Welnemex 3000®
+                If gProductLanguage = 9 Then lblAbout1.Text = GetMsg(5519) & GetMsg(5177) 'Welnemex 3000®
 			End If
 		End If
 		
