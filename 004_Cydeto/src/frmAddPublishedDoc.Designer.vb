@@ -339,7 +339,7 @@ Partial Class frmAddPublishedDoc
         'cmdHelp
         '
         Me.cmdHelp.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cmdHelp.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.cmdHelp.DialogResult = System.Windows.Forms.DialogResult.None
         Me.cmdHelp.Location = New System.Drawing.Point(652, 344)
         Me.cmdHelp.Name = "cmdHelp"
         Me.cmdHelp.Size = New System.Drawing.Size(114, 33)
