@@ -35,6 +35,7 @@ Public Class frmAddPublishedDoc
         dtpBefore.Enabled = False
 
         cmdClear.Enabled = False
+        cmdSearch.Enabled = True
 
     End Sub
 
@@ -66,7 +67,7 @@ Public Class frmAddPublishedDoc
     End Sub
 
     Dim curSize As Size
-    Dim fileDocDict As List(Of KWSDocInfo)
+    Dim fileDocDict As New List(Of KWSDocInfo)
     Dim curURL As String
     Dim search_applied As Boolean
     Dim searchByTag As Boolean
@@ -454,6 +455,13 @@ Public Class frmAddPublishedDoc
         Dim Δh As Integer
         Dim deltaYPos As Integer
 
+        ' The first call, from the designer's ClientSize, only records the size: nothing has been
+        ' laid out against an earlier one.
+        If curSize.IsEmpty Then
+            curSize = Me.Size
+            Exit Sub
+        End If
+
         Δh = Me.Size.Height - curSize.Height
         Δw = Me.Size.Width - curSize.Width
         If Δh = 0 And Δw = 0 Then Exit Sub ' maximize goes through 1 extra Leave venter
@@ -660,6 +668,7 @@ Public Class frmAddPublishedDoc
             tbTags.Clear()
             tbTags.ReadOnly = False
             cbTags.Enabled = True
+            cbTags.Items.Clear()
             ' The combo is filled from the tags of the documents listed at the moment Tags is
             ' picked.
             For i As Integer = 0 To dgvFileView.RowCount - 1
