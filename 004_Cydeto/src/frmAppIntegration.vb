@@ -307,7 +307,7 @@ ConnectionError:
         Controls.Add(sock)
 
         ' put the control in the array of Winsocks
-        ReDim Preserve arrWinSock1(index)
+        If UBound(arrWinSock1) < index Then ReDim Preserve arrWinSock1(index)
         arrWinSock1(index) = sock
 
         AddHandler sock.CloseEvent, AddressOf Winsock1_CloseEvent
@@ -438,6 +438,7 @@ DataArrivalError:
                     If Not cSep > 0 Then
                         Assert(False, "MozDoCommand: t missing length")
                         cTextLen = 0
+                        GoTo cmdLenErr
                     Else
                         On Error GoTo BadTextLen
                         cTextLen = CInt(Int(Val(Mid(strCommand, iStart + 1, cSep - iStart - 1))))
