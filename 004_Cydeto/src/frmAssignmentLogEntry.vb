@@ -148,13 +148,15 @@ Public Class frmAssignmentLogEntry
                 sortByDateList.Sort()
 
                 Dim j As Integer
+                Dim shownLogs As New List(Of Integer)
 
-                ' Each sorted time is matched back to the first log carrying it, and after the
-                ' inner loop j holds that log's index.
+                ' Each sorted time is matched back to the first log carrying it that is not yet
+                ' shown, and after the inner loop j holds that log's index.
                 For k = 0 To sortByDateList.Count - 1
                     For j = 0 To sortByDateList.Count - 1
-                        If sortByDateList(k) = mySamplesLogs(j).CreatedTime Then Exit For
+                        If sortByDateList(k) = mySamplesLogs(j).CreatedTime AndAlso Not shownLogs.Contains(j) Then Exit For
                     Next
+                    shownLogs.Add(j)
 
                     ' Only entries whose author is inputSID show the student name in regular type;
                     ' every other author is shown under creatAuthorName in bold.
