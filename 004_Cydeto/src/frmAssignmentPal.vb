@@ -201,12 +201,12 @@ Partial Public Class frmAssignmentPal
                     strTempFile = GetTempXMLFileName()
                     Document(ig).MarkDirty()
                     SaveHighlightsAsXML(strTempFile, ig)
-                    Document(ig).MarkClean()
                     strMarkupFile = RemoveUniLibPrefix(Document(ig).ULMarkupFileName)
                     DirToCreate = IO.Path.GetDirectoryName(strMarkupFile)
                     ' The folder is created first so that PutFile has a target directory.
                     UniLibAccessor.CreateDirectory(DirToCreate)
                     If UniLibAccessor.PutFile(strTempFile, strMarkupFile) Then
+                        Document(ig).MarkClean()
                         ' On a failed upload the temp file is kept and not deleted.
                         SafeKill(strTempFile)
                     Else
@@ -530,7 +530,7 @@ Partial Public Class frmAssignmentPal
 
     End Function
 
-    Private Sub JustSaveInProgress()
+    Private Function JustSaveInProgress() As Short
 
         Dim i As Short
 
@@ -542,8 +542,9 @@ Partial Public Class frmAssignmentPal
         If i = -1 Then
             DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSaveFail), "NADANADA", 0)
         End If
+        Return i
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Values of -100, -200 or -300 with a response doc index set match no branch below, so nothing
@@ -571,9 +572,9 @@ Partial Public Class frmAssignmentPal
     End Sub
 
     ''' <summary>
-    ''' Cancel keeps the assignment open, No closes it without saving, and with no assignment state
-    ''' the answer stays Ok and it closes at once. The answer is returned so callers can abort their
-    ''' own close.
+    ''' Cancel keeps the assignment open, as does Yes when the save fails (the answer then becomes
+    ''' Cancel). No closes it without saving, and with no assignment state the answer stays Ok and
+    ''' it closes at once. The answer is returned so callers can abort their own close.
     ''' </summary>
     Public Function DoDone(Optional ByVal bAlsoCloseOutAssignment As Boolean = True) As MsgBoxResult
         Dim ans As MsgBoxResult = MsgBoxResult.Ok
@@ -589,7 +590,10 @@ Partial Public Class frmAssignmentPal
                 ' This is set for any answer, including Cancel.
                 gKWSAskedAlready = True
                 If ans = MsgBoxResult.Yes Then
-                    JustSaveInProgress()
+                    If JustSaveInProgress() = -1 Then
+                        ' Keep the assignment open so the unsaved work is not discarded.
+                        ans = MsgBoxResult.Cancel
+                    End If
                 End If
             End If
         End If
