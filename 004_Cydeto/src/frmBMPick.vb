@@ -14,6 +14,8 @@ Public Class frmBMPick
     ' cached bookmarks from PDF
     Public arrCachedMarks() As PDFBookMarks.BookMarkInfo
     Private lowIdx As Short
+    ' cached index of each listed bookmark, in list order
+    Private listIdx As New System.Collections.Generic.List(Of Short)
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' With nothing selected, DialogResult is left unset, so the dialog stays open.
@@ -21,7 +23,7 @@ Public Class frmBMPick
             ttsModule.DALNELIOBox(LocaleModule.GetMsg(10363), "NADANADA", 0, -1, False, 0)
             lbBookMark.Focus()
         Else
-            selPage = arrCachedMarks(lowIdx + lbBookMark.SelectedIndex).pageNumber
+            selPage = arrCachedMarks(listIdx(lbBookMark.SelectedIndex)).pageNumber
             DialogResult = Windows.Forms.DialogResult.OK
         End If
 
@@ -52,6 +54,7 @@ Public Class frmBMPick
                 If arrCachedMarks(X).pageNumber >= lowPage Then
                     If arrCachedMarks(X).pageNumber <= highPage Then
                         lbBookMark.Items.Add(arrCachedMarks(X).description)
+                        listIdx.Add(X)
                         If lowIdx = -1 Then lowIdx = X
                     End If
                 End If

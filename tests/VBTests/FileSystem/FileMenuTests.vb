@@ -318,6 +318,22 @@ Namespace FileSystem
             Assert.True(doc.FileReadOnly)
             Assert.False(doc.DocEditingEnabled)
         End Sub
+
+        ''' <summary>A PDF's page range taken from its bookmarks (frmBMPick) gives the page of the bookmark
+        ''' picked, also when a bookmark too deep to be listed comes before it.</summary>
+        <Fact>
+        Public Sub BookmarkPickedForThePageRangeGivesItsPage()
+            ProgramState.MainWindow()
+            Dim mark = Function(text As String, level As Integer, page As Integer) New DALNELIO.PDFBookMarks.BookMarkInfo With {.description = text, .level = level, .pageNumber = page}
+            Using pick As New frmBMPick With {.frmPage = 1, .toPage = 3, .arrCachedMarks = {mark("Part 1", 1, 1), mark("Part 1 note", 6, 2), mark("Part 2", 1, 3)}}
+                ProgramState.WhenShown(Of frmBMPick)(Sub(f)
+                                                         f.lbBookMark.SelectedIndex = 1 ' Part 2
+                                                         f.cmdOK.PerformClick()
+                                                     End Sub)
+                Assert.Equal(DialogResult.OK, pick.ShowDialog())
+                Assert.Equal(3S, pick.selPage)
+            End Using
+        End Sub
     End Class
 
 End Namespace
