@@ -210,9 +210,13 @@ Public Class frmBibliographyEntryDetail
         If Not Me._sourceDetail.Equals(Me._workingDetail) Then
             Dim result As Integer = DALNELIOBox(GetMsg(10574), String.Empty, 4, 32, False, 0)
             If result = vbYes Then
-                ' The OK handler validates and copies to the source. The close itself is not
-                ' cancelled here.
+                ' The OK handler validates and copies to the source. The close is cancelled
+                ' when validation fails.
                 Me._okButton_Click(Me, EventArgs.Empty)
+                If Me.DialogResult <> System.Windows.Forms.DialogResult.OK Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 
@@ -305,6 +309,7 @@ Public Class frmBibliographyEntryDetail
             g.FillRectangle(Brushes.White, e.Bounds)
             Dim borderPen As New Pen(Brushes.DarkGray, 2)
             g.DrawRectangle(borderPen, tabRect.X + 1, tabRect.Y + 1, tabRect.Width - 1, tabRect.Height - 1)
+            borderPen.Dispose()
             itemFont = New Font(e.Font.FontFamily, 9, FontStyle.Bold, GraphicsUnit.Pixel)
         Else
 
@@ -331,7 +336,9 @@ Public Class frmBibliographyEntryDetail
         sf.LineAlignment = StringAlignment.Center
 
         'Draw text
-        g.DrawString(Me._resourceTabControl.TabPages(e.Index).Text, itemFont, dBrush, tabRect, New StringFormat(sf))
+        g.DrawString(Me._resourceTabControl.TabPages(e.Index).Text, itemFont, dBrush, tabRect, sf)
+        itemFont.Dispose()
+        dBrush.Dispose()
 
         'Dispose of string format
         sf.Dispose()
@@ -373,10 +380,16 @@ Public Class frmBibliographyEntryDetail
         Me._workingDetail.MaxAllowedContainers = Me._supportedFormats(CType(Me._formatComboBox.SelectedItem, BibliographyEntry.BibliographyFormatType)).MaxContainers
         ' Shows or hides the add page depending on the container count against the new format's
         ' maximum.
-        If Me._resourceTabControl.TabPages.Count < Me._workingDetail.MaxAllowedContainers Then
+        Dim containerCount As Integer = Me._resourceTabControl.TabPages.Count
+        If Me._resourceTabControl.TabPages.Contains(Me._addContainerTabPage) Then
+            containerCount -= 1
+        End If
+        If containerCount < Me._workingDetail.MaxAllowedContainers Then
             'Add the "Add....+" tabpage so user can add a new container
-            Me._resourceTabControl.TabPages.Add(Me._addContainerTabPage)
-        ElseIf Me._resourceTabControl.TabPages.Count >= Me._workingDetail.MaxAllowedContainers Then
+            If Not Me._resourceTabControl.TabPages.Contains(Me._addContainerTabPage) Then
+                Me._resourceTabControl.TabPages.Add(Me._addContainerTabPage)
+            End If
+        ElseIf containerCount >= Me._workingDetail.MaxAllowedContainers Then
             'Remove the "Add....+" tabpage so that no more may be added
             Me._resourceTabControl.TabPages.Remove(Me._addContainerTabPage)
             'If there are any existing tabs, over the current maximum, notify user that they will be deleted by another deliberate action.
