@@ -702,7 +702,7 @@ Partial Friend Class frmBubbleHelp
 
 		If imageWidth > mainHelp.Width Then
 			'  Widen the bubble to accommodate the wide image.
-			mainHelp.DocWidth = imageWidth
+			mainHelp.DocWidth = imageWidth * gTwipsPerPixel
 			mainHelp.Width = imageWidth + WIDTHFUDGE
 			mainHelp.Height = mainHelp.Height + WIDTHFUDGE
 			choiceFrame.Width = mainHelp.Width
@@ -1273,7 +1273,7 @@ Partial Friend Class frmBubbleHelp
 			'  Finally set the unit window region to the boundary of this round rect plus tail poly
 			If doSetRgn Then result = SetWindowRgn(Me.Handle.ToInt32, rgn1, True)
 
-			Call DeleteObject(rgn1)
+			If Not doSetRgn OrElse result = 0 Then Call DeleteObject(rgn1)
 		Else
 			' The cloud box extends 15 px beyond the rounded rectangle on every side, so the cups
 			' stick out around the text area.
@@ -1473,7 +1473,7 @@ Partial Friend Class frmBubbleHelp
 			End If
 
 			Call DeleteObject(rgn2)
-			Call DeleteObject(rgn1)
+			If Not doSetRgn OrElse result = 0 Then Call DeleteObject(rgn1)
 		End If
 
 		' Release the handle we got above.
@@ -1587,6 +1587,7 @@ Partial Friend Class frmBubbleHelp
 			' Right with no match, or with match 0, links the row to the right item on the same
 			' row.
 			If KeyCode = System.Windows.Forms.Keys.Right And matchRHSHit <= 0 Then
+				matchRHSHighlight(matchRHSHit, saveMatchRHSColor)
 				matchRHSHit = currMatchLine
 				matchRHSHighlight(matchRHSHit, System.Drawing.Color.Red)
 				matchAnswers(currMatchLine) = matchRHSHit
@@ -1834,7 +1835,7 @@ L0:
 
 	Private Sub optionCaption_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles _OptionCaption_0.KeyDown
 		Dim KeyCode As System.Windows.Forms.Keys = eventArgs.KeyCode
-		Dim Shift As Short = eventArgs.Shift
+		Dim Shift As Short = CShort(eventArgs.KeyData \ &H10000)
 		generic_KeyDown(CShort(KeyCode), Shift)
 	End Sub
 
@@ -1909,7 +1910,7 @@ L0:
 	Private Sub TextAnswer_KeyPressEvent(ByVal sender As Object, ByVal e As AxATX45Lib._DATX45Events_KeyPressEvent) Handles TextAnswer.KeyPressEvent
 		If bblNote.questFlag = 3 Then
 			With TextAnswer
-				.DocWidth = (.DocWidth * 100)
+				.DocWidth = (mainHelp.DocWidth * 100)
 			End With
 		Else
 			TextAnswer.DocWidth = 6000
