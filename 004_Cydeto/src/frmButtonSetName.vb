@@ -172,10 +172,12 @@ Public Class frmButtonSetName
         Handles btnDelete.Click
 
         Dim strPathName As String = ModernToolbarSet.GetPathFromToolButtonSetName(cbxNames.Text, True, False)
-        ' Any delete failure is ignored, so the server mark and list reload still run.
+        ' A delete failure is reported, and the server mark and list reload are then skipped.
         Try
             System.IO.File.Delete(strPathName)
         Catch ex As Exception
+            DALNELIOBox(ex.Message, "", 0, 64, False, Me.Handle.ToInt32())
+            Return
         End Try
         ModernToolbarSet.MarkDeletedToolButtonSetForServer(cbxNames.Text)
         LoadButtonSetList()
