@@ -260,9 +260,8 @@ Partial Friend Class frmChildDoc
                         Else
                             s = conMap.noteAt(gOutlinePrevPar)
                             If Nothing IsNot s AndAlso s.Note.Visible Then
-                                ' For notes the test is a strict greater-than, where topics use
-                                ' greater-or-equal.
-                                If tb.CurPar > s.Note.ParNumber + s.Note.ParTotal Then
+                                ' For notes the test is greater-or-equal, as for topics.
+                                If tb.CurPar >= s.Note.ParNumber + s.Note.ParTotal Then
                                     tb.SelStart = lOldStart
                                     tb.SelToPar = s.Note.ParNumber + s.Note.ParTotal - 1
                                     tb.SelToChar = CPMAX
