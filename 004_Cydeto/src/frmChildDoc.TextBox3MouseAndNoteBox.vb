@@ -599,17 +599,13 @@ Partial Friend Class frmChildDoc
                         .CurPar = gColnotePrevPar
                         .CurChar = gColnotePrevChar
                         rtn = ATX45API.ATX_GETCURCELLINFO(noteTextBox, tmpChar, tmpRow, tmpColChar, tmpParChar, tmpTotalChars)
-                        If rtn <> 0 Then Exit Sub
-                        rtn = ATX45API.ATX_SETCURTABLEROWCELL(noteTextBox, tmpRow, 0, 1)
-                        If rtn <> 0 Then Exit Sub
+                        If rtn = 0 Then rtn = ATX45API.ATX_SETCURTABLEROWCELL(noteTextBox, tmpRow, 0, 1)
                     Else
                         .SelLength = 0
                         .CurPar = gColnotePrevPar
                         .CurChar = gColnotePrevChar
                         rtn = ATX45API.ATX_GETCURCELLINFO(noteTextBox, tmpChar, tmpRow, tmpColChar, tmpParChar, tmpTotalChars)
-                        If rtn <> 0 Then Exit Sub
-                        rtn = ATX45API.ATX_SETCURTABLEROWCELL(noteTextBox, tmpRow, 1, 1)
-                        If rtn <> 0 Then Exit Sub
+                        If rtn = 0 Then rtn = ATX45API.ATX_SETCURTABLEROWCELL(noteTextBox, tmpRow, 1, 1)
                     End If
                     .WriteProtect = readOnly_
                 End If
