@@ -127,8 +127,8 @@ Partial Friend Class frmChildDoc
             ' Check if the user has moved to or changed the selection of a new bibliography note
             If ATX45API.ATX_GETCURCELLINFO(bibliographyNoteTextBox, curEntry, curListNum,
                                            curListLevel, curListStart, curListOW) Then
-                ' A True result from either API call jumps to ErrExit. That skips restoring
-                ' WriteProtect, clearing bibliographyNoteSelecting and TextBox_MouseUp.
+                ' A True result from either API call jumps to ErrExit, which still restores
+                ' WriteProtect, clears bibliographyNoteSelecting and runs TextBox_MouseUp.
                 GoTo ErrExit
             ElseIf curEntry <> bibliographyData.CurrentSelectedEntryNumber Then
                 bibliographyData.CurrentSelectedEntryNumber = curEntry
@@ -139,12 +139,12 @@ Partial Friend Class frmChildDoc
                 GoTo ErrExit
             End If
 
+ErrExit:
             txtBox.WriteProtect = whichEffect
             txtBox = Nothing
             bibliographyNoteSelecting = False
         End If
         TextBox_MouseUp(eventArgs.button, eventArgs.shift, eventArgs.X, eventArgs.Y)
-ErrExit:
     End Sub
     Private Sub bibliographyNoteTextBox_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bibliographyNoteTextBox.DblClick
         AddOrOpenBibliograpyNote(False)
@@ -168,6 +168,7 @@ ErrExit:
             ' was closed.
             dia.ShowDialog()
             SetBibliographyNoteFromData()
+            dia.Dispose()
             dia = Nothing
         End If
     End Sub
@@ -601,9 +602,9 @@ ErrHnd:
         End If
 
         ' Allow a Backspace Key to Fall through
-        If KeyAscii = 8 Then
-            ' Backspace marks the document dirty and updates the page tag before the FileReadOnly
-            ' test.
+        If KeyAscii = 8 And Not FileReadOnly Then
+            ' Backspace marks the document dirty and updates the page tag only when the file is
+            ' not read-only.
             MarkDirty()
             'DE18248 update TextPageTag
             TextBoxModule.TextPageDeleted(Me.Tag)
