@@ -102,10 +102,9 @@ Partial Friend Class frmChildDoc
 				.CurPar = par
 				If i = 0 Then
 					FLIndent = .FirstLineIndent
+					.FirstLineIndent = 0
 				End If
-				' Every paragraph's first-line indent is zeroed here, but only the first
-				' paragraph's value is saved and put back.
-				.FirstLineIndent = 0
+				' Only the first paragraph's first-line indent is zeroed, saved and put back.
 				LeftIndent(i) = .LeftIndent()
 				.LeftIndent = 0
 			Next i
@@ -330,7 +329,7 @@ L0:
 		' Top and left are packed into one Integer as top * 32768 + left, after moving up and left
 		' by the anchor size. Example: top 100, left 50 and an 8 x 12 anchor give 88 * 32768 + 42
 		' = 2883626. The left part must stay within 0..32767 for DrawSoundAnchor to split it back.
-		SetSoundTopLeft(n, ((top - anchorHeight) * 32768) + (left - anchorWidth))
+		SetSoundTopLeft(n, ((top - anchorHeight) * 32768) + Math.Max(0, left - anchorWidth))
 	End Sub
 	
     Public Sub DrawSoundAnchor(ByVal n As Short)
