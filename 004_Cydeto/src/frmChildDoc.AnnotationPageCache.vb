@@ -468,7 +468,7 @@ ErrHandler:
                                                 SetNoteHeightWidth(num, iStickyHeightWidth)
                                             End If
                                         Else
-                                            SetNoteHeightWidth(num, iStickyHeightWidth)
+                                            SetNoteHeightWidth(num, iStickyHeightWidth2)
                                         End If
                                     End If
                                 End If
