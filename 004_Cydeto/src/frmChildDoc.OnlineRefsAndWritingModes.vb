@@ -566,8 +566,8 @@ ErrHandler:
         If wordStartPos = -1 Then Return False
 
         ' This is a whole-word search: a hit counts only if no letter or digit touches either end.
-        ' Each rejected hit cuts writtenText past it and searches again, e.g. "cat" in "concat
-        ' cat" rejects position 3, then matches in the remaining " cat".
+        ' Each rejected hit resumes the search past it in the same text, e.g. "cat" in "concat
+        ' cat" rejects position 3, then matches at position 7.
         While (Not foundIt) And (Not wordStartPos = -1)
             foundIt = True
             If wordStartPos > 0 Then
@@ -583,8 +583,7 @@ ErrHandler:
             End If
 
             If Not foundIt Then
-                writtenText = writtenText.Substring(wordStartPos + targetLen)
-                wordStartPos = writtenText.IndexOf(targetText)
+                wordStartPos = writtenText.IndexOf(targetText, wordStartPos + targetLen)
             Else
                 'Do nothing...
             End If
