@@ -525,6 +525,9 @@ Error_ProcessFile:
         colHeaderLabel(2).BorderStyle = BorderStyle.FixedSingle
         colHeaderLabel(2).ContextMenuStrip = colHeaderCMS
         colNoteWTPanel.Controls.Add(Me.colHeaderLabel(2))
+        RemoveHandler colHeaderLabel(2).MouseDown, AddressOf headerLabel_MouseDown
+        RemoveHandler colHeaderLabel(2).MouseMove, AddressOf headerLabel_MouseMove
+        RemoveHandler colHeaderLabel(2).MouseUp, AddressOf headerLabel_MouseUp
         AddHandler colHeaderLabel(2).MouseDown, AddressOf headerLabel_MouseDown
         AddHandler colHeaderLabel(2).MouseMove, AddressOf headerLabel_MouseMove
         AddHandler colHeaderLabel(2).MouseUp, AddressOf headerLabel_MouseUp
@@ -646,10 +649,11 @@ Error_ProcessFile:
             dif = .contents.Count - rowNum
             If dif > 0 Then
                 Dim i As Integer
-                For i = 0 To dif
+                For i = 0 To dif - 1
                     Me.noteTextBox.SetCurTableRow(rowNum - 1 + i, 0, 0)
                     Me.noteTextBox.InsertTableRow()
                 Next i
+                ATX45API.ATX_GETCURTABLEINFO(noteTextBox, colNum, rowNum, row, col)
             End If
 
             Dim r As Integer
@@ -708,10 +712,11 @@ Error_ProcessFile:
             dif = .contents.Count - rowNum
             If dif > 0 Then
                 Dim i As Integer
-                For i = 0 To dif
+                For i = 0 To dif - 1
                     Me.noteTextBox.SetCurTableRow(rowNum - 1 + i, 0, 0)
                     Me.noteTextBox.InsertTableRow()
                 Next i
+                ATX45API.ATX_GETCURTABLEINFO(noteTextBox, colNum, rowNum, row, col)
             End If
 
             Dim r As Integer
