@@ -147,14 +147,14 @@ Public Sub getColumnNote()
     saveSelState = noteTextBox.SelStart
     saveSelLen = noteTextBox.SelLength
 
-    If noteTextBox.SetCurTable(0, 0, 0) Then Exit Sub
+    If noteTextBox.SetCurTable(0, 0, 0) Then GoTo RestoreState
 
     Dim Rc As Short
     Rc = noteTextBox.GetCurTableInfo(Nscell, Nsrow, Col, Row)
-    If Rc Then Exit Sub
+    If Rc Then GoTo RestoreState
 
     Rc = noteTextBox.GetCurRowInfo(0, rowCells, Col, Row)
-    If Rc Then Exit Sub
+    If Rc Then GoTo RestoreState
 
     If noteTextContents Is Nothing Then
         noteTextContents = notedata.contents
@@ -228,6 +228,7 @@ Public Sub getColumnNote()
     End If
 
     notedata.mainIdeaCount = Colmax
+RestoreState:
     noteTextBox.WriteProtect = saveWP
     noteTextBox.SelStart = saveSelState
     noteTextBox.SelLength = saveSelLen
@@ -260,14 +261,14 @@ Public Function getColumnNoteTableHeight() As Integer
     saveSelState = noteTextBox.SelStart
     saveSelLen = noteTextBox.SelLength
 
-    If noteTextBox.SetCurTable(0, 0, 0) Then Exit Function
+    If noteTextBox.SetCurTable(0, 0, 0) Then GoTo RestoreState
 
     Dim Rc As Short
     Rc = noteTextBox.GetCurTableInfo(Nscell, Nsrow, Col, Row)
-    If Rc Then Exit Function
+    If Rc Then GoTo RestoreState
 
     Rc = noteTextBox.GetCurRowInfo(0, rowCells, Col, Row)
-    If Rc Then Exit Function
+    If Rc Then GoTo RestoreState
 
     If noteTextContents Is Nothing Then
         noteTextContents = notedata.contents
@@ -318,6 +319,7 @@ Public Function getColumnNoteTableHeight() As Integer
         LastLRowToPrint = y + noteTextBox.ScrollVert
     Next i
 
+RestoreState:
     noteTextBox.WriteProtect = saveWP
     noteTextBox.SelStart = saveSelState
     noteTextBox.SelLength = saveSelLen
@@ -405,7 +407,6 @@ Public Sub updateTableWithExtracted(ByRef HighlightString As String, ByVal HiClr
             .FontColor = ColorTranslator.FromOle(HiClr)
         Else
             .FontBackColor = ColorTranslator.FromOle(HiClr)
-            .FontBackColor = Color.White
         End If
         .WriteProtect = False
     End With
@@ -460,7 +461,7 @@ Public Function getFirstBlankRow() As Integer
             If EmptyRowCount = 0 Then FirstEmptyRow = i
             EmptyRowCount += 1
         Else
-            FirstEmptyRow = i
+            FirstEmptyRow = i + 1
             EmptyRowCount = 0
         End If
 
@@ -660,6 +661,7 @@ Public Sub LoadConceptMap()
 
 Warn:
     Assert(False, "LoadConceptMap")
+    If stream IsNot Nothing Then stream.Close()
     MakeDefaultConceptMap()
 End Sub
 
@@ -698,11 +700,14 @@ Public Sub SaveConceptMap()
     If conMap.Version < 3 Then conMap.Version = 3
 
 Warn2:
+    If zstr IsNot Nothing Then zstr.Close()
+    If fstr IsNot Nothing Then fstr.Close()
     Diagram.ClearUndo()
     Exit Sub
 
 Warn:
     Assert(False, "SaveConceptMap")
+    If stream IsNot Nothing Then stream.Close()
 End Sub
 
 End Class
