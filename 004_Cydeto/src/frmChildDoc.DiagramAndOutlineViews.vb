@@ -83,7 +83,7 @@ Err_Renamed:
 		
 		On Error GoTo Err_Renamed
 		
-		If DALNELIOFile Is Nothing OrElse String.IsNullOrEmpty(DALNELIOFile.filename) Then Resume Next
+		If DALNELIOFile Is Nothing OrElse String.IsNullOrEmpty(DALNELIOFile.filename) Then Exit Sub
 		
 		Dim sURL = Path.Combine(Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData), "DALNELIO", "Welnemex 3000", "ePubReader")
 		
