@@ -108,7 +108,7 @@ Partial Friend Class frmChildDoc
                     .SelText = pastedText
                     ' The paragraph growth is taken from the count difference after the paste, not
                     ' from the CRLF count of the clipboard text.
-                    If Not (TextBox1.numParagraphs() = conMap.ParTotal) Then
+                    If Not (.numParagraphs() = conMap.ParTotal) Then
                         addedPars = .numParagraphs() - conMap.ParTotal
                     Else
                         addedPars = 0
@@ -120,7 +120,7 @@ Partial Friend Class frmChildDoc
                     node = conMap.noteAt(.CurPar)
                     If node IsNot Nothing AndAlso node.Note.Visible Then
                         .SelText = pastedText
-                        If Not (TextBox1.numParagraphs() = conMap.ParTotal) Then
+                        If Not (.numParagraphs() = conMap.ParTotal) Then
                             addedPars = .numParagraphs() - conMap.ParTotal
                         Else
                             addedPars = 0
@@ -762,7 +762,7 @@ ExitPoint:
         If palLeft = -1 OrElse palTop = -1 Then
             ' The default place is 10 pixels in from the diagram's right edge and 65 below its
             ' top.
-            palLocation = Diagram.PointToScreen(New Point(Diagram.Right - defaultSize.Width - 10, Diagram.Top + 65))
+            palLocation = Diagram.PointToScreen(New Point(Diagram.Width - defaultSize.Width - 10, 65))
         Else
             ' Only the right and bottom edges are clamped, and with the current palette size. With
             ' a right edge of 1920, a width of 200 and a saved left of 1800, the left becomes
