@@ -196,7 +196,7 @@ Partial Friend Class frmChildDoc
 
             ' subtract 300 twips to show the usual caret and not scroll in the middle of the 
             ' viewing window to keep it visible 
-            .DocWidth = Me.Width * gTwipsPerPixel - 300
+            .DocWidth = .Width * gTwipsPerPixel - 300
             TextBox = TextBox1
 
             ' DocWidth deletes the scroll bar; set it back if ruler isn't on.
@@ -396,8 +396,10 @@ SubErr:
         Dim index As Int16
         index = fileModule.ActiveDocumentTag
         Dim font As New Drawing.Font(Document(index).TextBox.FontName, 12, Drawing.FontStyle.Bold)
-        ' Clears slots 0 to 9 so that Array.IndexOf in initPrChkGroupBox finds the first slot this
-        ' pass did not fill.
+        ' Clears slots 0 to 9 so that initPrChkGroupBox finds only the slots this pass filled.
+        For Each oldChk As CheckBox In prChkboxArr
+            If oldChk IsNot Nothing Then oldChk.Dispose()
+        Next
         Array.Clear(prChkboxArr, 0, 10)
         ' Drops the previous pass's checkboxes. dscrTextBox is added back because Clear removed it
         ' too.
@@ -450,9 +452,10 @@ SubErr:
         Dim font As New Drawing.Font(Document(index).TextBox.FontName, 12)
         prChkGroupBox.Font = font
         CreatingPrChkboxes()
-        ' Find the first entry that is Nothing; -1 means all ten checkboxes are in use
-        count = CShort(Array.IndexOf(prChkboxArr, Nothing))
-        If count = -1 Then count = 10
+        ' Count the entries up to and including the last checkbox that was created
+        count = CShort(Array.FindLastIndex(prChkboxArr, Function(c) c IsNot Nothing) + 1)
+        ' With every item blank there is no checkbox to place the description under.
+        If count = 0 Then Exit Sub
         With dscrTextBox
             .Font = font
             .Text = ""
