@@ -156,7 +156,7 @@ ResizeNote:
 		If gMovingColNote Then
 			ColNoteResizing = False
 			If bEditingUnderlyingText Then
-				Resizing = ResizeEditOCRDocument(X, Y)
+				ColNoteResizing = ResizeEditOCRDocument(X, Y)
 				GoTo ResizeColumnNote
 			End If
 			If (gLastColNoteY < Y - 25) Or (gLastColNoteY > Y + 25) Then
@@ -211,7 +211,7 @@ ResizeColumnNote:
 		If gMovingBibliographyNote Then
 			BibliographyNoteResizing = False
 			If bEditingUnderlyingText Then
-				Resizing = ResizeEditOCRDocument(X, Y)
+				BibliographyNoteResizing = ResizeEditOCRDocument(X, Y)
 				GoTo ResizeBibliographyNote
 			End If
 			If (gLastBibliographyNoteY < Y - 25) Or (gLastBibliographyNoteY > Y + 25) Then
@@ -326,15 +326,6 @@ ErrHandler:
                     End If
                 End If
             End If
-        End If
-
-        ' This runs before the blocking checks below. The reader is shut down and unhooked even
-        ' when one of those checks cancels the close.
-        If kEpubReader IsNot Nothing Then
-            kEpubReader.ShutDown()
-            RemoveHandler kEpubReader.DiagnosticMessage, AddressOf kEpubReader_DiagnosticMessage
-            RemoveHandler kEpubReader.ReadingStopped, AddressOf kEpubReader_ReadingStopped
-            RemoveHandler kEpubReader.MagnifyReadWord, AddressOf kEpubReader_MagnifyReadWord
         End If
 
         'If the document is the one on which the part of the zone file is loaded, don't unload it until disconnected
@@ -454,6 +445,15 @@ ErrHandler:
         If eventArgs.Cancel Then
             ActivePointers()
             Exit Sub
+        End If
+
+        ' This runs only after every check above has let the close go ahead. The reader is then
+        ' shut down and unhooked.
+        If kEpubReader IsNot Nothing Then
+            kEpubReader.ShutDown()
+            RemoveHandler kEpubReader.DiagnosticMessage, AddressOf kEpubReader_DiagnosticMessage
+            RemoveHandler kEpubReader.ReadingStopped, AddressOf kEpubReader_ReadingStopped
+            RemoveHandler kEpubReader.MagnifyReadWord, AddressOf kEpubReader_MagnifyReadWord
         End If
 
         'Close the note snippet if it was opened
