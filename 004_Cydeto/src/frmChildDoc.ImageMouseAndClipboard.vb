@@ -267,7 +267,7 @@ Partial Friend Class frmChildDoc
                     'a normal click happened
 
                     'the old code all assumes NoBorders is false
-                    If ZoneDoc = 0 Or HFDoc = 0 Then
+                    If ZoneDoc = 0 And HFDoc = 0 Then
                         ReadingMouseDown(eventArgs.button, gSelectLength)
                     End If
 
@@ -794,6 +794,7 @@ editCut_Error:
                         End If
                         'FIX FOR TASK 3326
                         TextBox.TextFormatted = True
+                        lenBefore = TextBox.SelStart
                         TextBox.ClipboardAction = ATX45Lib.enumClipboardAction.atbPaste
                         TextBox.TextFormatted = True
 
@@ -837,6 +838,7 @@ editCut_Error:
                 'New .NET way of accessing the clipboard
                 cbImage = My.Computer.Clipboard.GetImage()
                 cbImage.Save(SaveFileName, System.Drawing.Imaging.ImageFormat.Bmp)
+                cbImage.Dispose()
 
                 TextBox.OleObject = "atxpic:" & SaveFileName
                 SafeKill(SaveFileName)
