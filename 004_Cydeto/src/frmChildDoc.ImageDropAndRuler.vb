@@ -348,7 +348,7 @@ ErrHandler:
         Dim NewAnn As annotation
         Dim nNote As Short
         Dim strChar, strClipboard, strText As String
-        Dim n, nLength As Short
+        Dim n, nLength As Integer
 
         If bEditingUnderlyingText Then Exit Sub
         If Not ShowNoteAnns Then
@@ -686,7 +686,7 @@ ErrHandler:
                     Call MoveLineStruct(pctRuler, arrLines(1), arrLines(0).X1 + 100, -1, arrLines(0).X1 + 100, -1)
                 Else
                     If X > Me.Width - 20 Then
-                        Call MoveLineStruct(pctRuler, arrLines(1), Me.Width - 20, -1, Me.Width - 35, -1)
+                        Call MoveLineStruct(pctRuler, arrLines(1), Me.Width - 20, -1, Me.Width - 20, -1)
                     Else
                         Call MoveLineStruct(pctRuler, arrLines(1), X, -1, X, -1)
                         gRightMarginLast = X
