@@ -13,6 +13,7 @@ Partial Friend Class frmChildDoc
 		On Error GoTo ErrHandler
 
 		Dim i As Short
+		Dim bWasOnlineRefDoc As Boolean = False
 
 		Assert(cachedirty = 0, "Unload Child Doc: cachedirty = " & cachedirty)
 
@@ -25,6 +26,7 @@ Partial Friend Class frmChildDoc
 		bUnloading = True
 
 		If Tag = Cydeto.OnlineRefDocTag Then
+			bWasOnlineRefDoc = True
 			OnlineRefDocTag = -1
 		End If
 
@@ -207,7 +209,7 @@ Partial Friend Class frmChildDoc
 		Call TextBoxModule.UpdateLanguageControl(0) 'val it is Docforms only
 		SafeKill(TextBackupFileName)
 
-		If Tag = Cydeto.OnlineRefDocTag Then
+		If bWasOnlineRefDoc Then
 			EnableFeature(ButtonFeature.OnlineReferenceHistory, False)
 		End If
 
