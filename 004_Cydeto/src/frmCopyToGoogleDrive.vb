@@ -230,6 +230,7 @@ Public Class frmCopyToGoogleDrive
                 String.IsNullOrEmpty(arguments.FolderId)) Then
 
                 Dim listRequest = service.Drives.List()
+                listRequest.PageToken = arguments.PageToken
                 Dim driveTask As Task(Of Google.Apis.Drive.v3.Data.DriveList) = Nothing
 
                 Try
@@ -276,7 +277,7 @@ Public Class frmCopyToGoogleDrive
                 End Try
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.ToString())
+            Throw
         End Try
     End Sub
 
@@ -355,6 +356,7 @@ Public Class frmCopyToGoogleDrive
                 Dim nextArgs As New GoogleDriveClient.GoogleDriveLoadFolderArguments With {
                     .CancelToken = response.CancelToken,
                     .FolderId = response.FolderId,
+                    .NodeName = FolderViewer.SelectedNode.Text,
                     .PageToken = pageToken
                 }
 
