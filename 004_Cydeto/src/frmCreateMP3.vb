@@ -145,9 +145,9 @@ LocalError:
             Exit Sub
         End If
 
-        ' The +1 maps the zero-based combo index onto Voices. VoiceArray uses the combo index
-        ' directly.
-        Dim strTTSEngineName As String = frmInvisibleControls.TTS1.Voices(comboVoice.SelectedIndex + 1).ProductName
+        ' VoiceArray maps the combo index onto the voice that is queued, so Voices is read with
+        ' the same voice number.
+        Dim strTTSEngineName As String = frmInvisibleControls.TTS1.Voices(VoiceArray(comboVoice.SelectedIndex)).ProductName
         If strTTSEngineName Like "*RealSpeak*" Or strTTSEngineName Like "*ATTNV*" Then
             If Not bAudioFileWarned Then
                 ' Set before the question is asked, so the warning appears once even when the user
@@ -874,9 +874,9 @@ LocalError:
             ' an extension and cut it.
             chapterName = chapterName.Replace(".", " ")
 
-            ' Only the file name is kept, so any folder part of the box is dropped. The box may
-            ' already carry an earlier chapter suffix, and the 50-character cut bounds each part.
-            Dim outputFileNameWithoutExtension As String = System.IO.Path.GetFileNameWithoutExtension(Me.txtOutFileName.Text)
+            ' Only the file name is kept, so any folder part is dropped. The name is built from
+            ' the original name without a chapter suffix, and the 50-character cut bounds each part.
+            Dim outputFileNameWithoutExtension As String = System.IO.Path.GetFileNameWithoutExtension(CStr(_originalOutputFileNameWithoutChapterName))
             If outputFileNameWithoutExtension.Length > 50 Then
                 outputFileNameWithoutExtension = outputFileNameWithoutExtension.Substring(0, 50)
             End If
