@@ -585,7 +585,7 @@ ErrHandler:
         If IsInitializing Then Exit Sub
         If DefaultingValues Then Exit Sub
 
-        If chkNoCopy.CheckState <> System.Windows.Forms.CheckState.Unchecked Then
+        If chkNoEdit.CheckState <> System.Windows.Forms.CheckState.Unchecked Then
             Call OptSpeakButton(GetMsg(4279))
         Else
             Call OptSpeakButton(GetMsg(4278))
