@@ -76,12 +76,12 @@ Public Class frmEditViewAssignment
             Exit Sub
         End If
         Call ttsModule.SpeakButton(LocaleModule.GetMsg(1010))
-        ' Setting DialogResult on a modal form closes it. A failed save therefore closes the
-        ' dialog as Cancel after its message box, not back to editing.
+        ' Setting DialogResult on a modal form closes it. A failed save therefore sets None after
+        ' its message box, so the dialog stays open for editing.
         If SaveChanges() Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = Windows.Forms.DialogResult.None
         End If
     End Sub
 
@@ -111,6 +111,10 @@ Public Class frmEditViewAssignment
             TheFont = New Font(TheFont, FontStyle.Bold)
         End If
         Mgraphics.DrawString(Title, TheFont, TheBrush, recF2)
+        If IsResponseDoc Then
+            TheFont.Dispose()
+        End If
+        Mgraphics.Dispose()
     End Sub
 
     ''' <summary>
@@ -394,6 +398,7 @@ Public Class frmEditViewAssignment
                                     Exit For
                                 End If
                             Next
+                            If k = tempDInfos.Length Then Continue For
                             ' docListDict and the list box are filled in step; the future mode is
                             ' the only one that edits documents.
                             tf.dId = tempDInfos(k).DocumentID
@@ -464,6 +469,7 @@ Public Class frmEditViewAssignment
                                     Exit For
                                 End If
                             Next
+                            If k = tempDInfos.Length Then Continue For
                             If Me.isAnswerType Then 'check if there is a response doc
                                 If Me.IsResponseDoc(taskType, tempDInfos(k)) Then
                                     ResponseDocID = tempDInfos(k).DocumentID
@@ -919,11 +925,15 @@ Public Class frmEditViewAssignment
 
     ''' <summary>
     ''' Every control is grown or moved by the change since the last call (dh, dw), and curSize is
-    ''' updated only at the end. Any new layout line must also be relative, or it will drift on each
-    ''' resize.
+    ''' updated at the end; the first call only records it. Any new layout line must also be
+    ''' relative, or it will drift on each resize.
     ''' </summary>
     Private Sub frmEditViewAssignment_ClientSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ClientSizeChanged
         Dim i As Int16
+        If Me.curSize.IsEmpty Then
+            Me.curSize = Me.Size
+            Exit Sub
+        End If
         Dim dh As Integer = Me.Size.Height - Me.curSize.Height
         Dim dw As Integer = Me.Size.Width - Me.curSize.Width
 
@@ -1010,10 +1020,10 @@ Public Class frmEditViewAssignment
             End With
         Next
 
-        If DGVStudentInfo.RowCount > 0 Then
+        If editingRowIdx < DGVStudentInfo.RowCount Then
             ' editingRowIdx and editingColumnIdx are 0 until a date cell is edited, so this sizes
-            ' the picker to cell (0,0) when no cell has been edited. RowCount > 0 keeps Rows(0) in
-            ' range.
+            ' the picker to cell (0,0) when no cell has been edited. Comparing with RowCount keeps
+            ' the row in range.
             dtPicker.Size = DGVStudentInfo.Rows(editingRowIdx).Cells(editingColumnIdx).Size
         End If
         With Me.tpStudentList
@@ -1992,9 +2002,10 @@ Public Class frmEditViewAssignment
     Private Sub lbAssignmentDocList_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lbAssignmentDocList.DrawItem
         Dim sel As Boolean = False
         e.DrawBackground()
+        If e.Index < 0 Then Exit Sub
         If Not (ResponseDocIndex < 0) Then
             ' Looks up the response document by ID once for every item drawn.
-            If Me.lbAssignmentDocList.Items(e.Index).ToString = System.IO.Path.GetFileName(KWSFindDocumentByID(ResponseDocID).URL) Then
+            If ResponseDocID IsNot Nothing AndAlso Me.lbAssignmentDocList.Items(e.Index).ToString = System.IO.Path.GetFileName(KWSFindDocumentByID(ResponseDocID).URL) Then
                 sel = True
                 ResponseDocIndex = e.Index
             End If
@@ -2011,6 +2022,7 @@ Public Class frmEditViewAssignment
         End If
 
         e.Graphics.DrawImage(g, e.Bounds.X, e.Bounds.Y, hgt, hgt)
+        bm.Dispose()
     End Sub
 
 End Class
