@@ -41,13 +41,13 @@ Partial Friend Class frmExport
 		' An empty name, as from a cancelled prompt, skips straight to cleanup and closing.
 		If Len(MyFile) = 0 Then GoTo ErrHandler
 		
+		If (NoActiveDocument() = True) Then GoTo ErrHandler
+		
 		' Any existing target is removed first, so the later FileExists check only sees a file
 		' written by the conversion.
 		If FileExists(MyFile) Then
 			SafeKill(MyFile)
 		End If
-		
-		If (NoActiveDocument() = True) Then Exit Sub
 		
 		' From here errors no longer jump, so the temp file is still deleted and the pointers
 		' restored.

@@ -275,6 +275,26 @@ Namespace FileSystem
         End Sub
 
         <Fact>
+        Public Sub ExportWithTheDocumentClosedKeepsAnExistingTarget()
+            ProgramState.MainWindow()
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("essay.txt", "An essay to hand in."))
+            Dim target = ProgramState.UserFile("kept.rtf", "Work kept from before.")
+            Dim closed As Boolean = False
+            ProgramState.WhenShown(Of frmExport)(Sub(f)
+                                                    ' The dialog is modeless: the document is closed while it is open.
+                                                    ProgramState.Bridge.CloseDoc()
+                                                    ' The Save dialog asks whether to replace the file: OK.
+                                                    ProgramState.WhenShown(Of Windows.Forms.Form)(Sub(m) m.Controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text = "OK").PerformClick(), Function(m) m.GetType().Name = "MessageBoxForm")
+                                                    ProgramState.WhenFileDialogShown(target)
+                                                    f.cmdExportOK.PerformClick()
+                                                    closed = True
+                                                End Sub)
+            modTopLevel.DoExportFile()
+            Assert.True(ProgramState.Pump(Function() closed))
+            Assert.Equal("Work kept from before.", File.ReadAllText(target))
+        End Sub
+
+        <Fact>
         Public Sub ImportConvertsTheChosenFileIntoANewDocument()
             ProgramState.MainWindow()
             Dim page = ProgramState.UserFile("notice.html", "<html><body><p>Library <b>closed</b> on Monday.</p></body></html>")
