@@ -44,6 +44,12 @@ Friend Class frmExtract
 	Private lastOutlineStyle As Integer
 	
 	''' <summary>
+	''' True while GenerateNewInserts reads indents, so ValidIndent neither shows a message nor
+	''' moves focus.
+	''' </summary>
+	Private quietIndentCheck As Boolean
+	
+	''' <summary>
 	''' Chooses the caption and help topic. Only FLAVORPRINTHIGHLIGHTS is told apart; every other
 	''' value counts as extract.
 	''' </summary>
@@ -902,8 +908,9 @@ Friend Class frmExtract
 
         ValidIndent = False
 
-        ' On text out of range ValidIndent shows a message and focuses the box; the caller gets
-        ' False and tempIndent is left as it was.
+        ' On text out of range ValidIndent shows a message and focuses the box, except while
+        ' GenerateNewInserts reads the indents; the caller gets False and tempIndent is left as it
+        ' was.
         If Me.ValidIndent(Control) Then
             If (0 = gRulerUnits) Then
                 tempIndent = CDbl("0" + CDbl(Control.Text))
@@ -950,12 +957,14 @@ Friend Class frmExtract
 
 
 L10:
-            DALNELIOBox(String.Format(LocaleModule.GetMsg(10190), CShort(0), MaxIndent), "", 0, 16, False, Me.Handle.ToInt32()) 'Template:10190 Value must be from {0} to {1}.
-            With TextControl
-                .Focus()
-                .SelectionStart = 0
-                .SelectionLength = Len(.Text)
-            End With
+            If Not quietIndentCheck Then
+                DALNELIOBox(String.Format(LocaleModule.GetMsg(10190), CShort(0), MaxIndent), "", 0, 16, False, Me.Handle.ToInt32()) 'Template:10190 Value must be from {0} to {1}.
+                With TextControl
+                    .Focus()
+                    .SelectionStart = 0
+                    .SelectionLength = Len(.Text)
+                End With
+            End If
             ValidIndent = False
             Exit Function
 
@@ -1220,9 +1229,11 @@ L1:
             For i = 0 To FLAVORMAX
                 If GetHLEnabled(i) Then
                     ' An enabled colour whose indent fails validation gets -1 from GetHLIndent, so
-                    ' it is left out of the ranking and keeps its current prefix; ValidIndent also
-                    ' shows its range message in that case.
+                    ' it is left out of the ranking and keeps its current prefix; the range message
+                    ' is left to AuditRequest when OK is pressed.
+                    quietIndentCheck = True
                     TempIndent(i) = GetHLIndent(i)
+                    quietIndentCheck = False
                 Else
                     TempIndent(i) = -1
                     Call SetHLInsert(i, "")
