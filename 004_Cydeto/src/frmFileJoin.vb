@@ -61,7 +61,7 @@ Partial Friend Class frmFileJoin
 
 	Private Sub cmdJoin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdJoin.Click
 		StopIfReading()
-		If Len(txtFileFrom.Text) = 0 Or Len(txtFileTo.Text) = 0 Then
+		If Len(txtFileFrom.Text) = 0 Or Len(txtFileTo.Text) = 0 Or Len(strFromFilePath) = 0 Or Len(strToFilePath) = 0 Then
 			DALNELIOBox(GetMsg(4672), "", 0, vbInformation, False, Me.Handle.ToInt32()) 'please specify a file to join form and a file to join to.
 			Exit Sub
 		End If

@@ -259,6 +259,32 @@ Namespace FileSystem
         End Sub
 
         <Fact>
+        Public Sub JoinAfterACancelledBrowseAsksForTheFileAgain()
+            ProgramState.MainWindow()
+            Dim first = ProgramState.UserFile("first.txt", "Chapter one.")
+            Dim second = ProgramState.UserFile("second.txt", "Chapter two.")
+            Dim thrown As Exception = Nothing
+            ProgramState.WhenShown(Of frmFileJoin)(Sub(f)
+                                                      ProgramState.WhenFileDialogShown(second)
+                                                      f.cmdBrowseFrom.PerformClick()
+                                                      ProgramState.WhenFileDialogShown(first)
+                                                      f.cmdBrowseTo.PerformClick()
+                                                      ' Browse again and cancel: the box still shows first.txt.
+                                                      ProgramState.WhenShown(Of Windows.Forms.Form)(Sub(d) d.CancelButton.PerformClick(), Function(d) d.GetType().Name = "DialogForm")
+                                                      f.cmdBrowseTo.PerformClick()
+                                                      Try
+                                                          f.cmdJoin.PerformClick()
+                                                      Catch ex As Exception
+                                                          thrown = ex
+                                                      End Try
+                                                      f.Close()
+                                                  End Sub)
+            ProgramState.Bridge.FileJoin()
+            Assert.Null(thrown)
+            Assert.Equal("Chapter one.", File.ReadAllText(first))
+        End Sub
+
+        <Fact>
         Public Sub ExportWritesTheDocumentInTheChosenFormatAndItOpensAgain()
             ProgramState.MainWindow()
             ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile("essay.txt", "An essay to hand in."))
