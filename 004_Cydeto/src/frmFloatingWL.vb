@@ -93,6 +93,7 @@ Friend Class frmFloatingWL
             ' count is fixed from the count at loop start.
             Dim thisTabPage As TabPage = floatWLTab.Controls(0)
             floatWLTab.Controls.Remove(thisTabPage)
+            thisTabPage.Dispose()
         Next
 
         'load items in tabs
@@ -207,7 +208,7 @@ Friend Class frmFloatingWL
             ' Saved and restored around the position change so the form keeps its client size.
             Dim curClientSize As System.Drawing.Size = Me.ClientSize ' need to set this, or else windows will screw this size.
             Me.StartPosition = FormStartPosition.Manual
-            Me.Location = Me.PointToScreen(New Point(Document(DocTag).TextBox1.Right - Me.Width - 10, Document(DocTag).TextBox1.Top + 10))
+            Me.Location = Document(DocTag).TextBox1.Parent.PointToScreen(New Point(Document(DocTag).TextBox1.Right - Me.Width - 10, Document(DocTag).TextBox1.Top + 10))
             Me.ClientSize = curClientSize
             Me.Show()
         Else
@@ -453,7 +454,7 @@ Friend Class frmFloatingWL
                                 Exit For
                             End If
                         Else
-                            If wlist(pPosOfAncestor + 1) <> curAncestor Then
+                            If pPosOfAncestor + 1 >= wlist.Count OrElse wlist(pPosOfAncestor + 1) <> curAncestor Then
                                 AncestorMatched = False
                                 Exit For
                             End If
