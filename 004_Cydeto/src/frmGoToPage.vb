@@ -93,6 +93,7 @@ ErrHandler:
         If ActiveTag <= 0 Then
             DALNELIOBox(GetMsg(4773), "", 0, 64, False, Me.Handle.ToInt32())
             Me.Close()
+            Exit Sub
         End If
 
         If GetMaxPages(ActiveTag) <= 1 Then
