@@ -26,6 +26,7 @@ Public Class frmCopyToGoogleDrive
     ''' Belongs to the enumeration currently in progress; replaced on each folder selection.
     ''' </summary>
     Private fileEnumeratorWorkerCancellationSource As CancellationTokenSource
+    Private fileEnumeratorLinkedCancellationSource As CancellationTokenSource
 
     Public Property ViewerContainer As Panel
     Public Property SplitViewer As SplitContainer
@@ -204,9 +205,13 @@ Public Class frmCopyToGoogleDrive
         supportedDocumentSet.Clear()
         DocumentListViewer.Items.Clear()
 
+        If (Not (fileEnumeratorLinkedCancellationSource Is Nothing)) Then
+            fileEnumeratorLinkedCancellationSource.Dispose()
+        End If
         fileEnumeratorWorkerCancellationSource = New CancellationTokenSource()
         ' The request stops if either the dialog closes or the user picks another folder.
-        Dim linkedToken = CancellationTokenSource.CreateLinkedTokenSource(DialogCancellationTokenSource.Token, fileEnumeratorWorkerCancellationSource.Token).Token
+        fileEnumeratorLinkedCancellationSource = CancellationTokenSource.CreateLinkedTokenSource(DialogCancellationTokenSource.Token, fileEnumeratorWorkerCancellationSource.Token)
+        Dim linkedToken = fileEnumeratorLinkedCancellationSource.Token
 
         Dim args As New GoogleDriveClient.GoogleDriveLoadFolderArguments With {
             .CancelToken = linkedToken,

@@ -10,6 +10,7 @@ Public Class frmGoogleDrive
   Private documentList As List(Of ListViewItem)
   Private supportedDocumentSet As HashSet(Of ListViewItem)
   Private fileEnumeratorWorkerCancellationSource As CancellationTokenSource
+  Private fileEnumeratorLinkedCancellationSource As CancellationTokenSource
 
   Public Property ViewerContainer As Panel
   Public Property SplitViewer As SplitContainer
@@ -214,10 +215,14 @@ Public Class frmGoogleDrive
     Me.supportedDocumentSet.Clear()
     Me.DocumentListViewer.Items.Clear()
 
+    If Me.fileEnumeratorLinkedCancellationSource IsNot Nothing Then
+      Me.fileEnumeratorLinkedCancellationSource.Dispose()
+    End If
     Me.fileEnumeratorWorkerCancellationSource = New CancellationTokenSource()
 
     ' Get user entered cancellation, or internal cancellation to allow cancelling from closing the dialog or when dismissing this folder load request
-    Dim mergedCancelToken = CancellationTokenSource.CreateLinkedTokenSource(Me.DialogCancellationTokenSource.Token, Me.fileEnumeratorWorkerCancellationSource.Token).Token
+    Me.fileEnumeratorLinkedCancellationSource = CancellationTokenSource.CreateLinkedTokenSource(Me.DialogCancellationTokenSource.Token, Me.fileEnumeratorWorkerCancellationSource.Token)
+    Dim mergedCancelToken = Me.fileEnumeratorLinkedCancellationSource.Token
     Dim loadFolder = New GoogleDriveClient.GoogleDriveLoadFolderArguments() With {
       .CancelToken = mergedCancelToken,
       .FolderId = node.Name,
@@ -239,6 +244,7 @@ Public Class frmGoogleDrive
       If loadFolder.NodeName = LocaleModule.GetMsg(10765) AndAlso String.IsNullOrEmpty(loadFolder.FolderId) Then
         ' If the user clicked "Drives," a specific drive list item will not have an empty folder ID.
         Dim driveList = Me.service.Drives.List()
+        driveList.PageToken = loadFolder.PageToken
         Dim driveRequest As Tasks.Task(Of DriveList) = Nothing
         Try
           driveRequest = driveList.ExecuteAsync(loadFolder.CancelToken)
@@ -282,7 +288,7 @@ Public Class frmGoogleDrive
         End Try
       End If
     Catch ex As Exception
-      MessageBox.Show(ex.ToString())
+      Throw
     End Try
   End Sub
 

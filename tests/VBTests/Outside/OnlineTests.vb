@@ -22,6 +22,30 @@ Namespace Outside
             Assert.Equal("My essay.", File.ReadAllText(Path.Combine(drive, "My Drive", "essay.txt")))
         End Sub
 
+        ''' <summary>Open from Google Drive, Shared drives node: 101 drives come in two pages, each listed once.</summary>
+        <Fact>
+        Public Sub SharedDrivesOverTwoPagesAreEachListedOnce()
+            ProgramState.MainWindow()
+            Dim drives = Path.Combine(Environment.GetEnvironmentVariable("WELNEMEX_GOOGLE_DRIVE"), "Shared drives")
+            For i = 1 To 101
+                Directory.CreateDirectory(Path.Combine(drives, "Team " & i))
+            Next
+            Dim loaded = False, listed = 0
+            Try
+                ProgramState.WhenShown(Of frmGoogleDrive)(Sub(f)
+                                                             f.FolderViewer.SelectedNode = f.FolderViewer.Nodes(2)
+                                                             loaded = ProgramState.Pump(Function() Not f.ProgressBar.Visible)
+                                                             listed = f.FolderViewer.Nodes(2).Nodes.Count
+                                                             f.CancellationButton.PerformClick()
+                                                         End Sub, Function(f) f.OpenButton.Enabled)
+                GoogleDriveClient.OpenGoogleDriveDocument()
+            Finally
+                Directory.Delete(drives, True)
+            End Try
+            Assert.True(loaded)
+            Assert.Equal(101, listed)
+        End Sub
+
         <Fact>
         Public Sub LibraryTakesADocumentAndGivesItBack()
             ProgramState.MainWindow()
