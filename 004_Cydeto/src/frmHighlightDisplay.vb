@@ -59,6 +59,9 @@ Friend Class frmHighlightDisplay
 
     Private Sub ClearHistory()
         wordHistoryList.Clear()
+        For Each oldImage As Image In imageHistoryList
+            oldImage.Dispose()
+        Next
         imageHistoryList.Clear()
     End Sub
 
@@ -144,6 +147,7 @@ Friend Class frmHighlightDisplay
         SizeControls()
 
 
+        desiredHistoryLength = gMagWindowHistoryLength
         textHistoryRender.HistoryItemCount = gMagWindowHistoryLength
         imageHistoryRender.HistoryItemCount = gMagWindowHistoryLength
         ' Setting Value raises ValueChanged when the value changes, and that stores the length
