@@ -85,27 +85,29 @@ Public Class frmImageRange
     End Sub
 
     Private Sub cmdFromBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFromBrowse.Click
-        Dim frm = New frmBMPick
-        frm.frmPage = 1
-        frm.toPage = maxPages
-        frm.arrCachedMarks = GetPDFBookmarks()
-        If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            tbFromPage.Text = frm.selPage.ToString
-        End If
+        Using frm = New frmBMPick
+            frm.frmPage = 1
+            frm.toPage = maxPages
+            frm.arrCachedMarks = GetPDFBookmarks()
+            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                tbFromPage.Text = frm.selPage.ToString
+            End If
+        End Using
 
     End Sub
 
     Private Sub cmdToBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdToBrowse.Click
-        Dim frm = New frmBMPick
-        ' frmPage comes from the From box, or 1 when that box does not hold a valid Short.
-        If Not Short.TryParse(tbFromPage.Text, frm.frmPage) Then
-            frm.frmPage = 1
-        End If
-        frm.toPage = maxPages
-        frm.arrCachedMarks = GetPDFBookmarks()
-        If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            tbToPage.Text = frm.selPage.ToString
-        End If
+        Using frm = New frmBMPick
+            ' frmPage comes from the From box, or 1 when that box does not hold a valid Short.
+            If Not Short.TryParse(tbFromPage.Text, frm.frmPage) Then
+                frm.frmPage = 1
+            End If
+            frm.toPage = maxPages
+            frm.arrCachedMarks = GetPDFBookmarks()
+            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                tbToPage.Text = frm.selPage.ToString
+            End If
+        End Using
 
     End Sub
 
