@@ -43,11 +43,11 @@ Public Class frmImgCapCam
     End Sub
 
     Public Sub Acquire() Implements IImgCapture.Acquire
-        ' Without a camera object the consumer gets no progress, done or failed call at all.
-        If cpc Is Nothing Then Exit Sub
         ' Stops the idle release so the camera is not dropped while a capture is pending.
         tmrPause.Enabled = False
         WakeUpCamera()
+        ' Without a camera object the consumer gets no progress, done or failed call at all.
+        If cpc Is Nothing Then Exit Sub
         imgConsumer.ScanPercentDone(0)
         Dim lngTickSpan As Long = GetTickCount() - lngCPCTick
         ' A camera started under 3 s ago always waits a full 3000 ms, not the remainder. For
