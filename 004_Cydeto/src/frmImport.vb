@@ -42,6 +42,7 @@ Friend Class frmImport
         TempFileName = GetUniqueTempFileName("KESConverted", "rtf")
 
         TextBoxModule.WaitPointers()
+        On Error GoTo ImportFail
         ' Combo entry 0 is the extra first item added in Load, not a converter, so it passes 0;
         ' entry i maps to converter item i because the collection is 1-based.
         If comboInputFormats.SelectedIndex = 0 Then
@@ -76,6 +77,7 @@ Friend Class frmImport
 
         Exit Sub
 ImportFail:
+        TextBoxModule.ActivePointers()
         Me.TopMost = False
         ttsModule.DALNELIOBox(LocaleModule.GetMsg(4844), "", 0, 48, False, Handle.ToInt32)
         Me.TopMost = True
