@@ -483,7 +483,7 @@ tmrMarathonMode_Error:
                 tag = ActiveDocumentTag()
                 If tag > 0 Then
                     With Document(tag)
-                        If .TextBox3.SelStart = .TextBox3.TextLength Then .TextBox3.SelStart = .TextBox3.TextLength() - 2
+                        If .TextBox3.SelStart = .TextBox3.TextLength Then .TextBox3.SelStart = Math.Max(0, .TextBox3.TextLength() - 2)
                     End With
 
                 End If
@@ -563,8 +563,9 @@ tmrMarathonMode_Error:
 
     Private Sub workerAutoUpdateFetch_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles workerAutoUpdateFetch.DoWork
         Try
-            Dim webClient As New System.Net.WebClient
-            webClient.DownloadFileAsync(New System.Uri(patchURL), patchPath)
+            Using webClient As New System.Net.WebClient
+                webClient.DownloadFile(New System.Uri(patchURL), patchPath)
+            End Using
         Catch ex As Exception
             ForceLogtime("AutoUpdate download failed for " & patchPath & ". error = " & ex.Message)
         End Try
