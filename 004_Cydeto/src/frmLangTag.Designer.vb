@@ -64,7 +64,7 @@ Partial Class frmLangTag
         'tsbLanguageTaggingButton2
         '
         Me.tsbLanguageTaggingButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tsbLanguageTaggingButton2.Image = My.Resources.Resources.en32x32
+        Me.tsbLanguageTaggingButton2.Image = My.Resources.Resources.fr32x321
         Me.tsbLanguageTaggingButton2.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbLanguageTaggingButton2.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbLanguageTaggingButton2.Name = "tsbLanguageTaggingButton2"
@@ -74,7 +74,7 @@ Partial Class frmLangTag
         'tsbLanguageTaggingButton3
         '
         Me.tsbLanguageTaggingButton3.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tsbLanguageTaggingButton3.Image = My.Resources.Resources.fr32x321
+        Me.tsbLanguageTaggingButton3.Image = My.Resources.Resources.en32x32
         Me.tsbLanguageTaggingButton3.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbLanguageTaggingButton3.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbLanguageTaggingButton3.Name = "tsbLanguageTaggingButton3"
