@@ -304,7 +304,11 @@ PROC_ERR:
                 tnodParent = tnodCurrent
                 iEndingLevelPrev = 0
             ElseIf (iEndingLevel > iEndingLevelPrev) Then
-                tnodParent.Nodes.Add(tnodCurrent)
+                If (tnodParent Is Nothing) Then
+                    tvwBookMarks.Nodes.Add(tnodCurrent)
+                Else
+                    tnodParent.Nodes.Add(tnodCurrent)
+                End If
                 tnodParent = tnodCurrent
                 iEndingLevelPrev = iEndingLevel
             Else

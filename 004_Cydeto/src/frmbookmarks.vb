@@ -833,10 +833,10 @@ ErrHandler:
             tnp = New System.Windows.Forms.TreeNode(sDescriptions(i))
             tnp.Tag = LinkOrder(i)
 
-            ' Level 0 starts a new top-level node. A deeper level nests under the previous node.
-            ' Otherwise the loop climbs the ancestors to the first one with a lower level and adds
-            ' there, or adds at the top when none is lower. Example: levels 0, 1, 2, 1 put the
-            ' last node under the level-0 node.
+            ' Level 0 starts a new top-level node. A deeper level nests under the previous node, or
+            ' starts at the top when it comes first. Otherwise the loop climbs the ancestors to the
+            ' first one with a lower level and adds there, or adds at the top when none is lower.
+            ' Example: levels 0, 1, 2, 1 put the last node under the level-0 node.
             birthOrder = bc.Item(LinkOrder(i)).level
 
             If birthOrder = 0 Then
@@ -849,7 +849,11 @@ ErrHandler:
 
                 If birthOrder > curLevel Then
 
-                    ptn.Nodes.Add(tnp)
+                    If ptn Is Nothing Then
+                        Me.tvwBookMarks.Nodes.Add(tnp)
+                    Else
+                        ptn.Nodes.Add(tnp)
+                    End If
                     ptn = tnp
                     curLevel = birthOrder
                 Else
