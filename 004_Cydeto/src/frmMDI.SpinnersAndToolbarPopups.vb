@@ -486,6 +486,7 @@ ERR_CLEANUP:
         'Always a TB4: ignored here.
 
         ToolbarHeight = TSH + RH + WBH + MMH + XPB '2*XPB Bug 12595
+        CalcToolbarHeight = ToolbarHeight
 
         Exit Function
 
