@@ -582,7 +582,7 @@ Partial Friend Class frmMDI
                      TransitionMenuItem(form.mnuWritingNewBrainstorm, state)
                 Case ButtonFeature.NewOutline
                      TransitionMenuItem(form.mnuFileNewOutline, state)
-                     TransitionMenuItem(form.mnuWritingNewBrainstorm, state)
+                     TransitionMenuItem(form.mnuWritingNewOutline, state)
                 ' Starting a new piece of writing has only the two tool-strip buttons here. No
                 ' menu item is bound to this feature.
                 Case ButtonFeature.StartWriting
