@@ -231,11 +231,14 @@ ErrorHandler: ' Then ignore
     Private Sub SetASRStatus(ByVal bVisible As Boolean)
         With sbrStatusBar
             If (bVisible = True) Then
+                If (.Items("asr").Visible = False) Then
+                    .Items("status").Width = .Items("status").Width - .Items("asr").Width
+                End If
                 .Items("asr").Visible = True
             Else
                 ' Hiding the ASR panel gives its width to the status panel, but only if it was
                 ' visible, so repeated hides don't widen the status panel twice. Showing it again
-                ' does not take the width back.
+                ' takes the width back.
                 If (.Items("asr").Visible = True) Then
                     .Items("status").Width = .Items("status").Width + .Items("asr").Width
                 End If
@@ -287,7 +290,7 @@ ErrorHandler: ' Then ignore
                     End With
                 Else
                     ' Only the first ten live documents get a menu entry.
-                    Exit For
+                    If bAnyLexicalText Then Exit For
                 End If
             End If
         Next A
