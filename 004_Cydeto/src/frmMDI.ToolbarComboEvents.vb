@@ -23,7 +23,7 @@ Partial Friend Class frmMDI
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         ' 115 is the code of Keys.F4.
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -50,7 +50,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -76,7 +76,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -105,7 +105,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -134,7 +134,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -159,7 +159,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -198,7 +198,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -232,7 +232,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -262,7 +262,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -292,7 +292,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -327,7 +327,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -352,7 +352,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -388,7 +388,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -424,7 +424,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
@@ -475,7 +475,7 @@ Partial Friend Class frmMDI
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 115 Then KeyCode = 0
+        If KeyCode = 115 Then KeyCode = 0 : eventArgs.Handled = True
 
     End Sub
 
