@@ -100,7 +100,7 @@ Partial Friend Class frmMDI
 
         nPhase = 22
         ' set current directory to where the application starts
-        ChDir(CurDir())
+        ChDir(Application.StartupPath)
         nPhase = 225
 
         ' Finds out if we have both Word & WordPad, or just Wordpad and if so,
@@ -610,8 +610,8 @@ ErrHandl:
 
             Me.pctTB0Large.Height = Me.tlbTB0Large.Height
             Me.pctTB0Small.Height = Me.tlbTB0Small.Height
-            Me.pctTB0Large.Height = Me.tlbTB0Large.Height
-            Me.pctTB0Small.Height = Me.tlbTB0Small.Height
+            Me.pctTB1Large.Height = Me.tlbTB1Large.Height
+            Me.pctTB1Small.Height = Me.tlbTB1Small.Height
 
             scrSwp = 0
             ' The width limit is the sum of all screen widths, so the form may span monitors side
