@@ -756,6 +756,11 @@ Public Class frmNewAssignment
         Dim gapWidth As Int32   'width difference
         Dim gapSpan As Int32
 
+        If Me.curSize.IsEmpty Then
+            Me.curSize = Me.Size
+            Exit Sub
+        End If
+
         gapHeight = Me.Size.Height - Me.curSize.Height
         gapWidth = Me.Size.Width - Me.curSize.Width
 
@@ -1129,8 +1134,8 @@ Public Class frmNewAssignment
         'the highlight area of the selected listbox item
         'as soon as this index changed highlight a new move up/down button as needed
 
-        If Me.lboxDocList.SelectedItems.Count > 1 Then
-            'if more than one item highlighted doesn't show up or down arrows
+        If Me.lboxDocList.SelectedItems.Count <> 1 Then
+            'if no item or more than one item highlighted doesn't show up or down arrows
             Me.cmdUp.Enabled = False
             Me.cmdDown.Enabled = False
         Else
@@ -1158,8 +1163,8 @@ Public Class frmNewAssignment
 
         If Me.lbStudentList.Items.Count > 0 Then
             ' The class box and date pickers show one student's values, so they are blanked and
-            ' disabled during multi-selection.
-            If Me.lbStudentList.SelectedItems.Count > 1 Then
+            ' disabled unless exactly one student is selected.
+            If Me.lbStudentList.SelectedItems.Count <> 1 Then
                 Me.tbClass.Text = ""
                 Me.tbClass.Enabled = False
 

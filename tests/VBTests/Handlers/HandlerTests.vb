@@ -73,6 +73,22 @@ Namespace Handlers
             doc.Hide()
         End Sub
 
+        ''' <summary>New Assignment: the teacher unselects the only student chosen; the class box is
+        ''' cleared and disabled.</summary>
+        <Fact>
+        Public Sub NewAssignmentStudentUnselectedClearsTheClass()
+            Using dlg As New frmNewAssignment()
+                dlg.studentListDict = New List(Of frmNewAssignment.StuAssignInfo)
+                dlg.AddStudent("Ann Lee", Guid.NewGuid(), "Class 5", Guid.NewGuid(), Now, Now)
+                dlg.updateStudentList()
+                Xunit.Assert.Equal("Class 5", dlg.tbClass.Text)
+
+                dlg.lbStudentList.SetSelected(0, False)
+                Xunit.Assert.Equal("", dlg.tbClass.Text)
+                Xunit.Assert.False(dlg.tbClass.Enabled)
+            End Using
+        End Sub
+
         ''' <summary>A colour chosen in the options' background list is the background colour
         ''' once the options are saved, and not before.</summary>
         <Fact>
