@@ -401,7 +401,7 @@ Public Class frmNewAssignmentBasedOnOld
         End If
 
         If newArray IsNot Nothing Then
-            If newArray.Count > 1 Then
+            If newArray.Count > 0 Then
                 For cnt = 0 To newArray.Count - 1
                     cbTags.Items.Add(newArray(cnt))
                 Next
