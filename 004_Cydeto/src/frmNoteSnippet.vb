@@ -100,6 +100,8 @@ Public Class frmNoteSnippet
                                     Else
                                         If xNode.ChildNodes.Count > 1 Then
                                             lvNode = New TreeNode(xNode.ChildNodes(1).InnerText)
+                                        Else
+                                            lvNode = New TreeNode
                                         End If
                                         If xNode.ChildNodes.Count > 2 Then
                                             lvNode.Nodes.Add(New TreeNode(xNode.ChildNodes(2).InnerText))
