@@ -295,7 +295,7 @@ ErrorHandler:
 		saveinit = initializingForm
 		initializingForm = True
 		
-		Query = "title contains " & Chr(34) & LCase(txtSVal1.Text) & Chr(34)
+		Query = "title contains " & Chr(34) & LCase(frmOnlSearch.RemoveQueryCharacters(txtSVal1.Text)) & Chr(34)
 		
 		' A year is used only when it has exactly four characters. Example: month index 4 and year
 		' 2003 add Date From "05 2003".

@@ -398,7 +398,7 @@ ErrorHandler:
 
         ' Example: author "Twain", And, additional title "river" gives: author contains "Twain" &
         ' title contains "river".
-        querySearchString = $"{querySearchString} contains ""{_searchTermTextBox.Text}"""
+        querySearchString = $"{querySearchString} contains ""{RemoveQueryCharacters(_searchTermTextBox.Text)}"""
 
         'Do the conjecture.
         If _conjectureAndRadioButton.Checked Then
@@ -415,7 +415,7 @@ ErrorHandler:
                 querySearchString += "author"
             End If
 
-            querySearchString = $"{querySearchString} contains """ + _additionalSearchTermTextBox.Text + """"
+            querySearchString = $"{querySearchString} contains """ + RemoveQueryCharacters(_additionalSearchTermTextBox.Text) + """"
         End If
         formattedSeachQuery = querySearchString
 
@@ -425,6 +425,14 @@ ErrorHandler:
         Assert(False, "RebuildQuery")
         Resume Next
     End Sub
+
+    Friend Shared Function RemoveQueryCharacters(ByVal value As String) As String
+        Dim builder As New System.Text.StringBuilder()
+        For Each ch As Char In value
+            If "<>&|()""".IndexOf(ch) < 0 Then builder.Append(ch)
+        Next
+        Return builder.ToString()
+    End Function
 
     Private Sub ValidateKeyCode(ByRef KeyAscii As Short)
 
