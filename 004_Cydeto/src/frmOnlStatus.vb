@@ -79,7 +79,7 @@ Friend Class frmOnlStatus
 
     Private Sub cmdResearch_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdResearch.Click
         Call frmOnline.RegisterFormForSendEvents(CType(Nothing, Form))
-        gOnlStatusReturn = 3 'terminate and Research, Returns relogin strings.
+        gOnlStatusReturn = CheckForError(3) 'terminate and Research, Returns relogin strings.
         InitOnlInfSearched()
         boolExplicitUnload = True
         Me.Close()
@@ -288,7 +288,7 @@ SetError:
             If uSiteCount = 0 Then
                 GetSiteNameForItem = frmOnline.objOnlineSites(1).SiteName
             Else
-                iUs = lvwItem.Index
+                iUs = lvwItem.Index + 1
                 ' Ranges are open at the bottom and closed at the top. With counts 3 and 2,
                 ' indexes 1 to 3 map to site 1 and 4 to 5 map to site 2.
                 iPrev = 0 'min is 0, items from 1 to n on listview correspond 
@@ -405,7 +405,7 @@ SetError:
         On Error GoTo SetError
 
         ' This runs on every callback, even while other sites are still searching.
-        cmdResearch.Enabled = True
+        UpdateResearchState()
         ActivePointers() 'Removed Wait and NoIcon pointers due to Search
         ChangeOnlStatusPointers(Windows.Forms.Cursors.Default)
         ' get count of results
@@ -449,7 +449,13 @@ SetError:
             'A PARTICULAR SITE HAS NO INFO THAT MATCHES OUR SEARCH QUERY.
             If OnlineNoDisc(Me.Handle.ToInt32) Then
                 'Throw us back to search screen.
-                frmOnline.objOnlineSites(ii).search(gOnlSearchQuery)
+                If gOnlSearchType = OnlineSearchType.onlSearchDALNELIO Then
+                    frmOnline.objOnlineSites(ii).search(gOnlSearchQuery)
+                ElseIf gOnlSearchType = OnlineSearchType.onlSearchMagazine Then
+                    frmOnline.objOnlineMagSites(ii).SearchMag(gOnlSearchQuery)
+                Else
+                    frmOnline.onlBooks.DALNELIOSite.Search(gOnlSearchQuery)
+                End If
             Else
                 'Must do something to avoid loop.
                 If frmOnlSearch._sitesListView.CheckedItems.Count = 1 Then
