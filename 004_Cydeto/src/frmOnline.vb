@@ -374,6 +374,9 @@ Exit_Sub:
         Exit Sub
 
 ErrHandler:
+        ' The error is read before Assert, whose On Error clears it.
+        If errorCode = 0 Then errorCode = -1
+        errorMsg &= " " & Err.Description
         Assert(False, "onlBooks_FetchDone")
         Resume Next
 
@@ -432,7 +435,9 @@ ErrHandler:
                 End If
             Next
 
-            If strListNames.Length = 1 Then  'Only one choice
+            If strListNames Is Nothing Then  'No supported choice
+                e.cancel = True
+            ElseIf strListNames.Length = 1 Then  'Only one choice
                 'End with only one format to (try and) fetch
                 e.selectionIndex = intListInts(0)
                 e.cancel = False
