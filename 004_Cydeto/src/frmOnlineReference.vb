@@ -245,6 +245,7 @@ ErrHandler:
         ' On an error the controls are re-enabled and the form stays open, so the user can try
         ' another entry.
         If errNum Then
+            bDownloadInProgress = False
             EnableControls(True)
             DALNELIOBox(errMsg, "", 0, 64, False, Me.Handle.ToInt32)
             Exit Sub
@@ -494,7 +495,7 @@ ErrHandler:
     Private Sub FixBoldLanguage(ByVal DocTag As Short, ByVal BoldLang As Short, ByVal RomanLang As Short, ByVal ItalLang As Short)
         On Error GoTo ErrHandler
         Dim SetBoldTrue, SetItalTrue As Boolean
-        Dim TextSize, CharPos, SelStart As Integer
+        Dim TextSize, CharPos, SelStart, RunEnd As Integer
 
         Dim Lang As Short
 
@@ -515,18 +516,21 @@ ErrHandler:
                         Lang = RomanLang
                     End If
 
+                    ' The caret shows the format of the character before it, so a change seen here
+                    ' starts at CharPos - 1; at the end with no change the run takes the last one.
+                    If .FontBold <> SetBoldTrue Or .FontItalic <> SetItalTrue Then RunEnd = CharPos - 1 Else RunEnd = CharPos
                     SetBoldTrue = (.FontBold <> 0)
                     SetItalTrue = (.FontItalic <> 0)
 
 
-                    .SelStart = SelStart - 1
-                    .SelLength = CharPos - SelStart - 1
+                    .SelStart = SelStart
+                    .SelLength = RunEnd - SelStart
                     ' The tag is this base plus a language number. FixSiteLanguage uses the same
                     ' base, so the two must stay in step.
                     .NTag = 1342177280 + Lang
                     .SelLength = 0
 
-                    SelStart = CharPos
+                    SelStart = RunEnd
                 End If
             Next
 
