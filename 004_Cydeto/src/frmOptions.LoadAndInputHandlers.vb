@@ -116,6 +116,7 @@ ErrorHandler:
 
         If InstallingDALNELIOReader = True Then
             Cancel = True
+            eventArgs.Cancel = Cancel
             Exit Sub
         End If
 
@@ -269,12 +270,14 @@ ErrorHandler:
         TextHighlightModeChanged = True
         tempTextHighlightMode = comboTextHighlight.SelectedIndex
 
-        Select Case comboTextHighlight.SelectedIndex
-            Case 0 'hear all
-                OptSpeakButton(GetMsg(7426)) 'hear all
-            Case 1 'word by word
-                OptSpeakButton(GetMsg(7425)) 'word by word
-        End Select
+        If DontSpeakChanges = False Then
+            Select Case comboTextHighlight.SelectedIndex
+                Case 0 'hear all
+                    OptSpeakButton(GetMsg(7426)) 'hear all
+                Case 1 'word by word
+                    OptSpeakButton(GetMsg(7425)) 'word by word
+            End Select
+        End If
 
         UpdatePreviewColors()
     End Sub
@@ -513,7 +516,10 @@ ErrorHandler:
 
     End Sub
 
+    Private quickPicksOnEnter As Short
+
     Private Sub txtNumQuickPicks_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtNumQuickPicks.Enter
+        quickPicksOnEnter = tempQuickPicks
         txtNumQuickPicks.SelectionStart = 0
         txtNumQuickPicks.SelectionLength = Len(txtNumQuickPicks.Text)
         OptSpeakButton(GetMsg(7141) & " " & txtNumQuickPicks.Text)
@@ -745,7 +751,7 @@ ErrorHandler:
         End If
         Dim num As Short
         num = CShort(txtNumQuickPicks.Text)
-        If (IsNumeric(num) And (num > -1) And (num <= 25)) Then
+        If (IsNumeric(txtNumQuickPicks.Text) And (num > -1) And (num <= 25)) Then
             tempQuickPicks = num
             GeneralTabChanged = True
             QuickPicksChanged = True
@@ -764,7 +770,7 @@ ErrorHandler:
                 ' repeated in the message below and must stay in step with it.
                 If CDbl(.Text) < 0 OrElse CDbl(.Text) > 25 Then
                 Else
-                    If tempQuickPicks = CShort(.Text) Then
+                    If quickPicksOnEnter = CShort(.Text) Then
                         Exit Sub
                     End If
                     tempQuickPicks = CShort(.Text)

@@ -110,6 +110,20 @@ Namespace Handlers
             End Using
         End Sub
 
+        ''' <summary>A letter typed into the options' quick picks count is no count: saving keeps
+        ''' the count there was.</summary>
+        <Fact>
+        Public Sub OptionsQuickPicksCountIgnoresALetter()
+            QuickPicks.MaxNumQuickPicks = 10 ' the default
+            Using opts As New frmOptions()
+                Dim f = BindingFlags.NonPublic Or BindingFlags.Instance
+                GetType(frmOptions).GetMethod("InitGeneralTab", f).Invoke(opts, Nothing)
+                opts.txtNumQuickPicks.Text = "x"
+                GetType(frmOptions).GetMethod("SaveNewOptions", f).Invoke(opts, Nothing)
+                Xunit.Assert.Equal(10, QuickPicks.MaxNumQuickPicks)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
