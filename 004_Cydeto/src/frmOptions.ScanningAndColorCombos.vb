@@ -558,7 +558,7 @@ ColorsError:
             ' The stored value is offset from Yellow, the first item in this list.
             tshort = tempImageBackgroundColor - ImageBackgroundColorType.Yellow
             ' Values out of range fall back to item 0 (Yellow), so Items.Item does not throw.
-            If tshort < 0 Or tshort > 6 Then tshort = 0
+            If tshort < 0 Or tshort > 7 Then tshort = 0
             .SelectedItem = .Items.Item(tshort)
         End With
     End Sub
