@@ -7,6 +7,8 @@ Imports System.Resources
 Partial Friend Class frmOptions
 	Inherits System.Windows.Forms.Form
 
+	Private optionsSaveDeclined As Boolean
+
 	'UPGRADE_WARNING: Event chkSpeakWholeSentences.CheckStateChanged may fire when form is initialized. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
 	Private Sub chkSpeakWholeSentences_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSpeakWholeSentences.CheckStateChanged
         ' DefaultingValues is raised by the reset buttons such as Default Colors and Default
@@ -367,6 +369,7 @@ Partial Friend Class frmOptions
             OptSpeakButton(GetMsg(7256)) 'Options OK
         End If
         Call SaveNewOptions() 'Call sub to actually do the work
+        If optionsSaveDeclined Then Exit Sub
         Me.Close() 'Close options window
     End Sub
 
@@ -424,6 +427,7 @@ eTrap:
 		On Error GoTo eTrap
 		
 		Dim Response As Short
+		optionsSaveDeclined = False
 		
 		Call TTSshutup()
 		Call TTSFinishSpeaking()
@@ -436,7 +440,10 @@ eTrap:
 			' nothing is saved and a later Apply checks the same changes again.
 			If (tempTextColor = tempBackColor) Then
                 Response = DALNELIOBox(GetMsg(7267) & GetMsg(7283), "", 1, 48, False, Me.Handle.ToInt32())
-                If Response = 2 Then Exit Sub
+                If Response = 2 Then
+                    optionsSaveDeclined = True
+                    Exit Sub
+                End If
 			End If
 		End If
 		
