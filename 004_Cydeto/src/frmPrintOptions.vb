@@ -146,14 +146,14 @@ Friend Class frmPrintOptions
 				Dim nMaxPage As Short = GetMaxPages(nReadDoc)
 				If nLast > nMaxPage Then nLast = nMaxPage
 
-				' The Print feature is switched back on in PrintDocument_EndPrint, based on
-				' IsPrintAllowed.
+				' The Print feature is switched back on in PrintDocument_EndPrint, or at PrintError,
+				' based on IsPrintAllowed.
 				EnableFeature(ButtonFeature.Print, False)
 
 				' Before this point On Error Resume Next is active, so faults in the range checks
-				' are skipped. From here any error hides the form and shows the failure message,
-				' then falls into OkExit, so the statistics point is logged on failure as well as
-				' on success.
+				' are skipped. From here any error hides the form, shows the failure message,
+				' switches Print back on and closes the form, then falls into OkExit, so the
+				' statistics point is logged on failure as well as on success.
 				On Error GoTo PrintError
 				varModule.gReadDocTag = ActiveDocumentTag()
 				If Not Imaging.GetImageControlVisible(Document(varModule.gReadDocTag).ImageControl) Then Document(varModule.gReadDocTag).Refresh()
@@ -203,6 +203,8 @@ Friend Class frmPrintOptions
 PrintError:
 				Me.Hide()
 				DALNELIOBox(GetMsg(7645), "", 0, 16, False, Me.Handle.ToInt32())
+				EnableFeature(ButtonFeature.Print, IsPrintAllowed(varModule.gReadDocTag))
+				Me.Close()
 OkExit:
 				'-Increment statistics.
 
