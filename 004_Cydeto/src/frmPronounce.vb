@@ -165,9 +165,9 @@ Friend Class frmPronounce
     Private Sub frmPronounce_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim UnloadMode As System.Windows.Forms.CloseReason = eventArgs.CloseReason
-        ' While Test All runs, a close with reason None is cancelled and turned into a stop
-        ' request.
-        If UnloadMode = CloseReason.None And nTestAll > 0 Then
+        ' While Test All runs, a close that did not come from OK or Cancel is cancelled and turned
+        ' into a stop request.
+        If (UnloadMode = CloseReason.None Or UnloadMode = CloseReason.UserClosing) And Not bUnloadRequested And nTestAll > 0 Then
             nTestAll = -1
             Cancel = True
         End If
@@ -339,9 +339,9 @@ Friend Class frmPronounce
 
         On Error GoTo ErrorHandler
 
-        ' With no entries, or with pronunciations disabled, there is nothing to save. Returning
-        ' True lets OK go on closing.
-        If lvwWord.Items.Count = 0 Or gTTPronEnabled = False Then
+        ' With no entries, no focused entry, or with pronunciations disabled, there is nothing to
+        ' save. Returning True lets OK go on closing.
+        If lvwWord.Items.Count = 0 Or gTTPronEnabled = False Or lvwWord.FocusedItem Is Nothing Then
             CommitChange = True
             Exit Function
         End If
@@ -651,14 +651,15 @@ ErrorHandler:
         strToFind = "" 'clear it out to start
 
         While True
-            ' The first "|" that is neither at position 0 nor the second of a "||" pair ends the
-            ' find text, and everything after it becomes the replacement.
+            ' The first "|" that is neither a lone "|" at position 0 nor part of a "||" pair ends
+            ' the find text, and everything after it becomes the replacement.
             i = strIn.IndexOf("|"c, beg + 1)
             If i = -1 Then Exit While 'Didn't find another |; leave with i = -1
-            If i = 0 Then
+            If i + 1 < strIn.Length AndAlso strIn.Chars(i + 1) = "|"c Then 'it's a double || - append a single |
+                strToFind = strToFind + strIn.Substring(beg + 1, (i - beg - 1)) + "|"
+                i = i + 1
+            ElseIf i = 0 Then
                 'ignore. It's a leading |
-            ElseIf i = beg + 1 Then 'it's a double || - append a single |
-                strToFind = strToFind + "|"
             Else
                 strToFind = strToFind + strIn.Substring(beg + 1, (i - beg - 1))
                 Exit While

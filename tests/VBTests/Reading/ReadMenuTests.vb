@@ -169,6 +169,33 @@ Namespace ReadingTests
         End Sub
 
         <Fact>
+        Public Sub ImportThenOKKeepsThePronunciationsAlreadyInTheList()
+            ProgramState.MainWindow()
+            Dim list = Cydeto.My.MyProject.Forms.frmInvisibleControls.srPronounce
+            ttsModule.InitSrPronounce(False)
+            list.Add("aardvark", "ard vark", False)
+            ' Tools > Pronunciations..., Advanced, Import of a file as Export writes it, then OK
+            Dim file = ProgramState.UserFile(Guid.NewGuid().ToString("N") & ".txt", "DALNELIO PRON V2" & vbCrLf & "fox|focks N" & vbCrLf)
+            Dim dlg As New frmPronounce()
+            Try
+                dlg.Show()
+                dlg.cmdAdvanced.PerformClick()
+                ProgramState.WhenFileDialogShown(file)
+                dlg.cmdImport.PerformClick()
+                dlg.cmdOK.PerformClick()
+                ttsModule.ExitSrPronounce()
+                ttsModule.InitSrPronounce(False)
+                Assert.Equal("focks", list.MultiFind("fox").Replacement)
+                Assert.Equal("ard vark", list.MultiFind("aardvark").Replacement)
+            Finally
+                dlg.Dispose()
+                list.Remove("fox", False)
+                list.Remove("aardvark", False)
+                ttsModule.ExitSrPronounce()
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub DefinitionOfTheSelectedWordOpensInADictionaryWindow()
             Dim doc = OpenText("The dog barked.")
             doc.TextBox.SelStart = 4
