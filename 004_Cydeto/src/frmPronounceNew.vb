@@ -48,6 +48,7 @@ Friend Class frmPronounceNew
 			End If
 			strWord = strWord.TrimStart(" "c)
 			If Len(strWord) = 0 Then
+				Me.boxAuto.CheckState = gPronounceAutoTest
 				Exit Sub
 			End If
 			strWord = PrepareForPronounce(strWord)
