@@ -5,6 +5,8 @@ Imports System.Runtime.InteropServices
 Partial Friend Class frmProofEdit
 	Inherits System.Windows.Forms.Form
 	
+	Private mEditInitialised As Boolean
+	
 	Private Sub cmdHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdHelp.Click
         HelpModule.HelpTopic("dboxes/edit_menu/db_change_under_word")
 	End Sub
@@ -39,6 +41,10 @@ Partial Friend Class frmProofEdit
 	Private Sub frmProofEdit_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         Dim TrimmedText As String
 
+        ' The edit box is filled once per showing, so returning to the dialog keeps typed text.
+        If mEditInitialised Then Exit Sub
+        mEditInitialised = True
+
 
         'K3 converts spaces to ChrW(160) in some text strings, since they won't wrap at line breaks
         'This made a mess of the Unerlying Word dialog
@@ -58,6 +64,10 @@ Partial Friend Class frmProofEdit
         txtProofEditWith.SelectionLength = Len(txtProofEditWith.Text)
         On Error Resume Next
 		txtProofEditWith.Focus()
+	End Sub
+	
+	Private Sub frmProofEdit_VisibleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.VisibleChanged
+		If Not Me.Visible Then mEditInitialised = False
 	End Sub
 	
 	
