@@ -43,7 +43,7 @@ Partial Class frmRMBCustomize
         '
         Me.cmdHelp.BackColor = System.Drawing.SystemColors.Control
         Me.cmdHelp.Cursor = System.Windows.Forms.Cursors.Default
-        Me.cmdHelp.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.cmdHelp.DialogResult = System.Windows.Forms.DialogResult.None
         Me.cmdHelp.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdHelp.ForeColor = System.Drawing.SystemColors.ControlText
         Me.cmdHelp.Location = New System.Drawing.Point(216, 232)
@@ -130,7 +130,7 @@ Partial Class frmRMBCustomize
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control
-        Me.CancelButton = Me.cmdHelp
+        Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(324, 371)
         Me.Controls.Add(Me.cmdHelp)
         Me.Controls.Add(Me.cmdDefaults)
