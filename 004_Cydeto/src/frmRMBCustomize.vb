@@ -211,7 +211,7 @@ Err_Renamed:
 			lstRMB.SetSelected(i, RMBVisible(i))
 		Next
 
-		lstRMB.SelectedIndex = 0
+		lstRMB.TopIndex = 0
 
 		If bRMBEnabled Then
 			' lstRMB.Enabled is set directly because the CheckStateChanged handler exits while

@@ -100,6 +100,26 @@ Namespace Forms
                 varModule.gMDIParent = savedParent
             End Try
         End Sub
+
+        ''' <summary>OK in the customise list keeps a first item (Cut) that was turned off turned off.</summary>
+        <Fact>
+        Public Sub CustomiseListOKKeepsTheFirstItemOff()
+            ProgramState.Started()
+            Dim savedVisible = CType(varModule.RMBVisible.Clone(), Boolean())
+            Try
+                For i = 0 To UBound(varModule.RMBVisible)
+                    varModule.RMBVisible(i) = varModule.RMBIsDefault(CShort(i))
+                Next
+                varModule.RMBVisible(0) = False
+                Using dlg As New frmRMBCustomize()
+                    dlg.Show()
+                    dlg.cmdOK.PerformClick()
+                End Using
+                Xunit.Assert.False(varModule.RMBVisible(0))
+            Finally
+                varModule.RMBVisible = savedVisible
+            End Try
+        End Sub
     End Class
 
 End Namespace
