@@ -196,6 +196,7 @@ Private Sub cmdContext_Click(ByVal eventSender As System.Object, ByVal eventArgs
 		End If
 	End With
 	
+    If lvMisspellings.SelectedItems.Count = 0 Then Exit Sub
     nLang = arrMisspellings(lvMisspellings.SelectedItems(0).Index).lngLang
     If FindMisspellingContext(TextOrig.Text, nLang) Then
         UpdateStatusDisplay(InsertAtWildCard(GetMsg(7824), TextOrig.Text))
@@ -448,7 +449,7 @@ Private Sub EnableButtons(ByVal IsEnabled As Boolean)
 	SkipAllButton.Enabled = IsEnabled
 	AddButton.Enabled = IsEnabled
 	ClearButton.Enabled = IsEnabled
-	cmdApply.Enabled = IsEnabled
+	ChangeApplyButtonStatus()
 End Sub
 
 Private Sub lvMisspellings_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lvMisspellings.Click
@@ -550,6 +551,7 @@ End Sub
 Private Sub ReplaceList_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles ReplaceList.SelectedIndexChanged
     If IsInitializing Then Exit Sub
 	If NoSpellingCorrections Then Exit Sub
+    If ReplaceList.SelectedIndex < 0 Then Exit Sub
     
     TextReplace.Text = ReplaceList.Items(ReplaceList.SelectedIndex)
 	ReadReplacement()
