@@ -186,6 +186,7 @@ UserBreak:
 		' In Find mode Replace stays enabled, because clicking it switches the dialog to the
 		' Replace layout.
 		If Not gReplaceDialog Then EnableReplace(True) ' Just a find dialog
+		saveReplaceEnabled = cmdReplace.Enabled
 		EndSearch()
 	End Sub
 	
@@ -244,6 +245,7 @@ UserBreak:
 			ReplacingAll = False
 			If SRInText() And Document(gReadDocTag).TextBox.SelLength = 0 Then
 				EnableReplace(FindNext(gReadDocTag))
+				saveReplaceEnabled = cmdReplace.Enabled
 			Else
 				ReplaceSelection(txtSearch.Text, txtReplace.Text)
 			End If
