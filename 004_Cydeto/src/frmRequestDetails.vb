@@ -16,6 +16,7 @@ Public Class frmRequestDetails
         Call ttsModule.SpeakButton(GetMsg(10018))
 
         ' Needs a selected row. MultiSelect is off, so there is at most one.
+        If dgvRequests.SelectedRows.Count = 0 Then Exit Sub
         Dim selRow As Int32 = dgvRequests.SelectedRows(0).Index
         Dim selSAsgn As studentAssignment = dgvRequests.Rows(selRow).Tag
 
@@ -31,6 +32,7 @@ Public Class frmRequestDetails
                 dgvRequests.Rows.RemoveAt(selRow)
             End If
         End If
+        frmResp.Dispose()
 
 
     End Sub
