@@ -41,6 +41,10 @@ Public Class frmSCEYECapCam
 
         ' The camera must be initialized and live before the save settings below are applied.
         WakeUpCamera()
+        If (Not bInited) Then
+            imgConsumer.ScanFailed()
+            Exit Sub
+        End If
 
         ' PixelType 0 maps to save mode 3, 1 to mode 2, any other value to mode 1; PixelType 0
         ' also selects TIFF below.
@@ -149,6 +153,7 @@ Public Class frmSCEYECapCam
         ' ScanCanceled is reported only while an acquisition is pending; both flags are cleared
         ' either way.
         If (bIsAcquiring Or bIsAlive) Then
+            tmrSnap.Enabled = False
             sceye.StopLive()
             If (bIsAcquiring) Then
                 imgConsumer.ScanCanceled()
@@ -580,7 +585,7 @@ Public Class frmSCEYECapCam
 
     Private Sub tmrSnap_Tick(sender As Object, e As EventArgs) Handles tmrSnap.Tick
         ' A frame is saved only once auto brightness reports steady; until then this polls every
-        ' 100 ms, with no retry limit, until exitSCEYE or FormClosed disables the timer.
+        ' 100 ms, with no retry limit, until DropScan, exitSCEYE or FormClosed disables the timer.
         If (sceye.GetAutoBrightnessSteadyState() = 1) Then
             ' Completion is not reported here; ScanDone comes from the NotifyImageReady handler.
             sceye.GetLastFrameExt(strImgFile, 0)
