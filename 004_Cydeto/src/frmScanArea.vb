@@ -98,8 +98,11 @@ Friend Class frmScanArea
 
 
 ErrorHandler:
+        ' Read before Assert, whose own On Error clears Err.
+        m_Message = Err.Description
         Assert((False), "frmScanSrea: cmdOK_Click")
-        Resume Next
+        DALNELIOBox(m_Message, "", 0, 16, False, Me.Handle.ToInt32())
+        Exit Sub
     End Sub
     Private Sub LoadDesignerText()
         Me.Text = GetMsg(8115)
