@@ -116,6 +116,8 @@ ErrHandler:
             ' Example: brightness plus DT needs 9 scans. Starting at engine 1 that becomes 9 * 3 =
             ' 27; starting at engine 2 it becomes 18.
             nScansRemaining = nScansRemaining * (nOCREngineCount - (nTestingEngineNum - 1))
+        Else
+            nTestingEngineNum = gOCREngine + 1
         End If
 
         Msg2 = GetMsg(8140) & nScansRemaining & GetMsg(8133)  'You are about to scan the page around  times. Is this OK?
@@ -143,6 +145,7 @@ ErrHandler:
             i = 64
             Cancel_Renamed = 0
             DALNELIOBox(Msg2, Msg1, j, i, Cancel_Renamed, Me.Handle.ToInt32) 'Coded box; shouldn't be translated!
+            If Not bEngineDone Then SwitchOCREngine((nSaveEngine), True)
             Exit Sub
         End If
 
@@ -266,8 +269,8 @@ ErrHandler:
         bSaveDT = LoadBlockThreshold()
         bSaveDespeckle = gDespeckle
         nSaveEngine = gOCREngine
-        ' The TWAIN UI stays off while the dialog is used; ScanOptimizationComplete and
-        ' ScanOptimizationFailed turn it back on.
+        ' The TWAIN UI stays off while the dialog is used; ScanOptimizationComplete,
+        ' ScanOptimizationFailed and closing the form turn it back on.
         bRestoreTWAINUI = ScannerTWAINUIVisible()
         If bRestoreTWAINUI Then SetScannerTWAINUI(False, True)
 
@@ -300,6 +303,8 @@ ErrHandler:
             Cancel = 1
         End If
 
+        If Not Cancel And bRestoreTWAINUI Then SetScannerTWAINUI(True, True)
+
         eventArgs.Cancel = Cancel
         Exit Sub
 
@@ -314,9 +319,10 @@ ErrHandler:
     Sub ProcessScanOptimization()
         On Error GoTo ErrHandler
 
-        ' Returns before the scan is counted or another timer is armed.
+        ' Ends the run before the scan is counted or another timer is armed.
         If Document(OptDocTag).CurrentPage Is Nothing Then
             'The operator deleted the page before the scan was complete!!!
+            ScanOptimizationFailed()
             Exit Sub
         End If
 
@@ -588,7 +594,11 @@ ErrHandler:
         ' the start.
         If bEngineDone Then
             Dim nBestEngine As Short
-            nBestEngine = FindBestEngine()
+            If chkEngine.CheckState = 1 Then
+                nBestEngine = FindBestEngine()
+            Else
+                nBestEngine = nTestingEngineNum
+            End If
 
             If Document(OptDocTag) Is Nothing = False Then
                 Document(OptDocTag).Close()
@@ -741,6 +751,7 @@ ErrHandler:
 
         If bRestoreTWAINUI Then SetScannerTWAINUI(True, True)
 
+        Call ChangePointers(System.Windows.Forms.Cursors.Default)
         DALNELIOBox(GetMsg(8129), "", 0, 64, 0, Me.Handle.ToInt32) 'A problem prevented continuing the scan optimization.
 
         Exit Sub
@@ -854,6 +865,8 @@ ErrHandler:
         bBrightDone = chkBright.CheckState <> 1
         bDTDone = chkDT.CheckState <> 1
         bDespeckleDone = chkDespeckle.CheckState <> 1
+        If Not bDTDone Then SetBlockThreshold(bSaveDT)
+        If Not bDespeckleDone Then gDespeckle = bSaveDespeckle
 
         nStagePassNumber = 1
         If Not bBrightDone Then
