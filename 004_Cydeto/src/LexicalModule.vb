@@ -1432,7 +1432,7 @@ ErrorHandler:
 
     'Strip interpunct, curly quotes from word
     Public Function StripSyllables(ByVal text As String) As String
-        Dim charNum, Index, chrVal As Short
+        Dim charNum, Index As Short, chrVal As Integer
         StripSyllables = ""
 
         On Error GoTo ErrorHandler

@@ -53,7 +53,7 @@ Friend Class frmSpelling
         ' dash flag lets the LF after a CR pass.
         For i As Short = 1 To Len(SelWord)
             Dim c As String = Mid$(SelWord, i, 1)
-            Dim a As Short = AscW(c)
+            Dim a As Integer = AscW(c)
             If a > 32 Then
                 NoDash = NoDash & c
                 dash = False

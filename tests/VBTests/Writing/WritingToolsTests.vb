@@ -116,6 +116,22 @@ Namespace WritingTests
             Assert.Equal({1, 10, 9}, {doc.GetLangTagStart(1), doc.GetLangTagLength(1), doc.GetLangTagLanguage(1)})
             Assert.Equal({20, 5, 12}, {doc.GetLangTagStart(2), doc.GetLangTagLength(2), doc.GetLangTagLanguage(2)})
         End Sub
+
+        ''' <summary>Spell Word on a selected Korean word (code points above 32767) opens the
+        ''' dialog with that word to spell.</summary>
+        <Fact>
+        Public Sub SpellWordTakesAKoreanWord()
+            doc.TextBox1.FText = "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0\fs24 The \u-10916?\u-20992? dog.}"
+            SelectWord(ChrW(&HD55C) & ChrW(&HAE00))
+            Dim f = Cydeto.My.MyProject.Forms.frmSpelling
+            Try
+                f.Show()
+                Assert.Equal(ChrW(&HD55C) & ChrW(&HAE00), f.WordBox.Text)
+            Finally
+                ttsModule.TTSshutup()
+                f.Close()
+            End Try
+        End Sub
     End Class
 
 End Namespace
