@@ -515,7 +515,7 @@ ErrHandler:
                 Exit Sub
             End If
             If bEditingUnderlyingText Then
-                DALNELIOBox(GetMsg(8207) & vbCrLf & GetMsg(8199), 0, 64, -1, False, 0)
+                DALNELIOBox(GetMsg(8207) & vbCrLf & GetMsg(8199), "", 0, 64, False, 0)
                 Exit Sub
             End If
             SwitchToNextDocument()
