@@ -30,6 +30,12 @@ Partial Friend Class frmStickyOptions
 	Private arrOptInitStickyWid(1) As System.Windows.Forms.RadioButton
 	Private arrOptInitTextWid(1) As System.Windows.Forms.RadioButton
 
+	''' <summary>
+	''' The sample fonts last built by UpdateSampleDisplays, disposed when replaced.
+	''' </summary>
+	Private fntStickySample As System.Drawing.Font
+	Private fntTextSample As System.Drawing.Font
+
 
 	Private Sub chkStickyFontBold_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkStickyFontBold.CheckStateChanged
 		On Error GoTo ErrHandler
@@ -860,7 +866,12 @@ ErrHandler:
 			If (chkStickyFontItalic.CheckState = System.Windows.Forms.CheckState.Checked) Then fs = (fs Or FontStyle.Italic)
 			' The font is built from the combo text, so the sample shows exactly the name and size
 			' that SaveChanges will store.
-			.Font = New System.Drawing.Font(comboStickyFont.Text, CType(comboStickyFontSize.Text, Single), fs)
+			Dim fntNewSticky As System.Drawing.Font = New System.Drawing.Font(comboStickyFont.Text, CType(comboStickyFontSize.Text, Single), fs)
+			If fntNewSticky IsNot Nothing Then
+				.Font = fntNewSticky
+				If fntStickySample IsNot Nothing Then fntStickySample.Dispose()
+				fntStickySample = fntNewSticky
+			End If
 		End With
 
 		fs = FontStyle.Regular
@@ -876,7 +887,12 @@ ErrHandler:
 
 			If (chkTextFontBold.CheckState = System.Windows.Forms.CheckState.Checked) Then fs = (fs Or FontStyle.Bold)
 			If (chkTextFontItalic.CheckState = System.Windows.Forms.CheckState.Checked) Then fs = (fs Or FontStyle.Italic)
-			.Font = New System.Drawing.Font(comboTextFont.Text, CType(comboTextFontSize.Text, Single), fs)
+			Dim fntNewText As System.Drawing.Font = New System.Drawing.Font(comboTextFont.Text, CType(comboTextFontSize.Text, Single), fs)
+			If fntNewText IsNot Nothing Then
+				.Font = fntNewText
+				If fntTextSample IsNot Nothing Then fntTextSample.Dispose()
+				fntTextSample = fntNewText
+			End If
 		End With
 
 		Exit Sub
