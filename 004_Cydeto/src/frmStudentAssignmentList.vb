@@ -77,6 +77,9 @@ Public Class frmStudentAssignmentList
 
         Public ReadOnly Property sClass() As String
             Get
+                If (mClass Is Nothing) Then
+                    Return ""
+                End If
                 Return mClass.Name
             End Get
         End Property
@@ -325,6 +328,7 @@ Public Class frmStudentAssignmentList
 
     Private rowHeight As Integer
     Private tImage As Bitmap
+    Private mOverdueFont As Font
 
     Private ResponseButtonValue As Short
 
@@ -385,6 +389,7 @@ Public Class frmStudentAssignmentList
         ALEForm.SetInputs(New System.Guid(TheAssignment.AssignmentID), _
                           gUserName, New System.Guid(gKWSUserId))
         ALEForm.ShowDialog()
+        ALEForm.Dispose()
     End Sub
 
     Private Sub cmdHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHelp.Click
@@ -464,6 +469,7 @@ Public Class frmStudentAssignmentList
         ' Guid.Empty means no assignment was viewed before, so no row is selected.
         If (gKWSLastAssignmentID <> System.Guid.Empty) Then
             'select the row of the last selected assignment
+            Me.LastAssignmentRowChosen = -1
             Dim iRow As Integer = LastAssignmentRow()
             If (iRow >= 0) Then
                 Me.DGVStudentAssignments.Rows(iRow).Selected = True
@@ -621,6 +627,7 @@ Public Class frmStudentAssignmentList
         ' The buttons are centred vertically between the tab control and the bottom of the
         ' drawable area.
         ycurr = CInt((g.VisibleClipBounds.Bottom - tbAssignmentList.Bottom - cmdView.Height) / 2)
+        g.Dispose()
         cmdView.Top = tbAssignmentList.Bottom + ycurr
         cmdReadRespond.Top = cmdView.Top
         cmdRefresh.Top = cmdView.Top
@@ -796,7 +803,10 @@ Public Class frmStudentAssignmentList
 
     Private Sub OverdueStyle(ByRef CStyle As DataGridViewCellStyle)
         ' The bold font is built from the cell's current font, keeping its family and size.
-        CStyle.Font = New Font(CStyle.Font, FontStyle.Bold)
+        If (mOverdueFont Is Nothing) OrElse (mOverdueFont.Name <> CStyle.Font.Name) OrElse (mOverdueFont.Size <> CStyle.Font.Size) Then
+            mOverdueFont = New Font(CStyle.Font, FontStyle.Bold)
+        End If
+        CStyle.Font = mOverdueFont
         CStyle.ForeColor = Color.Red
     End Sub
 
