@@ -1274,9 +1274,9 @@ WriteDelim:
 		Next i
 
 		' A final syllable without its own digit gets "0", or "1" when no separator was seen. This
-		' turns "0ab.cd" into "0ab.0cd". The test compares an output position with the input
-		' length j.
-		If SkipToIndex_Renamed < j Then
+		' turns "0ab.cd" into "0ab.0cd". The test compares an output position with the output
+		' length.
+		If SkipToIndex_Renamed < Len(HMtoViaVoice) Then
 			If SkipToIndex_Renamed = 0 Then strDig = "1" Else strDig = "0"
 			HMtoViaVoice = Microsoft.VisualBasic.Left(HMtoViaVoice, SkipToIndex_Renamed) & strDig & Microsoft.VisualBasic.Right(HMtoViaVoice, Len(HMtoViaVoice) - SkipToIndex_Renamed)
 		End If
