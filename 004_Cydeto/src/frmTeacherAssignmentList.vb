@@ -630,18 +630,19 @@ Public Class frmTeacherAssignmentList
     If Not oldTabInitialized Then
       oldTabInitialized = True
       Call initTeacherOldAssignmentData()
-    End If
+    Else
 
-    DGVOldAssignments.Rows.Add()
-    newTask = modKWS.KWSFindTask(selecteditaskItem.tInfo.TaskID)
-    DGVOldAssignments.Item(0, DGVOldAssignments.Rows.Count - 1).Value = newTask.Title
-    DGVOldAssignments.Item(1, DGVOldAssignments.Rows.Count - 1).Value = newTask.TaskHistory.LastModifiedTime
-    selecteditaskItem.tInfo = newTask
-    DGVOldAssignments.Rows(DGVOldAssignments.Rows.Count - 1).Tag = selecteditaskItem
-    If Not cmdCreateNew.Visible Then
-      cmdCreateNew.Visible = True
+      DGVOldAssignments.Rows.Add()
+      newTask = modKWS.KWSFindTask(selecteditaskItem.tInfo.TaskID)
+      DGVOldAssignments.Item(0, DGVOldAssignments.Rows.Count - 1).Value = newTask.Title
+      DGVOldAssignments.Item(1, DGVOldAssignments.Rows.Count - 1).Value = newTask.TaskHistory.LastModifiedTime
+      selecteditaskItem.tInfo = newTask
+      DGVOldAssignments.Rows(DGVOldAssignments.Rows.Count - 1).Tag = selecteditaskItem
+      If Not cmdCreateNew.Visible Then
+        cmdCreateNew.Visible = True
+      End If
+      oldTaskCount += 1
     End If
-    oldTaskCount += 1
     Call checkButtons()
   End Sub
 
