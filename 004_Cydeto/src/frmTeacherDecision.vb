@@ -10,6 +10,7 @@ Public Class frmTeacherDecision
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
     Private Sub frmTeacherDecision_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        LoadDesignerText()
         ' The title and student shown are those of the active document's review assignment.
         Dim nTag As Short = ActiveDocumentTag()
         Dim student As KWSClasses.KWSUser
