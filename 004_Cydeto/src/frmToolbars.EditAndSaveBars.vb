@@ -370,8 +370,12 @@ ErrHandler:
         ' assignment.
         GetButtonKey = ""
 
-        ' Get the key of the button in the button list
-        sListKey = Toolbars.GetButtonListItem(nButtonNum)
+        ' Get the key of the button in the button list (the control list for the combo bars)
+        If (nToolbarNum = 0) Or (nToolbarNum = 1) Then
+            sListKey = Toolbars.GetButtonListItem(nButtonNum)
+        Else
+            sListKey = Toolbars.GetControlListItem(nButtonNum)
+        End If
 
         If (nToolbarNum = 0) Or (nToolbarNum = 1) Then
             ' Toolbars 0 and 1 always look in the large strip, even while the small one is
