@@ -511,11 +511,11 @@ ErrorHandler:
                 arrPBSep0(lCount).Top = tbActive.Top + tbActive.Height + 4
                 ' Each real button is assumed to be followed by one separator, so the Nth button
                 ' sits at item index 2N-2. For example, button 1 is item 0 and button 3 is item 4.
-                ' The toggle goes at that button's right edge, measured from the strip's left.
-                arrPBSep0(lCount).Left = tbActive.Items(lCount * 2 - 2).Bounds.Right - tbActive.Left
+                ' The toggle goes at that button's right edge, offset by the strip's left.
+                arrPBSep0(lCount).Left = tbActive.Items(lCount * 2 - 2).Bounds.Right + tbActive.Left
             ElseIf TBID = 1 Then
                 arrPBSep1(lCount).Top = tbActive.Top + tbActive.Height + 4
-                arrPBSep1(lCount).Left = tbActive.Items(lCount * 2 - 2).Bounds.Right - tbActive.Left
+                arrPBSep1(lCount).Left = tbActive.Items(lCount * 2 - 2).Bounds.Right + tbActive.Left
             End If
         Next
 
