@@ -443,6 +443,7 @@ ErrHandler:
             comboFrom.Enabled = False
             comboTo.Enabled = False
             txtFrom.Enabled = False
+            bInProgress = True
             worker.RunWorkerAsync()
         End If
 
@@ -683,11 +684,13 @@ ErrHandler:
 
         e.DrawBackground()
         If (bSpeakable) Then
-            g.DrawString(sText, _
-                         New System.Drawing.Font(comboTo.Font, FontStyle.Bold), _
-                         Brushes.Black, _
-                         e.Bounds.X, _
-                         e.Bounds.Y)
+            Using boldFont As New System.Drawing.Font(comboTo.Font, FontStyle.Bold)
+                g.DrawString(sText, _
+                             boldFont, _
+                             Brushes.Black, _
+                             e.Bounds.X, _
+                             e.Bounds.Y)
+            End Using
         Else
             g.DrawString(sText, _
                          comboTo.Font, _

@@ -37,6 +37,22 @@ Namespace Forms
                 voices.SetValue(Nothing, installed) ' the voices as the program found them, for reading aloud
             End Try
         End Sub
+
+        ''' <summary>A second click on Translate while the first translation runs is ignored, and the first one's result shows.</summary>
+        <Fact>
+        Public Sub ASecondClickWhileTranslatingIsIgnored()
+            ProgramState.MainWindow()
+            Using f As New frmTranslate()
+                f.Show()
+                f.txtFrom.Text = "La casa es grande."
+                f.comboFrom.SelectedIndex = f.comboFrom.Items.Count - 1
+                f.comboTo.SelectedIndex = f.comboTo.Items.IndexOf("English")
+                f.cmdTranslate.PerformClick()
+                f.cmdTranslate.PerformClick()
+                Xunit.Assert.True(ProgramState.Pump(Function() f.txtTo.Text <> "", 60000))
+                Xunit.Assert.Equal("The house is big.", f.txtTo.Text)
+            End Using
+        End Sub
     End Class
 
 End Namespace
