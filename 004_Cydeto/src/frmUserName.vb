@@ -52,6 +52,7 @@ Friend Class frmUserName
                         formGraphics.ReleaseHdc()
                         ' gUserCancel is still True from Load, so a failed folder creation is
                         ' reported as a cancel.
+                        cmdUserNameCancel.Enabled = True
                         cmdUserNameCancel.PerformClick()
                         formGraphics.Dispose()
                         Exit Sub
