@@ -585,8 +585,8 @@ errHandler:
                         item = vocabLists.SelectedItems.Item(0).Index
                     End If
                     vocabLists.Items.RemoveAt(item)
-                    If item > vocabLists.Items.Count Then
-                        SelectItem(vocabLists.Items.Count)
+                    If item >= vocabLists.Items.Count Then
+                        SelectItem(vocabLists.Items.Count - 1)
                     Else
                         SelectItem(item)
                     End If
@@ -991,11 +991,13 @@ errHandler:
                             ApplyButton.Enabled = True
                         End If
                         If Not vocabLists.FocusedItem Is Nothing Then
+                            _loadingListControl = True
                             If Predict Or SearchMenu Or highlightMenu Or wphighlight Then
                                 vocabLists.FocusedItem.Checked = True
                             Else
                                 vocabLists.FocusedItem.Checked = False
                             End If
+                            _loadingListControl = False
                         End If
                         If frmVocabularyListEdit.VLlistChanged = True Then
                             Dim saveSuccess As Boolean = False
@@ -1639,8 +1641,8 @@ errHandler:
                 For Each File As String In System.IO.Directory.GetFiles(gUserAppDataDir, "*.kwl")
                     filename = File
                     SplitPath(filename, path, fname)
-                    ' The name is cut at the first dot, e.g. "Gefühle.kwl" gives "Gefühle".
-                    fname = fname.Remove(fname.IndexOf("."))
+                    ' The name is cut at the last dot, e.g. "Gefühle.kwl" gives "Gefühle".
+                    fname = fname.Remove(fname.LastIndexOf("."))
                     fullSet.Add(fname, 0)
                 Next
 
