@@ -566,9 +566,9 @@ L0:
             End If
         End If
         If shrtWCGLeft + Me.Width < My.Computer.Screen.WorkingArea.Width Then
-            shrtWCGLeft = shrtWCGLeft
+            Me.Left = shrtWCGLeft
         Else
-            shrtWCGLeft = My.Computer.Screen.WorkingArea.Width - Me.Width
+            Me.Left = My.Computer.Screen.WorkingArea.Width - Me.Width
         End If
     End Sub
 
@@ -958,7 +958,7 @@ L0:
         ttsshutup()
         vlDlgHighlightUnit(entryList, 0, entryList.TextLength(), False)
         vlDlgHighlightUnit(wordHelp, 0, wordHelp.TextLength(), False)
-        If Len(dlgEntries(ndx).Word) > 0 Then
+        If ndx < NWords AndAlso Len(dlgEntries(ndx).Word) > 0 Then
             If gSpellVocabularyWords Then
                 cuedSpell = True
                 ' cuedSpell becomes False only when the help text begins with the word (any case)
