@@ -349,6 +349,10 @@ ErrHandler:
         If FileExists(MyFileName) Then
             SoundModified = True
             With MMControl1
+                LengthOverride = False
+                lblEnd.Text = CStr(gSoundMaxLength)
+                RelPosMultiplier = pctIndex.Width / (gSoundMaxLength * UnitMultiplier)
+                cmdRecord.Enabled = True
                 .Command = "Close"
                 .FileName = MyFileName
                 .Command = "Open"
@@ -380,8 +384,14 @@ ErrHandler:
         End If
 
         Exit Sub
-' Any error in the open falls through to here and leaves the method without a message.
+' Any error in the open falls through to here and is reported; if the device was left closed,
+' the working file is reopened.
 ErrHandler:
+        DALNELIOBox(Err.Description, "", 0, 48, False, Me.Handle.ToInt32())
+        If MMControl1.Mode = MCI.ModeConstants.mciModeNotOpen Then
+            OpenWorkingFile()
+            SoundModified = False
+        End If
     End Sub
 
     Private Sub SaveWAVFile()
