@@ -43,8 +43,8 @@ Partial Friend Class frmWPListMgr
     Private Sub CancelButton_Renamed_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CancelButton_Renamed.Click
         _deletedWordList.Clear()
         _wordListChanged = False
-        ' The original file is reloaded only after an import or reload has replaced the engine's
-        ' words. Plain deletions need no undo because they never reached the engine.
+        ' The original file is reloaded only after an import, reload or Delete All has replaced
+        ' the engine's words. Plain deletions need no undo because they never reached the engine.
         If CBool(_wordPredictorResetByFile) Then
             WPModule.KWordPredictionEngine.LoadWordFrequencies(wpFilename)
             _wordPredictorResetByFile = False
@@ -99,6 +99,7 @@ L0:
             _wordListChanged = True
             ' Unlike single deletions, this empties the engine right away rather than waiting for
             ' OK.
+            _wordPredictorResetByFile = True
             KWordPredictionEngine.UnloadFromMemory()
         End If
         wordsListBox.Items.Clear()

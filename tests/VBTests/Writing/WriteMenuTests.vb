@@ -523,6 +523,20 @@ Namespace WritingTests
         End Sub
 
         <Fact>
+        Public Sub CancelAfterDeleteAllKeepsTheWordPredictionList()
+            NewDraft("")
+            Dim words As Integer = -1
+            ProgramState.WhenShown(Of frmWPListMgr)(Sub(f)
+                                                       words = WPModule.KWordPredictionEngine.WordCount()
+                                                       f.DeleteAllButton.PerformClick()
+                                                       f.CancelButton_Renamed.PerformClick()
+                                                   End Sub)
+            Cydeto.My.MyProject.Forms.frmWPListMgr.ShowDialog()
+            Assert.True(words > 0)
+            Assert.Equal(words, WPModule.KWordPredictionEngine.WordCount())
+        End Sub
+
+        <Fact>
         Public Sub SpeechToTextTypesWhatIsDictatedIntoTheDraft()
             Dim doc = NewDraft("")
             ' The microphone is the stand-in's dictation folder; each file put there is a phrase heard.
