@@ -916,7 +916,7 @@ ErrorHandler:
         SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\StudySkills", "WPWindowWidth", CStr(Me.Width))
 
         Dim visibleY As Integer = Me.Top + Me.Height
-        Dim boxTop As Integer = arrWordBox(0).Top + Me.Top
+        Dim boxTop As Integer = Me.Top
         Dim dialogRows As Short = 0
         ' Counts the rows that fit inside the window. The count is saved as WPNumChoices, which
         ' FormBuild uses to size the window next time.
