@@ -242,7 +242,7 @@ ErrHandler:
                                     .SelLength = 0
                                     .SelStart = iSelectAnchor + j
                                     If .HTag = iVirPos Then
-                                        If .SelStart + j < .TextLength Then
+                                        If .SelStart < .TextLength Then
                                             j = j + 1
                                         Else
                                             Found = True

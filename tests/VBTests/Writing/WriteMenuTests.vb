@@ -273,6 +273,28 @@ Namespace WritingTests
         End Sub
 
         <Fact>
+        Public Sub BookmarkDeletedFromTheLastWordLeavesNoMarkInTheText()
+            Dim doc = NewDraft("Chapter one")
+            doc.TextBox.SelStart = 8 : doc.TextBox.SelLength = 3
+            ProgramState.WhenShown(Of frmBookmarks)(Sub(f)
+                                                       f.Bookmark.Text = "End"
+                                                       f.cmdAdd.PerformClick()
+                                                   End Sub)
+            ProgramState.Bridge.HandleBookmarks()
+            ProgramState.WhenShown(Of frmBookmarks)(Sub(f)
+                                                       f.tvwBookMarks.SelectedNode = f.tvwBookMarks.Nodes(0)
+                                                       f.Delete.PerformClick()
+                                                       f.OKButton.PerformClick()
+                                                   End Sub)
+            ProgramState.Bridge.HandleBookmarks()
+            Assert.Equal(0, doc.DALNELIOFile.Bookmarks.Count)
+            For i = 0 To doc.TextBox.TextLength - 1
+                doc.TextBox.SelStart = i : doc.TextBox.SelLength = 1
+                Assert.Equal(0, doc.TextBox.HTag)
+            Next
+        End Sub
+
+        <Fact>
         Public Sub NewColumnNotesOpenBesideTheDocument()
             Dim doc = NewDraft("Notes on plants.")
             ProgramState.Bridge.CreateNewColumnNotes()
