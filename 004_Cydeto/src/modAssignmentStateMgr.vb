@@ -15,7 +15,6 @@ Module modAssignmentStateMgr
         Private AssignmentName As String = ""
         Private AssignmentType As KWSClasses.KWSTaskTypeExpectedResponseType
         Private ResponseDocIndex As Integer = -1
-        Private DocListSize As Integer = 0
         Private ResponseDocOpen As Boolean = False
         ''' <summary>
         ''' Indexes of documents with unsaved changes. AssignmentDocDirty never adds an index twice,
@@ -99,11 +98,11 @@ Module modAssignmentStateMgr
         End Sub
 
         ''' <summary>
-        ''' Returns an empty string for any index outside 0 to DocListSize - 1.
+        ''' Returns an empty string for any index outside the document list.
         ''' </summary>
         Public Function DocName(ByVal i_Index As Integer) As String
             DocName = ""
-            If i_Index >= 0 AndAlso i_Index < DocListSize Then
+            If gKWSADocs IsNot Nothing AndAlso i_Index >= 0 AndAlso i_Index <= UBound(gKWSADocs) Then
                 DocName = gKWSADocs(i_Index).Title
             End If
         End Function
