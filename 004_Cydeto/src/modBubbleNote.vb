@@ -187,15 +187,13 @@ Module modBubbleNote
                     .SelLength = 1
                     .ExtObjParam = "Height"
                     Dim getSize As Boolean = Double.TryParse(.ExtObjValue, imageInfo.Height)
-                    If Not getSize Then
-                        Continue While
+                    If getSize Then
+                        .ExtObjParam = "Width"
+                        getSize = Double.TryParse(.ExtObjValue, imageInfo.Width)
                     End If
-                    .ExtObjParam = "Width"
-                    getSize = Double.TryParse(.ExtObjValue, imageInfo.Width)
-                    If Not getSize Then
-                        Continue While
+                    If getSize Then
+                        imagesOnPageData.Add(imageInfo)
                     End If
-                    imagesOnPageData.Add(imageInfo)
                     imageInfo = Nothing
                     .SelLength = 0
                     ' Moves the selection past the found object and resumes the search from the
@@ -476,6 +474,10 @@ L1:
                         newNote.AppendFormat(",{0}", Len(bblnote.strMatchRHSCaptions(i)))
                     Next
                 End If
+            Case Else
+                For i = 1S To bblNote.nChoices
+                    newNote.Append(",0")
+                Next
         End Select
 
         ' All four trailing lengths are always written, so a decoder always finds the caption
@@ -604,7 +606,7 @@ removeAmp_exit:
         Dim i As Short = CShort(str.IndexOf(""""c))
         If i < 0 Then Return False
         strURL = str.Substring(0, i)
-        If str(i + 1) <> ">"c Then Return False
+        If i + 1 >= str.Length OrElse str(i + 1) <> ">"c Then Return False
         ' The closing tag must be the last four characters, compared case-sensitively. strURL is
         ' assigned before this check, so it can hold text even when False is returned.
         str = str.Substring(str.Length - 4)

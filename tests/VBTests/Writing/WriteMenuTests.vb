@@ -98,6 +98,16 @@ Namespace WritingTests
             edit.cmdOK.PerformClick()
         End Function
 
+        ''' <summary>A version 1 note with no question but a choice count, written again, still reads back.</summary>
+        <Fact>
+        Public Sub BubbleNoteWithoutAQuestionButWithChoicesReadsBackWhenWrittenAgain()
+            Dim stored = modBubbleNote.DecodeBubbleNote("29830,1,0,12,0,2,0,2,0,0,4,6,0,0;Mapsa plan", "")
+            Dim again = modBubbleNote.DecodeBubbleNote(modBubbleNote.EncodeBubbleNote(stored), "")
+            Assert.NotNull(again)
+            Assert.Equal("Maps", again.strKeyword)
+            Assert.Equal("a plan", again.strHelp)
+        End Sub
+
         ''' <summary>One click on a bubble note's anchor selects its note, one on plain text clears it.</summary>
         <Fact>
         Public Sub OneClickSelectsTheBubbleNoteOfTheAnchorClicked()
