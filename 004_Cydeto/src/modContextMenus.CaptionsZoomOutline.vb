@@ -136,7 +136,7 @@ Partial Module modContextMenus
                                     e As System.ComponentModel.CancelEventArgs) Handles cmsDiagram.Opening
 
         Dim DocTag As Int16 = ActiveDocumentTag()
-        If DocTag >= 0 Then
+        If DocTag > 0 Then
             If Document(DocTag).GetDocView() = frmChildDoc.DOCVIEW.brainstorm Then
                 With Document(DocTag)
                     ' Linking needs exactly one selected node and at least one other node to link
