@@ -191,7 +191,7 @@ Module modHotKeyConfiguration
         Dim _currentSetting As HotKeySetting = _hotKeySettingData(featureId)
 
         'clear current hotkey setting from key capture before updating to new hotkey configuration
-        If config.KeyCapId > 0 Then
+        If _currentSetting.KeyCapId > 0 Then
             KeyCaptureControl.ClearHotKey(_currentSetting.KeyCapId)
             _keyCapToHotKeySettingMap.Remove(_currentSetting.KeyCapId)
         End If
