@@ -385,6 +385,7 @@ ErrorHandler:
 
                 UnforcedComRelease(oDstBM)
                 UnforcedComRelease(oDstBMs)
+                UnforcedComRelease(oBM)
                 Exit For
             End If
 
