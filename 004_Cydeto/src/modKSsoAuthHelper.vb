@@ -29,8 +29,10 @@ Module modKSsoAuthHelper
 	End Function
 
 	Public Sub CloseKSso()
-		If Not _ssoProcess Is Nothing AndAlso Not _ssoProcess.HasExited Then
-			_ssoProcess.CloseMainWindow()
+		If Not _ssoProcess Is Nothing Then
+			If Not _ssoProcess.HasExited Then
+				_ssoProcess.CloseMainWindow()
+			End If
 			_ssoProcess.Close()
 			_ssoProcess = Nothing
 		End If
@@ -65,8 +67,6 @@ Module modKSsoAuthHelper
 
 		Dim ssoMessage As KWSClasses.KWSSsoAuthorizationMessage = Nothing
 
-		_ssoProcess = StartKSsoAuth(path)
-
 		If _waitingForMessage Then
 			Exit Sub
 		Else
@@ -84,8 +84,15 @@ Module modKSsoAuthHelper
 		security.AddAccessRule(New PipeAccessRule("SYSTEM", PipeAccessRights.FullControl, AccessControlType.Allow))
 
 		Try
-			Using pipeServer As New NamedPipeServerStream(K3SA_PIPE_NAME, PipeDirection.InOut, 1, PipeTransmissionMode.Message, PipeOptions.WriteThrough, BUFFER_SIZE, BUFFER_SIZE, security)
-				pipeServer.WaitForConnection()
+			_ssoProcess = StartKSsoAuth(path)
+			Using pipeServer As New NamedPipeServerStream(K3SA_PIPE_NAME, PipeDirection.InOut, 1, PipeTransmissionMode.Message, PipeOptions.WriteThrough Or PipeOptions.Asynchronous, BUFFER_SIZE, BUFFER_SIZE, security)
+				Dim connectResult As IAsyncResult = pipeServer.BeginWaitForConnection(Nothing, Nothing)
+				Do Until connectResult.AsyncWaitHandle.WaitOne(500)
+					If (_ssoProcess Is Nothing OrElse _ssoProcess.HasExited) AndAlso Not connectResult.AsyncWaitHandle.WaitOne(0) Then
+						Exit Sub
+					End If
+				Loop
+				pipeServer.EndWaitForConnection(connectResult)
 
 				If (pipeServer.CanRead) Then
 					Dim messageFormatter As System.Runtime.Serialization.IFormatter = New BinaryFormatter()
@@ -121,6 +128,7 @@ Module modKSsoAuthHelper
 		Catch ex As Exception
 			ExceptionLogger.traceException(ex)
 		Finally
+			_waitingForMessage = False
 			CloseKSso()
 		End Try
 
