@@ -77,9 +77,16 @@ Module modTIFFLib
             value = tiff.GetField(TiffTag.IMAGELENGTH)
             Dim nHeight As Integer = value(0).ToInt
             value = tiff.GetField(TiffTag.XRESOLUTION)
-            Dim xRes As Integer = value(0).ToInt
+            ' An absent resolution tag falls back to the same default as TiffGetBPPandRes.
+            Dim xRes As Integer = 300
+            If value IsNot Nothing Then
+                xRes = value(0).ToInt
+            End If
             value = tiff.GetField(TiffTag.YRESOLUTION)
-            Dim yRes As Integer = value(0).ToInt
+            Dim yRes As Integer = 300
+            If value IsNot Nothing Then
+                yRes = value(0).ToInt
+            End If
 
             'Read in the possibly multiple strips
             Dim pix() As Integer = Nothing
@@ -147,6 +154,7 @@ Module modTIFFLib
                     rasterPtr += stride
                 Next
             End Using
+            bmp.Dispose()
         End If
     End Sub
 
