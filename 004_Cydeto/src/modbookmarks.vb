@@ -45,6 +45,7 @@ Module modBookMarks
                 UnforcedComRelease(oldfileBookmarks)
                 Return GetVBookMarksForK3TextDoc(docIdx)
             End If
+            UnforcedComRelease(oldbookmark)
         End If
         
         nBMark = 0
@@ -165,6 +166,7 @@ Module modBookMarks
                 Exit While
             End If
         End While
+        UnforcedComRelease(bms)
         Return retbms
     End Function
 
