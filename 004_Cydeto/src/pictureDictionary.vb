@@ -305,7 +305,7 @@ Module pictureDictionary
         End If
 
         sK3PicturePath2 = CommonDALNELIOFilesLoc & sK3PictureFolder2
-        If DirExists(sK3PicturePath2) Then
+        If Not String.IsNullOrEmpty(sK3PictureFolder2) AndAlso DirExists(sK3PicturePath2) Then
             ReDim Preserve pictDicts(nPictDicts)
             pictDicts(nPictDicts).Name = sK3PictureName2
             pictDicts(nPictDicts).rootPath = sK3PicturePath2
@@ -321,7 +321,7 @@ Module pictureDictionary
         End If
 
         sK3PicturePath3 = CommonDALNELIOFilesLoc & sK3PictureFolder3
-        If DirExists(sK3PicturePath3) Then
+        If Not String.IsNullOrEmpty(sK3PictureFolder3) AndAlso DirExists(sK3PicturePath3) Then
             ReDim Preserve pictDicts(nPictDicts)
             pictDicts(nPictDicts).Name = sK3PictureName3
             pictDicts(nPictDicts).rootPath = sK3PicturePath3
@@ -523,7 +523,11 @@ L0:
             If pictDicts(x).showMultiple Then
                 dictOptions = dictOptions + SHOWMULTIPLEIMAGES
             End If
-            SaveToLocalPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\PictureDictionary", strPictDictOptionsPrefix & CStr(x + 1), CStr(dictOptions))
+            ' Built-in entries are not saved. User entries are read from key 2 up, or from key 1
+            ' while the old numbering is still in place (bV11SettingFixed False).
+            If x >= nK3PictureFound Then
+                SaveToLocalPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\PictureDictionary", strPictDictOptionsPrefix & CStr(x - nK3PictureFound + If(bV11SettingFixed, 2, 1)), CStr(dictOptions))
+            End If
         End If
     End Sub
 	
@@ -748,6 +752,7 @@ L0:
             Else
                 isAnimatedGIF = False
             End If
+            bitmap.Dispose()
         Else
             isAnimatedGIF = False
         End If
