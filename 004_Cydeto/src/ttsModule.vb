@@ -506,7 +506,7 @@ HandleError:
         Buttons = Buttons + MsgType
 		
 		If CommandNoMsgBox Or (CommandLineASAJob <> "") Then
-			Select Case Buttons
+			Select Case Buttons And &HF
 				Case MsgBoxStyle.OkOnly
 					DALNELIOBox = MsgBoxResult.Ok
 				Case MsgBoxStyle.OkCancel
@@ -1413,7 +1413,7 @@ HandleError:
 			
 			Call InitSrPronounceLocal(tag)
 			
-			If frmInvisibleControls.srPronounceLocal.Count = 0 Then
+			If Not boolSrPronounceLocalEnabled OrElse frmInvisibleControls.srPronounceLocal.Count = 0 Then
 				GoTo SkipLocalRepl
 			End If
 			

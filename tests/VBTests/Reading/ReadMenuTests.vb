@@ -143,6 +143,19 @@ Namespace ReadingTests
             End Try
         End Sub
 
+        ''' <summary>A lesson's own pronunciations (pronunciations.srp beside it) are not used for a document opened next.</summary>
+        <Fact>
+        Public Sub ALessonsOwnPronunciationsStayWithTheLesson()
+            ProgramState.MainWindow()
+            Dim lesson = ProgramState.UserFile("Lesson " & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(lesson)
+            File.WriteAllText(Path.Combine(lesson, "pronunciations.srp"), "zebu" & vbTab & "zee boo" & vbTab & "0")
+            ProgramState.Bridge.OpenAnyFile(ProgramState.UserFile(Path.Combine(lesson, "lesson.txt"), "A zebu."))
+            Assert.Equal("A zee boo.", ttsModule.ChangePronunciation("A zebu.", False))
+            OpenText("A zebu.")
+            Assert.Equal("A zebu.", ttsModule.ChangePronunciation("A zebu.", False))
+        End Sub
+
         <Fact>
         Public Sub EditChangesAnExistingPronunciation()
             ProgramState.MainWindow()
