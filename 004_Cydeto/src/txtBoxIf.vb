@@ -136,7 +136,7 @@ Module txtBoxIf
 
 		Public Property VisibleChanges() As Boolean Implements tbInterface.VisibleChanges
 			Get
-				Return (atx.WriteProtect = ATX45Lib.enumWriteProtect.wpNoGrayOut)
+				Return (atx.WriteProtect <> ATX45Lib.enumWriteProtect.wpNoGrayOut)
 			End Get
 			Set(ByVal value As Boolean)
 				' Calls nest. Each False saves the current WriteProtect before switching to
@@ -452,12 +452,12 @@ Module txtBoxIf
 			words = CType(ann.GetProperty("Words"), ACCESSIBLEIMAGELib.WordCollection)
 			If (words.Count = 0) Then Return Nothing
 			Dim chNum As Integer = 0
-			' The collection is 1-based. Only each word's own length is added, so no separators
-			' are counted. Words "The" and "cat" give running totals 3 and 6, so a start of 4
+			' The collection is 1-based. Each word's own length plus one separator is added.
+			' Words "The" and "cat" give running totals 4 and 8, so a start of 4
 			' returns "cat". A start at or past the total returns Nothing.
 			For lp As Integer = 1 To words.Count
 				Dim w As String = words(lp).text
-				chNum = chNum + w.Length
+				chNum = chNum + w.Length + 1
 				If (chNum > selPair(1)) Then Return words(lp)
 			Next lp
 			Return Nothing
