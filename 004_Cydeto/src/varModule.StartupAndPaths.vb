@@ -395,6 +395,7 @@ CancelLogin:
         End If
         If SoftwareKey IsNot Nothing Then
             SoftwareKey.SetValue(keyname, KeyValue)
+            SoftwareKey.Close()
         End If
 
         Exit Function
@@ -539,7 +540,7 @@ L0:
     Public Sub SetupUserFolder()
         ' gDALNELIOLogonName changes only when the user folder was missing, AddNewUserFolder
         ' succeeded, and SwitchDocPath then finds the folder.
-        If Not userPathsExist(gUserName) And AddNewUserFolder(gUserName, True, 0) Then
+        If Not userPathsExist(gUserName) AndAlso AddNewUserFolder(gUserName, True, 0) Then
             If SwitchDocPath(gUserName) Then
 
                 gDALNELIOLogonName = gUserName

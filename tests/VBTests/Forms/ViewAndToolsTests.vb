@@ -112,6 +112,17 @@ Namespace Forms
             End Try
             Assert.Equal(first, varModule.gUserName, ignoreCase:=True)
         End Sub
+
+        ''' <summary>A sign-on of a user whose folder is there (web sign-on) keeps the user's settings.</summary>
+        <Fact>
+        Public Sub SignOnOfAUserWithAFolderKeepsTheUsersSettings()
+            ProgramState.MainWindow()
+            Dim users = varModule.gNumUsers
+            PrefFileModule.SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Test", "Kept", "yes")
+            varModule.SetupUserFolder()
+            Assert.Equal("yes", PrefFileModule.GetFromPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Test", "Kept", ""))
+            Assert.Equal(users, varModule.gNumUsers)
+        End Sub
     End Class
 
 End Namespace
