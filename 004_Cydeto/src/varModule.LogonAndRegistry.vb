@@ -399,7 +399,9 @@ errorHandler:
             If (hkcuDALNELIO IsNot Nothing) Then
                 Dim value As Object = hkcuDALNELIO.GetValue(keyName)
                 If value IsNot Nothing Then returnValue = value.ToString()
+                hkcuDALNELIO.Close()
             End If
+            hkcu.Close()
         End If
         ' The result is "" when the key or value is missing, never Nothing.
         Return returnValue
@@ -418,6 +420,7 @@ errorHandler:
 
         If regkey IsNot Nothing Then
             strValue = regkey.GetValue(keyname)
+            regkey.Close()
             regkey = Nothing
         End If
         ' With no default, a missing value returns Nothing. A default is written back unless
@@ -434,14 +437,15 @@ errorHandler:
     End Function
 
     Public Function GetRegCUShort(ByVal keyLocation As String, ByVal keyName As String, ByVal defaultVal As Short) As Short
-        Dim hkcu As RegistryKey = Registry.CurrentUser.OpenSubKey(keyLocation, False)
-        If (hkcu IsNot Nothing) Then
-            ' A stored value outside the Short range makes CType throw. No handler here catches
-            ' it.
-            Return CType(hkcu.GetValue(keyName, defaultVal), Short)
-        Else
-            Return (defaultVal)
-        End If
+        Using hkcu As RegistryKey = Registry.CurrentUser.OpenSubKey(keyLocation, False)
+            If (hkcu IsNot Nothing) Then
+                ' A stored value outside the Short range makes CType throw. No handler here catches
+                ' it.
+                Return CType(hkcu.GetValue(keyName, defaultVal), Short)
+            Else
+                Return (defaultVal)
+            End If
+        End Using
     End Function
 
 
@@ -454,6 +458,7 @@ errorHandler:
         If keyDALNELIO IsNot Nothing Then
             ' Stored as DWORD, so GetRegCUShort reads it back as Integer and narrows it.
             keyDALNELIO.SetValue(KeyName, KeyValue, RegistryValueKind.DWord)
+            keyDALNELIO.Close()
         End If
     End Sub
     Public Sub SetRegLMInt(ByVal KeyLocation As String, ByVal KeyName As String, ByVal KeyValue As Integer)
@@ -464,25 +469,28 @@ errorHandler:
         End If
         If keyDALNELIO IsNot Nothing Then
             keyDALNELIO.SetValue(KeyName, KeyValue)
+            keyDALNELIO.Close()
         End If
 
     End Sub
     Public Function GetRegCUString(ByVal KeyLocation As String, ByVal KeyName As String, ByVal DefaultVal As String) As String
-        Dim keyDALNELIO As RegistryKey = Registry.CurrentUser.OpenSubKey(KeyLocation, False)
-        If keyDALNELIO IsNot Nothing Then
-            Return CStr(keyDALNELIO.GetValue(KeyName, DefaultVal))
-        Else
-            Return DefaultVal
-        End If
+        Using keyDALNELIO As RegistryKey = Registry.CurrentUser.OpenSubKey(KeyLocation, False)
+            If keyDALNELIO IsNot Nothing Then
+                Return CStr(keyDALNELIO.GetValue(KeyName, DefaultVal))
+            Else
+                Return DefaultVal
+            End If
+        End Using
     End Function
 
     Public Function GetRegLMInt(ByVal keyLocation As String, ByVal keyName As String, ByVal defaultVal As Integer) As Integer
-        Dim hkcu As RegistryKey = Registry.LocalMachine.OpenSubKey(keyLocation, False)
-        If (hkcu IsNot Nothing) Then
-            Return CType(hkcu.GetValue(keyName, defaultVal), Integer)
-        Else
-            Return (defaultVal)
-        End If
+        Using hkcu As RegistryKey = Registry.LocalMachine.OpenSubKey(keyLocation, False)
+            If (hkcu IsNot Nothing) Then
+                Return CType(hkcu.GetValue(keyName, defaultVal), Integer)
+            Else
+                Return (defaultVal)
+            End If
+        End Using
     End Function
 
     Public Sub SetRegCuString(ByVal KeyLocation As String, ByVal keyname As String, ByVal strVal As String)
@@ -492,6 +500,7 @@ errorHandler:
         End If
         If keyDALNELIO IsNot Nothing Then
             keyDALNELIO.SetValue(keyname, strVal)
+            keyDALNELIO.Close()
         End If
     End Sub
 
