@@ -338,17 +338,19 @@ Partial Module varModule
         ' Tests for unsupported languages, take it out of the scan languages string.
 
         Dim unsupported As String
-        ' The list is "|" separated. Removing an entry leaves a doubled separator, which is
-        ' collapsed, and a trailing one, which is cut. For example, "English|Latin|French" with
-        ' Latin unsupported becomes "English||French" and then "English|French". String.Contains
-        ' and Replace compare ordinally, so Option Compare Text does not make this match
+        ' The list is "|" separated. Whole entries equal to the unsupported language are dropped,
+        ' along with any empty entries, and the rest are joined again. For example,
+        ' "English|Latin|French" with Latin unsupported becomes "English|French". String.Contains
+        ' and String.Equals compare ordinally, so Option Compare Text does not make this match
         ' case-insensitive.
         For Each unsupported In OCR.UnsupportedScanLanguages
             If gScanLanguages.Contains(unsupported) Then
-                gScanLanguages = gScanLanguages.Replace(unsupported, String.Empty)
-                gScanLanguages = gScanLanguages.Replace("||", "|")
-                ' Take off the trailing separator if it's there
-                If gScanLanguages.EndsWith("|") Then gScanLanguages = gScanLanguages.Substring(0, gScanLanguages.Length - 1)
+                ' Keep only non-empty entries that are not the unsupported language
+                Dim kept As New List(Of String)
+                For Each entry As String In gScanLanguages.Split("|"c)
+                    If entry.Length > 0 AndAlso Not String.Equals(entry, unsupported) Then kept.Add(entry)
+                Next
+                gScanLanguages = String.Join("|", kept)
             End If
         Next
         gScanLanguageFollowsReadingLanguage = GetBoolFromPrefFile(strRegScanKeyName, strRegScanLanguageFollowsReadingLanguage, True)
