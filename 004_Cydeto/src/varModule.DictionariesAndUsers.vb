@@ -293,6 +293,7 @@ ST_Enable_Dict_Menus:
                 End If
             Next Name
             'Close the key.
+            Key.Close()
             Key = Nothing
         End If  'key opens ok
 
@@ -946,12 +947,13 @@ ErrHandler:
         strCompleted = strPatchFolder & "Completed Patches\"
         If DirExists(strCompleted) = False Then Exit Sub
 
+        Dim Patches() As String = Directory.GetFiles(strPatchFolder, "*.exe")
         For i = 1 To 10
-            ' Dir with a pattern starts a new search each pass, so each pass looks only at the
-            ' first matching .exe. That file is deleted only if Completed Patches holds a file
-            ' of the same name, and the loop stops after ten passes or when no .exe is left.
-            PatchName = Dir(strPatchFolder & "*.exe")
-            If Len(PatchName) <= 0 Then Exit Sub
+            ' The .exe files are listed once and each pass takes the next one. That file is
+            ' deleted only if Completed Patches holds a file of the same name, and the loop
+            ' stops after ten passes or when no .exe is left.
+            If i > Patches.Length Then Exit Sub
+            PatchName = System.IO.Path.GetFileName(Patches(i - 1))
             If FileExists(strCompleted & PatchName) = True Then SafeKill(strPatchFolder & PatchName)
         Next i
 
