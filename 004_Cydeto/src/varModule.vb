@@ -98,7 +98,7 @@ Partial Friend Module varModule
     Public Const SWP_NOSIZE As Short = 1
     Public Const SWP_NOACTIVATE As Short = &H10S
     Public Const SWP_SHOWWINDOW As Short = &H40S
-    Public Const Flags As Boolean = SWP_NOMOVE Or SWP_NOSIZE
+    Public Const Flags As Short = SWP_NOMOVE Or SWP_NOSIZE
     ''' <summary>
     ''' These are the special values for SetWindowPos's hWndInsertAfter, declared Short to match
     ''' that parameter. -1 puts the window above all non-topmost windows, and -2 puts it above
