@@ -1291,9 +1291,9 @@ L0:
     End Sub
     'TTS
     Public Function GetTranslatedStringFromReadingMode(ByVal rMode As READMODE) As String
-        If gReadingMode = READMODE.ENUMREADSelfPaced Then
+        If rMode = READMODE.ENUMREADSelfPaced Then
             GetTranslatedStringFromReadingMode = LocaleModule.GetMsg(5652) '"Self-paced"
-        ElseIf gReadingMode = READMODE.ENUMREADWordbyWord Then
+        ElseIf rMode = READMODE.ENUMREADWordbyWord Then
             GetTranslatedStringFromReadingMode = LocaleModule.GetMsg(5790) '"Word by word"
         Else
             GetTranslatedStringFromReadingMode = LocaleModule.GetMsg(5401) '"Continuous
@@ -1305,9 +1305,9 @@ L0:
     ''' GetReadingModeFromUntranslatedString parses, so both must stay in step.
     ''' </summary>
     Public Function GetUntranslatedStringFromReadingMode(ByVal rmode As READMODE) As String
-        If gReadingMode = READMODE.ENUMREADSelfPaced Then
+        If rmode = READMODE.ENUMREADSelfPaced Then
             GetUntranslatedStringFromReadingMode = "Self-paced"
-        ElseIf gReadingMode = READMODE.ENUMREADWordbyWord Then
+        ElseIf rmode = READMODE.ENUMREADWordbyWord Then
             GetUntranslatedStringFromReadingMode = "Word by word"
         Else
             GetUntranslatedStringFromReadingMode = "Continuous"
