@@ -263,8 +263,7 @@ Public Class ReferenceDateEntryControl
             Throw New ArgumentException($"The provided date string '{dts}' is incorrectly formed - it should be MM/DD/YYYY.")
         End If
 
-        Dim createdDateTime As New DateTime(CInt(matches(2)), CInt(matches(0)), CInt(matches(1)))
-        Return createdDateTime
+        Return New DateTime(CInt(matches(2)), CInt(matches(0)), CInt(matches(1)))
     End Function
 
 #End Region

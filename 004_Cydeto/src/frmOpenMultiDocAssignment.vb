@@ -80,13 +80,11 @@ Public Class frmOpenMultiDocAssignment
                     '--------------------------------------------------------------------------------
                     '   Already have a response doc
                     ResponseDocID = gKWSAssignment.ResponseDocumentID
-                    Dim kdTemp As KWSClasses.KWSDocInfo = KWSFindDocumentByID(ResponseDocID)
-                    KWSDIDocs(iLastDoc) = kdTemp
+                    KWSDIDocs(iLastDoc) = KWSFindDocumentByID(ResponseDocID)
                 Else
                     '--------------------------------------------------------------------------------
                     '   Make up a doc info with an empty doc ID for response doc
-                    Dim kdTemp As KWSClasses.KWSDocInfo = GetNewResponseDocumentLBI()
-                    KWSDIDocs(iLastDoc) = kdTemp
+                    KWSDIDocs(iLastDoc) = GetNewResponseDocumentLBI()
                 End If
             End If
 
