@@ -159,7 +159,7 @@ Namespace AxATX45Lib
         Private Shared Function GetFont(c As CF) As Font
             ' No underline: libgdiplus draws it at some sizes only (none at 12 points); rtb_Painted draws it.
             Dim st = If(c.Bold, FontStyle.Bold, 0) Or If(c.Italic, FontStyle.Italic, 0) Or If(c.Strike, FontStyle.Strikeout, 0)
-            Dim key = c.Name & "|" & c.Size & "|" & CInt(st)
+            Dim key = c.Name & "|" & c.Size & "|" & st
             Dim f As Font = Nothing
             If Not s_fonts.TryGetValue(key, f) Then
                 f = New Font(c.Name, Math.Max(1.0F, c.Size), CType(st, FontStyle), GraphicsUnit.Point)

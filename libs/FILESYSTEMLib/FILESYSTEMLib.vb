@@ -508,7 +508,7 @@ Namespace FILESYSTEMLib
 
         ''' <summary>Finds a section by "Root;Notes" style path, or Nothing.</summary>
         Public Function FindSectionByFullName(fullName As String) As SECTION
-            Dim parts = CStr(fullName).Split(";"c)
+            Dim parts = fullName.Split(";"c)
             If Not String.Equals(parts(0), RootSection.Name, StringComparison.OrdinalIgnoreCase) Then Return Nothing
             Dim s = RootSection
             For i = 1 To parts.Length - 1
@@ -520,7 +520,7 @@ Namespace FILESYSTEMLib
 
         ''' <summary>Finds a page by "Root;Notes;Note 7" style path, or Nothing.</summary>
         Public Function FindPageByFullName(fullName As String) As PAGE
-            Dim full = CStr(fullName)
+            Dim full = fullName
             Dim cut = full.LastIndexOf(";"c)
             If cut < 0 Then Return Nothing
             Dim s = FindSectionByFullName(full.Substring(0, cut))

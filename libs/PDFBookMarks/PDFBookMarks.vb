@@ -16,7 +16,7 @@ Namespace DALNELIO.PDFBookMarks
         ''' <summary>The outline entries that point into the document; Nothing when the file has none or is no readable PDF.</summary>
         Public Function GetBookMarkInfo(fileName As String) As BookMarkInfo()
             Try
-                Dim f = CStr(fileName)
+                Dim f = fileName
                 If IO.Path.DirectorySeparatorChar = "/"c Then f = f.Replace("\"c, "/"c)
                 Using doc = PdfDocument.Open(f)
                     Dim marks As Bookmarks = Nothing
