@@ -1141,7 +1141,7 @@ ErrHandler:
         StandardReturn = DALNELIOBox(msg, title, image, hlPoint, bSpeak, 0)
         ' Only the confirming answer, 1, applies the change. Any other answer shows the declined
         ' message.
-        ApplyChange = CBool(StandardReturn = 1)
+        ApplyChange = (StandardReturn = 1)
         Dim strMsg As String
         If Not ApplyChange Then strMsg = GetMsg(8787) : UpdateStatusDisplay(strMsg)
     End Function

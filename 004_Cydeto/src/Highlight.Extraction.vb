@@ -478,7 +478,7 @@ NoError:
                 If .TextLength > 0 Then
                     .SelLength = 0
                     .SelStart = .TextLength
-                    If CShort(gHilightBlankLinesEnable) Then
+                    If gHilightBlankLinesEnable Then
                         .SelText = vbCrLf & " " & vbCrLf
                     Else
                         .SelText = vbCrLf
@@ -551,7 +551,7 @@ NoError:
             If highlightExtractSpec(HiColorIdx).extractedFText = "" Then
 
             Else
-                If CShort(gHilightBlankLinesEnable) Then
+                If gHilightBlankLinesEnable Then
                     highlightExtractSpec(HiColorIdx).extractedFText &= " \par \par "
                 Else
                     highlightExtractSpec(HiColorIdx).extractedFText &= " \par "

@@ -22,10 +22,10 @@ Partial Module Highlight
         If TargetDoc.CurrentPage Is Nothing Then Exit Sub
 
         currpage = TargetDoc.CurrentPage.PageNumber
-        bkmarkcollec = CType(TargetDoc.DALNELIOFile.Marks.Item("linksource"), FILESYSTEMLib.BOOKMARKCOLLECTION)
+        bkmarkcollec = TargetDoc.DALNELIOFile.Marks.Item("linksource")
 
         For hlIdx = 1 To bkmarkcollec.Count
-            bkmark = CType(bkmarkcollec.Item(hlIdx), FILESYSTEMLib.BOOKMARK)
+            bkmark = bkmarkcollec.Item(hlIdx)
 
             ' Marks with a negative position are never drawn.
             If bkmark.Position < 0 Then

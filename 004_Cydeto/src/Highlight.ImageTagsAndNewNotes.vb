@@ -223,7 +223,7 @@ Err_Renamed:  Assert(False, ("NewHighlight"))
                     Color = 12
                     If HighlightIndex > 1 Then
                         For OverlapIndex = 1 To HighlightIndex - 1
-                            OverlapStart = CInt(.GetHighlightStart(OverlapIndex))
+                            OverlapStart = .GetHighlightStart(OverlapIndex)
                             If .GetHighlightType(OverlapIndex) = HighlightType.Ellipse And _
                                 OverlapStart <= HighlightStart And HighlightStart < OverlapStart + .GetHighlightLength(OverlapIndex) Then
                                 ' Each earlier ellipse whose range contains this start adds 6 to
@@ -499,7 +499,7 @@ Err_Renamed:  Assert(False, ("NewLangTag"))
 
             ' The cache is 1-based and follows the order of the file's bookmark collection. The
             ' array is grown but never shrunk.
-            .SetNumBookmarks(CInt(.DALNELIOFile.Bookmarks.count))
+            .SetNumBookmarks(.DALNELIOFile.Bookmarks.count)
             If .GetNumBookmarks > .GetNumBookmarkArrayEntries Then
                 .RedimBookmarks(.GetNumBookmarks)
             End If

@@ -480,7 +480,7 @@ ErrorHandler:
             'Set global to signal that current lookup is for synonyms
             gSynonyms = True
 
-            If (CStr(ShortDictName) = "COD") Then
+            If (ShortDictName = "COD") Then
                 searchString = "COT"
             Else
                 searchString = "Roget"

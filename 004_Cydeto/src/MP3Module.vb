@@ -235,8 +235,8 @@ ErrHandler:
 			ElseIf SelectionType = MP3_RANGE_PAGES Then 
 				' Page numbers from the dialog include the document's page offset. With an offset
 				' of 2, printed page 5 is internal page 3.
-				SelStartPage = CShort(StartPage - Document(DocTag).nPageOffset)
-				TmpEndPage = CShort(EndPage - Document(DocTag).nPageOffset)
+				SelStartPage = StartPage - Document(DocTag).nPageOffset
+				TmpEndPage = EndPage - Document(DocTag).nPageOffset
 				StartPos = 0
 				' Integer.MaxValue as the end position means "to the end of the page" in
 				' WriteSomeKMDData.

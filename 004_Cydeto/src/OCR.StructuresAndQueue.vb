@@ -429,7 +429,7 @@ LBL_ERROR:
             If (.Engines.count = 0) Then
                 Exit Function
             End If
-            IsFileRecognizable = CBool(.Engines(.Engines.Selected).IsRecognizableFile(strFile))
+            IsFileRecognizable = .Engines(.Engines.Selected).IsRecognizableFile(strFile)
         End With
 
 

@@ -35,7 +35,7 @@ Partial Module OCR
         If LineLoc = 2 Then
             ' Note regions are stored as the negated note number, which keeps them apart from
             ' positive page regions.
-            tmRegNo = CShort(-nNote)
+            tmRegNo = -nNote
             NewLine = True
         Else
             tmRegNo = 0
@@ -92,7 +92,7 @@ Partial Module OCR
                         If nVLines > 0 Then
                             VirCreateLine(2, tmRegNo) 'have to set to 2 otherwise error splitting the line. The first word of the first line is 0 (not valid)
                         Else
-                            VirCreateLine(1, CShort(-nNote))
+                            VirCreateLine(1, -nNote)
                         End If
                     Else
                         VirCreateLine(nWord + 1, tmRegNo)
@@ -569,7 +569,7 @@ VirError:
 
     Public Function VirGetFirstSecondaryNoteReg(DocTag As Short) As Integer
         ' Note regions are stored negated, so this returns the positive region number.
-        Return CInt(-nFirstSecondaryNote)
+        Return -nFirstSecondaryNote
     End Function
 
     Public Sub VirDebugLines()

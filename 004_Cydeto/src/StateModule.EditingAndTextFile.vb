@@ -336,7 +336,7 @@ Partial Module StateModule
 
         ' Highlighting is updated only in picture mode or when the active text box is TextBox1,
         ' compared by Name. Otherwise its state is left as it was.
-        If bInPicMode Or (Not bInPicMode And CStr(ocDoc.TextBox.Name) = CStr(ocDoc.TextBox1.Name)) Then
+        If bInPicMode Or (Not bInPicMode And ocDoc.TextBox.Name = ocDoc.TextBox1.Name) Then
             'normal doc or diagram doc diplayed in textbox
             Call EnableHighlight(bDocSelected And Not ocDoc.bThumbView)
         End If

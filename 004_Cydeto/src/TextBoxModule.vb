@@ -1116,7 +1116,7 @@ errorhandler:
     Public Sub TextPageDeleted(DocTag As Short)
         With Document(DocTag)
             .TextPages = TextBoxPages(DocTag)
-            SetText(TextFeature.LastPage, CStr(CShort(.TextPages + .nPageOffset)))
+            SetText(TextFeature.LastPage, CStr(.TextPages + .nPageOffset))
             SetTBPageNumber(.TextBox.PageNumber + 1, .nPageOffset)
         End With
     End Sub

@@ -261,10 +261,10 @@ Err_Handler:
 			End If
 			' The comparison is strict, so a page exactly at gMyConfidence is not marked.
 			If iPageConf < gMyConfidence Then
-				doc.ThumbnailManager.SetPoorPage(CShort(pageNum))
+				doc.ThumbnailManager.SetPoorPage(pageNum)
 			End If
 			' CInt rounds half to even, so 86.5 shows as 86 and 87.5 as 88.
-			doc.ThumbnailManager.SetToolTipInfo(CShort(pageNum), CInt(iPageConf))
+			doc.ThumbnailManager.SetToolTipInfo(pageNum, CInt(iPageConf))
 		Next 
 		doc = Nothing
 	End Sub

@@ -32,7 +32,7 @@ Partial Module Toolbars
 			Dim pos(nCount) As Short
 			For nItem As Short = 1 To nCount
 				Dim sKey As String = GetButtonRegKey(nTBID, nItem)
-				pos(nItem) = If(sKey = "", -1S, CShort(GetIntFromPrefFile(TBSections(nTBID), sKey, DefaultTBButtonPos(nTBID, nItem))))
+				pos(nItem) = If(sKey = "", -1S, GetIntFromPrefFile(TBSections(nTBID), sKey, DefaultTBButtonPos(nTBID, nItem)))
 			Next
 			TBButtonPos(nTBID) = pos
 		End If

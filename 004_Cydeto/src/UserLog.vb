@@ -49,7 +49,7 @@ Private Function writeLogHeader(ByVal logPath As String) As Boolean
     FileOpen(logFile, logPath, OpenMode.Output, , OpenShare.LockReadWrite)
 
     'write the changed version number
-    WriteLine(logFile, CShort(LOGMAGICNUMBER), LOGMAGICSTRING, CShort(LOGVERSION))
+    WriteLine(logFile, LOGMAGICNUMBER, LOGMAGICSTRING, LOGVERSION)
     FileClose(logFile)
 
     writeLogHeader = True
@@ -90,7 +90,7 @@ Private Function version1To2(ByRef v1Path As String, ByRef v2Path As String) As 
     FileOpen(logFile2, v2Path, OpenMode.Output, , OpenShare.LockReadWrite)
 
     'write a version 2 log header
-    WriteLine(logFile2, CShort(LOGMAGICNUMBER), LOGMAGICSTRING, CShort(LOGVERSION))
+    WriteLine(logFile2, LOGMAGICNUMBER, LOGMAGICSTRING, LOGVERSION)
 
     'open the version 1 log file
     logFile1 = FreeFile()
@@ -138,7 +138,7 @@ Private Function version1To2(ByRef v1Path As String, ByRef v2Path As String) As 
                         ' dropped.
                         str1 = Mid(inLine, quoteStart + 1, quoteEnd - quoteStart - 1)
                         str2 = Mid(inLine, quoteEnd + 9)
-                        WriteLine(logFile2, logtime, CShort(badCommandID), str1, str2)
+                        WriteLine(logFile2, logtime, badCommandID, str1, str2)
                     End If
                 End If
 
@@ -151,7 +151,7 @@ Private Function version1To2(ByRef v1Path As String, ByRef v2Path As String) As 
                     ' dropped.
                     str1 = Mid(inLine, 1, quoteStart - 1)
                     str2 = Mid(inLine, quoteStart + 6)
-                    WriteLine(logFile2, logtime, CShort(badCommandID), str1, str2)
+                    WriteLine(logFile2, logtime, badCommandID, str1, str2)
                 End If
 
             ElseIf badCommandID = 338 Then
@@ -166,7 +166,7 @@ Private Function version1To2(ByRef v1Path As String, ByRef v2Path As String) As 
                     If quoteEnd > 0 Then
                         str1 = Mid(inLine, quoteEnd + 8)
                         str2 = Mid(inLine, 16, quoteEnd - 16)
-                        WriteLine(logFile2, logtime, CShort(badCommandID), str1, str2)
+                        WriteLine(logFile2, logtime, badCommandID, str1, str2)
                     End If
                 End If
 

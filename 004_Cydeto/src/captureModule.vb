@@ -179,13 +179,13 @@ ErrHandler:
             Else
                 pFirstControlText = CStr(offset + 1)
             End If
-            If CShort(nCurrentPage + offset) > 0 Then
-                pCurrentControlText = CStr(CShort(nCurrentPage + offset))
+            If (nCurrentPage + offset) > 0 Then
+                pCurrentControlText = CStr(nCurrentPage + offset)
             Else
                 pCurrentControlText = "(" & nCurrentPage & ")"
             End If
-            If CShort(nPages + offset) > 0 Then
-                pLastControlText = CStr(CShort(nPages + offset))
+            If (nPages + offset) > 0 Then
+                pLastControlText = CStr(nPages + offset)
             Else
                 pLastControlText = "(" & nPages & ")"
             End If
@@ -709,7 +709,7 @@ NewDocumentCreated:
         End If
         With Document(CreateNewDocument)
             .DefaultDocumentData()
-            .Tag = CShort(CreateNewDocument)
+            .Tag = CreateNewDocument
         End With
         DocState(CreateNewDocument).Deleted = False
         DocState(CreateNewDocument).Dirty = False
@@ -851,7 +851,7 @@ NewDocumentCreated:
                 Logtime("Scanner name: " & strScannerName)
                 ' InStr here compares case-sensitively, so the name must match in lower case.
                 b8250Scanner = (InStr(strScannerName, "hp scanjet 8200") > 0)
-                bDuplexSupported = CBool(.DuplexSupported)
+                bDuplexSupported = .DuplexSupported
                 ' If the source rejects turning auto brightness off, gBrightnessDefault is left as
                 ' it was and execution jumps straight to setting Brightness.
                 On Error GoTo ReadBright
@@ -981,7 +981,7 @@ ErrHandler:
     Private bBlockThreshold As Boolean
     Public Function LoadBlockThreshold() As Boolean
         On Error GoTo ErrHandler
-        LoadBlockThreshold = CBool(GetBoolFromPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Scan", strRegScanKeyValueBlockThreshold, bBlockThresholdDefault))
+        LoadBlockThreshold = GetBoolFromPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Scan", strRegScanKeyValueBlockThreshold, bBlockThresholdDefault)
         ' bBlockThreshold is the copy NextScan reads. A failed read sets it to the default False.
         bBlockThreshold = LoadBlockThreshold
         Exit Function
@@ -1245,7 +1245,7 @@ ErrHandler:
             End If
             nSources = imgSCEYECam.SourceCount
             If nSources > 0 Then
-                ReDim Preserve arrScanChoices(CInt(idx + nSources - 1))
+                ReDim Preserve arrScanChoices(idx + nSources - 1)
                 ' sIdx walks the new slots. idx itself is not advanced here and is recomputed from
                 ' UBound below.
                 Dim sIdx As Short = idx
@@ -1277,7 +1277,7 @@ ErrHandler:
             nSources = 0
         End If
         If nSources > 0 Then
-            ReDim Preserve arrScanChoices(CInt(idx + nSources - 1))
+            ReDim Preserve arrScanChoices(idx + nSources - 1)
             For i = 1 To nSources
                 arrScanChoices(idx).strName = imgCapCam.GetSourceName(i)
                 arrScanChoices(idx).sourceType = ENUMSOURCETYPE.ENKP_IMGCAM

@@ -501,7 +501,7 @@ CleanupAndExit:
                     'pick bookmark/link located on the current page
                     If OleLink.PAGE IsNot Nothing Then
                         If OleLink.PAGE.PageNumber = .CurrentPage.PageNumber Then
-                            strLinkDest = CStr(OleLink.Destination)
+                            strLinkDest = OleLink.Destination
 
                             ' Name bookmarks begin with '*' so if this is one what that...
                             If strLinkDest.Length > 0 Then

@@ -396,7 +396,7 @@ Partial Module fileModule
                 ' Centres a 400-wide box over the parent. Example: parent width 1000 gives X =
                 ' (1000 - 400) / 2 = 300. A parent narrower than 400 gives a negative X, which
                 ' is clamped to 0.
-                X = (CInt(.Parent.Width) - TextWidth) / 2
+                X = (.Parent.Width - TextWidth) / 2
                 If Y < 0 Then
                     Y = 0
                 End If
@@ -700,7 +700,7 @@ AfterTextConversion:
             End If
 
             ' *** this code is the same as OpenTextFile
-            conversion = DirectCast(frmInvisibleControls.Convert.GetConversionFromID(nConversionID), FILECONVERSIONLib.CONVERSION)
+            conversion = frmInvisibleControls.Convert.GetConversionFromID(nConversionID)
             bLockStatusText = False
             If Not (conversion Is Nothing) Then
                 UpdateStatusDisplay("File converted from " & DirectCast(conversion, FILECONVERSIONLib.IConversion).Description)

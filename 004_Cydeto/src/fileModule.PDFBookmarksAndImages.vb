@@ -62,7 +62,7 @@ Partial Module fileModule
                         ' add bookmark to current page in saved document
                         If first Then
                             ' the bookmark should be added to the existing bookmarks already saved at the beginning
-                            GoToPage(docIdx, CShort(nPage - .nPageOffset), False, False)
+                            GoToPage(docIdx, nPage - .nPageOffset, False, False)
                             ' must wait for page to be loaded
                             If .CurrentPage Is Nothing Then Exit Sub
                             objCollec = .DALNELIOFile.Bookmarks

@@ -386,7 +386,7 @@ DoZoneEditorGotoPage:
             ' " 5", which SetPropValueInTag trims to "5".
             Call UpdatePageSelection(Index)
             'UPGRADE_WARNING: Couldn't resolve default property of object .DALNELIOFile.Tag. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-            .DALNELIOFile.Tag = SetPropValueInTag(CStr(.DALNELIOFile.Tag), "CurrentPage", Str(PageNumber))
+            .DALNELIOFile.Tag = SetPropValueInTag(.DALNELIOFile.Tag, "CurrentPage", Str(PageNumber))
 
             ' The DPI in use before loading. Notes are re-annotated below only if the load changed
             ' it.

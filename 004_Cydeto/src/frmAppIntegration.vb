@@ -459,7 +459,7 @@ BadTextLen2:
                     If .nTextPending > 0 Then cTextLen = i - cSep
                     .nState = stateGotText
                     ClearMozillaText(Index)
-                    DisplayMozillaText(CShort(Index), Mid(strCommand, cSep + 1, cTextLen))
+                    DisplayMozillaText(Index, Mid(strCommand, cSep + 1, cTextLen))
                     If .nTextPending = 0 Then
                         bWaitingForIncomingPage = False
                         If cPosForIncomingPage >= 0 Then

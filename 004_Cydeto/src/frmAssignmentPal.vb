@@ -503,7 +503,7 @@ Partial Public Class frmAssignmentPal
                                         .URL = strURL
                                         .Published = False
                                     End With
-                                    If KWSSaveDocument(gKWSADocs(CInt(gKWSAResponseDocIndex))) Then
+                                    If KWSSaveDocument(gKWSADocs(gKWSAResponseDocIndex)) Then
                                         gKWSAssignment.ResponseDocumentID = ResDocGuid.ToString
                                         bNewResponseDoc = False
                                         rc = True

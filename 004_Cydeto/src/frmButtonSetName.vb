@@ -131,7 +131,7 @@ Public Class frmButtonSetName
                     strMsg2 = GetMsg(2074) & cbxNames.Text & "'?"
                     strMsg1 = GetMsg(10166)
                     ' A result of 7 keeps the dialog open instead of overwriting.
-                    If DALNELIOBox(strMsg2, strMsg1, 4, 32, False, CInt(Me.Handle.ToInt32())) =
+                    If DALNELIOBox(strMsg2, strMsg1, 4, 32, False, Me.Handle.ToInt32()) =
                         7 Then
                         SwitchToCombo()
                         Return

@@ -468,7 +468,7 @@ L0:
                 Dim bwidth, bheight As Integer
 				SelectSound(Me.Tag, SoundIndex, True)
 				nSelSoundID = SoundIndex
-                CType(SoundAnnotationObjects(nSelSoundID), ACCESSIBLEIMAGELib.annotation).GetImagePosition(sx, sy, bwidth, bheight)
+                SoundAnnotationObjects(nSelSoundID).GetImagePosition(sx, sy, bwidth, bheight)
 				' Stores the marker position minus the click position. Example: a marker at x 200
 				' clicked at x 210 gives -10.
 				nSelSoundXOff = sx - X
@@ -717,7 +717,7 @@ Misc_Error:
         For i = 1 To CShort(GetNumNoteObjects())
             If Not NoteAnnotationObjects(i) Is Nothing Then
                 If GetNoteType(i) <> ACCESSIBLEIMAGELib.NotationType.kNoteFootnote Then 'Not a footnote
-                    UpdateStickyOrTextNoteInfo(CType(NoteAnnotationObjects(i), ACCESSIBLEIMAGELib.annotation), i)
+                    UpdateStickyOrTextNoteInfo(NoteAnnotationObjects(i), i)
                 End If
             End If
         Next i

@@ -520,8 +520,8 @@ ErrorHandler:
         End If
         ' Page thumbnails are disabled when there is no current page or the view is the epub
         ' reader. Thumbnail view also needs a picture to be displayed.
-        EnablePageThumbnail(CBool(Not CurrentPage Is Nothing And Not bReadableFile))
-        EnableThumbnailView(CBool(IsDisplayingPicture() And Not CurrentPage Is Nothing And Not bReadableFile))
+        EnablePageThumbnail(Not CurrentPage Is Nothing And Not bReadableFile)
+        EnableThumbnailView(IsDisplayingPicture() And Not CurrentPage Is Nothing And Not bReadableFile)
         If dgmPalLoaded() Then
             If Diagram.Visible Then
                 DgmPalShow()

@@ -657,7 +657,7 @@ ErrHandler:
         sDocStickyAnnReadingOrder = sNewValue
 
         If Not bFromDefaults Then
-            DALNELIOFile.Tag = SetPropValueInTag(DALNELIOFile.Tag, "StickyNoteReadingOrder", CStr(sDocStickyAnnReadingOrder))
+            DALNELIOFile.Tag = SetPropValueInTag(DALNELIOFile.Tag, "StickyNoteReadingOrder", sDocStickyAnnReadingOrder)
         End If
 
         MarkDirty()

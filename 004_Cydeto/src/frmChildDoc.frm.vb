@@ -791,7 +791,7 @@ ErrHandler:
 		If xPercent + WidthPercent > 1 Then WidthPercent = 1 - xPercent
 		If yPercent + HeightPercent > 1 Then HeightPercent = 1 - yPercent
 
-		UpdateThumbnailDisplay(CDbl(xPercent), yPercent, WidthPercent, HeightPercent)
+		UpdateThumbnailDisplay(xPercent, yPercent, WidthPercent, HeightPercent)
 
 Error_Exit:
 		Exit Sub

@@ -366,7 +366,7 @@ L0:
         Me.DictionaryFrame.Visible = bEditDictOnly
         Me.CorrectionFrame.Visible = Not bEditDictOnly
 
-        SpellCheckDocTag = CShort(SpellCheck.SpellCheckDocTag)
+        SpellCheckDocTag = SpellCheck.SpellCheckDocTag
         ' With no document tag above zero, Change and Change All keep their current enabled state.
         If SpellCheckDocTag > 0 Then
             SpellCheckDoc = captureModule.Document(SpellCheckDocTag)

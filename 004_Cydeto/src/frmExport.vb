@@ -60,12 +60,12 @@ Partial Friend Class frmExport
 		TextBoxSaveFile(ActiveDocumentTag, TmpFile, TextFormat.K3Format)
 		
 		Res = 	frmInvisibleControls.Convert.ConvertFileEx _
-			(TmpFile, MyFile, frmInvisibleControls.Convert.RTFInputIdentifier, CInt(cExportFormats.Item(comboExportFormats.SelectedIndex + 1).Identifier), intWordFlag)
+			(TmpFile, MyFile, frmInvisibleControls.Convert.RTFInputIdentifier, cExportFormats.Item(comboExportFormats.SelectedIndex + 1).Identifier, intWordFlag)
 		
 		' A negative result gets one retry with flags 0 instead of intWordFlag.
 		If Res < 0 Then
 			Res = 	frmInvisibleControls.Convert.ConvertFileEx _
-				(TmpFile, MyFile, frmInvisibleControls.Convert.RTFInputIdentifier, CInt(cExportFormats.Item(comboExportFormats.SelectedIndex + 1).Identifier), 0)
+				(TmpFile, MyFile, frmInvisibleControls.Convert.RTFInputIdentifier, cExportFormats.Item(comboExportFormats.SelectedIndex + 1).Identifier, 0)
 		End If
 		
 		If FileExists(TmpFile) Then
@@ -144,7 +144,7 @@ End Sub
 		
 		TextBoxModule.WaitPointers()
 		
-		cExportFormats = CType(frmInvisibleControls.Convert.TextOutputFormats(False), FILECONVERSIONLib.CONVERSIONCOLLECTION)
+		cExportFormats = frmInvisibleControls.Convert.TextOutputFormats(False)
 		
 		For i = 1 To cExportFormats.Count
 			

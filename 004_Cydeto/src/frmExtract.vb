@@ -913,12 +913,12 @@ Friend Class frmExtract
         ' was.
         If Me.ValidIndent(Control) Then
             If (0 = gRulerUnits) Then
-                tempIndent = CDbl("0" + CDbl(Control.Text))
+                tempIndent = "0" + CDbl(Control.Text)
             Else
                 ' Dividing by 2.54 turns centimetres into inches: 5.08 gives 2.0. With a numeric
                 ' right operand, + adds to 0 rather than concatenating, so the value is the parsed
                 ' text unchanged.
-                tempIndent = CDbl("0" + CDbl(Control.Text)) / 2.54
+                tempIndent = ("0" + CDbl(Control.Text)) / 2.54
             End If
             ValidIndent = True
         End If

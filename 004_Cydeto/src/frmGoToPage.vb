@@ -53,7 +53,7 @@ Friend Class frmGoToPage
             nMaxPages = GetMaxPages(ActiveTag)
             ' Likewise for the maximum: 10 pages with offset -12 shows "(10)".
             If nMaxPages + .nPageOffset > 0 Then
-                sMax = CStr(CShort(nMaxPages + .nPageOffset))
+                sMax = CStr(nMaxPages + .nPageOffset)
             Else
                 sMax = "(" & nMaxPages & ")"
             End If

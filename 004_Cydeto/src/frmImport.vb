@@ -125,7 +125,7 @@ Exit_cmdImportOK_Click:
 
         ' Items are 1-based, matching combo indexes after the first entry.
         For i = 1 To cInputFormats.Count
-            str = CStr(cInputFormats.Item(i).Description)
+            str = cInputFormats.Item(i).Description
             ' Only converter names are translated; English descriptions are shown as given.
             If Not LangIsEnglish(gUILanguage) Then
                 str = ImportReplace(str, "Comma Delimited", LocaleModule.GetMsg(4842))

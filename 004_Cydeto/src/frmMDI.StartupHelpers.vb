@@ -21,12 +21,12 @@ Partial Friend Class frmMDI
     Private Sub LoadCustomToolbars()
         On Error GoTo ErrorHandler
         Toolbars.gShowToolbarToggles = GetBoolFromPrefFile(strRegViewKeyName, Toolbars.strRegViewKeyValueToggles, CBool(Toolbars.gTBTogglesDefault))
-        gTBAlign = CShort(GetIntFromPrefFile(strRegViewKeyName, strRegViewKeyValueTBAlign, 1))
+        gTBAlign = GetIntFromPrefFile(strRegViewKeyName, strRegViewKeyValueTBAlign, 1)
         gTB1HLChangeMostRecently = GetBoolFromPrefFile("TB0orTB1HLChangeMostRecently", "TB1HLChangeMostRecently", False)
         ' Separators of the two button bars, saved as positions such as "3|7|".
         Dim sections() As String = {"ButtonBarOneCustomization", "ButtonBarTwoCustomization"}
         For nTBID As Short = 0 To 1
-            For Each sPos As String In CStr(GetFromPrefFile(sections(nTBID), "SeparatorPositions", "")).Split("|"c)
+            For Each sPos As String In GetFromPrefFile(sections(nTBID), "SeparatorPositions", "").Split("|"c)
                 Dim nPos As Short
                 If Short.TryParse(sPos, nPos) Then Toolbars.SetTBSeparatorEnabled(nTBID, nPos, True)
             Next

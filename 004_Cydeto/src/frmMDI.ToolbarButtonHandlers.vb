@@ -432,7 +432,7 @@ ErrHandler:
         If comboTextAlignment.SelectedIndex <> ComboIndex Then comboTextAlignment.SelectedIndex = ComboIndex
         If comboTextAlignment2.SelectedIndex <> ComboIndex Then comboTextAlignment2.SelectedIndex = ComboIndex
         FalseClick = FalseClick - 1
-        SelectWritingTextAlignment(comboTextAlignment.SelectedIndex, CStr(comboTextAlignment.Text))
+        SelectWritingTextAlignment(comboTextAlignment.SelectedIndex, comboTextAlignment.Text)
 
         Exit Sub
 ErrHandler:

@@ -798,7 +798,7 @@ EventErr:
         cmdPendingBottom.Enabled = False
 
         ' A click on the placeholder row leaves cmdDelCompleted disabled.
-        If CStr(Me.lvCompleted.SelectedItems(0).Text) = NO_COMPLETED_TEXT Then
+        If Me.lvCompleted.SelectedItems(0).Text = NO_COMPLETED_TEXT Then
             Exit Sub
         End If
         cmdDelCompleted.Enabled = True
@@ -831,7 +831,7 @@ EventErr:
         ' actions are live.
         cmdDelCompleted.Enabled = False
         ' A click on the placeholder row leaves the pending buttons disabled.
-        If CStr(Me.lvPending.SelectedItems(0).Text) = NO_PENDING_TEXT Then
+        If Me.lvPending.SelectedItems(0).Text = NO_PENDING_TEXT Then
             Exit Sub
         End If
 

@@ -176,18 +176,18 @@ ErrorHandler:
             ' The match ignores case, and tempFont takes the list's spelling so that the saved
             ' name matches the list entry. With no match, the selection and tempFont are left
             ' unchanged.
-            For i = 0 To (CInt((comboFont.Items.Count))) - 1
+            For i = 0 To (comboFont.Items.Count) - 1
                 If StrComp(comboFont.Items.Item(i), tempFont, CompareMethod.Text) = 0 Then
-                    comboFont.SelectedIndex = CShort(i)
+                    comboFont.SelectedIndex = i
                     tempFont = comboFont.Items.Item(i)
                     Exit For
                 End If
             Next 'i
 
             ' Starts at 1, so item 0 is never matched.
-            For i = 1 To (CInt((comboFontSize.Items.Count))) - 1
+            For i = 1 To (comboFontSize.Items.Count) - 1
                 If CShort(comboFontSize.Items.Item(i)) = tempFontSize Then
-                    comboFontSize.SelectedIndex = CShort(i)
+                    comboFontSize.SelectedIndex = i
                     Exit For
                 End If
             Next 'i

@@ -441,8 +441,8 @@ MagError:
     Private Sub InitImageCombos()
         On Error GoTo ComboBoxError
         ' Combos are filled first, because the selections below index into their item lists.
-        AddComboColors(icSelection, CShort(tempImageSelColor), False)
-        AddComboColors(icCaretColor, CShort(tempCaretColor), False)
+        AddComboColors(icSelection, tempImageSelColor, False)
+        AddComboColors(icCaretColor, tempCaretColor, False)
         AddImageBackgroundColors()
 
         Dim TotalString As String

@@ -354,7 +354,7 @@ ErrorHandler:
 		' The guide is opened read-only with editing off.
 		Document(l).FileReadOnly = True
 		Document(l).DocEditingEnabled = False
-		If p2 > 0 Then TileDocs(1, p2, CShort(l))
+		If p2 > 0 Then TileDocs(1, p2, l)
 		
 		gOpeningHelpFile = False
 		SetNoFileBit()
@@ -613,7 +613,7 @@ ErrorHandler:
 		
 		Document(i).FileReadOnly = True
 		Document(i).DocEditingEnabled = False
-		If p2 > 0 Then TileDocs(1, p2, CShort(i))
+		If p2 > 0 Then TileDocs(1, p2, i)
 		
 		gOpeningHelpFile = False
 		SetNoFileBit()

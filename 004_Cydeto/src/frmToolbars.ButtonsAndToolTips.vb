@@ -137,7 +137,7 @@ Err_:
             ' the new pair ends in "sep-4" and shows toggle picture box 4. DeleteButton depends on
             ' this button-then-separator pairing.
             Dim NewSepID As Short = GetNumRealButtons(Toolbar)
-            Dim NewSepName As String = SEP_ID & CShort(NewSepID)
+            Dim NewSepName As String = SEP_ID & NewSepID
             SepButton.Name = NewSepName
             SepButton.Tag = NewSepName
             Toolbar.Items.Add(SepButton)
@@ -236,8 +236,8 @@ Err_:
                                 ' Get # of separator
                                 sepIDNum = CShort(NetworkModule.Piece(Toolbar.Items(Z).Tag, "-", 2)) - 1
                                 ' Set the name and Tag with new separator number
-                                Toolbar.Items.Item(Z).Name = SEP_ID & CShort(sepIDNum)
-                                Toolbar.Items.Item(Z).Tag = SEP_ID & CShort(sepIDNum)
+                                Toolbar.Items.Item(Z).Name = SEP_ID & sepIDNum
+                                Toolbar.Items.Item(Z).Tag = SEP_ID & sepIDNum
                             End If
                         Next Z
                     End If

@@ -299,7 +299,7 @@ ErrHandler:
         End If
 
         If Selected = True Then
-            SelectedActiveButton = CType(objToTB.Items.Item(CStr(i)), ToolStripButton)
+            SelectedActiveButton = CType(objToTB.Items.Item(i), ToolStripButton)
             SelectedActiveButton.Checked = True
         End If
 

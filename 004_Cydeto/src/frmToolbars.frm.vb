@@ -23,7 +23,7 @@ Partial Friend Class frmToolbars
         Dim strSpeak As String
         ' One check shows or hides the toggle strips of all four toolbars together.
         For lTBID = 0 To 3
-            arrPctTBToggle(CShort(lTBID)).Visible = (chkToolbarToggles.CheckState = CheckState.Checked)
+            arrPctTBToggle(lTBID).Visible = (chkToolbarToggles.CheckState = CheckState.Checked)
         Next
 
         If chkToolbarToggles.CheckState = CheckState.Checked Then

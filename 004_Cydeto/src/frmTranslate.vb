@@ -548,7 +548,7 @@ ErrHandler:
 
         If bInitializing Then Exit Sub
 
-        sMsg = StripAmper(CStr(cmdTranslate.Text))
+        sMsg = StripAmper(cmdTranslate.Text)
         SpeakButton(sMsg)
 
     End Sub

@@ -1773,7 +1773,7 @@ errHandler:
 
                 End If
             End If
-            ListFlags = CShort(flags)
+            ListFlags = flags
             loadList(ListPath, ListFlags, highColor, uiOnly)
 
 

@@ -427,7 +427,7 @@ ErrHandler:
         End If
 
         ' tn.Tag is the 1-based index into Bookmarks set when the list was built.
-        Dim BM As BOOKMARK = CType(Document(ActiveDocumentTag()).DALNELIOFile.Bookmarks(tn.Tag), BOOKMARK)
+        Dim BM As BOOKMARK = Document(ActiveDocumentTag()).DALNELIOFile.Bookmarks(tn.Tag)
 
         GoToBookmark(BM.PAGE, BM.Position, CloseDialog)
 
@@ -500,7 +500,7 @@ ErrHandler:
             Exit Sub
         End If
 
-        BM = CType(Document(ActiveDocumentTag()).DALNELIOFile.Bookmarks(tn.Tag), BOOKMARK)
+        BM = Document(ActiveDocumentTag()).DALNELIOFile.Bookmarks(tn.Tag)
 
         Dim Deleted As Boolean = DeleteBookmark(BM)
         If Deleted Then

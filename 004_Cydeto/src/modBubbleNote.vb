@@ -222,7 +222,7 @@ Module modBubbleNote
                 End If
                 ' Indent characters are scaled by fontSize and added to the width. Width 200,
                 ' indent 3 and fontSize 10 give 230. Returns -1 when no images were measured.
-                Return imagesOnPageData.Max(Function(q) q.Width + (CShort(q.IndentCharacterCount) * fontSize))
+                Return imagesOnPageData.Max(Function(q) q.Width + (q.IndentCharacterCount * fontSize))
             End Get
         End Property
 

@@ -235,7 +235,7 @@ Partial Module modContextMenus
         mnuAnnStickyOptions.Name = "mnuAnnStickyOptions"
         ' ShortcutKeys also shows "Ctrl+F3" at the right of the entry. Keys.Control is a modifier
         ' flag, so Or-ing it with F3 gives one combined value.
-        mnuAnnStickyOptions.ShortcutKeys = CType(Keys.Control Or Keys.F3, Keys)
+        mnuAnnStickyOptions.ShortcutKeys = Keys.Control Or Keys.F3
         mnuAnnStickyOptions.Size = New Size(241, 22)
         mnuAnnStickyOptions.Text = "Default Note &Options..."
         cmsAnn.SuspendLayout()
@@ -389,7 +389,7 @@ Partial Module modContextMenus
         ' one shows a shortcut.
         mnuZoneEditorExit.Image = My.Resources.Resources.ZoneEditor
         mnuZoneEditorExit.Name = "mnuZoneEditorExit"
-        mnuZoneEditorExit.ShortcutKeys = CType(Keys.Control Or Keys.F5, Keys)
+        mnuZoneEditorExit.ShortcutKeys = Keys.Control Or Keys.F5
         mnuZoneEditorExit.Size = New Size(275, 22)
         mnuZoneEditorExit.Text = "Z&one Editor"
         mnuZoneEditorHelp.Name = "mnuZoneEditorHelp"
@@ -497,7 +497,7 @@ Partial Module modContextMenus
         ' Same text and image as mnuHFEditorPopup. Only this entry carries Ctrl+F8.
         mnuHFEditorExit.Image = My.Resources.Resources.HeaderEditor
         mnuHFEditorExit.Name = "mnuHFEditorExit"
-        mnuHFEditorExit.ShortcutKeys = CType(Keys.Control Or Keys.F8, Keys)
+        mnuHFEditorExit.ShortcutKeys = Keys.Control Or Keys.F8
         mnuHFEditorExit.Size = New Size(275, 22)
         mnuHFEditorExit.Text = "Header/Footer Ed&itor"
         mnuHFEditorHelp.Name = "mnuHFEditorHelp"

@@ -19,22 +19,22 @@ Module modK1Doc
         On Error GoTo ErrorHandler
 
         'Create new K1 doc
-        kNewFile = CType(frmInvisibleControls.PageManager1.CreateNewFile, KESIFILE)
+        kNewFile = frmInvisibleControls.PageManager1.CreateNewFile
         strFile = kDir.GetTempFileName("kes")
         kNewFile.TempFileName = strFile
         kNewFile.SaveFile()
         ForcedComRelease(kNewFile)
 
-        kNewFile = CType(frmInvisibleControls.PageManager1.OpenFile(strFile, False, ""), KESIFILE)
+        kNewFile = frmInvisibleControls.PageManager1.OpenFile(strFile, False, "")
         kNewFile.TempFileName = kNewFile.filename
         kNewFile.filename = ""
-        kNewSection = CType(kNewFile.RootSection, SECTION)
-        kNewPages = CType(kNewSection.Pages, PAGECOLLECTION)
+        kNewSection = kNewFile.RootSection
+        kNewPages = kNewSection.Pages
 
         oDoc = Document(docIdx)
         kOldPages = CType(oDoc.CurrentSection.pages, PAGECOLLECTION)
         For i = 1 To kOldPages.Count
-            kNewPage = CType(kNewPages.Add, PAGE)
+            kNewPage = kNewPages.Add
 
             'Release the previous OCR page
             If oDoc.NumOcrPage <> 0 Then
@@ -42,7 +42,7 @@ Module modK1Doc
             End If
 
             'Set rich text format
-            kOldPage = CType(kOldPages.Item(i), PAGE)
+            kOldPage = kOldPages.Item(i)
             strRTF = ""
             If kOldPage.ContainsOCRInfo Then
                 LoadDocumentOCRPage(docIdx, kOldPage)
@@ -107,13 +107,13 @@ ErrorHandler:
         Dim tmpCount As Short
         Dim strResText As String = ""
 
-        oBMs = CType(objSrcFile.Bookmarks, BOOKMARKCOLLECTION)
-        oDstBMs = CType(objDstFile.Bookmarks, BOOKMARKCOLLECTION)
+        oBMs = objSrcFile.Bookmarks
+        oDstBMs = objDstFile.Bookmarks
         tmpCount = oBMs.Count
 
         For tmpIndex = 1 To tmpCount
-            oBM = CType(oBMs.Item(tmpIndex), BOOKMARK)
-            oPage = CType(oBM.PAGE, PAGE)
+            oBM = oBMs.Item(tmpIndex)
+            oPage = oBM.PAGE
 
             If oPage.PageNumber = pageNum Then
                 If bFirstBM = False Then
@@ -128,7 +128,7 @@ ErrorHandler:
                     strResText = frmInvisibleControls.ATXInit.Text
                 End If
 
-                oDstBM = CType(oDstBMs.Add, BOOKMARK)
+                oDstBM = oDstBMs.Add
                 oDstBM.PAGE = objDstPage
                 oDstBM.level = oBM.level
                 oDstBM.Description = oBM.Description
@@ -173,16 +173,16 @@ ErrorHandler:
         Dim tmpIndex As Short
         Dim tmpCount As Short
 
-        oBMs = CType(objSrcFile.Bookmarks, BOOKMARKCOLLECTION)
-        oDstBMs = CType(objDstFile.Bookmarks, BOOKMARKCOLLECTION)
+        oBMs = objSrcFile.Bookmarks
+        oDstBMs = objDstFile.Bookmarks
         tmpCount = oBMs.Count
 
         For tmpIndex = 1 To tmpCount
-            oBM = CType(oBMs.Item(tmpIndex), BOOKMARK)
-            oPage = CType(oBM.PAGE, PAGE)
+            oBM = oBMs.Item(tmpIndex)
+            oPage = oBM.PAGE
 
             If oPage.PageNumber = pageNum Then
-                oDstBM = CType(oDstBMs.Add, BOOKMARK)
+                oDstBM = oDstBMs.Add
                 oDstBM.PAGE = objDstPage
                 oDstBM.level = oBM.level
                 oDstBM.Description = oBM.Description
@@ -222,20 +222,20 @@ ErrorHandler:
         End With
 
         'Create new K1 doc
-        kNewFile = CType(frmInvisibleControls.PageManager1.CreateNewFile, KESIFILE)
+        kNewFile = frmInvisibleControls.PageManager1.CreateNewFile
         strFile = kDir.GetTempFileName("kes")
         kNewFile.TempFileName = strFile
         kNewFile.SaveFile()
         ForcedComRelease(kNewFile)
 
-        kNewFile = CType(frmInvisibleControls.PageManager1.OpenFile(strFile, False, ""), KESIFILE)
+        kNewFile = frmInvisibleControls.PageManager1.OpenFile(strFile, False, "")
         kNewFile.TempFileName = kNewFile.filename
         kNewFile.filename = ""
-        kNewSection = CType(kNewFile.RootSection, SECTION)
-        kNewPages = CType(kNewSection.Pages, PAGECOLLECTION)
+        kNewSection = kNewFile.RootSection
+        kNewPages = kNewSection.Pages
         kOldPages = CType(Document(docIdx).CurrentSection.pages, PAGECOLLECTION)
         For i = 1 To kOldPages.Count
-            kOldPage = CType(kOldPages.Item(i), PAGE)
+            kOldPage = kOldPages.Item(i)
 
             'New way
             strRTF = ""
@@ -279,7 +279,7 @@ ErrorHandler:
                     .SelStart = iStartPos
                     .SelLength = iOffset - iStartPos + 1
 
-                    kNewPage = CType(kNewPages.Add, PAGE)
+                    kNewPage = kNewPages.Add
                     .SelFType = 63
                     strRTF = .SelFText
                     .SelLength = 0
@@ -364,19 +364,19 @@ ErrorHandler:
     End Function
 
     Private Sub CopyTextBM(bmTag As Integer, bmPos As Integer, objSrcFile As KESIFILE, objDstFile As KESIFILE, objDstPage As PAGE)
-        Dim oBMs As BOOKMARKCOLLECTION = CType(objSrcFile.Bookmarks, BOOKMARKCOLLECTION)
+        Dim oBMs As BOOKMARKCOLLECTION = objSrcFile.Bookmarks
         Dim oDstBMs As BOOKMARKCOLLECTION
         Dim oBM, oDstBM As BOOKMARK
         Dim i As Short, tmpCount As Short
 
         tmpCount = oBMs.Count
         For i = 1 To tmpCount
-            oBM = CType(oBMs.Item(i), BOOKMARK)
+            oBM = oBMs.Item(i)
 
             If oBM.Position = 1073741824 - bmTag Then
 
-                oDstBMs = CType(objDstFile.Bookmarks, BOOKMARKCOLLECTION)
-                oDstBM = CType(oDstBMs.Add, BOOKMARK)
+                oDstBMs = objDstFile.Bookmarks
+                oDstBM = oDstBMs.Add
 
                 oDstBM.PAGE = objDstPage
                 oDstBM.Position = bmPos

@@ -902,7 +902,7 @@ L0:
 			Else
 				wasOK = True
 				If extIndex >= nPictExtensionsFirstLink Then 'We found a .lnk file.  Need to find out what it points at
-                    CType(frmStartupControls1.Dictionary.AHD, DICTIONARYLib.IDict).resolveLink(fName, target)
+                    frmStartupControls1.Dictionary.AHD.resolveLink(fName, target)
                     ' An empty target means the shortcut could not be resolved, and the file is
                     ' ignored.
                     If Len(target) > 0 Then
@@ -928,7 +928,7 @@ L0:
                             While fName <> ""
                                 If IsANumber(Asc(Mid(fName, Len(fName) - Len(pictExtensions(extIndex2)), 1))) Then
                                     If extIndex2 >= nPictExtensionsFirstLink Then
-                                        CType(frmStartupControls1.Dictionary.AHD, DICTIONARYLib.IDict).resolveLink(path & fName, target)
+                                        frmStartupControls1.Dictionary.AHD.resolveLink(path & fName, target)
                                         If Len(target) > 0 Then
                                             addImageToDoc(Mid(fName, 1, Len(fName) - Len(pictExtensions(extIndex2))), target)
                                             searchDirectory = searchDirectory + 1
@@ -1022,7 +1022,7 @@ L0:
                         Else
                             ' Compares the last four characters with ".lnk", ignoring case.
                             If StrComp(Mid(fName, Len(fName) - 3), ".lnk", CompareMethod.Text) = 0 Then 'A shortcut.  Lets chase this thing down
-                                If CType(frmStartupControls1.Dictionary.AHD, DICTIONARYLib.IDict).linkTargetIsDirectory(path & fName, target) <> 0 Then
+                                If frmStartupControls1.Dictionary.AHD.linkTargetIsDirectory(path & fName, target) <> 0 Then
                                     ReDim Preserve subDir(dirCount)
                                     subDir(dirCount) = target
                                     dirCount = dirCount + 1

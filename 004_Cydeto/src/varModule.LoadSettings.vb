@@ -296,8 +296,8 @@ Partial Module varModule
         ' Before v11 the stored orientation is ignored, and automatic 90-degree rotation is forced
         ' and saved.
         If bUserPrefV11Above Then
-            ScanOrientation = CShort(GetIntFromPrefFile(strRegScanKeyName, strRegScanKeyValueOrientation,
-                                                        rotate90automatic))
+            ScanOrientation = GetIntFromPrefFile(strRegScanKeyName, strRegScanKeyValueOrientation,
+                                                        rotate90automatic)
         Else
             ScanOrientation = rotate90automatic
             SaveToPrefFile(strRegScanKeyName, strRegScanKeyValueOrientation, ScanOrientation)

@@ -169,22 +169,22 @@ Partial Public Class MainMenuStrip
         ''' </summary>
         Public Sub New()
 
-            Undo = New ToolStripMenuItem(GetMsg(5323)) With {.ShortcutKeys = CType(Keys.Control Or Keys.Z, Keys)}
+            Undo = New ToolStripMenuItem(GetMsg(5323)) With {.ShortcutKeys = Keys.Control Or Keys.Z}
             DropDownItems.Add(Undo)
 
             Separator1 = New ToolStripSeparator
             DropDownItems.Add(Separator1)
 
-            Cut = New ToolStripMenuItem(GetMsg(5416)) With {.ShortcutKeys = CType(Keys.Control Or Keys.X, Keys)}
+            Cut = New ToolStripMenuItem(GetMsg(5416)) With {.ShortcutKeys = Keys.Control Or Keys.X}
             DropDownItems.Add(Cut)
 
-            Copy = New ToolStripMenuItem(GetMsg(5215)) With {.ShortcutKeys = CType(Keys.Control Or Keys.C, Keys)}
+            Copy = New ToolStripMenuItem(GetMsg(5215)) With {.ShortcutKeys = Keys.Control Or Keys.C}
             DropDownItems.Add(Copy)
 
-            Paste = New ToolStripMenuItem(GetMsg(5279)) With {.ShortcutKeys = CType(Keys.Control Or Keys.V, Keys)}
+            Paste = New ToolStripMenuItem(GetMsg(5279)) With {.ShortcutKeys = Keys.Control Or Keys.V}
             DropDownItems.Add(Paste)
 
-            SelectAll = New ToolStripMenuItem(GetMsg(5644)) With {.ShortcutKeys = CType(Keys.Control Or Keys.A, Keys)}
+            SelectAll = New ToolStripMenuItem(GetMsg(5644)) With {.ShortcutKeys = Keys.Control Or Keys.A}
             DropDownItems.Add(SelectAll)
 
             ImageSelector = New ToolStripMenuItem(GetMsg(5504))
@@ -214,7 +214,7 @@ Partial Public Class MainMenuStrip
             PictureProperties = New ToolStripMenuItem(GetMsg(5576))
             DropDownItems.Add(PictureProperties)
 
-            FieldText = New ToolStripMenuItem(GetMsg(5460)) With {.ShortcutKeys = CType(Keys.Control Or Keys.T, Keys)}
+            FieldText = New ToolStripMenuItem(GetMsg(5460)) With {.ShortcutKeys = Keys.Control Or Keys.T}
             DropDownItems.Add(FieldText)
 
             Separator3 = New ToolStripSeparator
@@ -305,10 +305,10 @@ Partial Public Class MainMenuStrip
                 Initialize()
             End Sub
             Private Sub Initialize()
-                ChangeUnderlyingWord = New ToolStripMenuItem(GetMsg(5382)) With {.ShortcutKeys = CType(Keys.Control Or Keys.W, Keys)}
+                ChangeUnderlyingWord = New ToolStripMenuItem(GetMsg(5382)) With {.ShortcutKeys = Keys.Control Or Keys.W}
                 DropDownItems.Add(ChangeUnderlyingWord)
 
-                EditUnderlyingText = New ToolStripMenuItem(GetMsg(5441)) With {.ShortcutKeys = CType(Keys.Control Or Keys.F10, Keys)}
+                EditUnderlyingText = New ToolStripMenuItem(GetMsg(5441)) With {.ShortcutKeys = Keys.Control Or Keys.F10}
                 DropDownItems.Add(EditUnderlyingText)
 
             End Sub
@@ -342,14 +342,14 @@ Partial Public Class MainMenuStrip
             End Sub
             Private Sub Initialize()
 
-                TextItem = New ToolStripMenuItem(GetMsg(5316)) With {.ShortcutKeys = CType(Keys.Control Or Keys.F, Keys)}
+                TextItem = New ToolStripMenuItem(GetMsg(5316)) With {.ShortcutKeys = Keys.Control Or Keys.F}
                 DropDownItems.Add(TextItem)
 
                 ' [Object] is bracketed because Object is a Visual Basic keyword.
                 [Object] = New ToolStripMenuItem(GetMsg(5270))
                 DropDownItems.Add([Object])
 
-                ReplaceText = New ToolStripMenuItem(GetMsg(5295)) With {.ShortcutKeys = CType(Keys.Control Or Keys.H, Keys)}
+                ReplaceText = New ToolStripMenuItem(GetMsg(5295)) With {.ShortcutKeys = Keys.Control Or Keys.H}
                 DropDownItems.Add(ReplaceText)
 
                 Separator1 = New ToolStripSeparator

@@ -22,16 +22,16 @@ Partial Public Class MainMenuStrip
       ' ShortcutKeys needs a modifier combined with a key. Or-ing the enum flags produces an
       ' Integer, so CType converts it back to Keys. WinForms rejects a combination that is not a
       ' valid shortcut by throwing when it is assigned.
-      Open.ShortcutKeys = CType(Keys.O Or Keys.Control, Keys)
+      Open.ShortcutKeys = Keys.O Or Keys.Control
       DropDownItems.Add(Open)
 
       Close = New ToolStripMenuItem With {.Text = LocaleModule.GetMsg(5211)}
       ' Close uses Ctrl+F4, which is Ctrl plus a function key rather than a letter.
-      Close.ShortcutKeys = CType(Keys.F4 Or Keys.Control, Keys)
+      Close.ShortcutKeys = Keys.F4 Or Keys.Control
       DropDownItems.Add(Close)
 
       Save = New ToolStripMenuItem With {.Text = LocaleModule.GetMsg(5302)}
-      Save.ShortcutKeys = CType(Keys.S Or Keys.Control, Keys)
+      Save.ShortcutKeys = Keys.S Or Keys.Control
       DropDownItems.Add(Save)
 
       SaveAs = New ToolStripMenuItem With {.Text = LocaleModule.GetMsg(5626)}
@@ -72,7 +72,7 @@ Partial Public Class MainMenuStrip
       DropDownItems.Add(SendTo)
 
       Print = New ToolStripMenuItem With {.Text = LocaleModule.GetMsg(5284)}
-      Print.ShortcutKeys = CType(Keys.P Or Keys.Control, Keys)
+      Print.ShortcutKeys = Keys.P Or Keys.Control
       DropDownItems.Add(Print)
 
       Properties = New ToolStripMenuItem With {.Text = LocaleModule.GetMsg(5584)}
@@ -131,7 +131,7 @@ Partial Public Class MainMenuStrip
         ' The Ctrl+N shortcut goes on Draft's Blank item rather than on the New menu or the Draft
         ' submenu, so it creates a blank draft directly. This only works because ChoicesMenu has
         ' already built Blank by the time its constructor returns.
-        Draft.Blank.ShortcutKeys = CType(Keys.N Or Keys.Control, Keys)
+        Draft.Blank.ShortcutKeys = Keys.N Or Keys.Control
         DropDownItems.Add(Draft)
         ImageFile = New ToolStripMenuItem With {.Text = LocaleModule.GetMsg(5248)}
         DropDownItems.Add(ImageFile)

@@ -250,7 +250,7 @@ Partial Public Class MainMenuStrip
             SpellWord = New ToolStripMenuItem With {.Text = GetMsg(5708)}
             ' Ctrl+L is fixed here when the menu is built. Keys values combine as bit flags, so Or
             ' joins the letter with the modifier.
-            SpellWord.ShortcutKeys = CType((Keys.L Or Keys.Control), Keys)
+            SpellWord.ShortcutKeys = Keys.L Or Keys.Control
             DropDownItems.Add(SpellWord)
             ' The separator divides the word actions above it from the dictionary choice below it.
             Separator1 = New ToolStripSeparator

@@ -108,7 +108,7 @@ Partial Public Class MainMenuStrip
                     .Text = GetMsg(5761) '"Zoom To MyZoom %"
                     ' Or merges the letter key and the Control modifier into one Keys value, here
                     ' Ctrl+M. UpdateHotKey never touches this item.
-                    .ShortcutKeys = CType(Keys.M Or Keys.Control, Keys)
+                    .ShortcutKeys = Keys.M Or Keys.Control
                 End With
                 ToMyZoom = oToMyZoom
                 DropDownItems.Add(ToMyZoom)
@@ -198,7 +198,7 @@ Partial Public Class MainMenuStrip
                 With ONext
                     .Text = GetMsg(5546) '"Next"
                     ' Ctrl+E for Next and Ctrl+R for Previous below are fixed values.
-                    .ShortcutKeys = CType(Keys.E Or Keys.Control, Keys)
+                    .ShortcutKeys = Keys.E Or Keys.Control
                 End With
                 [Next] = ONext
                 DropDownItems.Add([Next])
@@ -206,7 +206,7 @@ Partial Public Class MainMenuStrip
                 Dim oPrevious As New ToolStripMenuItem()
                 With OPrevious
                     .Text = GetMsg(5567) '"Previous"
-                    .ShortcutKeys = CType(Keys.R Or Keys.Control, Keys)
+                    .ShortcutKeys = Keys.R Or Keys.Control
                 End With
                 Previous = OPrevious
                 DropDownItems.Add(Previous)
@@ -215,7 +215,7 @@ Partial Public Class MainMenuStrip
                 Dim OGoTo As New ToolStripMenuItem()
                 With OGoTo
                     .Text = GetMsg(5241) '"Go To"
-                    .ShortcutKeys = CType(Keys.G Or Keys.Control, Keys)
+                    .ShortcutKeys = Keys.G Or Keys.Control
                 End With
                 [GoTo] = OGoTo
                 DropDownItems.Add([GoTo])

@@ -153,7 +153,7 @@ Public Class RecentDocumentsList
             ' Text width is what remains after padding and image; the gap counts only when an
             ' image is present. Example: Width 300, Padding(5), 32-pixel image, gap 5 gives 300 -
             ' 10 - 32 - 5 = 253.
-            Dim lineWidth As Integer = Width - Padding.Horizontal - imageSize.Width - CInt(If(imageSize.Width = 0, 0, SpaceBetweenImageAndLines))
+            Dim lineWidth As Integer = Width - Padding.Horizontal - imageSize.Width - If(imageSize.Width = 0, 0, SpaceBetweenImageAndLines)
             For Each line As LineDescriptor In Lines
                 Dim lineSize As Size = TextRenderer.MeasureText(line.Text, line.Font, New Size(lineWidth, Integer.MaxValue))
                 totalTextWidth = Math.Max(totalTextWidth, lineSize.Width)
@@ -164,7 +164,7 @@ Public Class RecentDocumentsList
             ' padding plus the taller of image and text. Example: a 32-high image with 40 of text
             ' and Padding(5) gives 50.
             Return New Size(Padding.Horizontal + imageSize.Width +
-                            CInt(If(imageSize.Width <> 0 AndAlso totalTextWidth <> 0, SpaceBetweenImageAndLines, 0)) + totalTextWidth,
+                            If(imageSize.Width <> 0 AndAlso totalTextWidth <> 0, SpaceBetweenImageAndLines, 0) + totalTextWidth,
                             Padding.Vertical + Math.Max(imageSize.Height, totalTextHeight))
         End Function
 

@@ -3091,7 +3091,7 @@ ErrorHandler:
         ' The lookup is 1-based: 1 gives "A" and 26 gives "Z". A 0, or anything above 26, falls
         ' outside the array and throws.
         Dim alpha() = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
-        Return CStr(alpha(num - 1))
+        Return alpha(num - 1)
     End Function
 
 
