@@ -6,7 +6,7 @@ Imports Xunit
 Namespace ATX45Tests
 
     ''' <summary>
-    ''' 004's ATX45API module (004_Cydeto/src/Cydeto.ATX45API.vb) on the document text control: underline
+    ''' 004's ATX45API module (004_Cydeto/src/ATX45API.vb) on the document text control: underline
     ''' values, embedded objects, table cells and tags.
     ''' </summary>
     <Collection("WinForms")>

@@ -3,8 +3,8 @@ Imports AxFILECONVERSIONLib
 Imports FILECONVERSIONLib
 Imports Xunit
 
-' Conversions as fileModule.4 ConvertToRTF (open) and frmExport call them, and the PDF outline
-' that fileModule.12/13 read.
+' Conversions as fileModule.ConvertToRTF (open) and frmExport call them, and the PDF outline
+' that fileModule.PDFHasBookmarks and AddOriginalBookmarks read.
 Public Class FileConversionTests
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "conv" & Guid.NewGuid().ToString("N"))
 
@@ -76,7 +76,7 @@ Public Class FileConversionTests
         Assert.Equal("First page" & ChrW(12) & "Second page", ToRtfText(conv, pdf, id))
         Assert.Equal(KCFileConversion.FormatPDF, id)
         Assert.Equal({1, 2}, printed)
-        ' fileModule.4 ConvertToTIFF: 0 and a two-page TIFF with poppler-utils and libtiff-tools, else -1
+        ' fileModule.ConvertToTIFF: 0 and a two-page TIFF with poppler-utils and libtiff-tools, else -1
         Dim tif = Temp("e.tif")
         If File.Exists("/usr/bin/pdftoppm") AndAlso File.Exists("/usr/bin/tiffcp") Then
             Assert.Equal(0, conv.ConvertFileToTIFF(pdf, tif, 100000))

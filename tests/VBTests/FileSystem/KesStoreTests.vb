@@ -4,9 +4,9 @@ Imports FILESYSTEMLib
 Imports AxFILESYSTEMLib
 Imports Xunit
 
-' The KES store: the round trip goes through 004's own File > New (fileModule.2 NewImageFile),
-' File > Save As (fileModule.8 SaveFileAs -> fileModule.7 EncryptSaveFile) and the KES step of
-' File > Open (fileModule.5 OpenDALNELIOFile); the other tests drive the store directly.
+' The KES store: the round trip goes through 004's own File > New (fileModule.NewImageFile),
+' File > Save As (fileModule.SaveFileAs -> fileModule.EncryptSaveFile) and the KES step of
+' File > Open (fileModule.OpenDALNELIOFile); the other tests drive the store directly.
 Public Class KesStoreTests
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "kes" & Guid.NewGuid().ToString("N"))
 
@@ -39,7 +39,7 @@ Public Class KesStoreTests
         Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent
         Cydeto.varModule.gDocPath = Temp("") ' the user's document folder, where backups go
         Try
-            ' File > New (fileModule.2): a blank KES document under a backup name, untitled
+            ' File > New (fileModule.NewImageFile): a blank KES document under a backup name, untitled
             Dim n1 = Cydeto.fileModule.NewImageFile(False)
             Dim d = Cydeto.captureModule.Document(n1)
             Assert.True(d.bIsUntitled)
@@ -57,10 +57,10 @@ Public Class KesStoreTests
                 GetType(Cydeto.frmBookmarks).GetMethod("AddBookmarkToFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dlg, {n1, 2, "First page"})
             End Using
             Dim target = Temp("saved.kes")
-            ' File > Save As with the name given (fileModule.8 SaveFileAs -> fileModule.7 EncryptSaveFile)
+            ' File > Save As with the name given (fileModule.SaveFileAs -> fileModule.EncryptSaveFile)
             Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, target, True))
 
-            ' File > Open's KES step (fileModule.3 OpenFile calls OpenDALNELIOFile) in a new window,
+            ' File > Open's KES step (fileModule.OpenFile calls OpenDALNELIOFile) in a new window,
             ' under the program's main window, which takes a toolbar set saved in the document
             Cydeto.varModule.gMDIParent = New Cydeto.ModernUI.MainForm()
             Dim n2 = Cydeto.captureModule.CreateNewDocument()
@@ -97,7 +97,7 @@ Public Class KesStoreTests
             Dim target = Temp("saved.htm")
             Assert.Equal(1, Cydeto.fileModule.SaveFileAs(n1, target, True))
             Assert.Contains("<p>Fish &amp; chips</p>", File.ReadAllText(target))
-            ' File > Open's HTML step (fileModule.5 OpenTextFile) in a new window
+            ' File > Open's HTML step (fileModule.OpenTextFile) in a new window
             Dim n2 = Cydeto.captureModule.CreateNewDocument()
             Assert.True(Cydeto.fileModule.DisplayHTMLText(target, n2))
             Assert.Equal("Fish & chips", Cydeto.captureModule.Document(n2).TextBox.Text.Trim())
@@ -112,7 +112,7 @@ Public Class KesStoreTests
         Dim docPath = Cydeto.varModule.gDocPath, mainWindow = Cydeto.varModule.gMDIParent
         Cydeto.varModule.gDocPath = Temp("")
         Try
-            ' File > Open of an RTF file with a bold word (fileModule.5 OpenTextFile), then File > Save As .rtf and .htm
+            ' File > Open of an RTF file with a bold word (fileModule.OpenTextFile), then File > Save As .rtf and .htm
             Cydeto.varModule.gMDIParent = New Cydeto.ModernUI.MainForm()
             Dim n1 = Cydeto.captureModule.CreateNewDocument()
             Assert.True(Cydeto.fileModule.OpenTextFile(Temp("note.rtf", "{\rtf1\ansi Plain {\b bold} end\par}"), n1, "note"))
@@ -135,7 +135,7 @@ Public Class KesStoreTests
         Cydeto.varModule.gDocPath = Temp("")
         Cydeto.varModule.gTextHighlightMode = 1 ' the program's default: highlights as background colours
         Try
-            ' File > Open of a plain text file (fileModule.5 OpenTextFile), marked with the highlighter
+            ' File > Open of a plain text file (fileModule.OpenTextFile), marked with the highlighter
             ' as Highlight.DoHighlight does on a selection
             Cydeto.varModule.gMDIParent = New Cydeto.ModernUI.MainForm()
             Dim n1 = Cydeto.captureModule.CreateNewDocument()
@@ -231,7 +231,7 @@ Public Class KesStoreTests
         pages.Remove(3)
         Assert.Equal(0, doc.Bookmarks.Count)
         Assert.Equal(1, doc.Marks("LinkSource").Count)
-        ' notes live in a "Notes" sub-section, found by full name as fileModule.9 does
+        ' notes live in a "Notes" sub-section, found by full name as fileModule.GetPageForNote does
         Dim notes = doc.RootSection.SubSections.Add()
         notes.Name = "Notes"
         notes.Pages.Add.Name = "Note 7"
