@@ -6,8 +6,7 @@ Namespace CommandsTests
 
     ''' <summary>
     ''' Command routines of modTopLevel driven on a text document held in 004's Document array, as
-    ''' the menus and toolbars call them. They wait for 004 to compile (the project does not yet
-    ''' list Commands\*.vb).
+    ''' the menus and toolbars call them.
     ''' </summary>
     <Collection("WinForms")>
     Public Class TopLevelCommandTests

@@ -1,5 +1,5 @@
 ' 004's generated PersWS SOAP client (PersonalizationWS/PersWS.vb) against the stand-in: word lists and
-' preferences kept per user. Needs 004 (Cydeto) to compile: include this folder once it does.
+' preferences kept per user.
 Imports Cydeto.PersonalizationWS
 Imports WebServicesStandIn
 

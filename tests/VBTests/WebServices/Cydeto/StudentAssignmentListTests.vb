@@ -1,6 +1,6 @@
 ' 004's assignment jobs against the web-service stand-in, beginning behind the web-licence log-in
 ' (which the stand-in refuses): the session a log-in would leave (gKWSUserId, modKWS.KWSA) is set
-' directly. Needs 004 (Cydeto) to compile: include this folder once it does.
+' directly.
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Assert = Xunit.Assert
