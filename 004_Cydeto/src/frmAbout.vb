@@ -61,7 +61,7 @@ PROC_ERR:
             lblAbout1.Text = GetMsg(5519) & GetMsg(5177) 'Welnemex 3000®
 			Const PRODUCT_NAME As String = "Welnemex 3000 "
 
-			If gProductLanguage <> 9 Then
+			If gProductLanguage <> Language.LANG_ENGLISH Then
 				lblAbout1.Text = PRODUCT_NAME & gTransLanguage & GetMsg(5177) 'Welnemex 3000 lang
 			End If
 
@@ -74,7 +74,7 @@ PROC_ERR:
 					lblAbout1.Text = lblAbout1.Text & GetMsg(1553) 'WebLic
 				End If
 			Else
-                If gProductLanguage = 9 Then lblAbout1.Text = GetMsg(5519) & GetMsg(5177) 'Welnemex 3000®
+                If gProductLanguage = Language.LANG_ENGLISH Then lblAbout1.Text = GetMsg(5519) & GetMsg(5177) 'Welnemex 3000®
 			End If
 		End If
 		

@@ -191,13 +191,13 @@ Partial Module varModule
         ' Option Compare Text makes this match case-insensitive, so "spanish" or "SPANISH" also
         ' selects Spanish. Any other value, including an empty or unset string, falls to English.
         If gTransLanguage = "Spanish" Then
-            gProductLanguage = 10
+            gProductLanguage = LANG_SPANISH
             ' Only the Spanish branch sets gSwitchUILanguage, holding the number as text, e.g.
             ' "10".
             gSwitchUILanguage = CStr(gProductLanguage)
         Else 'assume English
-            gProductLanguage = 9
-            gUILanguage = 9
+            gProductLanguage = LANG_ENGLISH
+            gUILanguage = LANG_ENGLISH
             gRulerUnitsDefault = 0
         End If
         ' gScanLanguages is always overwritten with the product language name, so any earlier
