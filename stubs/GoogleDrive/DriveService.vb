@@ -1,5 +1,5 @@
 ' Stands in for the Google Drive v3 client library (Google.Apis.Drive.v3, Google.Apis.Drive.v3.Data),
-' which no registry serves here. A folder on this machine is the drive:
+' whose calls go to Google's servers. A folder on this machine is the drive:
 '   <drive folder>/My Drive/...            "root" (My Drive)
 '   <drive folder>/Shared with me/...      what sharedWithMe lists
 '   <drive folder>/Shared drives/<name>/   each shared drive
