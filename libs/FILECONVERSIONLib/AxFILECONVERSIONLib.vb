@@ -47,7 +47,7 @@ Namespace AxFILECONVERSIONLib
         ''' libtiff-tools tiffcp). Returns 0, or -1 for other inputs or when the tools are missing,
         ''' after which the callers convert the text instead.</summary>
         Public Function ConvertFileToTIFF(inFile As String, outFile As String, Optional maxPages As Integer = 0) As Integer
-            Dim src = KCFileConversion.P(inFile), dst = KCFileConversion.P(outFile)
+            Dim src = KCFileConversion.LocalPath(inFile), dst = KCFileConversion.LocalPath(outFile)
             Dim work = IO.Path.Combine(IO.Path.GetTempPath(), "kcv" & Guid.NewGuid().ToString("N"))
             Try
                 If KCFileConversion.DetectFormat(src) <> KCFileConversion.FormatPDF Then Return -1

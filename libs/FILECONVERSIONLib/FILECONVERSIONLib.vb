@@ -49,7 +49,7 @@ Namespace FILECONVERSIONLib
             New CONVERSION With {.Identifier = FormatDOC, .Description = "Microsoft Word 97-2003 Document (DOC)", .Extensions = "doc"},
             New CONVERSION With {.Identifier = FormatPDF, .Description = "Adobe PDF Document", .Extensions = "pdf"}}
 
-        Friend Shared Function P(s As String) As String
+        Friend Shared Function LocalPath(s As String) As String
             If s Is Nothing Then Return ""
             If Path.DirectorySeparatorChar = "/"c Then Return s.Replace("\"c, "/"c)
             Return s
@@ -77,7 +77,7 @@ Namespace FILECONVERSIONLib
         ''' <summary>Converts inFile to outFile; returns the input format's identifier, or -1 when it cannot.</summary>
         Public Shared Function Convert(inFile As String, outFile As String, inputFormat As Integer, outputFormat As Integer,
                                        Optional pagePrinted As Action(Of Integer) = Nothing) As Integer
-            Dim src = P(inFile), dst = P(outFile)
+            Dim src = LocalPath(inFile), dst = LocalPath(outFile)
             Try
                 If Not File.Exists(src) Then Return -1
                 Dim fmt = If(inputFormat > 0, inputFormat, DetectFormat(src))

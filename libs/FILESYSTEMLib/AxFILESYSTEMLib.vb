@@ -46,7 +46,7 @@ Namespace AxFILESYSTEMLib
 
         ''' <summary>Reads a KES file whole. Nothing when the user cancels the password request.</summary>
         Public Function OpenFile(fileName As String, Optional openReadOnly As Boolean = False, Optional password As String = "") As KESIFILE
-            Dim f = KesUtil.P(fileName)
+            Dim f = KesUtil.LocalPath(fileName)
             Dim data = System.IO.File.ReadAllBytes(f)
             Dim pw = ""
             If IKESIFile.IsSealed(data) Then
@@ -75,7 +75,7 @@ Namespace AxFILESYSTEMLib
         ''' <summary>True when the file reads back as a KES file (an encrypted one: when its header is whole).</summary>
         Public Function SmokeTest(fileName As String, Optional level As Integer = 1) As Boolean
             Try
-                Dim data = System.IO.File.ReadAllBytes(KesUtil.P(fileName))
+                Dim data = System.IO.File.ReadAllBytes(KesUtil.LocalPath(fileName))
                 If IKESIFile.IsSealed(data) Then Return True
                 Call New KESIFILE().LoadBytes(data)
                 Return True
@@ -86,7 +86,7 @@ Namespace AxFILESYSTEMLib
 
         ''' <summary>Rewrites an unencrypted KES file in compact form.</summary>
         Public Function DefragmentFile(fileName As String) As Boolean
-            Dim f = KesUtil.P(fileName)
+            Dim f = KesUtil.LocalPath(fileName)
             Dim data = System.IO.File.ReadAllBytes(f)
             If IKESIFile.IsSealed(data) Then Return True
             Dim k As New KESIFILE
@@ -96,22 +96,22 @@ Namespace AxFILESYSTEMLib
         End Function
 
         Public Function CopyFile(source As String, destination As String) As Boolean
-            Dim d = KesUtil.P(destination)
+            Dim d = KesUtil.LocalPath(destination)
             Dim dir = System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(d))
             If Not System.IO.Directory.Exists(dir) Then System.IO.Directory.CreateDirectory(dir)
-            System.IO.File.Copy(KesUtil.P(source), d, True)
+            System.IO.File.Copy(KesUtil.LocalPath(source), d, True)
             Return True
         End Function
 
         Public Function DeleteFile(fileName As String) As Boolean
-            Dim f = KesUtil.P(fileName)
+            Dim f = KesUtil.LocalPath(fileName)
             If Not System.IO.File.Exists(f) Then Return False
             System.IO.File.Delete(f)
             Return True
         End Function
 
         Public Function IsReadOnly(fileName As String) As Boolean
-            Return (System.IO.File.GetAttributes(KesUtil.P(fileName)) And System.IO.FileAttributes.ReadOnly) <> 0
+            Return (System.IO.File.GetAttributes(KesUtil.LocalPath(fileName)) And System.IO.FileAttributes.ReadOnly) <> 0
         End Function
     End Class
 

@@ -14,7 +14,7 @@ Namespace FILESYSTEMLib
 
     Friend Module KesUtil
         ' The callers build paths with "\"; on Linux these become "/".
-        Function P(s As String) As String
+        Function LocalPath(s As String) As String
             If s Is Nothing Then Return ""
             If Path.DirectorySeparatorChar = "/"c Then Return s.Replace("\"c, "/"c)
             Return s
@@ -25,7 +25,7 @@ Namespace FILESYSTEMLib
         End Function
 
         Function ReadIn(file As String, deleteAfter As Boolean) As Byte()
-            Dim f = P(file)
+            Dim f = LocalPath(file)
             Dim b = System.IO.File.ReadAllBytes(f)
             If deleteAfter Then
                 Try : System.IO.File.Delete(f) : Catch : End Try
@@ -256,7 +256,7 @@ Namespace FILESYSTEMLib
 
         ''' <summary>Stores an image file (TIFF, BMP, JPEG, PNG) as the page picture.</summary>
         Public Sub CopyTextPictureToPage(fileName As String, Optional deleteAfter As Boolean = False)
-            Dim ext = Path.GetExtension(P(fileName))
+            Dim ext = Path.GetExtension(LocalPath(fileName))
             Pic = ReadIn(fileName, deleteAfter)
             PicExt = If(ext = "", ".tif", ext.ToLowerInvariant())
             Cpc = Nothing
@@ -480,7 +480,7 @@ Namespace FILESYSTEMLib
         ''' <summary>Writes named image number index (0-based) to a temporary file and returns its path.</summary>
         Public Function GetNamedImage(index As Object) As String
             Dim kv = NamedImages(CInt(index))
-            Return WriteOut(kv.Value, Path.GetExtension(P(kv.Key)))
+            Return WriteOut(kv.Value, Path.GetExtension(LocalPath(kv.Key)))
         End Function
 
         Public ReadOnly Property HasDiagram As Boolean
@@ -532,7 +532,7 @@ Namespace FILESYSTEMLib
         ''' <summary>True when page number page (1-based) of a TIFF file has PhotometricInterpretation BlackIsZero.</summary>
         Public Function TIFFBlackIsZero(fileName As String, Optional page As Integer = 1) As Boolean
             Try
-                Dim b = System.IO.File.ReadAllBytes(P(fileName))
+                Dim b = System.IO.File.ReadAllBytes(LocalPath(fileName))
                 Dim le = b(0) = AscW("I"c)
                 Dim u16 = Function(o As Long) As Integer
                               Return If(le, b(o) Or (CInt(b(o + 1)) << 8), (CInt(b(o)) << 8) Or b(o + 1))
@@ -557,7 +557,7 @@ Namespace FILESYSTEMLib
         ' ---- storage ----
 
         Friend Sub WriteTo(target As String)
-            Dim f = P(target)
+            Dim f = LocalPath(target)
             Dim dir = Path.GetDirectoryName(Path.GetFullPath(f))
             If Not Directory.Exists(dir) Then Directory.CreateDirectory(dir)
             System.IO.File.WriteAllBytes(f, Seal(ToBytes(), Password))
