@@ -143,15 +143,15 @@ Namespace KePubReaderControl
 
         Public Sub NextPage()
             Dim i = _chapterStarts.FindIndex(Function(s) s > _view.SelectionStart)
-            If i >= 0 Then GoTo_(_chapterStarts(i))
+            If i >= 0 Then MoveCaretTo(_chapterStarts(i))
         End Sub
 
         Public Sub PreviousPage()
             Dim i = _chapterStarts.FindLastIndex(Function(s) s < _view.SelectionStart)
-            If i >= 0 Then GoTo_(_chapterStarts(i))
+            If i >= 0 Then MoveCaretTo(_chapterStarts(i))
         End Sub
 
-        Private Sub GoTo_(ByVal pos As Integer)
+        Private Sub MoveCaretTo(ByVal pos As Integer)
             _view.SelectionLength = 0
             _view.SelectionStart = pos
             _view.ScrollToCaret()

@@ -47,7 +47,7 @@ Namespace WebServicesStandIn
         Public Sub Start()
             _listener.Start()
             _running = True
-            _thread = New Thread(AddressOf Loop_) With {.IsBackground = True, .Name = "WebServicesStandIn"}
+            _thread = New Thread(AddressOf AcceptLoop) With {.IsBackground = True, .Name = "WebServicesStandIn"}
             _thread.Start()
         End Sub
 
@@ -60,7 +60,7 @@ Namespace WebServicesStandIn
             End Try
         End Sub
 
-        Private Sub Loop_()
+        Private Sub AcceptLoop()
             While _running
                 Dim ctx As HttpListenerContext
                 Try
