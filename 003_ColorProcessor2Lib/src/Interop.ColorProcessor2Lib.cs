@@ -10,15 +10,15 @@ namespace ColorProcessor2Lib
         private void Init
             ()
         {
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint tmp = null;
-            System.Guid g = new System.Guid(new byte[]
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint = null;
+            System.Guid eventsIid = new System.Guid(new byte[]
                 {194, 153, 84, 169, 134, 214, 208, 17, 181, 210, 0, 160, 36,
                  140, 67, 236});
             // If the component lacks this event interface, FindConnectionPoint throws and both
             // fields stay null.
-            m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
+            m_ConnectionPointContainer.FindConnectionPoint(ref eventsIid, out connectionPoint);
             m_ConnectionPoint =
-                ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmp));
+                ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(connectionPoint));
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

@@ -177,22 +177,22 @@ public enum TypeConstants {
 		/// <summary>
 		/// With no delegate the event is dropped, and the ref values go back unchanged.
 		/// </summary>
-		public void DelayedEvent(ref int a) {
+		public void DelayedEvent(ref int lvalue) {
 			if (m_DelayedEventDelegate != null) {
-				m_DelayedEventDelegate(ref a);
+				m_DelayedEventDelegate(ref lvalue);
 			}
 		}
 		/// <summary>
 		/// Arguments are passed on by reference so changes made by the handler reach the control.
 		/// </summary>
-		public void WndMessageX(ref int a, ref int b, ref int c, ref int d, ref int e, ref short f, ref int g) {
+		public void WndMessageX(ref int wnd, ref int msg, ref int wp, ref int lp, ref int retval, ref short nodef, ref int process) {
 			if (m_WndMessageXDelegate != null) {
-				m_WndMessageXDelegate(ref a, ref b, ref c, ref d, ref e, ref f, ref g);
+				m_WndMessageXDelegate(ref wnd, ref msg, ref wp, ref lp, ref retval, ref nodef, ref process);
 			}
 		}
-		public void WndMessage(ref int a, ref int b, ref int c, ref int d, ref int e, ref short f) {
+		public void WndMessage(ref int hwnd, ref int msg, ref int wp, ref int lp, ref int retval, ref short nodef) {
 			if (m_WndMessageDelegate != null) {
-				m_WndMessageDelegate(ref a, ref b, ref c, ref d, ref e, ref f);
+				m_WndMessageDelegate(ref hwnd, ref msg, ref wp, ref lp, ref retval, ref nodef);
 			}
 		}
 	}
