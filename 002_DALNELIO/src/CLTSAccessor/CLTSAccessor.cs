@@ -1343,13 +1343,13 @@ namespace DALNELIO.CLTSAccessor
                             // now rename the .ZIP file to what the student wants to name the entry
                             // The file is NOT zipped in the UL
                             string uploadName = Path.GetFileName(zipFile); // name used in temp folder
-                            string newName = Path.GetDirectoryName(bwo.DestinationName);
+                            string newPath = Path.GetDirectoryName(bwo.DestinationName);
                             string newFileName = Path.GetFileName(bwo.DestinationName);
                             try
                             {
                                 if (m_UseUniLib10)
                                 {
-                                    m_UniLib10Client.move(UL10_APPLICATION_NAME, AccessKey, BucketName, "\\" + uploadName, newName, newFileName, true);
+                                    m_UniLib10Client.move(UL10_APPLICATION_NAME, AccessKey, BucketName, "\\" + uploadName, newPath, newFileName, true);
                                 }
                             }
                             catch (Exception ex)

@@ -195,13 +195,13 @@ namespace DALNELIO.FileTransfer
                 {
                     // The declared length must equal exactly what is written: form fields plus
                     // file header, the raw file bytes, then the closing boundary. Writing anything
-                    // more or less into stream2 makes the request fail, so a cancelled upload
+                    // more or less into requestStream makes the request fail, so a cancelled upload
                     // abandons the request.
                     httpWebRequest.ContentLength = memStream.Length + fileStream.Length + boundarybytes.Length;
 
-                    using (Stream stream2 = httpWebRequest.GetRequestStream())
+                    using (Stream requestStream = httpWebRequest.GetRequestStream())
                     {
-                        memStream.WriteTo(stream2);
+                        memStream.WriteTo(requestStream);
 
                         int bytesRead = 0;
                         long TotalBytesRead = 0;
@@ -224,7 +224,7 @@ namespace DALNELIO.FileTransfer
                                 return false;
                             }
 
-                            stream2.Write(buffer, 0, bytesRead);
+                            requestStream.Write(buffer, 0, bytesRead);
 
                             // keep track of the number of bytes we have read as well.
                             TotalBytesRead += bytesRead;
@@ -232,7 +232,7 @@ namespace DALNELIO.FileTransfer
                             // calculate the percentage complete (0.00 - 100.00)
                             PercentComplete = (int)Math.Floor((double)((TotalBytesRead * 100f) / fileStream.Length));
                         }
-                        stream2.Write(boundarybytes, 0, boundarybytes.Length);
+                        requestStream.Write(boundarybytes, 0, boundarybytes.Length);
                     }
                 }
             }
