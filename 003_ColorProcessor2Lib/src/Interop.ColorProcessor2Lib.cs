@@ -17,8 +17,7 @@ namespace ColorProcessor2Lib
             // If the component lacks this event interface, FindConnectionPoint throws and both
             // fields stay null.
             m_ConnectionPointContainer.FindConnectionPoint(ref eventsIid, out connectionPoint);
-            m_ConnectionPoint =
-                ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(connectionPoint));
+            m_ConnectionPoint = connectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
