@@ -238,7 +238,7 @@ Module BibliographyNoteModule
                 ' place. The caller decides whether to keep or discard them.
                 If Not _supportedFormats.ContainsKey(LoadedDataFormatType) Then
                     ' No - inform user and then blow out
-                    DALNELIOBox(GetMsg(10634), String.Empty, 0, 48, False, 0) ' "The selected file contains bibliographic data that is not supported by this version of Welnemex 3000."
+                    DALNELIOBox(GetMsg(10634), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0) ' "The selected file contains bibliographic data that is not supported by this version of Welnemex 3000."
                     Return False
                 End If
             End If
@@ -290,7 +290,7 @@ Module BibliographyNoteModule
 
             Dim ask As String = String.Format(GetMsg(10618), _entries(indexTarget).Summary) ' "Do you want to delete" {0} "from your bibliography?"
             ' Removal happens only on a Yes answer; any other answer leaves the list untouched.
-            If DALNELIOBox(ask, String.Empty, 4, MB_ICONQUESTION, False, 0) = vbYes Then
+            If DALNELIOBox(ask, String.Empty, MB_YESNO, MB_ICONQUESTION, False, 0) = vbYes Then
                 If indexTarget >= 0 Then
                     _entries.RemoveAt(indexTarget)
                     _entryDeleted = True
@@ -408,10 +408,10 @@ Module BibliographyNoteModule
                     AddNewEntry(bibliographyEntry)
                 Next
             Catch ex As FileNotFoundException
-                DALNELIOBox(String.Format(GetMsg(10621), fileName), String.Empty, 0, 48, False, 0) ' "An error ocurred trying to load the file" {0} ". The file was not found."
+                DALNELIOBox(String.Format(GetMsg(10621), fileName), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0) ' "An error ocurred trying to load the file" {0} ". The file was not found."
             Catch ex As ArgumentException
                 _entries.Clear()
-                DALNELIOBox(String.Format(GetMsg(10622), fileName, ex.Message), String.Empty, 0, 48, False, 0) ' "An error ocurred trying to load the file" {0} ". The error that occurred was:" {1}
+                DALNELIOBox(String.Format(GetMsg(10622), fileName, ex.Message), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0) ' "An error ocurred trying to load the file" {0} ". The error that occurred was:" {1}
             End Try
             xmlDoc = Nothing
         End Sub
@@ -825,7 +825,7 @@ Module BibliographyNoteModule
 
         Catch ex As Exception
             bPreventGUIUpdates = False
-            DALNELIOBox(String.Format(GetMsg(10633), ex.Message), String.Empty, 0, 48, False, 0)
+            DALNELIOBox(String.Format(GetMsg(10633), ex.Message), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0)
         End Try
 
     End Sub
@@ -846,7 +846,7 @@ Module BibliographyNoteModule
                                                                     IIf(String.IsNullOrEmpty(doc.bibliographyData.SourceFileName),
                                                                         GetMsg(10624),
                                                                         GetMsg(10625) & Path.GetFileName(doc.bibliographyData.SourceFileName)))
-                result = CType(DALNELIOBox(prompt, String.Empty, 3, MB_ICONQUESTION, False, 0), DialogResult)
+                result = CType(DALNELIOBox(prompt, String.Empty, tagArgs1.MB_YESNOCANCEL, MB_ICONQUESTION, False, 0), DialogResult)
                 If result = DialogResult.No Then
                     Return True
                 ElseIf result = DialogResult.Cancel Then
@@ -901,7 +901,7 @@ Module BibliographyNoteModule
         ' Check the existence of the file
         If File.Exists(newFileName) Then
             ' Only a No answer cancels. Any other answer counts as consent to overwrite.
-            If DALNELIOBox(String.Format(GetMsg(10628), Path.GetFileName(newFileName)), String.Empty, 4, 48, False, 0) = vbNo Then ' "A file with the name" {0} "exists in this directory. Do you want to overwrite it?"
+            If DALNELIOBox(String.Format(GetMsg(10628), Path.GetFileName(newFileName)), String.Empty, MB_YESNO, MB_ICONEXCLAMATION, False, 0) = vbNo Then ' "A file with the name" {0} "exists in this directory. Do you want to overwrite it?"
                 ' The user has opted not to overwrite, so reset the old name in the document.
                 data.SourceFileName = currentFileName
                 ' We have to return cancel here so the save operation is halted.

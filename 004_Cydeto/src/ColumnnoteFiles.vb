@@ -140,9 +140,9 @@ Module ColumnnoteFiles
 
         msg = msg & GetMsg(1300)
         If ChoicesNum > 2 Then
-            UserResponse = DALNELIOBox(msg, GetMsg(1306), 3, 32, False, 0)
+            UserResponse = DALNELIOBox(msg, GetMsg(1306), tagArgs1.MB_YESNOCANCEL, MB_ICONQUESTION, False, 0)
         Else
-            UserResponse = DALNELIOBox(msg, GetMsg(1306), 4, 32, False, 0)
+            UserResponse = DALNELIOBox(msg, GetMsg(1306), MB_YESNO, MB_ICONQUESTION, False, 0)
         End If
 
         ' Any response other than IDNO, IDCANCEL or IDYES leaves the result False.

@@ -125,7 +125,7 @@ Module EditOCR
         If LineCnt < 1 Then
             ActivePointers()
             If bChangingPages = False Then ShowEditOCRTools(True)
-            DALNELIOBox(GetMsg(1353), "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(GetMsg(1353), "NADANADA", MB_OK, -1, False, 0)
             Exit Sub
         Else
             cnt = 0

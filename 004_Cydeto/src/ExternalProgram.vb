@@ -39,7 +39,7 @@ Module ExternalProgram
         End Try
 
         If lHwnd = 0 Then
-            DALNELIOBox(String.Format(GetMsg(10197), m_sExeName), "", 0, 64, False, 0)
+            DALNELIOBox(String.Format(GetMsg(10197), m_sExeName), "", MB_OK, MB_ICONINFORMATION, False, 0)
         Else
         End If
 

@@ -224,7 +224,7 @@ Public Module GoogleDriveClient
             If Not SupportedFileExtensions.Contains(sourceFilenameExtension) Then
                 ' The following should never happen since the Copy To Google Drive feature won't be available 
                 ' If the current doc is not of the right type.
-                DALNELIOBox(GetMsg(1466), "", 0, MB_OK + MB_ICONEXCLAMATION)    ' 1466	File type is not supported when copying a file to Google Drive.
+                DALNELIOBox(GetMsg(1466), "", MB_OK, MB_OK + MB_ICONEXCLAMATION)    ' 1466	File type is not supported when copying a file to Google Drive.
                 If killFile AndAlso IO.File.Exists(sourceFilename) Then SafeKill(sourceFilename)
                 Return
             End If
@@ -267,7 +267,7 @@ Public Module GoogleDriveClient
             service = AuthorizeAccess(CancellationToken.None)
         Catch
             ' User wasn't authorized probably
-            DALNELIOBox(GetMsg(10302), "", 0, MB_OK + MB_ICONEXCLAMATION)   ' 10302	There was a problem trying to access Google Drive. Check your Internet connection to resolve the issue.
+            DALNELIOBox(GetMsg(10302), "", MB_OK, MB_OK + MB_ICONEXCLAMATION)   ' 10302	There was a problem trying to access Google Drive. Check your Internet connection to resolve the issue.
             If killFile AndAlso IO.File.Exists(sourceFilename) Then SafeKill(sourceFilename)
             Return
         End Try
@@ -300,7 +300,7 @@ Public Module GoogleDriveClient
                 driveResource = requestUpload.ResponseBody
             End Using
         Catch ex As Exception
-            DALNELIOBox($"There was an exception - message : {ex.Message}", "", 0, MB_OK + MB_ICONEXCLAMATION)
+            DALNELIOBox($"There was an exception - message : {ex.Message}", "", MB_OK, MB_OK + MB_ICONEXCLAMATION)
             ' Skip the rest. Just know that it didn't "publish".
         Finally
             ' This runs after success and after failure. The temporary copy is deleted, and if the
@@ -319,7 +319,7 @@ Public Module GoogleDriveClient
             Cursor.Current = oldcursor
 
             Dim strReportMessage As String = IIf(driveResource IsNot Nothing, GetMsg(10493), GetMsg(10494)).ToString()
-            DALNELIOBox(strReportMessage, "", 0, MB_OK + MB_ICONINFORMATION)
+            DALNELIOBox(strReportMessage, "", MB_OK, MB_OK + MB_ICONINFORMATION)
         End Try
     End Sub
 
@@ -373,7 +373,7 @@ Public Module GoogleDriveClient
                     service = AuthorizeAccess(CancellationToken.None)
                 Catch
                     ' User wasn't authorized probably
-                    DALNELIOBox(GetMsg(10302), "", 0, MB_OK + MB_ICONEXCLAMATION)   ' 10302	There was a problem trying to access Google Drive. Check your Internet connection to resolve the issue.
+                    DALNELIOBox(GetMsg(10302), "", MB_OK, MB_OK + MB_ICONEXCLAMATION)   ' 10302	There was a problem trying to access Google Drive. Check your Internet connection to resolve the issue.
                     Return False
                 End Try
                 Dim request As FilesResource.GetRequest = service.Files().Get(fileId)
@@ -384,7 +384,7 @@ Public Module GoogleDriveClient
                 Try
                     fileData = request.Execute()
                 Catch ex As Google.GoogleApiException
-                    DALNELIOBox(String.Format("{1}{0}{0}{2}", Environment.NewLine, GetMsg(10303), ex.Message), "", 0, MB_OK + MB_ICONEXCLAMATION) ' 10303	There is a problem trying to access Google Drive or the file. Please try again.
+                    DALNELIOBox(String.Format("{1}{0}{0}{2}", Environment.NewLine, GetMsg(10303), ex.Message), "", MB_OK, MB_OK + MB_ICONEXCLAMATION) ' 10303	There is a problem trying to access Google Drive or the file. Please try again.
                     Return False
                 End Try
 
@@ -416,7 +416,7 @@ Public Module GoogleDriveClient
                     ' On Failed the stream is closed and the partial file deleted before returning.
                     If downloadProgress.Status = Google.Apis.Download.DownloadStatus.Failed Then
                         ' File wasn't downloaded doesn't exist or something.
-                        DALNELIOBox(String.Format(GetMsg(10766), fileData.Name), "", 0, MB_OK + MB_ICONEXCLAMATION) ' 10766	The document "{0}", was not found for opening.
+                        DALNELIOBox(String.Format(GetMsg(10766), fileData.Name), "", MB_OK, MB_OK + MB_ICONEXCLAMATION) ' 10766	The document "{0}", was not found for opening.
                         os.Close()
                         SafeKill(fileName)
                         Return False

@@ -66,7 +66,7 @@ LBLEXIT_HELPTOPIC:
         Exit Sub
 
 ' Jumps back to the exit label so the error box is shown only once.
-lblTryF1: DALNELIOBox(GetMsg(8780) & strTopic, "", 0, MB_OK + MB_ICONERROR)	' 8780	Windows could not open a help file for the topic: 
+lblTryF1: DALNELIOBox(GetMsg(8780) & strTopic, "", MB_OK, MB_OK + MB_ICONERROR)	' 8780	Windows could not open a help file for the topic: 
         GoTo LBLEXIT_HELPTOPIC
     End Sub
 

@@ -376,7 +376,7 @@ LocalError:
 		If Not MarksOnCurPage(Index) Then Exit Function
 
 		NotOKToDistroyMarks = True
-		msgRet = DALNELIOBox(GetMsg(8821), "", 0, -1, False, 0)
+		msgRet = DALNELIOBox(GetMsg(8821), "", MB_OK, -1, False, 0)
 	End Function
 
 	Function NotOKToLoseMarks(ByVal Index As Short) As Boolean
@@ -388,7 +388,7 @@ LocalError:
 			NotOKToLoseMarks = False
 			If (.GetNumHighlights > 0) OrElse (.GetNumFootnotes > 0) _
 					 OrElse PageHasSounds(Index) OrElse BookMarksOnCurPage(Index) Then
-				Call DALNELIOBox(GetMsg(8822), "", 0, -1, False, 0)
+				Call DALNELIOBox(GetMsg(8822), "", MB_OK, -1, False, 0)
 				NotOKToLoseMarks = True
 			End If
 		End With
@@ -404,9 +404,9 @@ LocalError:
 			AskIfOKToLoseLangTags = True
 			If .GetNumLangTags = 0 Then Exit Function
 
-			' Style 4 asks Yes/No. Only Yes returns True and clears the tag count. A document
+			' Only Yes returns True and clears the tag count. A document
 			' without language tags returns True without asking.
-			msgRet = DALNELIOBox(GetMsg(8820), "", 4, -1, False, 0)
+			msgRet = DALNELIOBox(GetMsg(8820), "", MB_YESNO, -1, False, 0)
 			AskIfOKToLoseLangTags = (msgRet = vbYes)
 			If AskIfOKToLoseLangTags Then
 				.SetNumLangTags(0)
@@ -791,7 +791,7 @@ LocalError:
 					BuildMsgList(MessageText, MsgFlashes, GetMsg(8810), GetMsg(8807), KFibdCnt)
 					If MsgFlashes <= 0 Then
 						'No annotation in selected Area.
-						Call DALNELIOBox(GetMsg(8825), "NADANADA", 0, -1, False, 0)
+						Call DALNELIOBox(GetMsg(8825), "NADANADA", MB_OK, -1, False, 0)
 						Exit Sub
 					End If
 					' The singular caption is used only when exactly one item of any type was
@@ -804,7 +804,7 @@ LocalError:
 					KCaption = InsertAtWildCard(KCaption, MessageText)
 					' Anything but Yes leaves every note in place, since deletion happens only in
 					' pass 2.
-					If DALNELIOBox(KCaption, "", 4, -1, False, 0) <> vbYes Then Exit Sub
+					If DALNELIOBox(KCaption, "", MB_YESNO, -1, False, 0) <> vbYes Then Exit Sub
 				Else
 					''04_06_2012_Added for readback changes after delete mutiple notes
 					If (KNoteCnt + KFibdCnt + KSoundCnt) > 0 Then

@@ -58,7 +58,7 @@ Partial Module Highlight
             Next i
         End With
         If HighlightCount > 1 Then
-            Dim Response As Short = ttsModule.DALNELIOBox(LocaleModule.GetMsg(8802), LocaleModule.GetMsg(8803), 4, -1, False, 0)
+            Dim Response As Short = ttsModule.DALNELIOBox(LocaleModule.GetMsg(8802), LocaleModule.GetMsg(8803), MB_YESNO, -1, False, 0)
             ' Any response other than 6 cancels the removal and returns False with no highlight
             ' changed.
             If Response <> 6 Then

@@ -899,13 +899,13 @@ ErrProc:
         If NewZoom * 100 > 2000 Then
             msg = LocaleModule.GetMsg(8852) & CStr(2000) & LocaleModule.GetMsg(8841) & CStr(2000) & "%."    '"Zoom is limited to " & 2000 & " percent." 'If the maximum zoom is changed, also change it in register.AddZoom
             MsgBoxIcon = 64
-            msgRet = DALNELIOBox(msg, "", 0, MsgBoxIcon, False)
+            msgRet = DALNELIOBox(msg, "", MB_OK, MsgBoxIcon, False)
             NewZoom = 20
         End If
         If NewZoom * 100 < 25 Then
             msg = LocaleModule.GetMsg(8853) & CStr(25) & LocaleModule.GetMsg(8841) & CStr(25) & "%."   '"Zoom is limited to 25 percent."
             MsgBoxIcon = 64
-            msgRet = DALNELIOBox(msg, "", 0, MsgBoxIcon, False)
+            msgRet = DALNELIOBox(msg, "", MB_OK, MsgBoxIcon, False)
             NewZoom = 0.25
         End If
 
@@ -1024,7 +1024,7 @@ ErrProc:
                 msg = GetMsg(lStep)
                 title = ""
                 nStyle = 0 + 64
-                DALNELIOBox(msg, title, 0, nStyle, False, 0)
+                DALNELIOBox(msg, title, MB_OK, nStyle, False, 0)
             Else
                 GoTo LoadPictureErr
             End If
@@ -1227,7 +1227,7 @@ LoadPictureErr:
                 ' Only 1-bit images pass without the color-depth warning.
                 If FileBitDepth <> 1 Then
                     Dim msg As String = LocaleModule.GetMsg(8850) & CStr(FileBitDepth) & "-bit."
-                    msgRet = DALNELIOBox(msg, "", 0, 64, False)
+                    msgRet = DALNELIOBox(msg, "", MB_OK, MB_ICONINFORMATION, False)
                 End If
             End If
 
@@ -1257,7 +1257,7 @@ ControlOpenErr:
         gMDIParent.Cursor = Cursors.Default
         If Err.Number = 20016 Then
             Dim msg As String = LocaleModule.GetMsg(8848)         '"Bad TIFF file"
-            msgRet = DALNELIOBox(msg, "", 0, -1, False)
+            msgRet = DALNELIOBox(msg, "", MB_OK, -1, False)
         Else
             OCR.Assert(False, "ImgControlOpenTiffFile")
         End If
@@ -1535,7 +1535,7 @@ ErrProc:
 RotateErr:
 
         ' After the error is shown, execution resumes with the zoom reapplied.
-        Call DALNELIOBox(LocaleModule.GetMsg(8847) & Err.Description, "", 0, 16, False)    '"Rotate does not work on a TIFF file. "
+        Call DALNELIOBox(LocaleModule.GetMsg(8847) & Err.Description, "", MB_OK, MB_ICONERROR, False)    '"Rotate does not work on a TIFF file. "
         Resume Next
 
     End Sub
@@ -1691,7 +1691,7 @@ ErrProc:
         Exit Function
 LoadCPCErr:
         ' On failure a message is shown and the function returns False.
-        DALNELIOBox(GetMsg(8863), "NADANADA", 0, -1, False)  '"Error reading a picture file."
+        DALNELIOBox(GetMsg(8863), "NADANADA", MB_OK, -1, False)  '"Error reading a picture file."
 
     End Function
 
@@ -1798,7 +1798,7 @@ Nope:
     Public Sub CopyFromImage(ByVal DocTag As Short)
         If Not CopyImageRect(DocTag, cImageSelectionPointA.Y, cImageSelectionPointA.X, cImageSelectionPointB.Y - cImageSelectionPointA.Y, cImageSelectionPointB.X - cImageSelectionPointA.X) Then
             Dim msg As String = LocaleModule.GetMsg(8846) '"Copy to clipboard failed."
-            DALNELIOBox(msg, "", 0, 64, False)
+            DALNELIOBox(msg, "", MB_OK, MB_ICONINFORMATION, False)
         End If
     End Sub
 
@@ -3198,7 +3198,7 @@ ErrProc:
                         On Error Resume Next
                         frmInvisibleControls.BackgroundImageControl.ComPict = .CurrentPage.DecompressCPCTextBitmapToPicture
                         If Err.Number <> 0 Then
-                            DALNELIOBox(GetMsg(8863), "NADANADA", 0, -1, False)      '"Error reading a picture file."
+                            DALNELIOBox(GetMsg(8863), "NADANADA", MB_OK, -1, False)      '"Error reading a picture file."
                             Exit For
                         End If
                         On Error GoTo ErrProc
@@ -3438,7 +3438,7 @@ ErrProc:
                     If Err.Number <> 0 Then
                         pgMsg = LocaleModule.GetMsg(8863)      '"Error reading a picture file."
                         title = "NADANADA"
-                        DALNELIOBox(pgMsg, title, 0, -1, False)
+                        DALNELIOBox(pgMsg, title, MB_OK, -1, False)
                     End If
                     On Error GoTo ErrProc
                 Else

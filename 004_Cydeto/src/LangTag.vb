@@ -96,7 +96,7 @@ Public Class LangTag
 
 		' For an unsupported type, the user may save a copy; True is returned if the new name has
 		' a supported extension, even when no file is found in gDocPath to reopen.
-		result = DALNELIOBox(GetMsg(10317), GetMsg(1306), 4, 32, False, 0)
+		result = DALNELIOBox(GetMsg(10317), GetMsg(1306), MB_YESNO, MB_ICONQUESTION, False, 0)
 		If result = IDYES Then
 			SaveAsCommand()
 			file = Document(ActiveDocumentTag()).GetMyCaptionName

@@ -506,7 +506,7 @@ ErrorHandler:
             ' is success.
             If (errcode = -1) Then 'if not there
                 msg = GetMsg(6117) & strWord & "'."
-                DALNELIOBox(msg, "", 0, vbInformation, False, hWnd)
+                DALNELIOBox(msg, "", MB_OK, vbInformation, False, hWnd)
                 UserLog.logUserEvent(g_USEREVENT.DICTIONARY_SYNONYM_ENTRY_NOT_FOUND, strWord, searchString)
                 Call LogServerEvent(g_USEREVENT.DICTIONARY_SYNONYM_ENTRY_NOT_FOUND, """" & strWord & GetMsg(6103))
                 KWSLogDataPoint(424, strWord)
@@ -539,7 +539,7 @@ ErrorHandler:
             End If
             If (errcode = -1) Then
                 msg = GetMsg(6114) & strWord & GetMsg(6104) & CurrentDictionaryName() & "."
-                DALNELIOBox(msg, "", 0, vbInformation, False, hWnd)
+                DALNELIOBox(msg, "", MB_OK, vbInformation, False, hWnd)
                 UserLog.logUserEvent(g_USEREVENT.DICTIONARY_WORD_ENTRY_NOT_FOUND, strWord, CurrentDictionaryName())
                 Call LogServerEvent(g_USEREVENT.DICTIONARY_WORD_ENTRY_NOT_FOUND, """" & strWord & GetMsg(6102) & CurrentDictionaryName() & ".")
                 KWSLogDataPoint(421, strWord)
@@ -1984,7 +1984,7 @@ ErrorHandler:
         gGetWord = ""
         ' Input that cleans to nothing shows a message and returns "".
         If Len(GetWordDialog) = 0 Then
-            DALNELIOBox(GetMsg(6113), "", 0, vbInformation, False, 0)
+            DALNELIOBox(GetMsg(6113), "", MB_OK, vbInformation, False, 0)
             Exit Function
         End If
 
@@ -2903,13 +2903,13 @@ ErrorHandler:
             ' -1 means no match.
             boolMatchFailure = True
             noMatch = GetMsg(6116) & matchWord & "'."
-            DALNELIOBox(noMatch, "", 0, vbInformation, False, hWnd)
+            DALNELIOBox(noMatch, "", MB_OK, vbInformation, False, hWnd)
             Exit Sub
         ElseIf matchErrCode = -2 Then
             ' -2 is also a failure, and the user is asked to change the search.
             boolMatchFailure = True
             noMatch = GetMsg(6118) & matchWord & "'.Please redefine your search."
-            DALNELIOBox(noMatch, "", 0, vbInformation, False, hWnd)
+            DALNELIOBox(noMatch, "", MB_OK, vbInformation, False, hWnd)
             Exit Sub
         End If
 

@@ -322,7 +322,7 @@ Public Class ModernToolbarSet
 
 				toolbarSet.ApplyTo(form)
 
-				DALNELIOBox(GetMsg(9156), "NADANADA", 0, -1, False, 0)
+				DALNELIOBox(GetMsg(9156), "NADANADA", MB_OK, -1, False, 0)
 			Catch ex As Exception
 				ExceptionLogger.traceException("Unable to load toolbar set from DALNELIO document " & document.filename, ex)
 			End Try

@@ -282,7 +282,7 @@ ErrorHandler:
                 If ReturnedQueueNum > 0 AndAlso OutboundMessageQueue IsNot Nothing AndAlso ReturnedQueueNum <= UBound(OutboundMessageQueue) Then OutboundMessageQueue(ReturnedQueueNum) = ""
                 CleanUpMessageQueue()
             Case CHATMESSAGE_MESS
-                DALNELIOBox(LocaleModule.GetMsg(8891) & Piece(sIncomingData, "§", 2), "", 0, 64, False, 0)
+                DALNELIOBox(LocaleModule.GetMsg(8891) & Piece(sIncomingData, "§", 2), "", MB_OK, MB_ICONINFORMATION, False, 0)
 
             Case FORCETOOLBAR_MESS
                 ForceToolbarSet(Piece(sIncomingData, "§", 2))
@@ -1941,7 +1941,7 @@ ErrorHandler:
             i = 1
             ReturnedMessage = Piece(MessagesReturned, "°", i)
             Do While ReturnedMessage <> ""
-                DALNELIOBox(LocaleModule.GetMsg(8891) & ReturnedMessage, "", 0, 64, False, 0)
+                DALNELIOBox(LocaleModule.GetMsg(8891) & ReturnedMessage, "", MB_OK, MB_ICONINFORMATION, False, 0)
                 i = i + 1
                 ReturnedMessage = Piece(MessagesReturned, "°", i)
             Loop
@@ -2037,7 +2037,7 @@ ErrorHandler:
     Private Sub ForceToolbarSet(ByVal sSetName As String)
         On Error Resume Next
 
-        DALNELIOBox(LocaleModule.GetMsg(8895) & sSetName & LocaleModule.GetMsg(8885), "", 0, 64, False, 0) 'The network administrator has assigned your Toolbar to "
+        DALNELIOBox(LocaleModule.GetMsg(8895) & sSetName & LocaleModule.GetMsg(8885), "", MB_OK, MB_ICONINFORMATION, False, 0) 'The network administrator has assigned your Toolbar to "
 
         'check for specified toolbar set
         ModernToolbarSet.LoadToolbarSetFromName(varModule.gMDIParent, sSetName)

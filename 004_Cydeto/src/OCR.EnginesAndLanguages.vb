@@ -512,7 +512,7 @@ ErrHandler:
         ' The warning appears once until ChangeScanLanguage changes the scan languages and clears
         ' bScanLangWarned, and never during a command-line exit.
         If Not ScanLanguagesContainReadingLanguage(gScanLanguages, gReadingLanguage) And Not bScanLangWarned And Not CommandLineExit Then
-            DALNELIOBox(GetMsg(8944), "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(GetMsg(8944), "NADANADA", MB_OK, -1, False, 0)
             bScanLangWarned = True
         End If
     End Sub

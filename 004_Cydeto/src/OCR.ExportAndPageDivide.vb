@@ -390,17 +390,17 @@ Partial Module OCR
 
         If bScanningColor Then
             Dim strMessage As String = GetMsg(8942)
-            DALNELIOBox(strMessage, "", 0, 64, False, 0)
+            DALNELIOBox(strMessage, "", MB_OK, MB_ICONINFORMATION, False, 0)
             SetTwoPageMode = False
         ElseIf Enable And Not bDisplayNewScan Then
             Dim sMessage As String = GetMsg(8915)
             '"Two-page mode is not compatible with legacy scanning mode.  To use Two-page scanning, please change the scanning mode to 'Multi-page' and the orientation to 'Standard Page' in the General Preferences dialog."
-            DALNELIOBox(sMessage, "", 0, 64, False, 0)
+            DALNELIOBox(sMessage, "", MB_OK, MB_ICONINFORMATION, False, 0)
             SetTwoPageMode = False
         ElseIf gUseADFSingle Or gUseADFDouble Then
             Dim sMessage As String = GetMsg(8943)
             '"You cannot use the Two Page Mode and the ADF Scanning Mode at the same time.  Please choose not to use the ADF."
-            DALNELIOBox(sMessage, "", 0, 64, False, 0)
+            DALNELIOBox(sMessage, "", MB_OK, MB_ICONINFORMATION, False, 0)
             SetTwoPageMode = False
         Else
             bTwoPageMode = Enable

@@ -144,7 +144,7 @@ Partial Module OCR
         ' the logging calls just above.
         If bCPDebug Or Err.Number = 339 Then
             bMarathonMode = False
-            Call DALNELIOBox(strError, "", 0, -1, False, 0)
+            Call DALNELIOBox(strError, "", MB_OK, -1, False, 0)
         End If
         DontAllowAssertToRecurse = False
 	End Sub

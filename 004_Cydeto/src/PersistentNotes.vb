@@ -381,7 +381,7 @@ Module PersistentNotes
                 xWriter.Close()
             End Using
         Catch ex As Exception
-            DALNELIOBox(ex.Message, "NADANADA", 0, 48, False, 0)
+            DALNELIOBox(ex.Message, "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Assert(False, "Failure in SaveAnswersAsXML - " + ex.Message)
         End Try
 
@@ -510,7 +510,7 @@ Module PersistentNotes
             thisDoc = Nothing
             Return
         Catch ex As Exception
-            DALNELIOBox(ex.Message, "NADANADA", 0, 48, False, 0)
+            DALNELIOBox(ex.Message, "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Assert(False, "Failure in LoadAnswersFromXML - " + ex.Message)
 
         End Try
@@ -592,7 +592,7 @@ Module PersistentNotes
                 xWriter.Close()
             End Using
         Catch ex As Exception
-            DALNELIOBox(ex.Message, "NADANADA", 0, 48, False, 0)
+            DALNELIOBox(ex.Message, "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Assert(False, "Failure in SaveAnswerCtxAsXML - " + ex.Message)
         End Try
     End Sub
@@ -722,7 +722,7 @@ Module PersistentNotes
                 xWriter.Close()
             End Using
         Catch ex As Exception
-            DALNELIOBox(ex.Message, "NADANADA", 0, 48, False, 0)
+            DALNELIOBox(ex.Message, "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Assert(False, "Failure in SaveHighlightsAsXML - " + ex.Message)
         End Try
     End Sub
@@ -775,7 +775,7 @@ Module PersistentNotes
             Call FlushUserChanges(docIdx)
 
         Catch ex As Exception
-            DALNELIOBox(ex.Message, "NADANADA", 0, 48, False, 0)
+            DALNELIOBox(ex.Message, "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Assert(False, "Failure in LoadHighlightsFromXML - " + ex.Message)
 
         End Try
@@ -880,7 +880,7 @@ Module PersistentNotes
     ''' </summary>
     Private Sub LoadAnswersError()
         Assert(False, "LoadAnswersFromXML mismatch occurred.")
-        DALNELIOBox(GetMsg(9450), "NADANADA", 0, 48, False, 0)
+        DALNELIOBox(GetMsg(9450), "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, 0)
     End Sub
 
     ''' <summary>

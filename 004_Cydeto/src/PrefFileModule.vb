@@ -240,7 +240,7 @@ Bad:
 					Catch ex As Exception
 						' A failure shows a message box and resolution continues with the local
 						' file.
-						DALNELIOBox(ex.Message & If(ex.InnerException Is Nothing, "", " - " & ex.InnerException.Message), "NADANADA", 0, -1, False, 0)
+						DALNELIOBox(ex.Message & If(ex.InnerException Is Nothing, "", " - " & ex.InnerException.Message), "NADANADA", MB_OK, -1, False, 0)
 					End Try
 				End If
 			End If

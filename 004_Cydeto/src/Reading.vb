@@ -561,7 +561,7 @@ Module Reading
         ' At the end of the page the whole page is read.
         If SkipSpace(startAt) >= endAt And endAt = FullPageLength Then startAt = 0
         If SkipSpace(startAt) >= endAt Then
-            If Warn Then DALNELIOBox(GetMsg(5607), "", 0, MsgBoxStyle.Information, False, 0)
+            If Warn Then DALNELIOBox(GetMsg(5607), "", MB_OK, MsgBoxStyle.Information, False, 0)
             Exit Sub
         End If
         If Speak Then

@@ -73,7 +73,7 @@ Err_Handler:
 		bGoneToPage = False
 		numThumbnailsCreated = 0
 		' DoEvents lets the message paint before the loop below blocks the UI thread.
-		Call DALNELIOBox(GetMsg(9096), "", 0, 64, False, 0)
+		Call DALNELIOBox(GetMsg(9096), "", MB_OK, MB_ICONINFORMATION, False, 0)
 		System.Windows.Forms.Application.DoEvents()
 		doc = Document(DocIndex)
 		' Saved so the viewer can return to this page if the loop navigates away.

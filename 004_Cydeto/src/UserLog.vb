@@ -689,7 +689,7 @@ Public Function openUserWordHelpLog(Optional ByRef parenthWnd As Integer = Nothi
 
     If Not FileExists(logPath) Then
         msgStr = GetMsg(9229)
-        Call DALNELIOBox(msgStr, "", 0, MsgBoxStyle.Information, False, parenthWnd)
+        Call DALNELIOBox(msgStr, "", MB_OK, MsgBoxStyle.Information, False, parenthWnd)
         Exit Function
     End If
 
@@ -1176,7 +1176,7 @@ Public Function openUserLog(Optional ByRef parenthWnd As Integer = Nothing) As B
 
     If Not FileExists(logPath) Then
         msgStr = GetMsg(9229)
-        Call DALNELIOBox(msgStr, "", 0, MsgBoxStyle.Information, False, parenthWnd)
+        Call DALNELIOBox(msgStr, "", MB_OK, MsgBoxStyle.Information, False, parenthWnd)
         Exit Function
     End If
 

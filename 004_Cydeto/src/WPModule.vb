@@ -1046,7 +1046,7 @@ ERR_LABEL:
             ' An answer of 6 keeps the word. Any other answer puts it on the skip list so that it
             ' is not asked again in this build, and an answer of 2 also stops the whole training
             ' run.
-            answer = DALNELIOBox(msg, msgTitle, 3, 32, False, parenthWnd)
+            answer = DALNELIOBox(msg, msgTitle, tagArgs1.MB_YESNOCANCEL, MB_ICONQUESTION, False, parenthWnd)
             If answer = 6 Then
 
                 If gWPAddToSpellDict Then
@@ -1711,7 +1711,7 @@ d0:
         If ErrCounter > 0 And verify <> 2 Then
             msgNum = 2156
             msg = GetMsg(msgNum)
-            DALNELIOBox(msg, "", 0, 64, False, parenthWnd) ' No else words need checking
+            DALNELIOBox(msg, "", MB_OK, MB_ICONINFORMATION, False, parenthWnd) ' No else words need checking
         End If
 
         parenthWnd = 0 ' reset it

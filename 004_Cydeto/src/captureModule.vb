@@ -279,7 +279,7 @@ ErrHandler:
                 StrMsg = String.Format(GetMsg(10125), Err.Number)
         End Select
         Assert(False, "ScanError: " & StrError)
-        DALNELIOBox(StrMsg, "", 0, -1, False)
+        DALNELIOBox(StrMsg, "", MB_OK, -1, False)
         ChangeGUIScanning(False)
         nScanInsertPage = -1
         nScanReplacePage = -1
@@ -319,9 +319,9 @@ ErrHandler:
         End If
         ' A forced exit passes a different button style to the box.
         If IsForcedExit() Then
-            FileSaveQuery = DALNELIOBox(StrMsg, GetMsg(1136), 4, 32, False)
+            FileSaveQuery = DALNELIOBox(StrMsg, GetMsg(1136), MB_YESNO, MB_ICONQUESTION, False)
         Else
-            FileSaveQuery = DALNELIOBox(StrMsg, GetMsg(1136), 3, 32, False)
+            FileSaveQuery = DALNELIOBox(StrMsg, GetMsg(1136), tagArgs1.MB_YESNOCANCEL, MB_ICONQUESTION, False)
         End If
     End Function
     Public Function UnloadForm(ByRef FileChanged As Boolean, ByRef FileIsUntitled As Boolean, ByRef FileName As String, ByVal DocIndex As Short) As Boolean
@@ -346,7 +346,7 @@ ErrHandler:
         ' Answering 6 goes on to the save prompt below. Any other answer cancels the close.
         If RecognitionPending(DocIndex) And Not bSuspendRecognition Then
             StrMsg = GetMsg(1138)
-            resp = DALNELIOBox(StrMsg, "", 4, -1, False)
+            resp = DALNELIOBox(StrMsg, "", MB_YESNO, -1, False)
             If resp = 6 Then
                 ' do nothing, we let them do a save then
             Else
@@ -460,7 +460,7 @@ ErrHandler:
         Document(DocIndex).FileIsBibliographyNoteFile = False
         If Document(DocIndex).FormFileIsHelpFile Then
             Msg = GetMsg(1127)
-            msgRet = DALNELIOBox(Msg, "", 0, 48, False)
+            msgRet = DALNELIOBox(Msg, "", MB_OK, MB_ICONEXCLAMATION, False)
             Exit Sub
         End If
         Document(DocIndex).HLUndo.ClearUndo()
@@ -468,7 +468,7 @@ ErrHandler:
         Exit Sub
 ErrHandler: 
         Msg = GetMsg(1140)
-        msgRet = DALNELIOBox(Msg, "", 0, 48, False)
+        msgRet = DALNELIOBox(Msg, "", MB_OK, MB_ICONEXCLAMATION, False)
     End Sub
     Public Sub SaveAsCommand()
 
@@ -499,7 +499,7 @@ ErrHandler:
         Document(DocIndex).FileIsBibliographyNoteFile = False
         If Document(DocIndex).FormFileIsHelpFile Then
             Msg = GetMsg(1127)
-            msgRet = DALNELIOBox(Msg, "", 0, 48, False)
+            msgRet = DALNELIOBox(Msg, "", MB_OK, MB_ICONEXCLAMATION, False)
             Exit Sub
         End If
         Document(DocIndex).HLUndo.ClearUndo()
@@ -507,7 +507,7 @@ ErrHandler:
         Exit Sub
 ErrHandler: 
         Msg = GetMsg(1139)
-        msgRet = DALNELIOBox(Msg, "", 0, 48, False)
+        msgRet = DALNELIOBox(Msg, "", MB_OK, MB_ICONEXCLAMATION, False)
     End Sub
     Public Sub NewScanCommand(Optional ByVal nInsertPage As Short = -1, Optional ByVal nReplacePage As Short = -1)
         On Error GoTo ErrHandler
@@ -523,7 +523,7 @@ ErrHandler:
 
         If Not ScannerAvailable() Then
             Msg = GetMsg(1146)
-            DALNELIOBox(Msg, "NADANADA", 0, -1, False)
+            DALNELIOBox(Msg, "NADANADA", MB_OK, -1, False)
             Exit Sub
         End If
 
@@ -537,7 +537,7 @@ ErrHandler:
 
         If bDuplexMode Then
             If Not imgCapAct.ADFReady Then
-                If DALNELIOBox(GetMsg(1135), GetMsg(1137), 1, 64, False) = 2 Then
+                If DALNELIOBox(GetMsg(1135), GetMsg(1137), tagArgs1.MB_OKCANCEL, MB_ICONINFORMATION, False) = 2 Then
                     ActivePointers()
                     Exit Sub
                 End If

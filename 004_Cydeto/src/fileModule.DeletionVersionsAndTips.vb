@@ -491,11 +491,11 @@ stampPage_err:
         CheckIfTIFFProhibited = True    ' Default to TIFF capture being prevented
 
         If IsReadStation() Then
-            DALNELIOBox(GetMsg(1497), "", 0, MsgBoxStyle.ApplicationModal Or MsgBoxStyle.Information, False, 0)
+            DALNELIOBox(GetMsg(1497), "", MB_OK, MsgBoxStyle.ApplicationModal Or MsgBoxStyle.Information, False, 0)
         Else
             If GetTwoPageMode Then
                 If TiffGetPageCount(strFile) > 1 Then
-                    DALNELIOBox(GetMsg(1401), "", 0, MsgBoxStyle.ApplicationModal Or MsgBoxStyle.Information, False, 0)
+                    DALNELIOBox(GetMsg(1401), "", MB_OK, MsgBoxStyle.ApplicationModal Or MsgBoxStyle.Information, False, 0)
                 Else
                     CheckIfTIFFProhibited = False
                 End If

@@ -45,7 +45,7 @@ Partial Module fileModule
         ' If either file is copy-protected or locked, the join stops with a message. bitFailed =
         ' False makes the end show the failure status.
         If InStr(tFrom.Tag, "CopyProtected=True", CompareMethod.Text) Then
-            DALNELIOBox(GetMsg(1491), "NADANADA", 0, -1, False, frmFileJoin.Handle.ToInt32())
+            DALNELIOBox(GetMsg(1491), "NADANADA", MB_OK, -1, False, frmFileJoin.Handle.ToInt32())
             bitFailed = False
             GoTo LaunchCatch
         End If
@@ -54,7 +54,7 @@ Partial Module fileModule
             ' gives 0, so it is allowed. A non-numeric value makes CLng raise, which ends in
             ' HandleError.
             If CLng(GetPropValueFromTag(tFrom.Tag, "Lockout")) And 2 Then
-                DALNELIOBox(GetMsg(1492), "NADANADA", 0, -1, False, frmFileJoin.Handle.ToInt32())
+                DALNELIOBox(GetMsg(1492), "NADANADA", MB_OK, -1, False, frmFileJoin.Handle.ToInt32())
                 bitFailed = False
                 GoTo LaunchCatch
             End If
@@ -65,13 +65,13 @@ Partial Module fileModule
         If boolJoinOpenFailed Then GoTo LaunchCatch
 
         If InStr(tTo.Tag, "CopyProtected=True", CompareMethod.Text) Then
-            DALNELIOBox(GetMsg(1491), "NADANADA", 0, -1, False, frmFileJoin.Handle.ToInt32())
+            DALNELIOBox(GetMsg(1491), "NADANADA", MB_OK, -1, False, frmFileJoin.Handle.ToInt32())
             bitFailed = False
             GoTo LaunchCatch
         End If
         If Len(GetPropValueFromTag(tTo.Tag, "Lockout")) > 0 Then
             If CLng(GetPropValueFromTag(tTo.Tag, "Lockout")) And 2 Then
-                DALNELIOBox(GetMsg(1492), "NADANADA", 0, -1, False, frmFileJoin.Handle.ToInt32())
+                DALNELIOBox(GetMsg(1492), "NADANADA", MB_OK, -1, False, frmFileJoin.Handle.ToInt32())
                 bitFailed = False
                 GoTo LaunchCatch
             End If
@@ -162,7 +162,7 @@ HandleError:
         Catch ex As Exception
             Assert(False, "fileModule::JoinTextFiles()")
             bitFailed = False
-            DALNELIOBox(GetMsg(1513), "", 0, 64, False, 0)
+            DALNELIOBox(GetMsg(1513), "", MB_OK, MB_ICONINFORMATION, False, 0)
         End Try
 
 
@@ -392,7 +392,7 @@ LaunchCatch:
             End If
         Else
             strMsg = Online.InsertAtWildCard("Cannot open ""%%"".", URL)
-            DALNELIOBox(strMsg, "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(strMsg, "NADANADA", MB_OK, -1, False, 0)
         End If
 
         Exit Function
@@ -450,7 +450,7 @@ LaunchCatch:
         varDocLFDes = GetPropValueFromTag(Document(DocTag).DALNELIOFile.Tag, DOC_LF_TAG)
         UnpackLockFeatures(varDocLFDes, FeatureLocks.LockCause.Document)
         bDocLFLoaded = True
-        DALNELIOBox(GetMsg(1476), "NADANADA", 0, -1, False, 0)
+        DALNELIOBox(GetMsg(1476), "NADANADA", MB_OK, -1, False, 0)
 
         Exit Sub
 

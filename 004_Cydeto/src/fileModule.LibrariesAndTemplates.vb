@@ -178,7 +178,7 @@ ConvertError:
 
         If Not DocumentTagIsValid(DocIndex) Then 'user switched to another doc while we were trying to convert this one so get out
             msg = GetMsg(1383) 'Cannot open the active image in the conversion process.
-            DALNELIOBox(msg, "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(msg, "NADANADA", MB_OK, -1, False, 0)
             If FileExists(strFile) Then SafeKill(strFile)
             Exit Function
         End If
@@ -210,7 +210,7 @@ ConvertError:
             ClearStatusDisplay()
             ' Any other code is shown as a number between two messages.
             msg = GetMsg(1483) & fcResult & GetMsg(1360)
-            DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+            DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
         End If
 
         ' The temp TIFF is removed on every path that does not go through recognition.
@@ -262,10 +262,10 @@ ConvertError:
         strLibPath = GetFromNamedPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Installed", "UniversalLibPath", "", SpecialFolder.gCommonSettingsFile)
         If strLibPath = "" Then 'There are no library files to be found!
             msg = GetMsg(1480)
-            DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+            DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
         ElseIf Not DirExists(strLibPath) Then
             msg = GetMsg(1443) 'Current library path "" ""  does not exist.  You need to load some files!
-            DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+            DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
         Else
             filterstr = FileFilterList()
             strFile = GetFile.FileDialog(0, filterstr, 0, "", strLibPath)
@@ -273,7 +273,7 @@ ConvertError:
             If strFile <> "" Then
                 If Not IsSupportedFileType(strFile) Then
                     msg = GetMsg(1466) 'kw file format is not supported.
-                    msgRet = DALNELIOBox(msg, "", 0, vbExclamation, False, 0)
+                    msgRet = DALNELIOBox(msg, "", MB_OK, vbExclamation, False, 0)
                 Else
                     OpenFile(strFile, False, "", False, False, False, False, False, False, "")
                     PickInitialDocView(ActiveDocumentTag)
@@ -368,7 +368,7 @@ ErrorHandler:
 
         If Not IsSupportedFileType(fileNameWithoutUniLibPrefix) Then
             Dim msg As String = GetMsg(1466) 'kw file format is not supported.
-            DALNELIOBox(msg, "", 0, vbExclamation, False, 0)
+            DALNELIOBox(msg, "", MB_OK, vbExclamation, False, 0)
             Return False
         End If
 
@@ -535,16 +535,16 @@ ErrorHandler:
         strLibPath = GetFromNamedPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Installed", "UniversalLibPath", "", SpecialFolder.gCommonSettingsFile)
         If strLibPath = "" Then 'There are no library files to be found!
             msg = GetMsg(1480)
-            DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+            DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
         ElseIf Not DirExists(strLibPath) Then
             msg = GetMsg(1443) 'Current library path "" ""  does not exist.  You need to load some files!
-            DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+            DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
         Else
             intDocIndex = ActiveDocumentTag()
 
             If intDocIndex < 1 Then 'no file
                 msg = GetMsg(1470)
-                DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+                DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
             Else
                 SaveFileAs(intDocIndex, "", False, strLibPath, False)
             End If
@@ -574,7 +574,7 @@ ErrorHandler:
 
         If Not FeatureLocks.gTTSaveLibEnabled Then
             ' not enabled, so don't do anything
-            DALNELIOBox(GetMsg(10516), vbNullString, 0, vbExclamation, False, 0)
+            DALNELIOBox(GetMsg(10516), vbNullString, MB_OK, vbExclamation, False, 0)
             Exit Function
         End If
 
@@ -588,7 +588,7 @@ ErrorHandler:
         End If
 
         If iActiveDocIndex < 1 Then 'no file
-            DALNELIOBox(GetMsg(1470), "", 0, vbInformation, False, 0)
+            DALNELIOBox(GetMsg(1470), "", MB_OK, vbInformation, False, 0)
             Exit Function
         End If
 
@@ -671,7 +671,7 @@ ErrorHandler:
         strTemplatePath = SpecialFolder.gCommonDocPath & "\DALNELIO\Writing Templates"
         If Not DirExists(strTemplatePath) Then
             msg = GetMsg(1468)
-            DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+            DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
         Else
             ' Dir returns "" only when nothing in the folder matches. That case gets the same
             ' message as a missing folder.
@@ -679,7 +679,7 @@ ErrorHandler:
 
             If strFile = "" Then
                 msg = GetMsg(1468)
-                DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+                DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
             Else
                 strFilter = SupportedFilesStr() & "RTF File (*.RTF)|*.rtf|"
                 strFile = GetFile.FileDialog(0, strFilter, 0, "", strTemplatePath)
@@ -688,7 +688,7 @@ ErrorHandler:
                 If strFile <> "" Then
                     If Not IsSupportedFileType(strFile) Then
                         msg = GetMsg(1466) 'kw file format is not supported.
-                        msgRet = DALNELIOBox(msg, "", 0, vbExclamation, False, 0)
+                        msgRet = DALNELIOBox(msg, "", MB_OK, vbExclamation, False, 0)
                     Else
                         ' Template text is copied into the active document's current page. With no
                         ' active document or no current page, nothing is done and False is
@@ -742,13 +742,13 @@ ErrorHandler:
         strTemplatePath = SpecialFolder.gCommonDocPath & "\DALNELIO\Writing Templates"
         If Not DirExists(strTemplatePath) Then
             msg = GetMsg(1468)
-            DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+            DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
         Else
             strFile = Dir(strTemplatePath & "\", FileAttribute.Directory)
 
             If strFile = "" Then
                 msg = GetMsg(1468)
-                DALNELIOBox(msg, "", 0, vbInformation, False, 0)
+                DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
             Else
                 strFilter = SupportedFilesStr() & "KES File (*.KES)|*.kes|"
 
@@ -757,7 +757,7 @@ ErrorHandler:
                 If strFile <> "" Then
                     If Not IsSupportedFileType(strFile) Then
                         msg = GetMsg(1466) 'kw file format is not supported.
-                        msgRet = DALNELIOBox(msg, "", 0, vbExclamation, False, 0)
+                        msgRet = DALNELIOBox(msg, "", MB_OK, vbExclamation, False, 0)
                     Else
                         i = ActiveDocumentTag()
                         strOldConceptMap = ""
@@ -805,7 +805,7 @@ ErrorHandler:
                                 ' If the template brings its own concept map, the user chooses
                                 ' between the two maps. Declining deletes the saved one.
                                 If Document(i).FileHasConceptMap() Then
-                                    resp = DALNELIOBox(GetMsg(1467), GetMsg(1427), 4, vbQuestion, False, 0)
+                                    resp = DALNELIOBox(GetMsg(1467), GetMsg(1427), MB_YESNO, vbQuestion, False, 0)
                                     If resp <> vbYes Then
                                         bReload = False
                                         SafeKill(strOldConceptMap)

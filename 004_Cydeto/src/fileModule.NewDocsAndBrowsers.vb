@@ -158,7 +158,7 @@ HandleErr:
 
         ' An empty gBrowser or "IE" shows a message and returns False without launching anything.
         If gBrowser.Equals("IE", StringComparison.OrdinalIgnoreCase) OrElse Browse1 Then
-            DALNELIOBox(GetMsg(10547), "", 0, 64, False, 0)
+            DALNELIOBox(GetMsg(10547), "", MB_OK, MB_ICONINFORMATION, False, 0)
             Return AttachToWebBrowser
         End If
 
@@ -453,7 +453,7 @@ L0:     On Error GoTo L2
         End With
         Exit Function
 
-L1:     DALNELIOBox(Err.Description, "NADANADA", 0, -1, False, 0)
+L1:     DALNELIOBox(Err.Description, "NADANADA", MB_OK, -1, False, 0)
         Assert(False, "NewTextFile")
         GoTo L0
 L2:     Assert(False, "NewTextFile 2")

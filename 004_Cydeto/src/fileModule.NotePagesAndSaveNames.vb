@@ -338,7 +338,7 @@ errorHandler:
         End Select
 
         Logtime("FileError: " & FileName & " " & sMsg)
-        msgRet = DALNELIOBox(sMsg, "", 0, vbExclamation, False, 0)
+        msgRet = DALNELIOBox(sMsg, "", MB_OK, vbExclamation, False, 0)
 
         Dim nState As Short = ActiveDocumentTag2()
         SetFileGUIState(nState, False) 'KWS Bug 4168
@@ -619,7 +619,7 @@ ErrorHandler:
         Else
             'does the file extension match one of the know extentions? 6915
             If Not IsSupportedFileType(sFileName) Then
-                msgRet = DALNELIOBox(GetMsg(1391), "", 0, vbExclamation, False, 0)  '1391="KWS has detected an invalid file format for saving."
+                msgRet = DALNELIOBox(GetMsg(1391), "", MB_OK, vbExclamation, False, 0)  '1391="KWS has detected an invalid file format for saving."
                 sFileName = ""
             End If
         End If

@@ -32,13 +32,13 @@ Partial Module fileModule
         End If
 
         If DirExists(TemplatesPath) = False Then
-            DALNELIOBox(LocaleModule.GetMsg(1468), "", 0, vbOKOnly + vbInformation, False, 0)
+            DALNELIOBox(LocaleModule.GetMsg(1468), "", MB_OK, vbOKOnly + vbInformation, False, 0)
             GoTo EndIt
         End If
         ' An empty result is treated the same as a missing folder.
         temP = Dir(TemplatesPath & "\", vbDirectory)
         If temP = "" Then
-            DALNELIOBox(LocaleModule.GetMsg(1468), "", 0, vbOKOnly + vbInformation, False, 0)
+            DALNELIOBox(LocaleModule.GetMsg(1468), "", MB_OK, vbOKOnly + vbInformation, False, 0)
             GoTo EndIt
         End If
 
@@ -49,7 +49,7 @@ Partial Module fileModule
         If temP = "" Then GoTo EndIt
 
         If Not IsSupportedFileType(temP) Then
-            msgRet = DALNELIOBox(LocaleModule.GetMsg(1466), "", 0, vbOKOnly + vbExclamation, False, 0)
+            msgRet = DALNELIOBox(LocaleModule.GetMsg(1466), "", MB_OK, vbOKOnly + vbExclamation, False, 0)
             GoTo EndIt
         Else
             ' This must be set before OpenFile so the new document is created in the brainstorm
@@ -331,7 +331,7 @@ L1:
                 If i Then
                     ' Return an error
                     OpenDALNELIOFile = False
-                    DALNELIOBox(LocaleModule.GetMsg(1475), "", 0, -1, False, 0)
+                    DALNELIOBox(LocaleModule.GetMsg(1475), "", MB_OK, -1, False, 0)
                     GoTo nextfile
 
                 End If
@@ -466,7 +466,7 @@ nextfile:
             sTextToDisplay = LocaleModule.GetMsg(1477) & regName & vbNewLine & LocaleModule.GetMsg(1433) & regCode & vbNewLine & LocaleModule.GetMsg(1434) & regDate
             sCaption = "NADANADA"
             nButtons = -1
-            DALNELIOBox(sTextToDisplay, sCaption, 0, nButtons, False, 0)
+            DALNELIOBox(sTextToDisplay, sCaption, MB_OK, nButtons, False, 0)
             eContentFilePass = True
             Exit Function
         End If
@@ -584,7 +584,7 @@ errhand:
         Exit Function
 L1:
         ' This shows message 1471 and returns False, and OpenTextFile then stops.
-        DALNELIOBox(LocaleModule.GetMsg(1471), "", 0, vbOKOnly + vbExclamation, False, 0)
+        DALNELIOBox(LocaleModule.GetMsg(1471), "", MB_OK, vbOKOnly + vbExclamation, False, 0)
         CopyData = False
     End Function
 

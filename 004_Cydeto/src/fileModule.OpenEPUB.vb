@@ -10,7 +10,7 @@ Partial Module fileModule
     Public Function OpenEPUBFile(ByVal strFile As String, ByVal Index As Short, ByRef Caption As String) As Boolean
         On Error GoTo errhand
         If Not FileExists(strFile) Then
-            DALNELIOBox(LocaleModule.GetMsg(1471), "", 0, vbOKOnly + vbExclamation, False, 0)
+            DALNELIOBox(LocaleModule.GetMsg(1471), "", MB_OK, vbOKOnly + vbExclamation, False, 0)
             Return False
         End If
         With Document(Index)

@@ -176,7 +176,7 @@ Partial Module fileModule
                 ' *** allow only one bibliography notes file per doc
                 If .gBibliographyNoteOpened Then
                     sResult = GetMsg(10654) ' Only one bibliography notes file can be opened at a time.
-                    DALNELIOBox(sResult, "", 0, vbExclamation, False, 0)
+                    DALNELIOBox(sResult, "", MB_OK, vbExclamation, False, 0)
                     If bAlreadyWaiting = False Then
                         ActivePointers()
                     End If
@@ -189,7 +189,7 @@ Partial Module fileModule
                     If .gBibliographyNoteOpened Then
                         .UndoSplitWindow()
                         sResult = GetMsg(10559) 'Bibliography notes cannot be used with this type of document
-                        DALNELIOBox(sResult, "", 0, vbExclamation, False, 0)
+                        DALNELIOBox(sResult, "", MB_OK, vbExclamation, False, 0)
                     End If
                     OpenFile = 0
                     If bAlreadyWaiting = False Then
@@ -223,7 +223,7 @@ Partial Module fileModule
                 gOpeningColumnNotes = False
                 If callFromButton Then
                     sResult = GetMsg(1500)  'Cannot read a note file with the Open command. Use Open Note.
-                    DALNELIOBox(sResult, "", 0, vbExclamation, False, 0)
+                    DALNELIOBox(sResult, "", MB_OK, vbExclamation, False, 0)
                     OpenFile = 0
                     If bAlreadyWaiting = False Then
                         ActivePointers()
@@ -256,10 +256,10 @@ Partial Module fileModule
                 If .gColumnNoteOpened And Not fromSnippet And .GetDocView() = frmChildDoc.DOCVIEW.normal Then
                     If .IsSubDocument And .SubDocumentType = enumSubDocumentType.columnnote Then
                         sResult = GetMsg(1510) ' Only one note can be opened at a time.
-                        DALNELIOBox(sResult, "", 0, vbExclamation, False, 0)
+                        DALNELIOBox(sResult, "", MB_OK, vbExclamation, False, 0)
                     Else
                         sResult = GetMsg(1501) ' Only one note file can be open at a time.
-                        DALNELIOBox(sResult, "", 0, vbExclamation, False, 0)
+                        DALNELIOBox(sResult, "", MB_OK, vbExclamation, False, 0)
                     End If
                     OpenFile = 0
                     If bAlreadyWaiting = False Then
@@ -270,10 +270,10 @@ Partial Module fileModule
                 If Not Document(nChildDocIndex).GetDocView = frmChildDoc.DOCVIEW.normal Then
                     If .gColumnNoteOpened And Not fromSnippet Then
                         sResult = GetMsg(1510) ' Only one note can be opened at a time.
-                        DALNELIOBox(sResult, "", 0, vbExclamation, False, 0)
+                        DALNELIOBox(sResult, "", MB_OK, vbExclamation, False, 0)
                     Else
                         sResult = GetMsg(1509) 'Notes cannot be used with this type of document
-                        DALNELIOBox(sResult, "", 0, vbExclamation, False, 0)
+                        DALNELIOBox(sResult, "", MB_OK, vbExclamation, False, 0)
                     End If
                     OpenFile = 0
                     If bAlreadyWaiting = False Then
@@ -332,7 +332,7 @@ Partial Module fileModule
             Else
                 ' *** "not a valid column notes file"
                 sResult = GetMsg(1312)
-                DALNELIOBox(sResult, "", 0, -1, False, 0)
+                DALNELIOBox(sResult, "", MB_OK, -1, False, 0)
                 OpenFile = 0
             End If
             If bAlreadyWaiting = False Then
@@ -588,7 +588,7 @@ CheckWriteability:
         ElseIf strExt Like "*.bmp" Then
             If IsReadStation() Then
                 sResult = GetMsg(1495) 'This version of SARA cannot read images.
-                DALNELIOBox(sResult, "", 0, vbInformation, False, 0)
+                DALNELIOBox(sResult, "", MB_OK, vbInformation, False, 0)
                 GoTo AllDone
             End If
             UpdateStatusDisplay(GetMsg(1394))
@@ -597,7 +597,7 @@ CheckWriteability:
         ElseIf strExt Like "*.jpg" Or strExt Like "*.jpeg" Or strExt Like "*.png" Then
             If IsReadStation() Then
                 sResult = GetMsg(1496) 'This version of SARA cannot read images.
-                DALNELIOBox(sResult, "", 0, vbInformation, False, 0)
+                DALNELIOBox(sResult, "", MB_OK, vbInformation, False, 0)
                 GoTo AllDone
             End If
             UpdateStatusDisplay(GetMsg(1395))
@@ -606,7 +606,7 @@ CheckWriteability:
         ElseIf strExt Like "*.pdf" Then
             If IsReadStation() Then
                 sResult = GetMsg(1514) 'This version of SARA cannot read PDF files.
-                DALNELIOBox(sResult, "", 0, vbInformation, False, 0)
+                DALNELIOBox(sResult, "", MB_OK, vbInformation, False, 0)
                 GoTo AllDone
             End If
 
@@ -673,7 +673,7 @@ AfterTextConversion:
                     msgWithSupressedDialog += vbCr + GetMsg(1516) 'Note that Microsoft Word may warn you about such problems
                 End If
 
-                DALNELIOBox(msgWithSupressedDialog, "", 0, vbExclamation, False, 0)
+                DALNELIOBox(msgWithSupressedDialog, "", MB_OK, vbExclamation, False, 0)
 
                 GoTo AllDone
             End If
@@ -684,7 +684,7 @@ AfterTextConversion:
                 End If
 
                 ActivePointers()
-                DALNELIOBox("Unable to open the converted file.", "", 0, vbExclamation, False, 0)
+                DALNELIOBox("Unable to open the converted file.", "", MB_OK, vbExclamation, False, 0)
                 GoTo AllDone
             End If
             ' *** Was converted to RTF

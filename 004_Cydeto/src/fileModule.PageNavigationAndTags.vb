@@ -414,9 +414,8 @@ DoZoneEditorGotoPage:
                     GoTo KeepGoing
                 End If
                 TempString = GetMsg(1469) & PageNumber & GetMsg(1367) & DALNELIOPageNumber & GetMsg(1371) & PageNumber & GetMsg(1365)
-                ' Style 3 is Yes/No/Cancel and 16 the critical icon. The answer is 2 for Cancel
-                ' and 6 for Yes.
-                MsgRet = DALNELIOBox(TempString, GetMsg(1426) & PageNumber, 3, 16, False, 0)   '*** 4.12.2021  round 5 bug list #20  #Bug 028655
+                ' The answer is 2 for Cancel and 6 for Yes.
+                MsgRet = DALNELIOBox(TempString, GetMsg(1426) & PageNumber, tagArgs1.MB_YESNOCANCEL, MB_ICONERROR, False, 0)   '*** 4.12.2021  round 5 bug list #20  #Bug 028655
                 ' Cancel stays on the failed page. Yes removes it and then goes to the fallback
                 ' page. No goes to the fallback page and keeps the failed one.
                 If MsgRet <> 2 Then
@@ -481,14 +480,13 @@ ErrorHandler:
             'UPGRADE_WARNING: Couldn't resolve default property of object Document.CurrentSection.Pages. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             If Document(CurrentIndex).CurrentSection.Pages.count <= 1 Then
                 ' The only page of a document is never deleted from the prompted path.
-                DALNELIOBox(GetMsg(1380), "", 0, 48, False, 0)
+                DALNELIOBox(GetMsg(1380), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
                 Exit Sub
             End If
             If NotOKToDistroyMarks(CurrentIndex) Then Exit Sub
 
 
-            ' Style 4 is Yes/No and 48 the exclamation icon.
-            MsgRet = DALNELIOBox(GetMsg(1481) & GetMsg(1376), "", 4, 48, False, 0)
+            MsgRet = DALNELIOBox(GetMsg(1481) & GetMsg(1376), "", MB_YESNO, MB_ICONEXCLAMATION, False, 0)
         End If
 
         cp = Nothing

@@ -166,13 +166,13 @@ PROC_ERR:
             'user will be re-notifed if the file is not supported
         Else
             If Dir(OPENFILENAME, vbHidden) = "" Then
-                msgRet = DALNELIOBox(System.String.Format(GetMsg(10104), OPENFILENAME), "", 0, 16, False, 0)
+                msgRet = DALNELIOBox(System.String.Format(GetMsg(10104), OPENFILENAME), "", MB_OK, MB_ICONERROR, False, 0)
                 Exit Function
             End If
         End If
 
         If Not IsSupportedFileType(OPENFILENAME) Then
-            msgRet = DALNELIOBox(GetMsg(1466), "", 0, 48, False, 0)
+            msgRet = DALNELIOBox(GetMsg(1466), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Exit Function
         End If
 
@@ -183,7 +183,7 @@ PROC_ERR:
             tmpchr = Asc(Mid(OPENFILENAME, i, 1))
             ' look for unicode character that need filename mapping or illegal characters
             If tmpchr = 63 Then
-                msgRet = DALNELIOBox(GetMsg(1517), "", 0, 48, False, 0)
+                msgRet = DALNELIOBox(GetMsg(1517), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
                 Exit Function
             End If
         Next i
@@ -228,7 +228,7 @@ PROC_ERR:
                                 On Error GoTo PROC_ERR
                             Else
                                 Msg = System.String.Format(GetMsg(10102), FileName)
-                                MsgRet = DALNELIOBox(Msg, GetMsg(1429), 4, 32, False, 0)
+                                MsgRet = DALNELIOBox(Msg, GetMsg(1429), MB_YESNO, MB_ICONQUESTION, False, 0)
                                 If MsgRet = 6 Then
                                     On Error Resume Next
                                     .Activate()
@@ -349,14 +349,14 @@ DoSaveAs:
                 If Not FileS Like "*.kes" Then
                     'Copy protect and PW protect security is incompatible with some file types
                     If Not IsCopyAllowed(Index) Then
-                        DALNELIOBox("This file is copy protected. It can be saved only in KES format.", "", 0, 48, False, 0)
+                        DALNELIOBox("This file is copy protected. It can be saved only in KES format.", "", MB_OK, MB_ICONEXCLAMATION, False, 0)
                         ActivePointers()
                         SaveFile = 2 ' cannot save this file
                         Exit Function
 
                     End If
                     If Len(.FileSavePassword) > 0 Then
-                        DALNELIOBox("This document is password protected. The file can be saved only in KES format.", 0, 48, -1, False, 0)
+                        DALNELIOBox("This document is password protected. The file can be saved only in KES format.", 0, MB_ICONEXCLAMATION, -1, False, 0)
                         ActivePointers()
                         SaveFile = 2 ' cannot save this file
                         Exit Function
@@ -555,7 +555,7 @@ PROC_ERR2:
                     End If
                 Next
                 .TempFileName = tempFileName
-                DALNELIOBox(Online.InsertAtWildCard(GetMsg(1403), tempFileMutex), "", 0, 48, False, 0)
+                DALNELIOBox(Online.InsertAtWildCard(GetMsg(1403), tempFileMutex), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
             End With
         End With
 

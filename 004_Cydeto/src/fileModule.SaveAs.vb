@@ -108,7 +108,7 @@ Partial Module fileModule
         ' refused, and with no message when NoQuestions is set.
         If Len(Dir(FileName, vbHidden)) > 0 Then
             If GetAttr(FileName) And vbReadOnly Then
-                If Not NoQuestions Then Call DALNELIOBox(GetMsg(1381), "", 0, vbExclamation + vbOKOnly, False, 0)
+                If Not NoQuestions Then Call DALNELIOBox(GetMsg(1381), "", MB_OK, vbExclamation + vbOKOnly, False, 0)
                 Return 2
             End If
         End If

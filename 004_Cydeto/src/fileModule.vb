@@ -501,7 +501,7 @@ Bye:
                 r = 1479  'This feature is not compatible
                 'with WordScan and TextScan documents.
                 strMsg = GetMsg(r)
-                DALNELIOBox(strMsg, "", 0, vbInformation, False, 0)
+                DALNELIOBox(strMsg, "", MB_OK, vbInformation, False, 0)
                 Exit Sub
             End If
             ' Position and zoom are cleared together, so no partial view remains.
@@ -539,7 +539,7 @@ Bye:
                 r = 1479  'This feature is not compatible
                 'with WordScan and TextScan documents.
                 strMsg = GetMsg(r)
-                DALNELIOBox(strMsg, "", 0, vbInformation, False, 0)
+                DALNELIOBox(strMsg, "", MB_OK, vbInformation, False, 0)
                 Exit Sub
             End If
             ' Scroll position comes from the image control and zoom as a percentage; all three are
@@ -1142,7 +1142,7 @@ BadEditor:
         s1 = GetMsg(r2)
         s2 = ""
 
-        DALNELIOBox(s1, s2, 0, vbOKOnly Or vbCritical, False, 0)
+        DALNELIOBox(s1, s2, MB_OK, vbOKOnly Or vbCritical, False, 0)
 
     End Sub
 
@@ -1196,7 +1196,7 @@ BadEditor:
             s1 = GetMsg(r2)
             s2 = ""
 
-            DALNELIOBox(s1, s2, 0, vbCritical Or vbOKOnly, False, 0)
+            DALNELIOBox(s1, s2, MB_OK, vbCritical Or vbOKOnly, False, 0)
             Exit Sub
         End If
         ' Word is made visible before the file is opened. The reference is released afterwards

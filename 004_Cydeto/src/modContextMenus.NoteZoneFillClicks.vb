@@ -160,7 +160,7 @@ EH:
         ' Each Document(ActiveDocumentTag()) call looks the document up again. The active document
         ' must not change between the check and Execute.
         If Document(ActiveDocumentTag()).objSelectedNote Is Nothing Then
-            DALNELIOBox(GetMsg(5646), "", 0, 64, False, 0) 'No active note
+            DALNELIOBox(GetMsg(5646), "", MB_OK, MB_ICONINFORMATION, False, 0) 'No active note
         Else
             Dim strMsg As String = GetMsg(5418) 'Cut
             SpeakButton(strMsg)
@@ -173,7 +173,7 @@ EH:
     Private Sub mnuAnnPopupCopy_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAnnPopupCopy.Click
         If NoActiveDocument() Then Return
         If Document(ActiveDocumentTag()).objSelectedNote Is Nothing Then
-            DALNELIOBox(GetMsg(5646), "", 0, 64, False, 0) 'No active note
+            DALNELIOBox(GetMsg(5646), "", MB_OK, MB_ICONINFORMATION, False, 0) 'No active note
         Else
             Dim strMsg As String = GetMsg(5402) 'Copy
             SpeakButton(strMsg)
@@ -184,7 +184,7 @@ EH:
     Private Sub mnuAnnPopupPaste_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAnnPopupPaste.Click
         If NoActiveDocument() Then Return
         If Document(ActiveDocumentTag()).objSelectedNote Is Nothing Then
-            DALNELIOBox(GetMsg(5646), "", 0, 64, False, 0) 'No active note
+            DALNELIOBox(GetMsg(5646), "", MB_OK, MB_ICONINFORMATION, False, 0) 'No active note
         Else
             Dim strMsg As String = GetMsg(5572) 'Paste
             SpeakButton(strMsg)

@@ -41,7 +41,7 @@ Module modPublish
         ' A teacher cannot publish while any scoreable note is empty; the first empty one is
         ' opened instead.
         If (Not asStudent AndAlso tmpIdx > 0) Then
-            DALNELIOBox(GetMsg(9525), "NADANADA", 0, 64, False, 0)
+            DALNELIOBox(GetMsg(9525), "NADANADA", MB_OK, MB_ICONINFORMATION, False, 0)
             OpenScoreableNote(captionIdx, tmpIdx) 'return user to where he was
             Exit Sub
         End If
@@ -147,7 +147,7 @@ Module modPublish
                         UniLibAccessor.DeleteFile(myUNIDoc)
                     Next
                 End If
-                DALNELIOBox(GetMsg(9527), 0, 48, -1, False, 0)
+                DALNELIOBox(GetMsg(9527), 0, MB_ICONEXCLAMATION, -1, False, 0)
                 Exit Sub
             End If
 
@@ -165,7 +165,7 @@ Module modPublish
             pubQM = Nothing
             pubDocInfo = Nothing
 
-            DALNELIOBox(InsertAtWildCard(GetMsg(9526), Path.GetFileName(myDocMaker)), "", 0, 64, False, 0)
+            DALNELIOBox(InsertAtWildCard(GetMsg(9526), Path.GetFileName(myDocMaker)), "", MB_OK, MB_ICONINFORMATION, False, 0)
             Exit Sub
         End If
 

@@ -383,7 +383,7 @@ Partial Module modTopLevel
     Public Sub DoFromOutline()
         Dim doc As frmChildDoc = ActiveDoc()
         If doc Is Nothing OrElse Not doc.showingOutline Then Exit Sub
-        If doc.DraftPresent() AndAlso DALNELIOBox(GetMsg(5731), "", 1, -1, False, 0) <> 1 Then Exit Sub
+        If doc.DraftPresent() AndAlso DALNELIOBox(GetMsg(5731), "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> 1 Then Exit Sub
         Dim outlineText As String = doc.TextBox3.Text
         doc.HideOutline()
         doc.TextBox1.Text = outlineText
@@ -735,7 +735,7 @@ Partial Module modTopLevel
     Public Sub DoScannerSelection()
         Dim choices As SCANSOURCE_TYPE() = GetScannerChoices()
         If choices Is Nothing OrElse choices.Length = 0 Then
-            DALNELIOBox(GetMsg(1146), "NADANADA", 0, -1, False)
+            DALNELIOBox(GetMsg(1146), "NADANADA", MB_OK, -1, False)
             Exit Sub
         End If
         Dim names As New List(Of String)

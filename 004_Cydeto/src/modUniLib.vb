@@ -172,9 +172,9 @@ Module modUniLib
             ' Exact, case-sensitive match. A cancel shows its own message without the code or
             ' context.
             If strErrorCode = "UserCancel" Then
-                DALNELIOBox(GetMsg(10653), "NADANADA", 0, 64, False, 0) ' "Operation cancelled by user."
+                DALNELIOBox(GetMsg(10653), "NADANADA", MB_OK, MB_ICONINFORMATION, False, 0) ' "Operation cancelled by user."
             Else
-                DALNELIOBox(GetMsg(9428) & " - " & strContext & ": ID = " & strErrorCode & ", " & strErrorMsg, "NADANADA", 0, 48, False, 0) ' Universal Library Error
+                DALNELIOBox(GetMsg(9428) & " - " & strContext & ": ID = " & strErrorCode & ", " & strErrorMsg, "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, 0) ' Universal Library Error
             End If
         End If
 

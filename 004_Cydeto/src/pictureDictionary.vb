@@ -593,18 +593,18 @@ L0:
 		If pictureAdded = 0 And pictureFound = 0 Then
             logUserEvent(LogCode.PictureDictionary.SearchFailed, strWord, "")
             If nPictDicts = 0 Then
-                result = DALNELIOBox(LocaleModule.GetMsg(8990), "", 4, 32, False, 0)
+                result = DALNELIOBox(LocaleModule.GetMsg(8990), "", MB_YESNO, MB_ICONQUESTION, False, 0)
                 If result = 6 Then
                     frmPictureDictionaries.ShowDialog()
                 End If
             Else
                 If nEffectiveDicts = 0 Then
-                    DALNELIOBox(LocaleModule.GetMsg(8989) & vbCrLf & LocaleModule.GetMsg(8986) & vbCrLf & LocaleModule.GetMsg(8980), "NADANADA", 0, -1, False, 0)
+                    DALNELIOBox(LocaleModule.GetMsg(8989) & vbCrLf & LocaleModule.GetMsg(8986) & vbCrLf & LocaleModule.GetMsg(8980), "NADANADA", MB_OK, -1, False, 0)
                 Else
                     If searchInterrupted Then
-                        Call DALNELIOBox(LocaleModule.GetMsg(8984) & strWord & LocaleModule.GetMsg(8975), "NADANADA", 0, -1, False, 0)
+                        Call DALNELIOBox(LocaleModule.GetMsg(8984) & strWord & LocaleModule.GetMsg(8975), "NADANADA", MB_OK, -1, False, 0)
                     Else
-                        Call DALNELIOBox(LocaleModule.GetMsg(8984) & strWord & """", "NADANADA", 0, -1, False, 0)
+                        Call DALNELIOBox(LocaleModule.GetMsg(8984) & strWord & """", "NADANADA", MB_OK, -1, False, 0)
                     End If
                 End If
             End If
@@ -859,7 +859,7 @@ L0:
 			Else
 				errString = LocaleModule.GetMsg(8982) & drv.driveLetter & LocaleModule.GetMsg(8978) & vbCrLf & LocaleModule.GetMsg(8983) & pictDicts(DictIndex).Name & LocaleModule.GetMsg(8977)
 			End If
-            Call DALNELIOBox(errString, "NADANADA", 0, -1, False, 0)
+            Call DALNELIOBox(errString, "NADANADA", MB_OK, -1, False, 0)
 			warnedOnce = True
 		End If
 		Exit Sub
@@ -870,7 +870,7 @@ L0:
 		Else
 			errString = LocaleModule.GetMsg(8987) & pictDicts(DictIndex).Name & LocaleModule.GetMsg(8976)
 		End If
-        Call DALNELIOBox(errString, "NADANADA", 0, -1, False, 0)
+        Call DALNELIOBox(errString, "NADANADA", MB_OK, -1, False, 0)
         warnedOnce = True
     End Sub
 	

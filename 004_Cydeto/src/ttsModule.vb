@@ -493,8 +493,8 @@ HandleError:
 		End If
 		
 		If MsgType = -1 Then
-			' MsgBoxStyle values 3 and 4 are YesNoCancel and YesNo, which get the question icon.
-			If Buttons = 4 Or Buttons = 3 Then
+			' YesNo and YesNoCancel boxes get the question icon.
+			If Buttons = MsgBoxStyle.YesNo Or Buttons = MsgBoxStyle.YesNoCancel Then
 				MsgType = MsgBoxStyle.Question
 			Else
 				MsgType = MsgBoxStyle.Information
@@ -1075,7 +1075,7 @@ HandleError:
                 ' each activation error to once per speaker, until a different one occurs.
                 If LangID <> WarnedLangID Then
                     Dim s As String = GetMsg(9184) & GetMsg(9180) & CStr(LangID) & ")"
-                    msgRet = DALNELIOBoxSilent(s, 0, MsgBoxStyle.Information)
+                    msgRet = DALNELIOBoxSilent(s, MB_OK, MsgBoxStyle.Information)
                     WarnedLangID = LangID
                 End If
             End If
@@ -1162,7 +1162,7 @@ HandleError: 'Error handler
                 Dim s As String = "Error activating voice"
                 Logtime(s)
                 s = GetMsg(9181) & TTSSpeakerName(newSpeaker)
-                msgRet = DALNELIOBoxSilent(s, 0, MsgBoxStyle.Information)
+                msgRet = DALNELIOBoxSilent(s, MB_OK, MsgBoxStyle.Information)
                 lastSpeakerError = newSpeaker
             End If
         End If

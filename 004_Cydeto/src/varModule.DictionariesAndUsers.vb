@@ -721,7 +721,7 @@ OpenErr:
 TooShort:
         ' Windows user name MUST be > 0 and <= 25 characters
         Dim msg2 As String = GetMsg(9258)
-        DALNELIOBox(msg2, "", MB_OK, 48, False, 0)
+        DALNELIOBox(msg2, "", MB_OK, MB_ICONEXCLAMATION, False, 0)
         GoTo Exit_Error
 
 ControlChar:
@@ -729,7 +729,7 @@ ControlChar:
         Dim msg1 As String = GetMsg(9278)
         ' No GoTo follows, so this falls through to Exit_Error. Every rejection ends with the
         ' box enabled, focused and its text selected.
-        DALNELIOBox(msg1, "", MB_OK, 48, False, 0)
+        DALNELIOBox(msg1, "", MB_OK, MB_ICONEXCLAMATION, False, 0)
 
         '  Ensure user is exit the combo box in an edit mode.
 Exit_Error:
@@ -788,7 +788,7 @@ ErrHandler:
             strErrorText = strErrorText & " This can be changed by using the "
             strErrorText = strErrorText & "Settings tab on the Display Control Panel."
 
-            DALNELIOBox(strErrorText, "", 0, 48, False, 0)
+            DALNELIOBox(strErrorText, "", MB_OK, MB_ICONEXCLAMATION, False, 0)
 
         End If
     End Sub

@@ -172,7 +172,7 @@ ErrorHandler:
                 ((ch > 246) And (ch < 249)) Or
                 ((ch > 249) And (ch < 251)) Or
                  (ch > 252)) Then
-                DALNELIOBox(GetMsg(9278), "NADANADA", 0, -1, False, 0)
+                DALNELIOBox(GetMsg(9278), "NADANADA", MB_OK, -1, False, 0)
                 ValidateNewAccountName = False
                 Exit Function
             End If

@@ -315,7 +315,7 @@ errorHandler:
                             End If
                         Else
                             msg = GetMsg(9267) & gNewUserName & GetMsg(9261)
-                            DALNELIOBox(msg, "", 0, 16, False, 0)
+                            DALNELIOBox(msg, "", MB_OK, MB_ICONERROR, False, 0)
                             Return False
                         End If
                     End If
@@ -349,7 +349,7 @@ errorHandler:
             tempname = Trim(Left(NewUserName, 20))
             msg = GetMsg(9281) & CStr(20) & GetMsg(9262)
             msg = msg & GetMsg(9283) & tempname & "'?"
-            Reply = DALNELIOBox(msg, GetMsg(9285), 4, 32, False, 0)
+            Reply = DALNELIOBox(msg, GetMsg(9285), MB_YESNO, MB_ICONQUESTION, False, 0)
             If Reply = 7 Then
                 Return False
             Else
@@ -360,11 +360,11 @@ errorHandler:
         If gTraditionalPaths Then
             msg = GetMsg(9289) & NewUserName & GetMsg(9264)
             ' Only a reply of 6 counts as agreement to create the user.
-            Return (DALNELIOBox(msg, GetMsg(9284), 4, 32, False, 0) = 6)
+            Return (DALNELIOBox(msg, GetMsg(9284), MB_YESNO, MB_ICONQUESTION, False, 0) = 6)
         Else
             Assert(NewUserName <> gWindowsUserName, "AskIfAddNewUser: adding Windows user name")
             msg = String.Format(GetMsg(10211), NewUserName, Environment.NewLine, gDocParentPath, Environment.NewLine, gWindowsUserName, Environment.NewLine)
-            Return (DALNELIOBox(msg, GetMsg(9284), 4, 32, False, 0) = 6)
+            Return (DALNELIOBox(msg, GetMsg(9284), MB_YESNO, MB_ICONQUESTION, False, 0) = 6)
         End If
     End Function
     Public Function GetWindowsUserName() As String

@@ -543,7 +543,7 @@ L0:
     End Function
     Public Sub PrintCommand()
         If NoActiveDocument() Then
-            msgRet = DALNELIOBox(GetMsg(2108), "", 0, 48, False, 0)
+            msgRet = DALNELIOBox(GetMsg(2108), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Exit Sub
         End If
         ' Any error from printing is ignored.
@@ -573,7 +573,7 @@ L0:
                 ' On failure the speech-to-text state is switched back off, so the UI does not
                 ' show dictation as active.
                 SetSpeechToText(False)
-                DALNELIOBox(GetMsg(10651), String.Empty, 0, 48, False, 0)
+                DALNELIOBox(GetMsg(10651), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0)
             End Try
         End If
         If mSpeechEngine.IsListening = False AndAlso enable = True Then
@@ -583,7 +583,7 @@ L0:
                 KWSLogDataPoint(528, "")
             Catch ex As Exception
                 SetSpeechToText(False)
-                DALNELIOBox(GetMsg(10651), String.Empty, 0, 48, False, 0)
+                DALNELIOBox(GetMsg(10651), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0)
             End Try
         End If
     End Sub
@@ -974,7 +974,7 @@ L0:
         If ActiveDocumentTag() > 0 Then
             Document(ActiveDocumentTag()).EditCut()
         Else
-            msgRet = DALNELIOBox(GetMsg(2106), "", 0, 48, False, 0)
+            msgRet = DALNELIOBox(GetMsg(2106), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
         End If
     End Sub
     Public Sub EditCopyCommand()
@@ -982,7 +982,7 @@ L0:
         If ActiveDocumentTag() > 0 Then
             Document(ActiveDocumentTag()).EditCopy()
         Else
-            msgRet = DALNELIOBox(GetMsg(2105), "", 0, 48, False, 0)
+            msgRet = DALNELIOBox(GetMsg(2105), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
         End If
     End Sub
 
@@ -991,7 +991,7 @@ L0:
         If ActiveDocumentTag() > 0 Then
             Document(ActiveDocumentTag()).EditPaste()
         Else
-            msgRet = DALNELIOBox(GetMsg(2107), "", 0, 48, False, 0)
+            msgRet = DALNELIOBox(GetMsg(2107), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
         End If
     End Sub
 
