@@ -65,7 +65,7 @@ Public Class frmAddStudentsToAssignment
         ' open.
         If DTPAssignmentDue.Value < Date.Now Or DTPAssignmentDue.Value < DTPAssignmentBegin.Value Then
             'This is a simple error, make sure that the due date is correct through out this code
-            DALNELIOBox(GetMsg(9816), "", 0, -1, False, 0)
+            DALNELIOBox(GetMsg(9816), "", MB_OK, -1, False, 0)
             Exit Sub
         End If
 

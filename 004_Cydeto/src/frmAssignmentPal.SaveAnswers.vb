@@ -15,7 +15,7 @@ Partial Public Class frmAssignmentPal
         If qm Is Nothing OrElse qm.Questions Is Nothing OrElse qm.Questions.Length = 0 Then Exit Sub
         Dim entry As New KWSClasses.KWSAssignmentLog(Guid.NewGuid().ToString(), gKWSAssignment.AssignmentID, _
                                                      WebLic.GetWebLicUserID.ToString(), AnswersAsText(qm))
-        If Not KWSSaveAssignmentLog(entry) Then DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSaveFail), "NADANADA", 0)
+        If Not KWSSaveAssignmentLog(entry) Then DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSaveFail), "NADANADA", MB_OK)
         Exit Sub
 ErrorHandler:
         Assert(False, "frmAssignmentPal::SaveAnswersToVPORT()")

@@ -102,7 +102,7 @@ Partial Public Class frmAssignmentPal
             .ULMarkupFileName = MarkupURL
             If gKWSATask.ExpectedResponseType = KWSClasses.KWSTaskTypeExpectedResponseType.KWSErNotes Then
                 If FoundNotes(True) Then
-                    DALNELIOBox(GetMsg(MsgNums.PreviousAnswersLoaded), 0, 0)
+                    DALNELIOBox(GetMsg(MsgNums.PreviousAnswersLoaded), 0, MB_OK)
                 End If
             End If
             KWSLogDataPoint(KWSClasses.KWSStudentDataPointsEnum.KWSAnswersLoaded, ResponseURL)
@@ -537,10 +537,10 @@ Partial Public Class frmAssignmentPal
         i = DoSaveInProgress()
         ' -300 means genuine notes were found. -100 and -200 pass without a message.
         If i = -300 Then
-            DALNELIOBox(GetMsg(MsgNums.ErnRemovePreviousAnswersSIP), 0, 0)
+            DALNELIOBox(GetMsg(MsgNums.ErnRemovePreviousAnswersSIP), 0, MB_OK)
         End If
         If i = -1 Then
-            DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSaveFail), "NADANADA", 0)
+            DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSaveFail), "NADANADA", MB_OK)
         End If
         Return i
 
@@ -564,9 +564,9 @@ Partial Public Class frmAssignmentPal
             ' to Nothing.
             CloseOutAssignment()
         ElseIf docIndex = 0 Then
-            DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSubmitFail), "NADANADA", 0)
+            DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSubmitFail), "NADANADA", MB_OK)
         ElseIf docIndex = -1 Then
-            DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSaveFail), "NADANADA", 0)
+            DALNELIOBox(GetMsg(MsgNums.AdamAssignmentSaveFail), "NADANADA", MB_OK)
         End If
 
     End Sub

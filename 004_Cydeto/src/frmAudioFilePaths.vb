@@ -34,7 +34,7 @@ LocalError:
 
         If Me.CompletedJobsExist Then
             ' A result of 7 leaves the completed path unchanged.
-            If DALNELIOBox(GetMsg(1916), GetMsg(1911), 4, 32, False, Me.Handle.ToInt32) = 7 Then
+            If DALNELIOBox(GetMsg(1916), GetMsg(1911), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
                 Exit Sub
             End If
         End If
@@ -47,7 +47,7 @@ LocalError:
         If Microsoft.VisualBasic.Right(sPath, 1) <> "\" Then sPath = sPath & "\"
         If Not DirExists(sPath) Then
             If Not CreateDirectory(sPath) Then
-                DALNELIOBox(String.Format(GetMsg(10164), sPath), "NADANADA", 0, -1, False, Me.Handle.ToInt32)
+                DALNELIOBox(String.Format(GetMsg(10164), sPath), "NADANADA", MB_OK, -1, False, Me.Handle.ToInt32)
             End If
         End If
         ' The label is updated whether or not the folder could be created; the failure is only
@@ -70,12 +70,12 @@ LocalError:
         ' A current job takes precedence, so the pending-jobs warning is shown only when no
         ' current job is found.
         If CurrentJobExists() Then
-            If DALNELIOBox(GetMsg(1918), GetMsg(1912), 4, 32, False, Me.Handle.ToInt32) = 7 Then
+            If DALNELIOBox(GetMsg(1918), GetMsg(1912), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
                 Exit Sub
             End If
         Else
             If PendingJobsExist() Then
-                If DALNELIOBox(GetMsg(1917), GetMsg(1912), 4, 32, False, Me.Handle.ToInt32) = 7 Then
+                If DALNELIOBox(GetMsg(1917), GetMsg(1912), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
                     Exit Sub
                 End If
             End If
@@ -87,7 +87,7 @@ LocalError:
         If Microsoft.VisualBasic.Right(sPath, 1) <> "\" Then sPath = sPath & "\"
         If Not DirExists(sPath) Then
             If Not CreateDirectory(sPath) Then
-                DALNELIOBox(String.Format(GetMsg(10164), sPath), "NADANADA", 0, -1, False, Me.Handle.ToInt32)
+                DALNELIOBox(String.Format(GetMsg(10164), sPath), "NADANADA", MB_OK, -1, False, Me.Handle.ToInt32)
             End If
         End If
         lblPendingPath.Text = sPath
@@ -121,7 +121,7 @@ LocalError:
         ' Option Compare Text makes this comparison case-insensitive, so "C:\Audio\" and
         ' "c:\audio\" count as unchanged and skip the prompt.
         If sPendingPath <> lblPendingPath.Text Or sCompletedPath <> lblCompletedPath.Text Then
-            If DALNELIOBox(GetMsg(1908), GetMsg(1023), 4, 32, False, Me.Handle.ToInt32) = 7 Then
+            If DALNELIOBox(GetMsg(1908), GetMsg(1023), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
                 Exit Sub
             End If
         End If

@@ -20,7 +20,7 @@ Public Class frmBMPick
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' With nothing selected, DialogResult is left unset, so the dialog stays open.
         If lbBookMark.SelectedIndex < 0 Then
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(10363), "NADANADA", 0, -1, False, 0)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(10363), "NADANADA", MB_OK, -1, False, 0)
             lbBookMark.Focus()
         Else
             selPage = arrCachedMarks(listIdx(lbBookMark.SelectedIndex)).pageNumber

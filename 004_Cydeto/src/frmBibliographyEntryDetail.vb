@@ -208,7 +208,7 @@ Public Class frmBibliographyEntryDetail
         Me.Validate()
         Me.ValidateChildren()
         If Not Me._sourceDetail.Equals(Me._workingDetail) Then
-            Dim result As Integer = DALNELIOBox(GetMsg(10574), String.Empty, 4, 32, False, 0)
+            Dim result As Integer = DALNELIOBox(GetMsg(10574), String.Empty, MB_YESNO, MB_ICONQUESTION, False, 0)
             If result = vbYes Then
                 ' The OK handler validates and copies to the source. The close is cancelled
                 ' when validation fails.
@@ -395,7 +395,7 @@ Public Class frmBibliographyEntryDetail
             'If there are any existing tabs, over the current maximum, notify user that they will be deleted by another deliberate action.
             If Me._resourceTabControl.TabPages.Count > Me._workingDetail.MaxAllowedContainers Then
                 ' Containers over the new maximum are kept here; only a warning is shown.
-                DALNELIOBox(GetMsg(10632), String.Empty, 0, 48, False, 0)
+                DALNELIOBox(GetMsg(10632), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0)
             End If
 
         End If
@@ -687,7 +687,7 @@ Public Class frmBibliographyEntryDetail
         If Me._workingDetail.Authors.Count > 0 AndAlso _
            String.IsNullOrEmpty(Me._workingDetail.Containers(0).ResourceTitle) AndAlso _
            String.IsNullOrEmpty(Me._workingDetail.Containers(0).PublicationDate) Then
-            DALNELIOBox(GetMsg(10575), String.Empty, 0, 48, False, 0)
+            DALNELIOBox(GetMsg(10575), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0)
             Return False
         End If
         Return True

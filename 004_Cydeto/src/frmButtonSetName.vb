@@ -95,26 +95,26 @@ Public Class frmButtonSetName
         If cbxNames.Text = "" Then
             strMsg1 = GetMsg(2080)
             strMsg2 = ""
-            DALNELIOBox(strMsg1, strMsg2, 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(strMsg1, strMsg2, MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             SwitchToCombo()
         ElseIf (Len(cbxNames.Text) > 30) Then
             strMsg2 = GetMsg(2075)
             strMsg1 = ""
-            DALNELIOBox(strMsg2, strMsg1, 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(strMsg2, strMsg1, MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             SwitchToCombo()
         ElseIf cbxNames.Text.IndexOfAny(System.IO.Path.GetInvalidFileNameChars()) >= 0 Then
             strMsg1 = GetMsg(9278)
             strMsg2 = ""
-            DALNELIOBox(strMsg1, strMsg2, 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(strMsg1, strMsg2, MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
         ElseIf boolToWrite AndAlso UCase(cbxNames.Text) = UCase(ModernToolbarSet.DefaultToolbarSetName) Then
             strMsg2 = GetMsg(10348)  ' Cannot save over the default toolbar set. Please choose a different name for your toolbar set.
             strMsg1 = ""
-            DALNELIOBox(strMsg2, strMsg1, 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(strMsg2, strMsg1, MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             SwitchToCombo()
         ElseIf boolToWrite AndAlso UCase(cbxNames.Text) = UCase("__current__") Then
             strMsg1 = GetMsg(10349)  ' Cannot save over the __CURRENT__ toolbar set. Please choose a different name for your toolbar set.
             strMsg2 = ""
-            DALNELIOBox(strMsg1, strMsg2, 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(strMsg1, strMsg2, MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             SwitchToCombo()
         Else
             strPathName = ModernToolbarSet.GetPathFromToolButtonSetName(cbxNames.Text, boolToWrite, False)
@@ -124,14 +124,14 @@ Public Class frmButtonSetName
             If boolToWrite = False AndAlso blnFileExists = False AndAlso UCase(cbxNames.Text) <> UCase(ModernToolbarSet.DefaultToolbarSetName) Then
                 strMsg2 = GetMsg(2083)
                 strMsg1 = ""
-                DALNELIOBox(strMsg2, strMsg1, 0, 64, False, Me.Handle.ToInt32())
+                DALNELIOBox(strMsg2, strMsg1, MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
                 SwitchToCombo()
             Else
                 If boolToWrite And blnFileExists Then
                     strMsg2 = GetMsg(2074) & cbxNames.Text & "'?"
                     strMsg1 = GetMsg(10166)
                     ' A result of 7 keeps the dialog open instead of overwriting.
-                    If DALNELIOBox(strMsg2, strMsg1, 4, 32, False, Me.Handle.ToInt32()) =
+                    If DALNELIOBox(strMsg2, strMsg1, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32()) =
                         7 Then
                         SwitchToCombo()
                         Return
@@ -140,7 +140,7 @@ Public Class frmButtonSetName
 
                 ' AndAlso shows this prompt only in load mode. A result of 2 keeps the dialog
                 ' open.
-                Dim boolNoToDelete As Boolean = (Not boolToWrite) AndAlso DALNELIOBox(String.Format(GetMsg(10357), cbxNames.Text), "NADANADA", 1, -1, False, 0) = 2
+                Dim boolNoToDelete As Boolean = (Not boolToWrite) AndAlso DALNELIOBox(String.Format(GetMsg(10357), cbxNames.Text), "NADANADA", tagArgs1.MB_OKCANCEL, -1, False, 0) = 2
                 If boolNoToDelete Then
                     SwitchToCombo()
                 Else
@@ -176,7 +176,7 @@ Public Class frmButtonSetName
         Try
             System.IO.File.Delete(strPathName)
         Catch ex As Exception
-            DALNELIOBox(ex.Message, "", 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(ex.Message, "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             Return
         End Try
         ModernToolbarSet.MarkDeletedToolButtonSetForServer(cbxNames.Text)
@@ -189,7 +189,7 @@ Public Class frmButtonSetName
         ' The message repeats on each change while an invalid character remains, and the Delete
         ' state is left as it was.
         If (cbxNames.Text.IndexOfAny(System.IO.Path.GetInvalidFileNameChars()) >= 0) Then
-            DALNELIOBox(GetMsg(9278), "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(GetMsg(9278), "NADANADA", MB_OK, -1, False, 0)
             Return
         End If
         Dim strPathName As String = ModernToolbarSet.GetPathFromToolButtonSetName(cbxNames.Text, True, False)

@@ -27,7 +27,7 @@ Partial Class frmChildDoc
         Dim v As Object
 
         If IsDisplayingText() Then
-            DALNELIOBox(GetMsg(1220), "", 0, 48, False, 0)
+            DALNELIOBox(GetMsg(1220), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Exit Sub
         End If
 
@@ -99,7 +99,7 @@ Partial Class frmChildDoc
 ' Any runtime error in this sub also lands here. The message is shown and the remaining steps are
 ' skipped.
 L1:
-        msgRet = DALNELIOBox(GetMsg(1229), "", 0, 48, False, 0)
+        msgRet = DALNELIOBox(GetMsg(1229), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
 
     End Sub
 

@@ -400,7 +400,7 @@ Err_Renamed:
 			Else
 				' There is no map in memory or in the file, so the user is told and no outline is
 				' shown.
-				DALNELIOBox(GetMsg(1247), CStr(0), 48, -1, False, 0)
+				DALNELIOBox(GetMsg(1247), CStr(0), MB_ICONEXCLAMATION, -1, False, 0)
 				Exit Sub
 			End If
 		End If

@@ -399,7 +399,7 @@ ErrorHandler:
         ' shows the message and hands activation back to the editing document.
         If bEditingUnderlyingText And CDbl(Me.Tag) <> EditingUnderlyingTextDocTag Then
             Dim strMsg As String = String.Format(GetMsg(10128), Environment.NewLine)
-            DALNELIOBox(strMsg, 0, 64, -1, False, 0)
+            DALNELIOBox(strMsg, 0, MB_ICONINFORMATION, -1, False, 0)
             Document(CInt(EditingUnderlyingTextDocTag)).Activate()
             Exit Sub
         End If

@@ -160,7 +160,7 @@ ErrExit:
         ' Every resource container must have a type that the entry's format supports. Otherwise
         ' the dialog is not opened.
         If Not TestForSupportedResourceFormats(curEntry.FormatType, curEntry.Containers) Then
-            DALNELIOBox(LocaleModule.GetMsg(10557), "", 0, 48, False, 0)
+            DALNELIOBox(LocaleModule.GetMsg(10557), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
         Else
             ' Show the dialog window
             Dim dia As New frmBibliographyEntryDetail(curEntry, bibliographyData.SupportedFormats)
@@ -189,7 +189,7 @@ ErrExit:
     Public Sub DeleteBibliographyNote()
         ' A negative entry number means nothing is selected, so only a message is shown.
         If bibliographyData.CurrentSelectedEntryNumber < 0 Then
-            DALNELIOBox(LocaleModule.GetMsg(10558), String.Empty, 0, 64, False, 0)
+            DALNELIOBox(LocaleModule.GetMsg(10558), String.Empty, MB_OK, MB_ICONINFORMATION, False, 0)
         Else
             Dim curEntry As BibliographyEntry = bibliographyData.GetCurrentEntry(False)
             bibliographyData.DeleteBibliographyNote(curEntry)
@@ -314,7 +314,7 @@ ErrHnd:
                         If shellReturn <= 32 Then '32 or less indicates an error.
                             Dim strMsg As String
                             strMsg = GetMsg(1249)
-                            DALNELIOBox(strMsg, "", 0, 64, False, 0)
+                            DALNELIOBox(strMsg, "", MB_OK, MB_ICONINFORMATION, False, 0)
                         Else
                             AddToOnlineRefHistory(OnlineRefSiteNum, OnlineRefLink(OnlineLinkNum), OnlineRefDesc(OnlineLinkNum))
                             RTRWebHost.ReadTheWeb(OnlineRefLink(OnlineLinkNum))
@@ -365,7 +365,7 @@ ErrHnd:
                             Dim iRet As Integer
                             ' The orphaned anchor is removed only after a Yes answer. Otherwise
                             ' the anchor stays in the text.
-                            iRet = DALNELIOBox(GetMsg(1246), GetMsg(1235), 4, 32, False, Me.Handle.ToInt32())
+                            iRet = DALNELIOBox(GetMsg(1246), GetMsg(1235), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32())
                             If iRet = VB.MsgBoxResult.Yes Then
                                 ' The anchor text has to be selected first, because the HTag,
                                 ' colour and underline changes below apply to the current
@@ -426,7 +426,7 @@ ErrHnd:
         End If
     End Sub
     Private Sub TextBox_DblClick()
-        If gHyperlinkILTargetLocating Then DALNELIOBox("Locating tthe target Mark using single click", "NADANADA", 0, -1, False, 0)
+        If gHyperlinkILTargetLocating Then DALNELIOBox("Locating tthe target Mark using single click", "NADANADA", MB_OK, -1, False, 0)
         Dim linkTag As Integer = TextBox.HTag
         Dim num As Integer
         If linkTag <> 0 Then
@@ -451,7 +451,7 @@ ErrHnd:
                     If SoundIndex(Me.Tag, num) < 1 Then
                         'Prompt to delete orphaned sound annotation .
                         Dim iRet As Integer
-                        iRet = DALNELIOBox(GetMsg(1248), GetMsg(1237), 4, 32, False, Me.Handle.ToInt32())
+                        iRet = DALNELIOBox(GetMsg(1248), GetMsg(1237), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32())
                         If iRet = VB.MsgBoxResult.Yes Then
                             SoundTextAnchorSelect(Me.Tag, num)
                             With TextBox
@@ -479,7 +479,7 @@ ErrHnd:
                     If NoteIndexOfID(Me.Tag, num) < 1 Then
                         'Prompt to delete orphaned note anchor.
                         Dim iRet As Integer
-                        iRet = DALNELIOBox(GetMsg(1245), GetMsg(1234), 4, 32, False, Me.Handle.ToInt32())
+                        iRet = DALNELIOBox(GetMsg(1245), GetMsg(1234), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32())
                         If iRet = VB.MsgBoxResult.Yes Then
                             NoteTextAnchorSelect(Me.Tag, num)
                             With TextBox

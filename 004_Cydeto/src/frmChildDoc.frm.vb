@@ -576,7 +576,7 @@ ErrHandler:
 					mystr = System.String.Format(LocaleModule.GetMsg(10136), zoomMin)
 					NewZoom = zoomMin
 				End If
-				retval = DALNELIOBox(mystr, "", 0, 64, False, 0)
+				retval = DALNELIOBox(mystr, "", MB_OK, MB_ICONINFORMATION, False, 0)
 				SetComboText(ComboFeature.Zoom, CStr(GetCurrentZoomPercent()) & "%")
 			End If
 

@@ -146,7 +146,7 @@ Public Class frmCopyToGoogleDrive
         If args.Cancelled Then
             Return
         ElseIf Not (args.Error Is Nothing) Then
-            DALNELIOBox(GetMsg(10302), "", 0, 48, False, 0)
+            DALNELIOBox(GetMsg(10302), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
             ' Setting DialogResult closes the modal dialog.
             DialogResult = DialogResult.Cancel
             Return
@@ -291,7 +291,7 @@ Public Class frmCopyToGoogleDrive
         If (args.Cancelled) Then
             Return
         ElseIf Not (args.Error Is Nothing) Then
-            DALNELIOBox(GetMsg(10303), "", 0, 48, False, 0)
+            DALNELIOBox(GetMsg(10303), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
             DialogResult = DialogResult.Cancel
             Return
         End If
@@ -383,11 +383,11 @@ Public Class frmCopyToGoogleDrive
     Private Sub Copy(sender As Object, args As EventArgs)
 
         If FolderViewer.SelectedNode Is Nothing Then
-            DALNELIOBox(GetMsg(10489), String.Empty, 0, 64, False, 0)
+            DALNELIOBox(GetMsg(10489), String.Empty, MB_OK, MB_ICONINFORMATION, False, 0)
             FolderViewer.Focus()
             Return
         ElseIf String.IsNullOrEmpty(FolderViewer.SelectedNode.Name) Then 'Shared with me folder = ""
-            DALNELIOBox(GetMsg(10490), String.Empty, 0, 64, False, 0)
+            DALNELIOBox(GetMsg(10490), String.Empty, MB_OK, MB_ICONINFORMATION, False, 0)
             FolderViewer.Focus()
             Return
         End If
@@ -395,14 +395,14 @@ Public Class frmCopyToGoogleDrive
         Dim fileName As String = BuildFullFileNameToBeCopied()
 
         If String.IsNullOrEmpty(fileName) Then
-            DALNELIOBox(GetMsg(10491), String.Empty, 0, 64, False, 0)
+            DALNELIOBox(GetMsg(10491), String.Empty, MB_OK, MB_ICONINFORMATION, False, 0)
             FileNameTextBox.Focus()
             Return
         End If
 
         ' The name checked includes the extension and is compared without regard to case against
         ' files listed so far; answering No keeps the dialog open.
-        If TestForExistingFile(fileName) AndAlso DALNELIOBox(String.Format(GetMsg(10492), vbCrLf, FileNameTextBox.Text), String.Empty, 4, 32, False, 0) = MsgBoxResult.No Then
+        If TestForExistingFile(fileName) AndAlso DALNELIOBox(String.Format(GetMsg(10492), vbCrLf, FileNameTextBox.Text), String.Empty, MB_YESNO, MB_ICONQUESTION, False, 0) = MsgBoxResult.No Then
             Return
         End If
 

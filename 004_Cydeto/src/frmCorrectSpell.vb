@@ -129,7 +129,7 @@ L0:
             ' Only deleting more than one word asks for confirmation, with the count put into
             ' message 4000. Any answer but OK removes nothing.
             If .SelectedItems.Count > 1 Then
-                If ttsModule.DALNELIOBox(Online.InsertAtWildCard(LocaleModule.GetMsg(4000), CStr(.SelectedItems.Count)), "", 1, -1, False, 0) <> MsgBoxResult.Ok Then
+                If ttsModule.DALNELIOBox(Online.InsertAtWildCard(LocaleModule.GetMsg(4000), CStr(.SelectedItems.Count)), "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> MsgBoxResult.Ok Then
                     Exit Sub
                 End If
             End If

@@ -22,14 +22,14 @@ Friend Class frmCorrectionAdd
 
         ' A whitespace-only term passes this check.
         If Len(newReplace) <= 0 Then
-            DALNELIOBox(GetMsg(3052), "", 0, 64, False, Me.Handle.ToInt32) 'No title
+            DALNELIOBox(GetMsg(3052), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32) 'No title
             txtReplace.Focus()
             Exit Sub
         End If
         If frmInvisibleControls.srCorrect.MultiFind(newReplace) IsNot Nothing Then
             ' TopMost is dropped around each box so the message can show above this dialog.
             TopMost = False
-            DALNELIOBox(GetMsg(3051), "", 0, 64, False, Me.Handle.ToInt32) 'No title
+            DALNELIOBox(GetMsg(3051), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32) 'No title
             TopMost = True
             txtReplace.Focus()
             Exit Sub
@@ -41,7 +41,7 @@ Friend Class frmCorrectionAdd
 
         If IsWordCorrect((newReplace)) Then
             TopMost = False
-            result = DALNELIOBox(GetMsg(3049), GetMsg(3046), 4, 64, False, Me.Handle.ToInt32)
+            result = DALNELIOBox(GetMsg(3049), GetMsg(3046), MB_YESNO, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             TopMost = True
             ' Only Yes goes on to save; any other answer returns to the term.
             If result <> MsgBoxResult.Yes Then
@@ -62,19 +62,19 @@ Friend Class frmCorrectionAdd
 
         If ret = 0 Then
             TopMost = False
-            DALNELIOBox(GetMsg(3043), "", 0, 64, False, Me.Handle.ToInt32) 'No title
+            DALNELIOBox(GetMsg(3043), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32) 'No title
             TopMost = True
         ElseIf ret = -1 Then
             TopMost = False
-            DALNELIOBox(GetMsg(3048), "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(3048), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             TopMost = True
         ElseIf ret = -2 Then
             TopMost = False
-            DALNELIOBox(GetMsg(3047), "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(3047), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             TopMost = True
         ElseIf ret = -3 Then
             TopMost = False
-            DALNELIOBox(GetMsg(3050), "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(3050), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             TopMost = True
         End If
 

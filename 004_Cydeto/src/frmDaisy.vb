@@ -26,7 +26,7 @@ Friend Class frmDaisy
             html = ConvertDaisyToHtml(strFile)
         Catch ex As Exception
             Me.Hide()
-            DALNELIOBox(GetMsg(11567), "", 0, 48, False, 0)
+            DALNELIOBox(GetMsg(11567), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Return False
         End Try
         Me.Hide()
@@ -35,7 +35,7 @@ Friend Class frmDaisy
         Try
             System.IO.File.WriteAllText(htmlFile, html, Encoding.UTF8)
         Catch ex As Exception
-            DALNELIOBox(GetMsg(1471), "", 0, 48, False, 0)
+            DALNELIOBox(GetMsg(1471), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
             Return False
         End Try
         Return OpenTextFile(htmlFile, nChildDocIndex, Caption)

@@ -69,7 +69,7 @@ Public Class frmEditColumnHeader
         ' kept. The 30-character limit counts untrimmed text, so surrounding spaces count toward
         ' it.
         If tbox.Text.Trim = "" Or tbox.Text.Length > 30 Then
-            DALNELIOBox(GetMsg(4436), "", 0, 48, False, 0)
+            DALNELIOBox(GetMsg(4436), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
         End If
 
 

@@ -671,7 +671,7 @@ Public Class frmEditViewAssignment
                         Dim msg As String = numNew
                         msg = msg + LocaleModule.GetMsg(9815)
                         Dim msg1 As String = ""
-                        ttsModule.DALNELIOBox(msg, msg1, 0, 48, False, 0)
+                        ttsModule.DALNELIOBox(msg, msg1, MB_OK, MB_ICONEXCLAMATION, False, 0)
                         Exit Sub
                     Else
                         .SetInputs(assignmentIDs, True)
@@ -868,7 +868,7 @@ Public Class frmEditViewAssignment
                 End If
             Next
             If count > 0 Then
-                retDlg = ttsModule.DALNELIOBox(LocaleModule.GetMsg(9812), "", 1, 32, False, 0)
+                retDlg = ttsModule.DALNELIOBox(LocaleModule.GetMsg(9812), "", tagArgs1.MB_OKCANCEL, MB_ICONQUESTION, False, 0)
             Else
                 retDlg = 1
             End If
@@ -1410,7 +1410,7 @@ Public Class frmEditViewAssignment
             'add tuple for student (in row tag)
             DGVStudentInfo.Rows.Item(currentRowCount - 1).Tag = newStudent
         Else
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(9817), "", 48, -1, False, 0)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(9817), "", MB_ICONEXCLAMATION, -1, False, 0)
         End If
     End Sub
 
@@ -1627,7 +1627,7 @@ Public Class frmEditViewAssignment
                 ' The trimmed title must not be empty, but the change test below compares the
                 ' untrimmed text with the stored title.
                 If title.Length = 0 Then
-                    ttsModule.DALNELIOBox(LocaleModule.GetMsg(9918), "", 0, 48, False, 0)
+                    ttsModule.DALNELIOBox(LocaleModule.GetMsg(9918), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
                     Return 0  'the title should not be empty
                 Else
                     If Not Me.tbTitle.Text = Me.inputFutureTask.tInfo.Title Then
@@ -1698,7 +1698,7 @@ Public Class frmEditViewAssignment
                             ' of them. When several maps are found the teacher picks one. Closing
                             ' the picker without OK leaves QMID empty and rejects the save.
                             If docListDict.Count = 0 Then
-                                ttsModule.DALNELIOBox(LocaleModule.GetMsg(9917), "", 0, 48, False, 0)
+                                ttsModule.DALNELIOBox(LocaleModule.GetMsg(9917), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
                                 Return 0
                             End If
                             For Each Item As IdName In docListDict
@@ -1706,7 +1706,7 @@ Public Class frmEditViewAssignment
                             Next
                             qMaps = KWSFindQuestionMapsByDocuments(dNamesL)
                             If qMaps Is Nothing Then
-                                ttsModule.DALNELIOBox(LocaleModule.GetMsg(9921), "", 0, 48, False, 0)
+                                ttsModule.DALNELIOBox(LocaleModule.GetMsg(9921), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
                                 Return 0
                             Else
                                 If qMaps.Length > 1 Then
@@ -1734,7 +1734,7 @@ Public Class frmEditViewAssignment
                                 End If
                             End If
                             If QMID = Guid.Empty Then
-                                ttsModule.DALNELIOBox(LocaleModule.GetMsg(9917), "", 0, 48, False, 0)
+                                ttsModule.DALNELIOBox(LocaleModule.GetMsg(9917), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
                                 Return 0
                             End If
                         End If

@@ -26,7 +26,7 @@ Partial Friend Class frmExport
 		If comboExportFormats.SelectedIndex = -1 Then
 			' TopMost is dropped while a message box is up, then restored.
 			TopMost = False
-			Call ttsModule.DALNELIOBox(LocaleModule.GetMsg(4492), "", 0, MsgBoxStyle.Information, False, Me.Handle.ToInt32)
+			Call ttsModule.DALNELIOBox(LocaleModule.GetMsg(4492), "", MB_OK, MsgBoxStyle.Information, False, Me.Handle.ToInt32)
 			TopMost = True
 			On Error Resume Next
 			comboExportFormats.Focus()
@@ -77,18 +77,18 @@ Partial Friend Class frmExport
 		' Below 1 is failure. A positive result with no output file is reported separately.
 		If Res < 1 Then
 			TopMost = False
-			Call ttsModule.DALNELIOBox(LocaleModule.GetMsg(4486), "", 0, MsgBoxStyle.Exclamation, False, Me.Handle.ToInt32)
+			Call ttsModule.DALNELIOBox(LocaleModule.GetMsg(4486), "", MB_OK, MsgBoxStyle.Exclamation, False, Me.Handle.ToInt32)
 			TopMost = True
 		Else
 			If FileExists(MyFile) = False Then
 				TopMost = False
-				Call ttsModule.DALNELIOBox(LocaleModule.GetMsg(4485), "", 0, MsgBoxStyle.Exclamation, False, Me.Handle.ToInt32)
+				Call ttsModule.DALNELIOBox(LocaleModule.GetMsg(4485), "", MB_OK, MsgBoxStyle.Exclamation, False, Me.Handle.ToInt32)
 				TopMost = True
 			Else
 				NewFmt = ""
 				Msg = cExportFormats.Item(comboExportFormats.SelectedIndex + 1).Description
 				TopMost = False
-				Call ttsModule.DALNELIOBox(System.String.Format(LocaleModule.GetMsg(10189), MyFile, Msg), NewFmt, 0, MsgBoxStyle.Information, False, Me.Handle.ToInt32)
+				Call ttsModule.DALNELIOBox(System.String.Format(LocaleModule.GetMsg(10189), MyFile, Msg), NewFmt, MB_OK, MsgBoxStyle.Information, False, Me.Handle.ToInt32)
 				TopMost = True
 			End If
 		End If

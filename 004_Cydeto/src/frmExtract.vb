@@ -655,7 +655,7 @@ Friend Class frmExtract
                 Doc = Doc & " "
             Else
                 ' On a failed extraction the dialog stays open, with the settings already saved.
-                DALNELIOBox(LocaleModule.GetMsg(4556), "", 0, 16, False, Me.Handle.ToInt32()) 'Template:4556 Extract function has failed.
+                DALNELIOBox(LocaleModule.GetMsg(4556), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Template:4556 Extract function has failed.
                 Document(Idx).Activate()
                 Exit Sub
             End If
@@ -685,7 +685,7 @@ Friend Class frmExtract
             OptionsChosen = OptionsChosen + 1
             ValidRequest = (CheckAnnoBubble.Checked OrElse CheckAnnoFoot.Checked OrElse CheckAnnoSticky.Checked) OrElse CheckAnnoText.Checked
             If (Not ValidRequest) Then
-                DALNELIOBox(LocaleModule.GetMsg(4557), "", 0, 16, False, Me.Handle.ToInt32()) 'Template:4557 You must choose at least one type of notes to extract.
+                DALNELIOBox(LocaleModule.GetMsg(4557), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Template:4557 You must choose at least one type of notes to extract.
                 AuditRequest = False
                 Exit Function
             End If
@@ -694,7 +694,7 @@ Friend Class frmExtract
         If checkDoHighlights.Checked Then
             OptionsChosen = OptionsChosen + 1
             If (CheckYellow.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckGreen.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckCyan.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckMagenta.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckPeach.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckGray.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckRedCircle.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckBlueCircle.CheckState = System.Windows.Forms.CheckState.Unchecked) Then
-                DALNELIOBox(LocaleModule.GetMsg(4558), "", 0, 16, False, Me.Handle.ToInt32()) 'Template:4558 Highlight output failure. You must choose at least one type of highlights to extract.
+                DALNELIOBox(LocaleModule.GetMsg(4558), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Template:4558 Highlight output failure. You must choose at least one type of highlights to extract.
                 AuditRequest = False
                 Exit Function
             Else
@@ -742,14 +742,14 @@ Friend Class frmExtract
 
             If (Not ValidRequest) Then
                 'Template:4521 There are no bookmarks for {0}.
-                DALNELIOBox(InsertAtWildCard(LocaleModule.GetMsg(4521), Document(Doc).Text), "", 0, 16, False, Me.Handle.ToInt32())
+                DALNELIOBox(InsertAtWildCard(LocaleModule.GetMsg(4521), Document(Doc).Text), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32())
                 AuditRequest = False
                 Exit Function
             End If
         End If
 
         If OptionsChosen = 0 Then
-            DALNELIOBox(LocaleModule.GetMsg(4548), "", 0, 16, False, Me.Handle.ToInt32()) 'Template:4548 Extract function has failed. You must choose at least one option from Notes and Highlights.
+            DALNELIOBox(LocaleModule.GetMsg(4548), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Template:4548 Extract function has failed. You must choose at least one option from Notes and Highlights.
             AuditRequest = False
         Else
             AuditRequest = True
@@ -958,7 +958,7 @@ Friend Class frmExtract
 
 L10:
             If Not quietIndentCheck Then
-                DALNELIOBox(String.Format(LocaleModule.GetMsg(10190), CShort(0), MaxIndent), "", 0, 16, False, Me.Handle.ToInt32()) 'Template:10190 Value must be from {0} to {1}.
+                DALNELIOBox(String.Format(LocaleModule.GetMsg(10190), CShort(0), MaxIndent), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Template:10190 Value must be from {0} to {1}.
                 With TextControl
                     .Focus()
                     .SelectionStart = 0

@@ -130,7 +130,7 @@ Partial Public Class frmExtractToColNote
 		
 		' With nothing selected the dialog shows a message and stays open.
 		If CheckYellow.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckGreen.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckCyan.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckMagenta.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckPeach.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckGray.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckRedCircle.CheckState = System.Windows.Forms.CheckState.Unchecked And CheckBlueCircle.CheckState = System.Windows.Forms.CheckState.Unchecked Then
-			DALNELIOBox(GetMsg(4639), "", 0, 16, False, Me.Handle.ToInt32)
+			DALNELIOBox(GetMsg(4639), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32)
 			Exit Sub
 		End If
 		
@@ -181,9 +181,9 @@ Partial Public Class frmExtractToColNote
 				' Checked is 1 and Unchecked is 0, so a sum of 8 means all eight boxes are
 				' checked.
 				If CheckYellow.CheckState + CheckGreen.CheckState + CheckCyan.CheckState + CheckMagenta.CheckState + CheckPeach.CheckState + CheckGray.CheckState + CheckRedCircle.CheckState + CheckBlueCircle.CheckState = 8 Then
-					DALNELIOBox(InsertAtWildCard(GetMsg(4630), Document(tag).Text), "", 0, 16, False, Me.Handle.ToInt32)
+					DALNELIOBox(InsertAtWildCard(GetMsg(4630), Document(tag).Text), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32)
 				Else
-					DALNELIOBox(InsertAtWildCard(GetMsg(4631), Document(tag).Text), "", 0, 16, False, Me.Handle.ToInt32)
+					DALNELIOBox(InsertAtWildCard(GetMsg(4631), Document(tag).Text), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32)
 				End If
 				Document(tag).Activate()
 			Else

@@ -62,13 +62,13 @@ Partial Friend Class frmFileJoin
 	Private Sub cmdJoin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdJoin.Click
 		StopIfReading()
 		If Len(txtFileFrom.Text) = 0 Or Len(txtFileTo.Text) = 0 Or Len(strFromFilePath) = 0 Or Len(strToFilePath) = 0 Then
-			DALNELIOBox(GetMsg(4672), "", 0, vbInformation, False, Me.Handle.ToInt32()) 'please specify a file to join form and a file to join to.
+			DALNELIOBox(GetMsg(4672), "", MB_OK, vbInformation, False, Me.Handle.ToInt32()) 'please specify a file to join form and a file to join to.
 			Exit Sub
 		End If
 
 		' And masks the ReadOnly bit, and a nonzero result counts as True.
 		If (GetAttr(strToFilePath) And FileAttribute.ReadOnly) Then
-			DALNELIOBox(Online.InsertAtWildCard(GetMsg(4660), strJoinToFileName), "", 0, vbInformation, False, Me.Handle.ToInt32()) 'The file """ + strJoinToFileName + """ is read only and cannot be joined to.
+			DALNELIOBox(Online.InsertAtWildCard(GetMsg(4660), strJoinToFileName), "", MB_OK, vbInformation, False, Me.Handle.ToInt32()) 'The file """ + strJoinToFileName + """ is read only and cannot be joined to.
 			Exit Sub
 		End If
 

@@ -60,7 +60,7 @@ Public Class frmFileJoinColumnNotes
             intStyle = 0 'MsgBoxStyle.OKOnly
             boolHelp = False
 
-            DALNELIOBox(strMsg, strTitle, intStyle, 64, boolHelp, Me.Handle.ToInt32)
+            DALNELIOBox(strMsg, strTitle, intStyle, MB_ICONINFORMATION, boolHelp, Me.Handle.ToInt32)
 
             Exit Sub
         End If
@@ -75,7 +75,7 @@ Public Class frmFileJoinColumnNotes
             boolHelp = False
 
             ' Only a return of 7 stops the join; any other answer goes ahead.
-            If (DALNELIOBox(strMsg, strTitle, intStyle, 32, boolHelp, Me.Handle.ToInt32)) = 7 Then
+            If (DALNELIOBox(strMsg, strTitle, intStyle, MB_ICONQUESTION, boolHelp, Me.Handle.ToInt32)) = 7 Then
                 Exit Sub
             End If
         End If

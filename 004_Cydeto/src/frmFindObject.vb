@@ -181,7 +181,7 @@ Friend Class frmFindObject
 
         ' Dropped while the message box is up, so the box is not hidden behind this dialog.
         TopMost = False
-        DALNELIOBox(strNoMoreMessage, "", 0, 64, False, Me.Handle.ToInt32)
+        DALNELIOBox(strNoMoreMessage, "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         TopMost = True
 
         CancelButton_Renamed.Focus()
@@ -659,7 +659,7 @@ WayBack:
         'Confirm cancel if necessary
         System.Windows.Forms.Application.DoEvents()
         If SearchReplaceInterrupted = 1 Then
-            If DALNELIOBox(GetMsg(4705), "", 4, 32, False, Me.Handle.ToInt32) = 6 Then
+            If DALNELIOBox(GetMsg(4705), "", MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 6 Then
                 SearchReplaceInterrupted = 2
             Else
                 SearchReplaceInterrupted = 0

@@ -213,7 +213,7 @@ Friend Class frmFloatingWL
             Me.Show()
         Else
             'if none of the selected WL files exist, then no dialog box is going to pop-up(cmdWordListCheck_Click).
-            DALNELIOBox(GetMsg(4735), "", 0, 48, False, 0)
+            DALNELIOBox(GetMsg(4735), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
         End If
 
     End Sub

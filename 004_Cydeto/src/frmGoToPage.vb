@@ -57,7 +57,7 @@ Friend Class frmGoToPage
             Else
                 sMax = "(" & nMaxPages & ")"
             End If
-            DALNELIOBox(String.Format(GetMsg(10193), sMin, sMax), "", 0, 48, False, Me.Handle.ToInt32())
+            DALNELIOBox(String.Format(GetMsg(10193), sMin, sMax), "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32())
 
             ' Selecting the whole entry lets the user type over the rejected number.
             With txtPage
@@ -91,13 +91,13 @@ ErrHandler:
 
         ' Closes when no document is active.
         If ActiveTag <= 0 Then
-            DALNELIOBox(GetMsg(4773), "", 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(4773), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             Me.Close()
             Exit Sub
         End If
 
         If GetMaxPages(ActiveTag) <= 1 Then
-            DALNELIOBox(GetMsg(4775), "", 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(4775), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             Me.Close()
         End If
 

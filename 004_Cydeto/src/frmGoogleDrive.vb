@@ -166,7 +166,7 @@ Public Class frmGoogleDrive
     End If
 
     If args.Error IsNot Nothing Then
-      DALNELIOBox(LocaleModule.GetMsg(10302), "", 0, 48, False, 0)
+      DALNELIOBox(LocaleModule.GetMsg(10302), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
       ' Setting DialogResult closes the modal dialog.
       Me.DialogResult = DialogResult.Cancel
     Else
@@ -298,7 +298,7 @@ Public Class frmGoogleDrive
     End If
 
     If args.Error IsNot Nothing Then
-      DALNELIOBox(LocaleModule.GetMsg(10303), "", 0, 48, False, 0)
+      DALNELIOBox(LocaleModule.GetMsg(10303), "", MB_OK, MB_ICONEXCLAMATION, False, 0)
       Me.DialogResult = DialogResult.Cancel
       Return
     End If

@@ -363,7 +363,7 @@ L0:
             oName = ""
             Options = 64
             Myio = False
-            DALNELIOBox(Mycmd, oName, 0, Options, Myio, Me.Handle.ToInt32)
+            DALNELIOBox(Mycmd, oName, MB_OK, Options, Myio, Me.Handle.ToInt32)
         End If
 
 

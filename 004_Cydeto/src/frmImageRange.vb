@@ -75,9 +75,9 @@ Public Class frmImageRange
         ElseIf errnum = 9333 Then
             ' The valid range is appended to the message. With maxPages 40 this is the text
             ' followed by "1", GetMsg(1018) and "40".
-            DALNELIOBox(GetMsg(errnum) & "1" & GetMsg(1018) & maxPages.ToString, "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(GetMsg(errnum) & "1" & GetMsg(1018) & maxPages.ToString, "NADANADA", MB_OK, -1, False, 0)
         Else
-            DALNELIOBox(GetMsg(errnum), "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(GetMsg(errnum), "NADANADA", MB_OK, -1, False, 0)
         End If
         tbFromPage.SelectAll()
         tbFromPage.Focus()

@@ -25,7 +25,7 @@ Friend Class frmImport
             ' TopMost is dropped while the message box is up so the dialog does not sit above it,
             ' then restored.
             Me.TopMost = False
-            ttsModule.DALNELIOBox((LocaleModule.GetMsg(4851)), (""), 0, 64, False, Me.Handle.ToInt32)
+            ttsModule.DALNELIOBox((LocaleModule.GetMsg(4851)), (""), MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             Me.TopMost = True
             On Error Resume Next
             comboInputFormats.Focus()
@@ -62,7 +62,7 @@ Friend Class frmImport
         ' have produced it.
         If Not fileModule.FileExists(TempFileName) Then
             Me.TopMost = False
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(4845), "", 0, 48, False, Handle.ToInt32)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(4845), "", MB_OK, MB_ICONEXCLAMATION, False, Handle.ToInt32)
             Me.TopMost = True
         Else
             ' From here on any error reports the failure and still deletes the temp file.
@@ -79,7 +79,7 @@ Friend Class frmImport
 ImportFail:
         TextBoxModule.ActivePointers()
         Me.TopMost = False
-        ttsModule.DALNELIOBox(LocaleModule.GetMsg(4844), "", 0, 48, False, Handle.ToInt32)
+        ttsModule.DALNELIOBox(LocaleModule.GetMsg(4844), "", MB_OK, MB_ICONEXCLAMATION, False, Handle.ToInt32)
         Me.TopMost = True
         fileModule.SafeKill(TempFileName)
         ChDir(gStartPath)

@@ -51,7 +51,7 @@ L1:
 		On Error Resume Next
 		
 		' The range is given in displayed numbers, from 1 + offset to total + offset.
-		Call DALNELIOBox(String.Format(GetMsg(10190), 1 + Document(ActiveDocumentTag).nPageOffset, DocTotalPages + Document(ActiveDocumentTag).nPageOffset), "", 0, 16, False, Me.Handle.ToInt32)
+		Call DALNELIOBox(String.Format(GetMsg(10190), 1 + Document(ActiveDocumentTag).nPageOffset, DocTotalPages + Document(ActiveDocumentTag).nPageOffset), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32)
 		With txtPage
 			' Selecting the whole entry lets the user type a new number straight over it.
 			.Focus()

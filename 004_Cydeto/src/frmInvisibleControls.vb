@@ -169,12 +169,12 @@ PageManager1_Error:
 
                     If Document(ScanDocumentTag).CurrentSection.Pages.count = gADFStartedAtPage + 1 Then
                         If bADFUsed Then
-                            answer = DALNELIOBox(GetMsg(2400), GetMsg(1137), 1, 64, False, 0)
+                            answer = DALNELIOBox(GetMsg(2400), GetMsg(1137), tagArgs1.MB_OKCANCEL, MB_ICONINFORMATION, False, 0)
                         Else
-                            answer = DALNELIOBox(GetMsg(2401), GetMsg(1137), 1, 64, False, 0)
+                            answer = DALNELIOBox(GetMsg(2401), GetMsg(1137), tagArgs1.MB_OKCANCEL, MB_ICONINFORMATION, False, 0)
                         End If
                     Else
-                        answer = DALNELIOBox(GetMsg(2402), GetMsg(1137), 1, 64, False, 0)
+                        answer = DALNELIOBox(GetMsg(2402), GetMsg(1137), tagArgs1.MB_OKCANCEL, MB_ICONINFORMATION, False, 0)
                     End If
 
                     If answer = 2 Then
@@ -604,7 +604,7 @@ tmrMarathonMode_Error:
             SetRegCuString("Software\DALNELIO\tempfile", "", "")
 
             If gTTLocalDriveEnabled = False Then
-                DALNELIOBox(GetMsg(10515), Nothing, 0, 48, False, 0)
+                DALNELIOBox(GetMsg(10515), Nothing, MB_OK, MB_ICONEXCLAMATION, False, 0)
                 Exit Sub
             End If
 
@@ -618,7 +618,7 @@ tmrMarathonMode_Error:
                 If Document(tag).FileReadOnly = False Then
 
                     If GetImageControlVisible(Document(tag).ImageControl) Then
-                        tmp = DALNELIOBox(GetMsg(5836), Nothing, 4, 32, False, 0)
+                        tmp = DALNELIOBox(GetMsg(5836), Nothing, MB_YESNO, MB_ICONQUESTION, False, 0)
                         If tmp = 6 Then ans = True
                     End If
                 End If

@@ -11,7 +11,7 @@ Friend Class frmLexOptions
 		Reading.StopIfReading()
 		
         If Len(comboWord.Text) = 0 Then
-            DALNELIOBox(GetMsg(4907), "", 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(4907), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             ' Resume Next only guards the focus call. It stays in effect for the rest of this
             ' handler.
             On Error Resume Next
@@ -34,7 +34,7 @@ Friend Class frmLexOptions
 		Reading.StopIfReading()
 
         If Len(comboWord.Text) = 0 Then
-            DALNELIOBox(GetMsg(4907), "", 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(4907), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             On Error Resume Next
             comboWord.Focus()
         Else
@@ -54,7 +54,7 @@ Friend Class frmLexOptions
         If ProductExpired Then Exit Sub
 
         If Len(comboWord.Text) = 0 Then
-            DALNELIOBox(GetMsg(4907), "", 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(4907), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             comboWord.Focus()
             Exit Sub
         End If
@@ -81,7 +81,7 @@ MyError:
 		Reading.StopIfReading()
 		
         If Len(comboWord.Text) = 0 Then
-            DALNELIOBox(GetMsg(4907), "", 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(4907), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             On Error Resume Next
             comboWord.Focus()
         Else
@@ -97,7 +97,7 @@ MyError:
         ' When another document is refused, the form is closed without being shown. FormClosed
         ' still runs its cleanup.
         If Not AllowAnotherDoc() Then
-             DALNELIOBox(GetMsg(4905), "", 0, 64, False, Me.Handle.ToInt32())
+             DALNELIOBox(GetMsg(4905), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
              Me.Close()
             Exit Sub
         End If
@@ -156,7 +156,7 @@ MyError:
         If ProductExpired Then Exit Sub
 
         If Len(comboWord.Text) = 0 Then
-            DALNELIOBox(GetMsg(4907), "", 0, 64, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(4907), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
             On Error Resume Next
             comboWord.Focus()
         Else

@@ -24,7 +24,7 @@ Public Class frmLocateInternalLink
         If selectedNode Is Nothing Then
             ' With no selection, only a message is shown. retIndex, retPageIndex and Description
             ' keep their earlier values.
-            DALNELIOBox(GetMsg(9306), "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(9306), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         Else
             ' Tag holds the 1-based collection index that the build routine stored, not a position
             ' or a tree index.

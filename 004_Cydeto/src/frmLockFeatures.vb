@@ -146,7 +146,7 @@ ErrHandler:
         If gValidTTPasswordEntered And (gValidTTPasswordText = gTTPassword) Then
             PasswordEntered = True
         Else
-            DALNELIOBox(GetMsg(7105), "", 0, 16, False, Me.Handle.ToInt32) 'Bad Password
+            DALNELIOBox(GetMsg(7105), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32) 'Bad Password
             PasswordEntered = False
         End If
     End Function

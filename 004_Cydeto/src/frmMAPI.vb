@@ -86,13 +86,13 @@ Friend Class frmMAPI
     Private Sub cmdSend_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSend.Click
         On Error GoTo ErrHandler
         If Trim(txtTo.Text) = "" Then
-            DALNELIOBox(GetMsg(11519), "", 0, 48, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(11519), "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32())
             txtTo.Focus()
             Exit Sub
         End If
         Dim result As Integer = SendMessage(Trim(txtTo.Text), txtSubject.Text, txtMessage.Text, m_AttachmentPath)
         If result <> SUCCESS_SUCCESS Then
-            DALNELIOBox(GetMsg(11518), "", 0, 48, False, Me.Handle.ToInt32())
+            DALNELIOBox(GetMsg(11518), "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32())
             Exit Sub
         End If
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

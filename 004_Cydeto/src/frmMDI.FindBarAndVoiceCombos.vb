@@ -398,14 +398,14 @@ ErrorHandler: ' Then ignore
         ' Switching windows is refused while the zone editor, the header/footer editor or
         ' underlying-text editing is active.
         If ActiveDocumentTag() = ZoneEditor.ZoneDoc Then
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(5804), "", 0, -1, False, 0)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(5804), "", MB_OK, -1, False, 0)
             Exit Sub
         ElseIf ActiveDocumentTag() = HFEditor.HFDoc Then
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(5803), "", 0, -1, False, 0)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(5803), "", MB_OK, -1, False, 0)
             Exit Sub
         End If
         If bEditingUnderlyingText Then
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(5802) & vbCrLf & LocaleModule.GetMsg(5338), "", 0, 64, False, 0)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(5802) & vbCrLf & LocaleModule.GetMsg(5338), "", MB_OK, MB_ICONINFORMATION, False, 0)
             Exit Sub
         End If
 
@@ -743,7 +743,7 @@ ErrorHandler: ' Then ignore
             If Document(nDocTag).DraftPresent() Then
                 Dim nResponse As Short
                 ' confirm that we want to replace it.
-                nResponse = ttsModule.DALNELIOBox(LocaleModule.GetMsg(5731), "", 1, -1, False, 0)
+                nResponse = ttsModule.DALNELIOBox(LocaleModule.GetMsg(5731), "", tagArgs1.MB_OKCANCEL, -1, False, 0)
                 ' A response of 1 confirms replacing the draft and marks the document dirty. Any
                 ' other response cancels.
                 If nResponse = 1 Then
@@ -791,7 +791,7 @@ ErrorHandler: ' Then ignore
             ' we have a draft present. Confirm that we want to replace it.
             msg = LocaleModule.GetMsg(5731)
             ' Any response other than 1 cancels before the template opens.
-            If ttsModule.DALNELIOBox(msg, "", 1, -1, False, 0) <> 1 Then
+            If ttsModule.DALNELIOBox(msg, "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> 1 Then
                 Exit Sub
             End If
         End If

@@ -258,7 +258,7 @@ Partial Friend Class frmMDI
         ' the normal open.
         Dim nResult As Short
         If (nOnlineFilesFetched > 0) Then
-            nResult = ttsModule.DALNELIOBox(LocaleModule.GetMsg(5793), "", 4, -1, False, 0)
+            nResult = ttsModule.DALNELIOBox(LocaleModule.GetMsg(5793), "", MB_YESNO, -1, False, 0)
             If nResult = vbCancel Then
                 Exit Sub
             ElseIf nResult = vbYes Then

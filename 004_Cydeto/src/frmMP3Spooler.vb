@@ -66,7 +66,7 @@ Friend Class frmMP3Spooler
         sTitle = LocaleModule.GetMsg(6539) '"Confirm delete"
         nFlags = 4
         bSilent = False
-        nReturn = ttsModule.DALNELIOBox(sMsg, sTitle, nFlags, 32, bSilent, Me.Handle.ToInt32)
+        nReturn = ttsModule.DALNELIOBox(sMsg, sTitle, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
         ' Only a return of 7 cancels. Any other value goes ahead.
         If nReturn = 7 Then Exit Sub
@@ -78,7 +78,7 @@ Friend Class frmMP3Spooler
             sTitle = LocaleModule.GetMsg(6545) '"File Delete Failed"
             sMsg = "" '"Delete completed job failed."
             nFlags = 0
-            ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, 64, False, Me.Handle.ToInt32)
+            ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         Else
             RefreshDisplay()
         End If
@@ -109,7 +109,7 @@ EventErr:
         sMsg = LocaleModule.GetMsg(6540) '"Deleting selected completed job."
         nFlags = 4
         bSilent = False
-        nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, 32, bSilent, Me.Handle.ToInt32)
+        nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
         ' Returning here leaves all four row buttons disabled until a row is clicked again. It
         ' also skips WaitPointers, so no ActivePointers is needed.
         If nReturn = 7 Then Exit Sub
@@ -162,7 +162,7 @@ EventErr:
         sMsg = LocaleModule.GetMsg(6541) '"Deleting selected pending job."
         nFlags = 4
         bSilent = False
-        nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, 32, bSilent, Me.Handle.ToInt32)
+        nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
         ' Returning here leaves the row buttons disabled until a row is clicked again.
         If nReturn = 7 Then Exit Sub
@@ -192,7 +192,7 @@ EventErr:
             sTitle = LocaleModule.GetMsg(6545) '"File Delete Failed"
             sMsg = "" '"Delete completed job failed."
             nFlags = 0
-            ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, 64, False, Me.Handle.ToInt32)
+            ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         Else
             RefreshDisplay()
         End If
@@ -223,7 +223,7 @@ EventErr:
             sTitle = LocaleModule.GetMsg(6545) '"File Delete Failed"
             sMsg = "" '"Delete completed job failed."
             nFlags = 0
-            nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, 64, bSilent, Me.Handle.ToInt32)
+            nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONINFORMATION, bSilent, Me.Handle.ToInt32)
         End If
 
 EventExit:
@@ -267,7 +267,7 @@ EventErr:
         sMsg = LocaleModule.GetMsg(6543) '"Moving selected pending job to top."
         nFlags = 4
         bSilent = False
-        nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, 32, bSilent, Me.Handle.ToInt32)
+        nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
         ' Returning here leaves the row buttons disabled until a row is clicked again.
         If nReturn = 7 Then Exit Sub
@@ -314,7 +314,7 @@ EventErr:
         sMsg = LocaleModule.GetMsg(6542) '"Moving selected pending job to bottom."
         nFlags = 4
         bSilent = False
-        nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, 32, bSilent, Me.Handle.ToInt32)
+        nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
         ' Returning here leaves the row buttons disabled until a row is clicked again.
         If nReturn = 7 Then Exit Sub
@@ -365,7 +365,7 @@ EventErr:
             sTitle = LocaleModule.GetMsg(6545) '"File Delete Failed"
             sMsg = "" '"Delete completed job failed."
             nFlags = 0
-            nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, 64, bSilent, Me.Handle.ToInt32)
+            nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONINFORMATION, bSilent, Me.Handle.ToInt32)
         End If
 
 EventExit:
@@ -734,7 +734,7 @@ EventErr:
         ' -1 means the open failed. The method returns before WaitPointers, so there is nothing to
         ' restore.
         If nFile = -1 Then
-            Call ttsModule.DALNELIOBox(LocaleModule.GetMsg(6545), "", 0, 64, False, Me.Handle.ToInt32) '"File Open Failed"
+            Call ttsModule.DALNELIOBox(LocaleModule.GetMsg(6545), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32) '"File Open Failed"
             Exit Sub
         End If
 

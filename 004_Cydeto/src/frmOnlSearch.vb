@@ -664,7 +664,7 @@ ErrorHandler:
         Else
             Dim accessTextSearchItem As ListViewItem = Nothing
             If AccessTextSearchSelected(accessTextSearchItem) Then
-                DALNELIOBox("Please unselect the AccessText site before selecting other sites.", String.Empty, 0, 64, False, 0)
+                DALNELIOBox("Please unselect the AccessText site before selecting other sites.", String.Empty, MB_OK, MB_ICONINFORMATION, False, 0)
                 ignoreItemCheckedEvents = True
                 ' Unchecking here raises ItemChecked for the same item again. The flag stops that
                 ' second call from showing the message box a second time.

@@ -350,7 +350,7 @@ Exit_Sub:
         End If
 
         If Len(strErrMsg) > 0 Then
-            Call DALNELIOBox(strErrMsg, "", 0, 64, False, Me.Handle.ToInt32)
+            Call DALNELIOBox(strErrMsg, "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         End If
 
         If errorCode = 631 Then 'Login failed

@@ -52,7 +52,7 @@ ErrHandler:
         bAddToHistory = False
 
         If VB.Trim(txtTopic.Text) = "" Then
-            DALNELIOBox(GetMsg(6770), "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(6770), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             txtTopic.Focus()
             Exit Sub
         End If
@@ -247,7 +247,7 @@ ErrHandler:
         If errNum Then
             bDownloadInProgress = False
             EnableControls(True)
-            DALNELIOBox(errMsg, "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(errMsg, "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             Exit Sub
         End If
 
@@ -328,7 +328,7 @@ ErrHandler:
         SetSearching(False)
 
         If errNum Then
-            DALNELIOBox(errMsg, "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(errMsg, "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             Exit Sub
         End If
 

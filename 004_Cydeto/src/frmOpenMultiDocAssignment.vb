@@ -165,7 +165,7 @@ Public Class frmOpenMultiDocAssignment
             ' rather than OK, so no document is opened.
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
         ElseIf lbDocuments.SelectedIndex < 0 Then
-            DALNELIOBox(GetMsg(9647), "NADANADA", 0, -1, False, 0)        'You must select a document before pressing 'Go'.
+            DALNELIOBox(GetMsg(9647), "NADANADA", MB_OK, -1, False, 0)        'You must select a document before pressing 'Go'.
             Exit Sub
         Else
             ' The caller is told whether the chosen row is the response row, along with its index,

@@ -368,7 +368,7 @@ err_handler:
             ' The refusal happens the moment the box is cleared, not when the dialog is saved, so
             ' the user hears the reason while still on the control.
             If OCR.GetTwoPageMode() = True Then
-                Call DALNELIOBox(LocaleModule.GetMsg(6961), "", 0, MsgBoxStyle.Information, False, Handle.ToInt32())
+                Call DALNELIOBox(LocaleModule.GetMsg(6961), "", MB_OK, MsgBoxStyle.Information, False, Handle.ToInt32())
                 tempDisplayNewScan = True
                 ' Assigning CheckState here raises CheckStateChanged again before this line
                 ' returns. The nested call sees the box checked, skips this branch, speaks the

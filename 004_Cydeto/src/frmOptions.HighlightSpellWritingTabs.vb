@@ -693,7 +693,7 @@ ErrorHandler:
         If gValidTTPasswordEntered And (gValidTTPasswordText = gTTPassword) Then
             GetPassword = True
         Else
-            DALNELIOBox(GetMsg(7105), "", 0, 16, False, Me.Handle.ToInt32) 'Bad Password
+            DALNELIOBox(GetMsg(7105), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32) 'Bad Password
         End If
 
     End Function 'GetPassword() 

@@ -82,7 +82,7 @@ Partial Friend Class frmOptions
 
     Private Sub _resetAllKeyMappingsButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _resetAllKeyMappingButton.Click
         ' Only result 6 resets everything; any other answer leaves every setting as it was.
-        If DALNELIOBox(GetMsg(10696), String.Empty, 4, 48, False, 0) = 6 Then
+        If DALNELIOBox(GetMsg(10696), String.Empty, MB_YESNO, MB_ICONEXCLAMATION, False, 0) = 6 Then
             For Each setting As modHotKeyConfiguration.HotKeySetting In _keyMappingSettings
                 setting.ResetToDefault()
             Next

@@ -479,7 +479,7 @@ ErrorHandler:
                 ShowTextOptions()
             End If
 
-            DALNELIOBox(GetMsg(7167), "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(7167), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
 
             txtAutoBackupTextInterval.Focus()
 
@@ -672,7 +672,7 @@ ErrorHandler:
 
         ' The limits in this message are written out separately from the check above and must be
         ' changed together with it.
-        DALNELIOBox(GetMsg(7164) & CStr(25) & GetMsg(1018) & CStr(2000), "", 0, 48, False, Me.Handle.ToInt32)
+        DALNELIOBox(GetMsg(7164) & CStr(25) & GetMsg(1018) & CStr(2000), "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32)
 
         txtMyZoom.Focus()
         Exit Function
@@ -734,7 +734,7 @@ ErrorHandler:
             ShowScanningOptions()
         End If
 
-        DALNELIOBox(GetMsg(7166), "", 0, 48, False, Me.Handle.ToInt32)
+        DALNELIOBox(GetMsg(7166), "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32)
 
         txtMyConfidence.Focus()
         Exit Function
@@ -785,7 +785,7 @@ ErrorHandler:
             If GeneralOptionsActive() = False Then
                 ShowGeneralOptions()
             End If
-            DALNELIOBox(GetMsg(7165) & CStr(25), "", 0, 48, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(7165) & CStr(25), "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32)
             .Focus()
         End With
     End Sub

@@ -439,7 +439,7 @@ eTrap:
 			' prompt returns before WaitOptionsPointers and before any tab flag is cleared, so
 			' nothing is saved and a later Apply checks the same changes again.
 			If (tempTextColor = tempBackColor) Then
-                Response = DALNELIOBox(GetMsg(7267) & GetMsg(7283), "", 1, 48, False, Me.Handle.ToInt32())
+                Response = DALNELIOBox(GetMsg(7267) & GetMsg(7283), "", tagArgs1.MB_OKCANCEL, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32())
                 If Response = 2 Then
                     optionsSaveDeclined = True
                     Exit Sub
@@ -628,7 +628,7 @@ eTrap:
 			' While OCR pages are in use, the combo is put back by SetOCRIndex and tempOCREngine
 			' keeps its old value. The tab is not marked changed.
 			If AnyOCRPagesInUse = True Then
-                DALNELIOBox(GetMsg(7163), "", 0, 48, False, Me.Handle.ToInt32()) 'Can't change OCR engines while OCR pages are in use.
+                DALNELIOBox(GetMsg(7163), "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32()) 'Can't change OCR engines while OCR pages are in use.
                 SetOCRIndex()
                 Exit Sub
             Else

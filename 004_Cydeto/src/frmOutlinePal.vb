@@ -466,7 +466,7 @@ Public Class frmOutlinePal
                     If node.HasTreeChildren() Then
                         Dim rc As Short
                         ' Asks only when the topic has subtopics; any answer but Yes cancels.
-                        rc = DALNELIOBox(GetMsg(KESID.IDS_LABEL_ALL_SUBTOPICS_UNDER_THIS_NODE_WILL_BE_DELETED), GetMsg(KESID.IDS_LABEL_CONFIRM_DELETE), 4, 32, False, 0)
+                        rc = DALNELIOBox(GetMsg(KESID.IDS_LABEL_ALL_SUBTOPICS_UNDER_THIS_NODE_WILL_BE_DELETED), GetMsg(KESID.IDS_LABEL_CONFIRM_DELETE), MB_YESNO, MB_ICONQUESTION, False, 0)
                         If rc = vbYes Then
                             goAhead = True
                         Else

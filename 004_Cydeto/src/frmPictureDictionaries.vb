@@ -292,9 +292,9 @@ ErrorHandler:
 			If uipictDicts(i).rootPath = samplePath Then
 				
 				If LangIsEnglish(gProductLanguage) Then 
-					DALNELIOBox("The Mayer-Johnson PCS Samples are already installed.", "", 0, 64, False, Handle.ToInt32)
+					DALNELIOBox("The Mayer-Johnson PCS Samples are already installed.", "", MB_OK, MB_ICONINFORMATION, False, Handle.ToInt32)
 				Else
-					DALNELIOBox(GetMsg(7573), "", 0, 64, False, Handle.ToInt32)
+					DALNELIOBox(GetMsg(7573), "", MB_OK, MB_ICONINFORMATION, False, Handle.ToInt32)
 				End If 
 				Exit Sub
 			End If 
@@ -302,9 +302,9 @@ ErrorHandler:
 		
 		If Not (DirExists(samplePath)) Then
 			If LangIsEnglish(gProductLanguage) Then
-				DALNELIOBox("You do not have the Mayer-Johnson PCS Samples loaded. Please see your System Administrator for assistance.", "", 0, 64, False, Handle.ToInt32)
+				DALNELIOBox("You do not have the Mayer-Johnson PCS Samples loaded. Please see your System Administrator for assistance.", "", MB_OK, MB_ICONINFORMATION, False, Handle.ToInt32)
 			Else
-				DALNELIOBox(GetMsg(7574), "", 0, 64, False, Handle.ToInt32)
+				DALNELIOBox(GetMsg(7574), "", MB_OK, MB_ICONINFORMATION, False, Handle.ToInt32)
 			End If
 			Exit Sub
 		End If 
@@ -335,9 +335,9 @@ ErrorHandler:
 		readMeFile = samplePath & GetMsg(7565)
 		If Not (FileExists((readMeFile))) Then
 			If LangIsEnglish(gProductLanguage) Then
-				DALNELIOBox("The Mayer-Johnson PCS Sample document was not found. Please see your System Administrator for assistance.", "", 0, 64, False, 0)
+				DALNELIOBox("The Mayer-Johnson PCS Sample document was not found. Please see your System Administrator for assistance.", "", MB_OK, MB_ICONINFORMATION, False, 0)
 			Else
-				DALNELIOBox(GetMsg(7571), "", 0, 64, False, 0)
+				DALNELIOBox(GetMsg(7571), "", MB_OK, MB_ICONINFORMATION, False, 0)
 			End If
 			Exit Sub
 		End If 
@@ -545,7 +545,7 @@ ErrorHandler:
 		' on activation.
 		If sDir.Substring(sDir.Length - 1) <> "\" Then sDir = sDir & "\"
 		If Not (DirExists(sDir)) Then
-			DALNELIOBox(GetMsg(7558),"NADANADA",0,-1, False, Handle.ToInt32)
+			DALNELIOBox(GetMsg(7558),"NADANADA",MB_OK,-1, False, Handle.ToInt32)
 		Else
 			pathTextBox.Text = sDir
 		End If 
@@ -574,13 +574,13 @@ ErrorHandler:
 		For i = 0 To listBoxDict.Items.Count - 1
 			
 			If uipictDicts(i).rootPath = picDictK3Path Then
-				DALNELIOBox("The K3000 Picture Dictionary is already installed.","", 0, 64, False, Handle.ToInt32)
+				DALNELIOBox("The K3000 Picture Dictionary is already installed.","", MB_OK, MB_ICONINFORMATION, False, Handle.ToInt32)
 				Exit Sub
 			End If 
 		Next i
 		
 		If Not (DirExists(picDictK3Path)) Then
-			DALNELIOBox("You do not have the K3000 Picture Dictionary loaded. Please see your System Administrator for assistance.","", 0, 64, False, Handle.ToInt32)
+			DALNELIOBox("You do not have the K3000 Picture Dictionary loaded. Please see your System Administrator for assistance.","", MB_OK, MB_ICONINFORMATION, False, Handle.ToInt32)
 			Exit Sub
 		End If 
 		
@@ -601,7 +601,7 @@ ErrorHandler:
 		
 		k3PicSamples = picDictK3Path & "K3000 Pic Samples.rtf"
 		If Not (FileExists((k3PicSamples))) Then
-			DALNELIOBox("The K3000 Picture Dictionary Sample document was not found. Please see your System Administrator for assistance.","", 0, 64, False, 0)
+			DALNELIOBox("The K3000 Picture Dictionary Sample document was not found. Please see your System Administrator for assistance.","", MB_OK, MB_ICONINFORMATION, False, 0)
 			Exit Sub
 		End If 
 		

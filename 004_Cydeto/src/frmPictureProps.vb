@@ -77,7 +77,7 @@ L0:
 			unitStr = GetMsg(7601)
 		End If
 		
-		DALNELIOBox(lblStr & GetMsg(7603) & minStr & GetMsg(1018) & maxStr & unitStr, "", 0, 16, False, Handle.ToInt32)
+		DALNELIOBox(lblStr & GetMsg(7603) & minStr & GetMsg(1018) & maxStr & unitStr, "", MB_OK, MB_ICONERROR, False, Handle.ToInt32)
 	End Sub
 	
 	Private Function sanityCheck() As Boolean
@@ -303,7 +303,7 @@ L0:
 			End With
 			Me.ImageCaptionTextBox.Text = Me.ImageCaption
 		Else
-			DALNELIOBox(GetMsg(5463), "", 0, 64, False, gMDIParent.Handle.ToInt32)
+			DALNELIOBox(GetMsg(5463), "", MB_OK, MB_ICONINFORMATION, False, gMDIParent.Handle.ToInt32)
 			ComboBoxBaseline.SelectedIndex = 0 'top
 			ComboBoxBaseline.Enabled = False
 			LabelBaseline.Enabled = False

@@ -92,7 +92,7 @@ Friend Class frmPrintOptions
 		' When the device box shows message 7655, the error box is shown and nothing is printed.
 		Select Case txtDevice.Text
 			Case GetMsg(7655)
-				DALNELIOBox(GetMsg(7674), "", 0, 16, False, Me.Handle.ToInt32())
+				DALNELIOBox(GetMsg(7674), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32())
 				Exit Sub
 
 			' Orientation 0 (Automatic) leaves the printer's Landscape setting as it is.
@@ -116,13 +116,13 @@ Friend Class frmPrintOptions
 				ElseIf arrOptRange(2).Checked = True Then
 					Dim pageOffset As Short = Document(nReadDoc).nPageOffset
 					If ConvertPageNum(TxtFrom.Text, nFirst, pageOffset) = False Then
-						DALNELIOBox(GetMsg(7620), "", 0, 16, False, Me.Handle.ToInt32()) 'Print error message...
+						DALNELIOBox(GetMsg(7620), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Print error message...
 						Exit Sub
 					End If
 					If Len(TxtTo.Text) = 0 Then
 						nLast = 99999999
 					ElseIf ConvertPageNum(TxtTo.Text, nLast, pageOffset) = False Then
-						DALNELIOBox(GetMsg(7621), "", 0, 16, False, Me.Handle.ToInt32()) 'Print error message...
+						DALNELIOBox(GetMsg(7621), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Print error message...
 						Exit Sub
 					End If
 					' Typed page numbers include the document's page offset, and subtracting it
@@ -135,7 +135,7 @@ Friend Class frmPrintOptions
 					' the page-count check, so an empty "to" box passes, while a typed number past
 					' the last page is rejected.
 					If (nFirst <= 0) Or (nLast <= 0) Or (nFirst > nLast) Or (nFirst > nMaxPages) Or ((nLast < 90000000) And (nLast > nMaxPages)) Then
-						DALNELIOBox(GetMsg(7622), "", 0, 16, False, Me.Handle.ToInt32()) 'Print error message...
+						DALNELIOBox(GetMsg(7622), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Print error message...
 						Exit Sub
 					End If
 				End If
@@ -202,7 +202,7 @@ Friend Class frmPrintOptions
 				GoTo OkExit
 PrintError:
 				Me.Hide()
-				DALNELIOBox(GetMsg(7645), "", 0, 16, False, Me.Handle.ToInt32())
+				DALNELIOBox(GetMsg(7645), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32())
 				EnableFeature(ButtonFeature.Print, IsPrintAllowed(varModule.gReadDocTag))
 				Me.Close()
 OkExit:
@@ -337,7 +337,7 @@ OkExit:
 		'-Check for printers
 		If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
 			' With no printers installed the form closes right after this message.
-			DALNELIOBox(GetMsg(7659), "", 0, 64, False, Me.Handle.ToInt32())
+			DALNELIOBox(GetMsg(7659), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
 			Close()
 		Else
 			'-Set the default pointers
@@ -702,7 +702,7 @@ InvalidInput:
 		Dim stMsg As String
 		' The message states the allowed range, from 0 to dblMax.
 		stMsg = GetMsg(7664) & "0" & GetMsg(1018) & dblMax
-		DALNELIOBox(stMsg, "", 0, 16, False, Me.Handle.ToInt32())
+		DALNELIOBox(stMsg, "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32())
 		' Focus returns to the box with its text selected, so the user can retype.
 		With TextControl
 			.Focus()
@@ -893,20 +893,20 @@ InvalidInput:
 		ElseIf arrOptRange(2).Checked = True Then
 			Dim pageOffset As Short = Document(nReadDoc).nPageOffset
 			If ConvertPageNum(TxtFrom.Text, nFirst, pageOffset) = False Then
-				DALNELIOBox(GetMsg(7620), "", 0, 16, False, Me.Handle.ToInt32()) 'Print error message...
+				DALNELIOBox(GetMsg(7620), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Print error message...
 				Exit Sub
 			End If
 			If Len(TxtTo.Text) = 0 Then
 				nLast = 99999999
 			ElseIf ConvertPageNum(TxtTo.Text, nLast, pageOffset) = False Then
-				DALNELIOBox(GetMsg(7621), "", 0, 16, False, Me.Handle.ToInt32()) 'Print error message...
+				DALNELIOBox(GetMsg(7621), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Print error message...
 				Exit Sub
 			End If
 			nFirst = nFirst - pageOffset
 			nLast = nLast - pageOffset
 			Dim nMaxPages As Short = GetMaxPages(nReadDoc)
 			If (nFirst <= 0) Or (nLast <= 0) Or (nFirst > nLast) Or (nFirst > nMaxPages) Or ((nLast < 90000000) And (nLast > nMaxPages)) Then
-				DALNELIOBox(GetMsg(7622), "", 0, 16, False, Me.Handle.ToInt32()) 'Print error message...
+				DALNELIOBox(GetMsg(7622), "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32()) 'Print error message...
 				Exit Sub
 			End If
 		End If

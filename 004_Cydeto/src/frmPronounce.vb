@@ -153,7 +153,7 @@ Friend Class frmPronounce
             Next
         Catch ex As Exception
             ' If reading the list fails, the file name is shown and the dialog closes.
-            DALNELIOBox(InsertAtWildCard(GetMsg(7743), srp.FileName), "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(InsertAtWildCard(GetMsg(7743), srp.FileName), "NADANADA", MB_OK, -1, False, 0)
             Close()
         End Try
     End Sub
@@ -371,11 +371,11 @@ Friend Class frmPronounce
                 boolChangePending = False
                 CommitChange = True
             ElseIf value = -1 Then
-                DALNELIOBox(GetMsg(7741), "", 0, 0 Or 64, False, Me.Handle.ToInt32) '"Term is too long."
+                DALNELIOBox(GetMsg(7741), "", MB_OK, MB_OK Or MB_ICONINFORMATION, False, Me.Handle.ToInt32) '"Term is too long."
             ElseIf value = -2 Then
-                DALNELIOBox(GetMsg(7740), "", 0, 0 Or 64, False, Me.Handle.ToInt32) ' "The string to search for is invalid as entered."
+                DALNELIOBox(GetMsg(7740), "", MB_OK, MB_OK Or MB_ICONINFORMATION, False, Me.Handle.ToInt32) ' "The string to search for is invalid as entered."
             ElseIf value = -3 Then  'error is fatal
-                DALNELIOBox(GetMsg(7742), "", 0, 0 Or 64, False, Me.Handle.ToInt32) ' "Error in writing pronunciations. Fix memory or disk space problem, or shut down other programs."
+                DALNELIOBox(GetMsg(7742), "", MB_OK, MB_OK Or MB_ICONINFORMATION, False, Me.Handle.ToInt32) ' "Error in writing pronunciations. Fix memory or disk space problem, or shut down other programs."
             End If
         End With
 
@@ -612,7 +612,7 @@ ErrorHandler:
 
         UpdateLangProdCount()  'DE16389
         UpdateFields()
-        DALNELIOBox(InsertAtWildCard(GetMsg(7736), cntr.ToString), "NADANADA", 0, -1, False, 0)
+        DALNELIOBox(InsertAtWildCard(GetMsg(7736), cntr.ToString), "NADANADA", MB_OK, -1, False, 0)
         '"%d1 words were imported."
 
         Exit Sub
@@ -741,7 +741,7 @@ ErrorHandler:
         Next i
 
         FileClose(fHandle)
-        DALNELIOBox(InsertAtWildCard(GetMsg(7735), cntr.ToString), "NADANADA", 0, -1, False, 0)
+        DALNELIOBox(InsertAtWildCard(GetMsg(7735), cntr.ToString), "NADANADA", MB_OK, -1, False, 0)
         Exit Sub
 
 ErrorHandler:

@@ -60,14 +60,14 @@ Friend Class frmPronounceNew
 			
 			
 			If frmInvisibleControls.srPronounceLocal.Count > 0 Then
-				Call DALNELIOBox(GetMsg(7767), "NADA" & "NADA", 0, -1, False, 0)
+				Call DALNELIOBox(GetMsg(7767), "NADA" & "NADA", MB_OK, -1, False, 0)
 			End If
 			Me.boxAuto.CheckState = gPronounceAutoTest
             If Me.boxAuto.CheckState = CheckState.Checked Then
                 cmdTest_Click(cmdTest, New System.EventArgs())
             End If
 		Catch exL As Exception
-			DALNELIOBox(InsertAtWildCard(GetMsg(7743), frmInvisibleControls.srPronounce.FileName), "NADA" & "NADA", 0, -1, False, 0)
+			DALNELIOBox(InsertAtWildCard(GetMsg(7743), frmInvisibleControls.srPronounce.FileName), "NADA" & "NADA", MB_OK, -1, False, 0)
 			Me.Close()
 		End Try
 	End Sub
@@ -95,7 +95,7 @@ Friend Class frmPronounceNew
 		End If
 		
 		If frmInvisibleControls.srPronounce.MultiFind(txtWord.Text) IsNot Nothing Then
-			Call DALNELIOBox(GetMsg(7776), "", 0, &H40, False, Me.Handle.ToInt32)
+			Call DALNELIOBox(GetMsg(7776), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
 			Exit Sub
 		End If
 		
@@ -109,7 +109,7 @@ Friend Class frmPronounceNew
 		End If
 		If Len(Trim(strPronounce)) <= 0 Then
 			Dim intAnswer As Short
-			intAnswer = DALNELIOBox(GetMsg(7770), GetMsg(7769), 4, &H40, False, Me.Handle.ToInt32)
+			intAnswer = DALNELIOBox(GetMsg(7770), GetMsg(7769), MB_YESNO, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
 			If intAnswer = 7 Then
 				Exit Sub
 			End If
@@ -128,11 +128,11 @@ Friend Class frmPronounceNew
 			End Try
 			Me.Close()
 		ElseIf lNewRecID = -1 Then
-			Call DALNELIOBox(GetMsg(7774), "", 0, &H40, False, Me.Handle.ToInt32)
+			Call DALNELIOBox(GetMsg(7774), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
 		ElseIf lNewRecID = -2 Then
-			Call DALNELIOBox(GetMsg(7773), "", 0, &H40, False, Me.Handle.ToInt32)
+			Call DALNELIOBox(GetMsg(7773), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
 		ElseIf lNewRecID = -3 Then
-			Call DALNELIOBox(GetMsg(7775), "", 0, &H40, False, Me.Handle.ToInt32)
+			Call DALNELIOBox(GetMsg(7775), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
 		End If
 	End Sub
 	

@@ -57,7 +57,7 @@ errExit:
         Dim sCaption As String = GetMsg(8078)
         Dim sMessage As String = GetMsg(8075)
         ' Only an explicit No cancels; any other result goes ahead.
-        nResult = DALNELIOBox(sCaption, sMessage, 4, 32, False, Handle.ToInt32)
+        nResult = DALNELIOBox(sCaption, sMessage, MB_YESNO, MB_ICONQUESTION, False, Handle.ToInt32)
         If nResult = MsgBoxResult.No Then
             Exit Sub
         End If
@@ -88,7 +88,7 @@ errExit:
         ' Localize Message Box strings.
         Dim sCaption As String = GetMsg(8077)
         Dim sMessage As String = GetMsg(8074)
-        nResult = DALNELIOBox(sCaption, sMessage, 4, 32, False, Handle.ToInt32)
+        nResult = DALNELIOBox(sCaption, sMessage, MB_YESNO, MB_ICONQUESTION, False, Handle.ToInt32)
         If nResult = MsgBoxResult.No Then
             Exit Sub
         End If

@@ -82,7 +82,7 @@ NumErrSR:
         Else
             LastPageString = "(" & CStr(MaxPages) & ")"
         End If
-        DALNELIOBox(GetMsg(8101) & PageString & GetMsg(1018) & LastPageString & ".", "", 0, vbExclamation, False, Me.Handle.ToInt32)
+        DALNELIOBox(GetMsg(8101) & PageString & GetMsg(1018) & LastPageString & ".", "", MB_OK, vbExclamation, False, Me.Handle.ToInt32)
 
         With txtFrom
             .Focus()
@@ -130,7 +130,7 @@ ErrHandle:
 		
 		' A tag of 0 or less means there is no open document, so the dialog closes at once.
 		If ActiveTag <= 0 Then
-            DALNELIOBox(GetMsg(4773), "", 0, vbInformation, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(4773), "", MB_OK, vbInformation, False, Me.Handle.ToInt32)
             Me.Close()
             Exit Sub
         End If

@@ -101,7 +101,7 @@ ErrorHandler:
         ' Read before Assert, whose own On Error clears Err.
         m_Message = Err.Description
         Assert((False), "frmScanSrea: cmdOK_Click")
-        DALNELIOBox(m_Message, "", 0, 16, False, Me.Handle.ToInt32())
+        DALNELIOBox(m_Message, "", MB_OK, MB_ICONERROR, False, Me.Handle.ToInt32())
         Exit Sub
     End Sub
     Private Sub LoadDesignerText()
@@ -138,7 +138,7 @@ ErrorHandler:
         Dim CurHgt, CurWid As Double
         ' Without a scanner the fields stay empty and the limits stay zero.
         If Not ScannerAvailable() Then
-            DALNELIOBox(GetMsg(1146), "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(GetMsg(1146), "NADANADA", MB_OK, -1, False, 0)
             Exit Sub
         End If
         With captureModule.imgCapAct

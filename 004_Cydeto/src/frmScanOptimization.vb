@@ -700,7 +700,7 @@ ErrHandler:
         If bRestoreTWAINUI Then SetScannerTWAINUI(True, True)
 
         Call ChangePointers(System.Windows.Forms.Cursors.Default)
-        DALNELIOBox(GetMsg(8146), "", 0, 64, 0, Me.Handle.ToInt32) '"Scan optimization is complete."
+        DALNELIOBox(GetMsg(8146), "", MB_OK, MB_ICONINFORMATION, 0, Me.Handle.ToInt32) '"Scan optimization is complete."
 
         Exit Sub
 ErrHandler:
@@ -752,7 +752,7 @@ ErrHandler:
         If bRestoreTWAINUI Then SetScannerTWAINUI(True, True)
 
         Call ChangePointers(System.Windows.Forms.Cursors.Default)
-        DALNELIOBox(GetMsg(8129), "", 0, 64, 0, Me.Handle.ToInt32) 'A problem prevented continuing the scan optimization.
+        DALNELIOBox(GetMsg(8129), "", MB_OK, MB_ICONINFORMATION, 0, Me.Handle.ToInt32) 'A problem prevented continuing the scan optimization.
 
         Exit Sub
 ErrHandler:
@@ -855,7 +855,7 @@ ErrHandler:
         OptDocTag = NewImageFile(True)
 
         If OptDocTag < 1 Then
-            DALNELIOBox(GetMsg(8143), "", 0, 64, 0, Me.Handle.ToInt32) 'Can't open the file to store scan data.
+            DALNELIOBox(GetMsg(8143), "", MB_OK, MB_ICONINFORMATION, 0, Me.Handle.ToInt32) 'Can't open the file to store scan data.
             ScanOptimizationFailed()
             Exit Sub
         End If

@@ -507,15 +507,15 @@ ErrHandler:
         If eventArgs.shift = vbOldSchoolCtrlMask AndAlso (eventArgs.keyCode = vbKeyTab OrElse eventArgs.keyCode = vbKeyF6) Then
             KeyCap.SuppressKey()
             If ActiveDocumentTag = ZoneEditor.ZoneDoc Then
-                DALNELIOBox(GetMsg(8209), "", 0, 64, False, 0)
+                DALNELIOBox(GetMsg(8209), "", MB_OK, MB_ICONINFORMATION, False, 0)
                 Exit Sub
             End If
             If ActiveDocumentTag = HFEditor.HFDoc Then
-                DALNELIOBox(GetMsg(8208), "", 0, 64, False, 0)
+                DALNELIOBox(GetMsg(8208), "", MB_OK, MB_ICONINFORMATION, False, 0)
                 Exit Sub
             End If
             If bEditingUnderlyingText Then
-                DALNELIOBox(GetMsg(8207) & vbCrLf & GetMsg(8199), "", 0, 64, False, 0)
+                DALNELIOBox(GetMsg(8207) & vbCrLf & GetMsg(8199), "", MB_OK, MB_ICONINFORMATION, False, 0)
                 Exit Sub
             End If
             SwitchToNextDocument()
@@ -785,7 +785,7 @@ ErrHandler:
             ' Specifically indicate which pages failed OCR
             Const OCRFailedPageNumberMsg = 8205
             ' The failing page number is inserted at the message's wildcard.
-            DALNELIOBox(Online.InsertAtWildCard(GetMsg(OCRFailedPageNumberMsg), eventArgs.pageNumber.ToString), "NADANADA", 0, -1, False, 0)
+            DALNELIOBox(Online.InsertAtWildCard(GetMsg(OCRFailedPageNumberMsg), eventArgs.pageNumber.ToString), "NADANADA", MB_OK, -1, False, 0)
 
         End If
     End Sub

@@ -435,7 +435,7 @@ Public Class frmStudentAssignmentList
         Catch ex As Exception
             ActivePointers()
             ' Any failure while loading is reported with message 9634 instead of leaving Load.
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(9634), "NADANADA", 0, -1, False, 0)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(9634), "NADANADA", MB_OK, -1, False, 0)
         End Try
         ActivePointers()
         Application.DoEvents()
@@ -948,7 +948,7 @@ Public Class frmStudentAssignmentList
         ' The grid's own error dialog is replaced by ttsModule.DALNELIOBox with message 9635 and the
         ' error context. Only the current list handles this event.
         endMsg = LocaleModule.GetMsg(9635) & vbCrLf & e.Context().ToString()
-        ttsModule.DALNELIOBox(endMsg, "NADANADA", 0, -1, False, 0)
+        ttsModule.DALNELIOBox(endMsg, "NADANADA", MB_OK, -1, False, 0)
     End Sub
 
 

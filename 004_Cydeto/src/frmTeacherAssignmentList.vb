@@ -86,7 +86,7 @@ Public Class frmTeacherAssignmentList
     If bTask Then
       msg = LocaleModule.GetMsg(&H16F6S)
       errStr = ""
-      Call ttsModule.DALNELIOBox(msg, errStr, 0, &H30, False, 0)
+      Call ttsModule.DALNELIOBox(msg, errStr, MB_OK, MB_ICONEXCLAMATION, False, 0)
     End If
 
     Dim frmEditViewAssignmentDlg As New frmEditViewAssignment
@@ -666,7 +666,7 @@ Public Class frmTeacherAssignmentList
     If currentPage = 2 Then Exit Sub
 
     msg = LocaleModule.GetMsg(&H25FCS)
-    nsignal = ttsModule.DALNELIOBox(msg, "", 1, &H30, False, 0)
+    nsignal = ttsModule.DALNELIOBox(msg, "", tagArgs1.MB_OKCANCEL, MB_ICONEXCLAMATION, False, 0)
 
     ' Only a return of 1 from the prompt goes on to delete.
     If nsignal = 1 Then

@@ -491,7 +491,7 @@ ErrHandler:
         Else
             ' On failure m_strResult holds the error text rather than a translation.
             UpdateStatusDisplay(m_strResult)
-            DALNELIOBox(m_strResult, "", 0, 48, False, 0)
+            DALNELIOBox(m_strResult, "", MB_OK, MB_ICONEXCLAMATION, False, 0)
         End If
         bInProgress = False
     End Sub

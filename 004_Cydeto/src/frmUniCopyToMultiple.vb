@@ -57,7 +57,7 @@ Public Class frmUniCopyToMultiple
 
     ' On failure this returns without setting DialogResult, so the dialog stays open.
     If Not UniLibAccessor.CanCopyFromPath(SourceFileName) Then
-      DALNELIOBox(GetMsg(10535), "NADANADA", 0, 48, False, Me.Handle.ToInt32)
+      DALNELIOBox(GetMsg(10535), "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32)
       Return
     End If
 
@@ -344,7 +344,7 @@ Public Class frmUniCopyToMultiple
     ' Switching to student mode clears the tree, so any checked folders are thrown away. The
     ' message tells the user about this first.
     If Not revertToShowAllFolders AndAlso treeHasAtLeastOneCheckedNode(_destinationTreeView) Then
-      DALNELIOBox(GetMsg(10543), "NADANADA", 0, 64, False, Me.Handle.ToInt32)
+      DALNELIOBox(GetMsg(10543), "NADANADA", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
     End If
 
     WaitPointers()

@@ -78,7 +78,7 @@ Public Class frmUniFile
     Private Sub frmUniFile_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         If UniLibAccessor Is Nothing Then
             ' No library connection (not signed in to a web licence): nothing to browse.
-            DALNELIOBox(GetMsg(9428), "NADANADA", 0, 48, False, Me.Handle.ToInt32) ' Universal Library Error
+            DALNELIOBox(GetMsg(9428), "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32) ' Universal Library Error
             DialogResult = Windows.Forms.DialogResult.Cancel
             Close()
             Return
@@ -233,7 +233,7 @@ Public Class frmUniFile
             If lvFiles.SelectedItems.Count > 0 AndAlso CStr(lvFiles.SelectedItems(0).Tag) = ITEM_FOLDER Then
                 ShowFolder(CombinePath(_currentFolder, lvFiles.SelectedItems(0).Text), True)
             Else
-                DALNELIOBox(GetMsg(10490), "NADANADA", 0, 48, False, Me.Handle.ToInt32) ' Please enter a file name.
+                DALNELIOBox(GetMsg(10490), "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32) ' Please enter a file name.
                 txtFileName.Focus()
             End If
             Return
@@ -265,13 +265,13 @@ Public Class frmUniFile
         End If
 
         If leaf.IndexOfAny(IO.Path.GetInvalidFileNameChars()) >= 0 OrElse leaf.IndexOfAny(New Char() {":"c, """"c, "<"c, ">"c, "|"c}) >= 0 Then
-            DALNELIOBox(GetMsg(1517), "NADANADA", 0, 48, False, Me.Handle.ToInt32) ' The file name contains characters that cannot be used.
+            DALNELIOBox(GetMsg(1517), "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32) ' The file name contains characters that cannot be used.
             txtFileName.Focus()
             Return
         End If
 
         If Not IsInsideRoot(folder) Then
-            DALNELIOBox(GetMsg(11711), "NADANADA", 0, 48, False, Me.Handle.ToInt32) ' Please choose a file in this folder or in one of its folders.
+            DALNELIOBox(GetMsg(11711), "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32) ' Please choose a file in this folder or in one of its folders.
             Return
         End If
 
@@ -286,12 +286,12 @@ Public Class frmUniFile
             Dim canWrite As Boolean = UniLibAccessor.CanWriteToPath(ULFolderPath(folder))
             ActivePointers()
             If Not canWrite Then
-                DALNELIOBox(GetMsg(11708), "NADANADA", 0, 48, False, Me.Handle.ToInt32) ' You cannot save files in this folder.
+                DALNELIOBox(GetMsg(11708), "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32) ' You cannot save files in this folder.
                 Return
             End If
 
             If ULFileExists(folder, leaf) Then
-                If DALNELIOBox(GetMsg(4091), GetMsg(4081), 4, 32, False, Me.Handle.ToInt32) <> vbYes Then ' Replace File?
+                If DALNELIOBox(GetMsg(4091), GetMsg(4081), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) <> vbYes Then ' Replace File?
                     Return
                 End If
             End If
@@ -303,7 +303,7 @@ Public Class frmUniFile
                     leaf = withExtension
                     fullPath = CombinePath(folder, leaf)
                 Else
-                    DALNELIOBox(GetMsg(1474), "NADANADA", 0, 48, False, Me.Handle.ToInt32) ' The file name or path is not valid.
+                    DALNELIOBox(GetMsg(1474), "NADANADA", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32) ' The file name or path is not valid.
                     txtFileName.Focus()
                     Return
                 End If

@@ -135,7 +135,7 @@ Friend Class frmVocabularyLists
 
         Exit Sub
 ErrorHandler: 
-        DALNELIOBox(GetMsg(8562), "", 0, 64, False, Me.Handle.ToInt32)
+        DALNELIOBox(GetMsg(8562), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         OCR.Assert(False, "frmVocabularyLists:ExportButton_Click")
     End Sub
 	
@@ -154,7 +154,7 @@ ErrorHandler:
             If FileExists(newName) = False Then
 				fCopy = True
 			Else
-                Dim response As Short = DALNELIOBox(GetMsg(8583) & nameFromPath(fName) & GetMsg(8560), GetMsg(8580), 4, 32, False, Me.Handle.ToInt32)
+                Dim response As Short = DALNELIOBox(GetMsg(8583) & nameFromPath(fName) & GetMsg(8560), GetMsg(8580), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32)
                 If response = 7 Or response = 2 Then
                     'no or cancel
                     fCopy = False
@@ -419,7 +419,7 @@ errHandler:
         End If
 
         If Len(Label) = 0 Then
-            DALNELIOBox(GetMsg(8587), "", 0, 64, False, Me.Handle.ToInt32)          'Cannot have a (list) with no name!
+            DALNELIOBox(GetMsg(8587), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)          'Cannot have a (list) with no name!
             Cancel = True
             eventArgs.CancelEdit = Cancel
             Exit Sub
@@ -439,7 +439,7 @@ errHandler:
             End If
             ' The comparison ignores case, so names that differ only in case count as duplicates.
             If (StrComp(Label, vocabLists.Items(idx).Text, CompareMethod.Text) = 0) Then
-                DALNELIOBox(GetMsg(8582) & Label & ".""", "", 0, 64, False, Me.Handle.ToInt32)
+                DALNELIOBox(GetMsg(8582) & Label & ".""", "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
                 Cancel = True
                 eventArgs.CancelEdit = Cancel
                 Exit Sub
@@ -469,9 +469,9 @@ errHandler:
 
                         ' may contain invalid characters!
                         If (InStr(1, Label, "/", CompareMethod.Text) > 0) Or (InStr(1, Label, "\", CompareMethod.Text) > 0) Or (InStr(1, Label, ":", CompareMethod.Text) > 0) Or (InStr(1, Label, "*", CompareMethod.Text) > 0) Or (InStr(1, Label, "?", CompareMethod.Text) > 0) Or (InStr(1, Label, """", CompareMethod.Text) > 0) Or (InStr(1, Label, "<", CompareMethod.Text) > 0) Or (InStr(1, Label, ">", CompareMethod.Text) > 0) Or (InStr(1, Label, "|", CompareMethod.Text) > 0) Then
-                            DALNELIOBox(GetMsg(8575), "", 0, 64, False, Me.Handle.ToInt32)
+                            DALNELIOBox(GetMsg(8575), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
                         Else
-                            DALNELIOBox(GetMsg(8568), "", 0, 64, False, Me.Handle.ToInt32)
+                            DALNELIOBox(GetMsg(8568), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
                         End If
                         Cancel = True
                         eventArgs.CancelEdit = Cancel
@@ -535,10 +535,10 @@ errHandler:
             killFile = True
         ElseIf Err.Number = 75 Then ' Path/File Access Error, maybe read only permission, or the disk is write protected:
             killFile = False
-            DALNELIOBox("""" & strListName & GetMsg(8552), "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox("""" & strListName & GetMsg(8552), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         Else
             killFile = False
-            DALNELIOBox(GetMsg(8567) & strListName & """", "", 0, 64, False, Me.Handle.ToInt32)
+            DALNELIOBox(GetMsg(8567) & strListName & """", "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         End If
     End Function
     Private Sub deleteList()
@@ -555,7 +555,7 @@ errHandler:
             If uiVocabularyLists(idx).strName = listName Then
                 ' We have selected an item for which we can delete.
 
-                response = DALNELIOBox(GetMsg(8561) & uiVocabularyLists(idx).strName & """?", GetMsg(8579), 4, 32, False, Me.Handle.ToInt32)
+                response = DALNELIOBox(GetMsg(8561) & uiVocabularyLists(idx).strName & """?", GetMsg(8579), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32)
                 If response = 7 Or response = 2 Then
                     'no or cancel
                     Exit Sub
@@ -887,7 +887,7 @@ errHandler:
 
                 Else
 
-                    DALNELIOBox(GetMsg(8569) & word_list_path & """", "", 0, 64, False, Me.Handle.ToInt32)
+                    DALNELIOBox(GetMsg(8569) & word_list_path & """", "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
 
                 End If
             End If
@@ -1024,9 +1024,9 @@ errHandler:
                             Else
                                 ' When the save fails, a read-only file gets its own message.
                                 If (GetAttr(uiVocabularyLists(idx).path) And vbReadOnly) Then ' The list is read-only !
-                                    DALNELIOBox("""" & uiVocabularyLists(idx).strName & GetMsg(8552), "", 0, 64, False, Me.Handle.ToInt32)
+                                    DALNELIOBox("""" & uiVocabularyLists(idx).strName & GetMsg(8552), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
                                 Else
-                                    DALNELIOBox(GetMsg(8569) & uiVocabularyLists(idx).path & """", "", 0, 64, False, Me.Handle.ToInt32)
+                                    DALNELIOBox(GetMsg(8569) & uiVocabularyLists(idx).path & """", "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
                                 End If
                             End If
 
@@ -1056,7 +1056,7 @@ errHandler:
             If uiVocabularyLists(idx).strName = listName Then
                 ' Already exists so leave
                 If Silent = False Then
-                    DALNELIOBox(listName & GetMsg(8551), GetMsg(8581), 0, 64, False, Me.Handle.ToInt32)
+                    DALNELIOBox(listName & GetMsg(8551), GetMsg(8581), MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
                 End If
                 Exit Sub
             End If

@@ -36,7 +36,7 @@ Friend Class frmWAV
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 
         If SoundModified Then
-            If DALNELIOBox(GetMsg(8653), GetMsg(8661), 4, 32, False, Me.Handle.ToInt32()) = MsgBoxResult.No Then
+            If DALNELIOBox(GetMsg(8653), GetMsg(8661), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32()) = MsgBoxResult.No Then
                 ' cmdCancel carries DialogResult.Cancel, so clearing the result here is what keeps
                 ' the dialog open when the user declines to discard.
                 Me.DialogResult = Windows.Forms.DialogResult.None
@@ -69,7 +69,7 @@ Friend Class frmWAV
             SoundSaved = False
             ' With no sound, the user may still accept. The result then counts as saved with an
             ' empty AnnFileName, which marks "no voice note".
-            If DALNELIOBox(GetMsg(8667), GetMsg(8660), 4, 32, False, Me.Handle.ToInt32()) = MsgBoxResult.Yes Then
+            If DALNELIOBox(GetMsg(8667), GetMsg(8660), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32()) = MsgBoxResult.Yes Then
                 SoundSaved = True
                 AnnFileName = ""
             End If
@@ -387,7 +387,7 @@ ErrHandler:
 ' Any error in the open falls through to here and is reported; if the device was left closed,
 ' the working file is reopened.
 ErrHandler:
-        DALNELIOBox(Err.Description, "", 0, 48, False, Me.Handle.ToInt32())
+        DALNELIOBox(Err.Description, "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32())
         If MMControl1.Mode = MCI.ModeConstants.mciModeNotOpen Then
             OpenWorkingFile()
             SoundModified = False

@@ -161,7 +161,7 @@ L0:
             success = KWordPredictionEngine.SaveWordFrequencies(destFname)
         End If
         If Not success Then
-            DALNELIOBox(GetMsg(8710), CStr(0), 64, 0, Me.Handle.ToInt32, 0)
+            DALNELIOBox(GetMsg(8710), CStr(0), MB_ICONINFORMATION, 0, Me.Handle.ToInt32, 0)
         End If
         Exit Sub
 L0:
@@ -184,7 +184,7 @@ L0:
         On Error GoTo L0
         Dim ret As Short
         Dim success As Boolean
-        ret = DALNELIOBox(warnStr1, warnStr2, 4, 32, False, Me.Handle.ToInt32)
+        ret = DALNELIOBox(warnStr1, warnStr2, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32)
         ' A return of 7 or 2 abandons the load before any state is touched, and the dialog stays
         ' as it was.
         If ret = 7 Or ret = 2 Then
@@ -207,7 +207,7 @@ L0:
         If success Then
             LoadWordsListBox()
         Else
-            DALNELIOBox(GetMsg(8709), CStr(0), 64, 0, Me.Handle.ToInt32, 0)
+            DALNELIOBox(GetMsg(8709), CStr(0), MB_ICONINFORMATION, 0, Me.Handle.ToInt32, 0)
         End If
         Me.Cursor = Cursors.Default
         ClearStatusDisplay()
@@ -258,7 +258,7 @@ L0:
             ' are not reloaded over.
             If KWordPredictionEngine.WordCount() = 0 Then
                 If Not KWordPredictionEngine.LoadWordFrequencies(wpFilename) Then
-                    DALNELIOBox(GetMsg(8709), CStr(0), 64, 0, Me.Handle.ToInt32, 0)
+                    DALNELIOBox(GetMsg(8709), CStr(0), MB_ICONINFORMATION, 0, Me.Handle.ToInt32, 0)
                 End If
             End If
         End If

@@ -245,7 +245,7 @@ Friend Class frmZoneProps
             Else
                 If Not Integer.TryParse(tbZoneNumber.Text, iReadOrder) Then
                 Dim msg As String = GetMsg(8772)
-                DALNELIOBox(msg, "", 0, 48, False, Me.Handle.ToInt32())
+                DALNELIOBox(msg, "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32())
                 Return False
             End If
             End If
@@ -259,7 +259,7 @@ Friend Class frmZoneProps
                 newZoneNumber = newZone
                 If Not ZoneRenumber(oldZone, newZone, znList, znList2) Then
                     newZoneNumber = oldZone
-                    DALNELIOBox(GetMsg(8771), "", 0, 64, False, Me.Handle.ToInt32())
+                    DALNELIOBox(GetMsg(8771), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32())
                     Return False
                 End If
             End If
@@ -267,7 +267,7 @@ Friend Class frmZoneProps
             If Len(tbAltText.Text) = 0 Then
                 Dim sMsg As String = GetMsg(8773)
                 ' Only a return value of 1 continues with empty replacement text.
-                If DALNELIOBox(sMsg, "", 1, -1, False, 0) <> 1 Then Return False
+                If DALNELIOBox(sMsg, "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> 1 Then Return False
             End If
             ZoneTypeChange(ZoneSelect, Z_OVERRIDE)
             ZoneTextChange(zNum, tbAltText.Text)
@@ -364,7 +364,7 @@ Friend Class frmZoneProps
             sMsg = String.Format("{1}{0}{0}{2}", Environment.NewLine, GetMsg(10774), GetMsg(10775))
 
             ' A No answer returns before the preference is saved.
-            If DALNELIOBox(sMsg, String.Empty, 4, 32, False, 0) = vbNo Then Exit Sub 'dont change it
+            If DALNELIOBox(sMsg, String.Empty, MB_YESNO, MB_ICONQUESTION, False, 0) = vbNo Then Exit Sub 'dont change it
         End If
         ' CStr stores the flag as "True" or "False".
         SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\HiddenSettings", "ZoneEditorWarningDisabled", CStr(bZoneEditorWarningDisabled))

@@ -422,7 +422,7 @@ ErrHandler:
         End If
 
         If tn Is Nothing Then
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(2019), "", 0, 64, False, Me.Handle.ToInt32)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(2019), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             Exit Sub
         End If
 
@@ -459,14 +459,14 @@ ErrHandler:
 
 
             If Not ValidBookmarkName(strName) Then
-                ttsModule.DALNELIOBox(LocaleModule.GetMsg(2016), "", 0, 64, False, Me.Handle.ToInt32)
+                ttsModule.DALNELIOBox(LocaleModule.GetMsg(2016), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
                 Exit Sub
             End If
             If Not Imaging.GetImageControlVisible(.ImageControl) Then
                 ' Text mode needs SelectTextForAnnotation to succeed with the name wrapped as "
                 ' (name) ". On failure a message is shown and the dialog stays open.
                 If Not (Highlight.SelectTextForAnnotation(ActiveDocumentTag(), " (" & strName & ") ", False)) Then
-                    ttsModule.DALNELIOBox(LocaleModule.GetMsg(2020), "", 0, 48, False, Me.Handle.ToInt32)
+                    ttsModule.DALNELIOBox(LocaleModule.GetMsg(2020), "", MB_OK, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32)
                     Exit Sub
                 End If
             End If
@@ -496,7 +496,7 @@ ErrHandler:
         Dim tn As System.Windows.Forms.TreeNode = Nothing
         tn = Me.tvwBookMarks.SelectedNode
         If tn Is Nothing Then
-            ttsModule.DALNELIOBox(LocaleModule.GetMsg(2019), "", 0, 64, False, Me.Handle.ToInt32)
+            ttsModule.DALNELIOBox(LocaleModule.GetMsg(2019), "", MB_OK, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
             Exit Sub
         End If
 

@@ -743,7 +743,7 @@ Partial Public Class frmOutlinePalNew
                     Dim dr As Short
 
                     'Issue 1842 - changing msg from delete to collapse
-                    dr = DALNELIOBox(LocaleModule.GetMsg(7503), LocaleModule.GetMsg(7512), 4, 32, False, 0) ' "WARNING.  All child notes and topics will also be collapsed.  Are you sure?"
+                    dr = DALNELIOBox(LocaleModule.GetMsg(7503), LocaleModule.GetMsg(7512), MB_YESNO, MB_ICONQUESTION, False, 0) ' "WARNING.  All child notes and topics will also be collapsed.  Are you sure?"
 
                     ' Only a return of 6 from the message box counts as confirmation; any other
                     ' value cancels the delete.
