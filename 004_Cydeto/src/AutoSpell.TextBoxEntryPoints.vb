@@ -39,7 +39,7 @@ Partial Module autoSpell
         Dim selStart As Integer = ATXCtrl.SelStart
         Dim selLength As Integer = ATXCtrl.SelLength
         Dim pos As Integer = selStart
-        If KeyCode = 8 Or KeyCode = 46 Then
+        If KeyCode = vbKeyBack Or KeyCode = vbKeyDelete Then
             recheckWordPair(ATXCtrl, pos)
         ElseIf IsWordBreakKey(KeyCode) Then
             checkWordLeft(ATXCtrl, pos)

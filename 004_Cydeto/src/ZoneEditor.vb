@@ -1636,7 +1636,7 @@ e_Exit:
         End If
 
         'shift, control, alt, caps lock
-        If (KeyCode = 16) Or (KeyCode = 17) Or (KeyCode = 18) Or (KeyCode = 20) Then
+        If (KeyCode = vbKeyShift) Or (KeyCode = vbKeyControl) Or (KeyCode = 18) Or (KeyCode = 20) Then
             ZoneKeyCapHandler = False
             Exit Function
         End If
@@ -1649,9 +1649,9 @@ e_Exit:
 
         ZoneAdjustFinish()
 
-        If (KeyCode = 9) And (Shift = 0) Then 'tab
+        If (KeyCode = vbKeyTab) And (Shift = 0) Then 'tab
             TabToNextZone()
-        ElseIf (KeyCode = 9) And (Shift = vbOldSchoolShiftMask) Then 'shift + tab
+        ElseIf (KeyCode = vbKeyTab) And (Shift = vbOldSchoolShiftMask) Then 'shift + tab
             TabToPrevZone()
         ElseIf KeyCode = 33 Then 'page up
             If Shift = vbOldSchoolShiftMask Then 'shift
@@ -1666,9 +1666,9 @@ e_Exit:
             Else
                 Call ImgControlScrollDownCommand(0)
             End If
-        ElseIf (KeyCode = 46) And (Shift = 0) Then 'del
+        ElseIf (KeyCode = vbKeyDelete) And (Shift = 0) Then 'del
             ZoneDelete()
-        ElseIf (KeyCode = 46) And (Shift = vbOldSchoolShiftMask) Then 'shift + del
+        ElseIf (KeyCode = vbKeyDelete) And (Shift = vbOldSchoolShiftMask) Then 'shift + del
             ZoneDeleteAll()
         ElseIf (KeyCode = 72) And (Shift = 0) Then 'h
             ZoneEditorHelp()
@@ -1866,11 +1866,11 @@ e_Exit:
         Dim newstr As String
         AddKeyToOverrideZone = False
         ' Enter ends entry and returns False, so the key goes on to normal handling.
-        If KeyCode = 13 Then 'return key - finish
+        If KeyCode = vbKeyReturn Then 'return key - finish
             ZoneOverrideTextFinish()
         ElseIf ZoneSelect > 0 Then
             With Zones(ZoneSelect)
-                If KeyCode = 8 Then 'backspace
+                If KeyCode = vbKeyBack Then 'backspace
                     L = Len(.text)
                     If L > 0 Then
                         .text = Left(.text, L - 1)
@@ -1892,7 +1892,7 @@ e_Exit:
     Private Function KeyCodeToASCII(ByVal KeyCode As Short, ByVal Shift As Short) As String
         'finds an approximation to the ASCII character for this key code with shift
         'assumes shift-ctrl pressed
-        If ((KeyCode = 16) Or (KeyCode = 17) Or (KeyCode = 18) Or (KeyCode = 20)) Then
+        If ((KeyCode = vbKeyShift) Or (KeyCode = vbKeyControl) Or (KeyCode = 18) Or (KeyCode = 20)) Then
             KeyCodeToASCII = ""
         ElseIf ((Shift And vbOldSchoolShiftMask) = 0) Then 'shift not pressed
             ' Letters map to lower case by adding 32: 65 ('A') gives 97 ('a'). Other keys follow a

@@ -1530,7 +1530,7 @@ Partial Friend Class frmBubbleHelp
 
 		On Error GoTo L1
 		'  ESC closes the dialog
-		If KeyCode = 27 Then
+		If KeyCode = vbKeyEscape Then
 			KeyCode = 0
 			stopSpeaking()
 			Do While SpeakingBubbleHelp
@@ -1916,7 +1916,7 @@ L0:
 			TextAnswer.DocWidth = 6000
 		End If
 		' Single-line answers swallow Enter so the text stays on one line.
-		If e.keyAscii = 13 And bblNote.questFlag = 3 Then
+		If e.keyAscii = vbKeyReturn And bblNote.questFlag = 3 Then
 			e.keyAscii = 0
 		End If
 	End Sub

@@ -18,7 +18,7 @@ Partial Friend Class frmChildDoc
             KeyCode = 0
             Exit Sub
         End If
-        If KeyCode = 27 Then
+        If KeyCode = vbKeyEscape Then
             KeyCode = 0
             Exit Sub
         End If
@@ -31,7 +31,7 @@ Partial Friend Class frmChildDoc
             If WPKeyDown(GetLikelyITB(), KeyCode, Shift) Then KeyCode = 0 : Exit Sub
         End If
 
-        If KeyCode = 46 Then
+        If KeyCode = vbKeyDelete Then
             If FileReadOnly OrElse TextBox.WriteProtect = ATX45Lib.enumWriteProtect.wpDisable Then
                 KeyCode = 0
                 Beep()

@@ -565,7 +565,7 @@ ErrHnd:
         End If
 
 
-        If KeyAscii = 27 Then ' Esc key pressed
+        If KeyAscii = vbKeyEscape Then ' Esc key pressed
             KeyAscii = 0
             Exit Sub
         End If
@@ -579,7 +579,7 @@ ErrHnd:
         End If
         ' Ctrl+Tab has to be tested before the general Ctrl swallow below, or it would never pass
         ' through.
-        If KeyAscii = 9 And ControlPressed Then '' Allow CTRL-Tab to fall thru
+        If KeyAscii = vbKeyTab And ControlPressed Then '' Allow CTRL-Tab to fall thru
             Exit Sub
         End If
         If (ControlPressed) And (Not IsEnterOrReturnKey) Then
@@ -602,7 +602,7 @@ ErrHnd:
         End If
 
         ' Allow a Backspace Key to Fall through
-        If KeyAscii = 8 And Not FileReadOnly Then
+        If KeyAscii = vbKeyBack And Not FileReadOnly Then
             ' Backspace marks the document dirty and updates the page tag only when the file is
             ' not read-only.
             MarkDirty()
@@ -653,7 +653,7 @@ ErrHnd:
             Exit Sub
         End If
 
-        If KeyCode = 27 Then ' Esc key pressed
+        If KeyCode = vbKeyEscape Then ' Esc key pressed
             KeyCode = 0
             Exit Sub
         End If
@@ -675,7 +675,7 @@ ErrHnd:
                 ' see GoToSpellError
                 autoSpellLocationChanged(TextBox)
             End If
-            If KeyCode = 8 Or KeyCode = 46 Then
+            If KeyCode = vbKeyBack Or KeyCode = vbKeyDelete Then
                 ' Deleted or DeleteForword for better Autocorrect
                 ' This delete/backspace / is to avoid the
                 ' autocorrection when text is listent in a different
@@ -685,7 +685,7 @@ ErrHnd:
         End If
 
         ' handle DELETEBackword
-        If KeyCode = 46 Then
+        If KeyCode = vbKeyDelete Then
             'DE18248 update TextPageTag
             TextBoxModule.TextPageDeleted(Me.Tag)
             ' Returning here skips the caret width update and the queued key handling for this

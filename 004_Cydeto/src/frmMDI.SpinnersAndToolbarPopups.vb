@@ -311,7 +311,7 @@ ERR_CLEANUP:
         On Error GoTo ERR_CLEANUP
 
         'If Enter key pressed, search for next occurrence
-        If KeyAscii = 13 Then
+        If KeyAscii = vbKeyReturn Then
             cmdFindNext.PerformClick()
         End If
 
@@ -356,7 +356,7 @@ ERR_CLEANUP:
 
         ' Enter applies the page and is then swallowed (KeyAscii 0 sets Handled), so it does not
         ' reach the text box.
-        If KeyAscii = 13 Then
+        If KeyAscii = vbKeyReturn Then
             SetTextPage(txtPage.Text)
             KeyAscii = 0
         End If
@@ -385,7 +385,7 @@ ERR_CLEANUP:
 
         ' Unlike txtPage, the Enter character is not set to 0 here, so it is passed on to the text
         ' box.
-        If KeyAscii = 13 Then SetTextPage(txtPage2.Text)
+        If KeyAscii = vbKeyReturn Then SetTextPage(txtPage2.Text)
 
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then eventArgs.Handled = True

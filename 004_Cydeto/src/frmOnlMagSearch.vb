@@ -329,7 +329,7 @@ ErrorHandler:
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		
 		On Error Resume Next
-		If KeyCode = 13 And Shift = 0 Then
+		If KeyCode = vbKeyReturn And Shift = 0 Then
 			cmdOK.Focus()
 			System.Windows.Forms.SendKeys.Send("{ENTER}")
 		End If

@@ -342,7 +342,7 @@ L0:
 		
 		' Only backspace, one period and the digits 0 to 9 get through. Every other key, including
 		' other control characters, is rejected.
-		If KeyAscii = 8 Then 'Allow BackSpace
+		If KeyAscii = vbKeyBack Then 'Allow BackSpace
 			textBoxKeyPressOk = True
 		ElseIf KeyAscii = 46 Then 'Decimal keyed
 			'Disallow if "." already is in text box

@@ -200,9 +200,9 @@ Friend Class frmPronounce
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        ' Key code 46 is Delete. Any other key first commits a pending edit, so the edit is saved
-        ' to its own entry before the selection moves.
-        If (KeyCode = 46) Then
+        ' Any key other than Delete first commits a pending edit, so the edit is saved to its own
+        ' entry before the selection moves.
+        If (KeyCode = vbKeyDelete) Then
             DoDelete()
         Else
             If boolChangePending Then CommitChange()
@@ -216,8 +216,8 @@ Friend Class frmPronounce
 
         On Error Resume Next
         ' Shift holds all modifier bits shifted down (Shift 1, Ctrl 2, Alt 4), so only a plain
-        ' Enter (code 13) presses OK.
-        If KeyCode = 13 And Shift = False Then
+        ' Enter presses OK.
+        If KeyCode = vbKeyReturn And Shift = False Then
             cmdOK.Focus()
             System.Windows.Forms.SendKeys.Send("{ENTER}")
 

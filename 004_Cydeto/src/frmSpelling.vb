@@ -241,7 +241,7 @@ ErrorHandler:
 
     Private Sub WordBox_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles WordBox.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-        If KeyAscii = 13 Then SpellButton.PerformClick()
+        If KeyAscii = vbKeyReturn Then SpellButton.PerformClick()
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
             eventArgs.Handled = True

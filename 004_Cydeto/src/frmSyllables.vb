@@ -1426,7 +1426,7 @@ ExitSub:
 	Private Sub txtWordFirst_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtWordFirst.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		' Enter in the word box acts as Pronounce, which loads the word if needed.
-		If KeyAscii = 13 Then
+		If KeyAscii = vbKeyReturn Then
 			Call CmdRepeat_Click(CmdRepeat, New System.EventArgs())
 		End If
 		eventArgs.KeyChar = Chr(KeyAscii)

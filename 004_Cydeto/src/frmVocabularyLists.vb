@@ -604,7 +604,7 @@ errHandler:
 	Private Sub vocabLists_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles vocabLists.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Select Case KeyCode
-            Case 46 ' Delete key
+            Case vbKeyDelete ' Delete key
                 deleteList()
         End Select
 
