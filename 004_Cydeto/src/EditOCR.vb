@@ -52,8 +52,8 @@ Module EditOCR
             If bZoneEditorWarningDisabled = False And bEditingUnderlyingText = False Then
                 tMsg = GetMsg(1354)
                 sMsg = GetMsg(1352)
-                nStyle = 4
-                nFlags = 32
+                nStyle = MB_YESNO
+                nFlags = MB_ICONQUESTION
                 If DALNELIOBox(tMsg, sMsg, nStyle, nFlags, False, 0) = 7 Then
                     StateModule.CheckFeature(ButtonFeature.EditUnderlyingText, False)
                     Exit Sub
@@ -364,8 +364,8 @@ ErrHandler:
         If bOCRChanged Then
             EditMsg = GetMsg(1350)
             sMsg = GetMsg(1351)
-            nStyle = 3
-            nFlags = 32
+            nStyle = tagArgs1.MB_YESNOCANCEL
+            nFlags = MB_ICONQUESTION
             'If user hits cancel exit the function right away and do not go to manual read.
             nResult = DALNELIOBox(EditMsg, sMsg, nStyle, nFlags, False, Document(nWorkingDoc).Handle.ToInt32)
             ' A result of 2 keeps edit mode and checks the feature again. A result of 7 leaves

@@ -518,7 +518,7 @@ ErrHandler:
         Else
             myStr = GetMsg(8790)
             Dim title As String = ""
-            Dim image As Integer = 1
+            Dim image As Integer = tagArgs1.MB_OKCANCEL
             Dim hlPoint As Integer = -1
             Dim bSpeak As Boolean = False
 
@@ -1132,7 +1132,7 @@ ErrHandler:
          change & _
          GetMsg(8785)
         Dim title As String = ""
-        Dim image As Integer = 1
+        Dim image As Integer = tagArgs1.MB_OKCANCEL
         Dim hlPoint As Integer = -1
         Dim bSpeak As Boolean = False
 

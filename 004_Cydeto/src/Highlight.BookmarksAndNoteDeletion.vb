@@ -75,8 +75,8 @@ LocalError:
 			AnnotationAtPosition = True
 			Msg = GetMsg(8828)
 			MsgTitle = ""
-			MsgTimeOut = 0
-			MsgStyle = 48
+			MsgTimeOut = MB_OK
+			MsgStyle = MB_ICONEXCLAMATION
 			MsgNoVoice = False
 			Call DALNELIOBox(Msg, MsgTitle, MsgTimeOut, MsgStyle, MsgNoVoice, 0)
 			Exit Function
@@ -87,8 +87,8 @@ LocalError:
 			AnnotationAtPosition = True
 			MsgTitle = GetMsg(8829)
 			Msg = ""
-			MsgTimeOut = 0
-			MsgStyle = 48
+			MsgTimeOut = MB_OK
+			MsgStyle = MB_ICONEXCLAMATION
 			MsgNoVoice = False
 			Call DALNELIOBox(MsgTitle, Msg, MsgTimeOut, MsgStyle, MsgNoVoice, 0)
 			Exit Function
@@ -98,8 +98,8 @@ LocalError:
 			AnnotationAtPosition = True
 			Msg = GetMsg(8830)
 			MsgTitle = ""
-			MsgTimeOut = 0
-			MsgStyle = 48
+			MsgTimeOut = MB_OK
+			MsgStyle = MB_ICONEXCLAMATION
 			MsgNoVoice = False
 			Call DALNELIOBox(Msg, MsgTitle, MsgTimeOut, MsgStyle, MsgNoVoice, 0)
 			Exit Function
@@ -109,8 +109,8 @@ LocalError:
 			AnnotationAtPosition = True
 			MsgTitle = GetMsg(8827)
 			Msg = ""
-			MsgTimeOut = 0
-			MsgStyle = 48
+			MsgTimeOut = MB_OK
+			MsgStyle = MB_ICONEXCLAMATION
 			MsgNoVoice = False
 			Call DALNELIOBox(MsgTitle, Msg, MsgTimeOut, MsgStyle, MsgNoVoice, 0)
 			Exit Function
@@ -120,8 +120,8 @@ LocalError:
 			AnnotationAtPosition = True
 			Msg = GetMsg(8833)
 			MsgTitle = ""
-			MsgTimeOut = 0
-			MsgStyle = 48
+			MsgTimeOut = MB_OK
+			MsgStyle = MB_ICONEXCLAMATION
 			MsgNoVoice = False
 			Call DALNELIOBox(Msg, MsgTitle, MsgTimeOut, MsgStyle, MsgNoVoice, 0)
 			Exit Function
@@ -136,8 +136,8 @@ LocalError:
 					AnnotationAtPosition = True
 					Msg = GetMsg(8831)
 					MsgTitle = ""
-					MsgTimeOut = 0
-					MsgStyle = 48
+					MsgTimeOut = MB_OK
+					MsgStyle = MB_ICONEXCLAMATION
 					MsgNoVoice = False
 					Call DALNELIOBox(Msg, MsgTitle, MsgTimeOut, MsgStyle, MsgNoVoice, 0)
 					Exit Function
@@ -146,8 +146,8 @@ LocalError:
 					AnnotationAtPosition = True
 					Msg = GetMsg(8826)
 					MsgTitle = ""
-					MsgTimeOut = 0
-					MsgStyle = 48
+					MsgTimeOut = MB_OK
+					MsgStyle = MB_ICONEXCLAMATION
 					MsgNoVoice = False
 					Call DALNELIOBox(Msg, MsgTitle, MsgTimeOut, MsgStyle, MsgNoVoice, 0)
 					Exit Function

@@ -214,8 +214,8 @@ errh:
                     If gTTBubbleEditEnabled Then
                         msg = GetMsg(8835)
                         caption = GetMsg(8836)
-                        prompt = 4
-                        button = 32
+                        prompt = MB_YESNO
+                        button = MB_ICONQUESTION
                         Dim checkboxEnabled As Boolean = False
                         ret = DALNELIOBox(msg, caption, prompt, button, checkboxEnabled, 0)
                     Else
@@ -228,8 +228,8 @@ errh:
                 Else
                     caption = GetMsg(8837)
                     msg = GetMsg(8838)
-                    button = 4 'yes/no
-                    prompt = 32 'question mark
+                    button = MB_YESNO 'yes/no
+                    prompt = MB_ICONQUESTION 'question mark
                     Dim checkboxEnabled As Boolean = False
                     ret = DALNELIOBox(caption, msg, button, prompt, checkboxEnabled, 0)
                 End If

@@ -898,13 +898,13 @@ ErrProc:
         ' through 2000 percent with a message; a request of 25 becomes 20.
         If NewZoom * 100 > 2000 Then
             msg = LocaleModule.GetMsg(8852) & CStr(2000) & LocaleModule.GetMsg(8841) & CStr(2000) & "%."    '"Zoom is limited to " & 2000 & " percent." 'If the maximum zoom is changed, also change it in register.AddZoom
-            MsgBoxIcon = 64
+            MsgBoxIcon = MB_ICONINFORMATION
             msgRet = DALNELIOBox(msg, "", MB_OK, MsgBoxIcon, False)
             NewZoom = 20
         End If
         If NewZoom * 100 < 25 Then
             msg = LocaleModule.GetMsg(8853) & CStr(25) & LocaleModule.GetMsg(8841) & CStr(25) & "%."   '"Zoom is limited to 25 percent."
-            MsgBoxIcon = 64
+            MsgBoxIcon = MB_ICONINFORMATION
             msgRet = DALNELIOBox(msg, "", MB_OK, MsgBoxIcon, False)
             NewZoom = 0.25
         End If
@@ -1023,7 +1023,7 @@ ErrProc:
                 lStep = 8862 '"TOTAL MEMORY ERROR INCOMPLETE COLOR IMAGE - Please close the document(s) you have open and reopen just this document."
                 msg = GetMsg(lStep)
                 title = ""
-                nStyle = 0 + 64
+                nStyle = MB_OK + MB_ICONINFORMATION
                 DALNELIOBox(msg, title, MB_OK, nStyle, False, 0)
             Else
                 GoTo LoadPictureErr

@@ -186,8 +186,8 @@ Partial Module OCR
         If Document(Index).CurrentPage.ContainsModifiedOCRInfo Then
             sPrompt = GetMsg(8936) ' "This page has been corrected. Rotating pages will make the changes permanent, then remove it from the Selecton Cart. Would you like to continue?"
             sMboxTitle = GetMsg(8925) ' "Rotate Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
         End If
@@ -195,8 +195,8 @@ Partial Module OCR
         If Document(Index).bZoneEdited Or Highlight.PageHasHiddenNotes(Index) Then
             sPrompt = GetMsg(8935) ' "This page contains zones. Rotating pages will make the changes permanent, then remove it from the Selecton Cart. Would you like to continue?"
             sMboxTitle = GetMsg(8925) ' "Rotate Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
             ' Cleared only after the user agrees to continue.
@@ -218,8 +218,8 @@ Partial Module OCR
             End If
 
             sMboxTitle = GetMsg(8925) ' "Rotate Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
 
@@ -228,8 +228,8 @@ Partial Module OCR
         If Highlight.PageHasHighlights(Index) Then
             sPrompt = GetMsg(8937) ' "This page has highlights. Rotating pages will make the changes permanent, then remove it from the Selection Cart. Would you like to continue?"
             sMboxTitle = GetMsg(8925) ' "Rotate Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
         End If
@@ -237,8 +237,8 @@ Partial Module OCR
         If Highlight.PageHasLangTags(Index) Then
             sPrompt = GetMsg(8938) ' "This page has language tags. Rotating pages will make the changes permanent, then remove it from the Selection Cart. Would you like to continue?"
             sMboxTitle = GetMsg(8925) ' "Rotate Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
         End If
@@ -246,8 +246,8 @@ Partial Module OCR
         If frmBookmarks.PageHasBookmarks(Index) Then
             sPrompt = GetMsg(8934) ' "This page has one or more bookmarks which may be incorrect if the page is rotated. Would you like to continue?"
             sMboxTitle = GetMsg(8925) ' "Rotate Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
         End If
@@ -294,8 +294,8 @@ Partial Module OCR
             End If
 
             sMboxTitle = GetMsg(8924) ' "Rescan Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
 
@@ -304,8 +304,8 @@ Partial Module OCR
         If Highlight.PageHasHighlights(Index) Then
             sPrompt = GetMsg(8929) ' "This page has highlights. Rescanning the page will remove these highlights. Would you like to continue?"
             sMboxTitle = GetMsg(8924) ' "Rescan Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
         End If
@@ -313,8 +313,8 @@ Partial Module OCR
         If Highlight.PageHasLangTags(Index) Then
             sPrompt = GetMsg(8930) ' "This page has language tags. Rescanning the page will remove these language tags. Would you like to continue?"
             sMboxTitle = GetMsg(8924) ' "Rescan Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
         End If
@@ -322,8 +322,8 @@ Partial Module OCR
         If frmBookmarks.PageHasBookmarks(Index) Then
             sPrompt = GetMsg(8928) ' "This page has one or more bookmarks which may be incorrect if the page is rescanned. Would you like to continue?"
             sMboxTitle = GetMsg(8924) ' "Rescan Page"
-            sIcon = 4
-            iButtons = 32
+            sIcon = MB_YESNO
+            iButtons = MB_ICONQUESTION
             bHelp = False
             If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
         End If

@@ -323,8 +323,8 @@ L0:
 			strMsg = GetMsg(iMsgID) & strSettingsFN & "'"
 
 			strTitle = ""
-			iHelpContext = 0
-			iType = 16
+			iHelpContext = MB_OK
+			iType = MB_ICONERROR
 			bDALNELIO = False
 			DALNELIOBox(strMsg, strTitle, iHelpContext, iType, bDALNELIO, 0)
 			bPrefFileWarned = True
@@ -338,8 +338,8 @@ L0:
 				iMsgID = 8996
 				strTitle = GetMsg(iMsgID)
 				strMsg = ""
-				iType = 0
-				iHelpContext = 16
+				iType = MB_OK
+				iHelpContext = MB_ICONERROR
 				bDALNELIO = False
 				DALNELIOBox(strTitle, strMsg, iType, iHelpContext, bDALNELIO, 0)
 				bPrefFileWarned = True

@@ -239,8 +239,8 @@ Public Class ReferenceDateEntryControl
         If Not String.IsNullOrEmpty(currentError) Then
             currentError = $"{Description}: {currentError}"
             Dim response As String = String.Empty
-            Dim seconds As Integer = 0
-            Dim j_buttons As Integer = 48
+            Dim seconds As Integer = MB_OK
+            Dim j_buttons As Integer = MB_ICONEXCLAMATION
             Dim blnFromPropertyGrid As Boolean = False
             ttsModule.DALNELIOBox(currentError, response, seconds, j_buttons, blnFromPropertyGrid, 0)
             ' Cleared again at the start of the next validation.

@@ -177,8 +177,8 @@ ErrHandler:
 		If Not bDeleteNoteWarningDisabled Then
 			sMessage = GetMsg(9046)
 			msg = GetMsg(9047)
-			btn = 4
-			icon = 32
+			btn = MB_YESNO
+			icon = MB_ICONQUESTION
 			' When the warning is enabled, only a Yes answer continues the delete.
 			RTNbbutton = DALNELIOBox(sMessage, msg, btn, icon, False, 0)
 			If RTNbbutton <> IDYES Then

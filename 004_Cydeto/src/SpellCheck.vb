@@ -1540,8 +1540,8 @@ ErrorHandler:
         If Not LegalWord(Word) Then
             msg = LocaleModule.GetMsg(9066) & Word & LocaleModule.GetMsg(9056)   ' "A valid new word cannot contain any spaces, punctuation, or special symbols. Try again."
             cap = "" 'be caption
-            iDlgLeft = 0
-            iDlgTop = 64
+            iDlgLeft = MB_OK
+            iDlgTop = MB_ICONINFORMATION
             tooltip = False
             DALNELIOBox(msg, cap, iDlgLeft, iDlgTop, tooltip, hWnd)
             VerifyAddWord = False

@@ -1026,8 +1026,8 @@ errorhandler:
             If Not TextBoxLoadFile(.TextBox, FileName, FileType) Then
                 Msg = LocaleModule.GetMsg(1102)
                 Caption = ""
-                rtfH = 0
-                btnHide = 48
+                rtfH = MB_OK
+                btnHide = MB_ICONEXCLAMATION
                 boolReturn = False
                 DALNELIOBox(Msg, Caption, rtfH, btnHide, boolReturn, 0)
             End If
@@ -1091,8 +1091,8 @@ errorhandler:
 
             Msg = LocaleModule.GetMsg(1103)
             Caption = ""
-            rtfH = 0
-            btnHide = 16
+            rtfH = MB_OK
+            btnHide = MB_ICONERROR
             boolReturn = False
             DALNELIOBox(Msg, Caption, rtfH, btnHide, boolReturn, 0)
         End If

@@ -305,7 +305,7 @@ e_Error:
             sngTagValue = 2182
             sngMessStr = GetMsg(sngTagValue)
             sngTitleStr = ""
-            sngButtonType = 1
+            sngButtonType = tagArgs1.MB_OKCANCEL
             sngDefaultButton = -1
             bVB6LikeDialog = False
             msgRet = DALNELIOBox(sngMessStr, sngTitleStr, sngButtonType, sngDefaultButton, bVB6LikeDialog, 0)
@@ -1477,7 +1477,7 @@ e_Exit:
         Dim bVB6LikeDialog As Boolean
         sngMessStr = GetMsg(2181)
         sngTitleStr = ""
-        sngButtonType = 1
+        sngButtonType = tagArgs1.MB_OKCANCEL
         sngDefaultButton = -1
         bVB6LikeDialog = False
         msgRet = DALNELIOBox(sngMessStr, sngTitleStr, sngButtonType, sngDefaultButton, bVB6LikeDialog, 0)

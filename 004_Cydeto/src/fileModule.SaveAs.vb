@@ -41,7 +41,7 @@ Partial Module fileModule
             msgKey = 10517
             TheMessage = GetMsg(msgKey)
             Title = vbNullString
-            TheStyle = 0
+            TheStyle = MB_OK
             TheTitle = MsgBoxStyle.Exclamation
             bMuteVoice = False
             Call DALNELIOBox(TheMessage, Title, TheStyle, TheTitle, bMuteVoice, 0)

@@ -273,11 +273,10 @@ Bye:
                 s1 = GetMsg(r)
                 r = 1415 'Unload Dictionary
                 s2 = GetMsg(r)
-                ' The third argument is the button set and the fourth the icon: 4 is Yes/No, 32
-                ' the question icon, and a return of 6 means Yes. The same values recur in every
-                ' prompt below.
-                i = 4
-                iLstIndex = 32
+                ' The third argument is the button set and the fourth the icon, and a return of 6
+                ' means Yes. The same values recur in every prompt below.
+                i = MB_YESNO
+                iLstIndex = MB_ICONQUESTION
                 Response = False
 
                 If DALNELIOBox(s1, s2, i, iLstIndex, Response, 0) = 6 Then
@@ -294,10 +293,10 @@ Bye:
                 r = 1464
                 s2 = GetMsg(r)
                 s1 = ""
-                iLstIndex = 0
-                ' The variables are passed in swapped order below, so 0 (OK only) is the button
-                ' set and 64 (information icon) is the icon.
-                i = 64
+                iLstIndex = MB_OK
+                ' The variables are passed in swapped order below, so iLstIndex is the button set
+                ' and i the icon.
+                i = MB_ICONINFORMATION
                 Response = False
                 DALNELIOBox(s2, s1, iLstIndex, i, Response, 0)
                 AllowAnotherDoc = False
@@ -579,8 +578,8 @@ Bye:
             s1 = GetMsg(r2)
             r2 = 1421  'WARNING!
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
 
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
@@ -603,8 +602,8 @@ Bye:
             r2 = 1425   'WARNING!
 
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
@@ -626,8 +625,8 @@ Bye:
             r2 = 1420   'WARNING!  Data Loss
 
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
@@ -650,8 +649,8 @@ Bye:
             r2 = 1424   'WARNING!
             s2 = GetMsg(r2)
 
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
@@ -674,8 +673,8 @@ Bye:
             r2 = 1423   'WARNING!
             s2 = GetMsg(r2)
 
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
@@ -712,8 +711,8 @@ Bye:
             End If
             r2 = 1418  'Data loss warning
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
             If resp <> 6 Then
@@ -741,8 +740,8 @@ Bye:
             r2 = 1420   '"WARNING!  Data Loss."
             s2 = GetMsg(r2)
 
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
@@ -769,8 +768,8 @@ Bye:
             r2 = 1420   'WARNING!
             s2 = GetMsg(r2)
 
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
 
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
@@ -797,8 +796,8 @@ Bye:
             r2 = 1419
             s2 = GetMsg(r2)
 
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
             If resp <> 6 Then
@@ -825,8 +824,8 @@ Bye:
             r2 = 1423
 
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
@@ -861,8 +860,8 @@ Bye:
             r2 = 1419
 
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
             If resp <> 6 Then
@@ -884,8 +883,8 @@ Bye:
             r2 = 1423
 
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
@@ -918,8 +917,8 @@ Bye:
             s1 = GetMsg(r2)
             r2 = 1418  'Data loss warning
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
             If resp <> 6 Then
@@ -939,8 +938,8 @@ Bye:
             s1 = GetMsg(r2)
             r2 = 1419
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
             If resp <> 6 Then
@@ -960,8 +959,8 @@ Bye:
             s1 = GetMsg(r2)
             r2 = 1423
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
             If resp <> 6 Then
@@ -993,8 +992,8 @@ Bye:
             s1 = GetMsg(r2)
             r2 = 1422
             s2 = GetMsg(r2)
-            i = 4
-            iLstIndex = 32
+            i = MB_YESNO
+            iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 

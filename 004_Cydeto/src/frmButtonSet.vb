@@ -41,8 +41,8 @@ Friend Class frmButtonSet
 			iMsgID = 2079 'Please enter a name this screen style.
             sMsg = LocaleModule.GetMsg(iMsgID)
             sTitle = ""
-            iMsgChoice = 0
-            iMsgButtons = 64
+            iMsgChoice = MB_OK
+            iMsgButtons = MB_ICONINFORMATION
             fReadback = False
             ttsModule.DALNELIOBox(sMsg, sTitle, iMsgChoice, iMsgButtons, fReadback, Me.Handle.ToInt32)
             SwitchToCombo()
@@ -51,8 +51,8 @@ Friend Class frmButtonSet
 			iMsgID = 2075 'The name of your toolbar set is too long. It can only be 30 letters or less.
             sTitle = LocaleModule.GetMsg(iMsgID)
             sMsg = ""
-            iMsgButtons = 0
-            iMsgChoice = 64
+            iMsgButtons = MB_OK
+            iMsgChoice = MB_ICONINFORMATION
             fReadback = False
             ttsModule.DALNELIOBox(sTitle, sMsg, iMsgButtons, iMsgChoice, fReadback, Me.Handle.ToInt32)
             SwitchToCombo()
@@ -61,8 +61,8 @@ Friend Class frmButtonSet
 			iMsgID = 2070 'You cannot save over the default set.
             sMsg = LocaleModule.GetMsg(iMsgID)
             sTitle = ""
-            iMsgChoice = 0
-            iMsgButtons = 64
+            iMsgChoice = MB_OK
+            iMsgButtons = MB_ICONINFORMATION
             fReadback = False
             ttsModule.DALNELIOBox(sMsg, sTitle, iMsgChoice, iMsgButtons, fReadback, Me.Handle.ToInt32)
             SwitchToCombo()
@@ -76,8 +76,8 @@ Friend Class frmButtonSet
             sTitle = LocaleModule.GetMsg(iMsgID) & comboView.Text & "'?"
             iMsgID = 10166 ' Replace Toolbar?
             sMsg = LocaleModule.GetMsg(iMsgID)
-            iMsgButtons = 4 '&YesNo
-            iMsgChoice = 32 'question
+            iMsgButtons = MB_YESNO '&YesNo
+            iMsgChoice = MB_ICONQUESTION 'question
             fReadback = False
             ' Any answer but No replaces the set and closes.
             If ttsModule.DALNELIOBox(sTitle, sMsg, iMsgButtons, iMsgChoice, fReadback, Me.Handle.ToInt32) = vbNo Then
@@ -93,8 +93,8 @@ Friend Class frmButtonSet
             sTitle = System.String.Format(LocaleModule.GetMsg(iMsgID), comboView.Text)
             iMsgID = 2076 ' Save As
             sMsg = LocaleModule.GetMsg(iMsgID)
-            iMsgChoice = 4 '&YesNo
-			iMsgButtons = 32 'question
+            iMsgChoice = MB_YESNO '&YesNo
+			iMsgButtons = MB_ICONQUESTION 'question
 			fReadback = False
             If ttsModule.DALNELIOBox(sTitle, sMsg, iMsgChoice, iMsgButtons, fReadback, Me.Handle.ToInt32) = vbNo Then
                 SwitchToCombo()

@@ -853,7 +853,7 @@ ErrHandler:
             Call TextBox1.Focus()
             Text = "Please locate the target for hyperlink"
             Voice = "NADANADA"
-            KeyCode = 0
+            KeyCode = MB_OK
             Shift = -1
             Delay = False
             Call DALNELIOBox(Text, Voice, KeyCode, Shift, Delay, 0)

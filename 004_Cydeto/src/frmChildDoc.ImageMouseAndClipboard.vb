@@ -714,7 +714,7 @@ editCopy_Error:
                 Title = GetMsg(MsgID)
                 Text = "" 'No message needed or wanted on the msg box
                 [Default] = 0
-                Style = 48
+                Style = MB_ICONEXCLAMATION
 
                 msgRet = DALNELIOBox(Title, Text, [Default], Style, False, 0)
                 Exit Sub
@@ -783,7 +783,7 @@ editCut_Error:
                     Title = GetMsg(MsgID)
                     Text = ""   'No message needed or wanted on the msg box
                     [Default] = 0
-                    Style = 48
+                    Style = MB_ICONEXCLAMATION
 
                     msgRet = DALNELIOBox(Title, Text, [Default], Style, False, 0)
                     Exit Sub

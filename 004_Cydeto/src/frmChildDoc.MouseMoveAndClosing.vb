@@ -333,8 +333,8 @@ ErrHandler:
             strText = String.Format(GetMsg(10129), Environment.NewLine)
             strCaption = ""
             Dim boolBeep As Boolean = False
-            Dim nbutton As Integer = 0
-            Dim dlgResponse As Integer = 64
+            Dim nbutton As Integer = MB_OK
+            Dim dlgResponse As Integer = MB_ICONINFORMATION
             DALNELIOBox(strText, strCaption, nbutton, dlgResponse, boolBeep, 0)
             ActivePointers()
             eventArgs.Cancel = True
@@ -344,8 +344,8 @@ ErrHandler:
             strText = String.Format(GetMsg(10130), Environment.NewLine)
             strCaption = ""
             Dim boolBeep As Boolean = False
-            Dim nbutton As Integer = 0
-            Dim dlgResponse As Integer = 64
+            Dim nbutton As Integer = MB_OK
+            Dim dlgResponse As Integer = MB_ICONINFORMATION
             DALNELIOBox(strText, strCaption, nbutton, dlgResponse, boolBeep, 0)
             ActivePointers()
             eventArgs.Cancel = True
@@ -355,8 +355,8 @@ ErrHandler:
             strText = String.Format(GetMsg(10131), Environment.NewLine)
             strCaption = ""
             Dim boolBeep As Boolean = False
-            Dim nbutton As Integer = 0
-            Dim dlgResponse As Integer = 64
+            Dim nbutton As Integer = MB_OK
+            Dim dlgResponse As Integer = MB_ICONINFORMATION
             DALNELIOBox(strText, strCaption, nbutton, dlgResponse, boolBeep, 0)
             eventArgs.Cancel = True
             Exit Sub
@@ -364,8 +364,8 @@ ErrHandler:
             strText = String.Format(GetMsg(10132), Environment.NewLine)
             strCaption = ""
             Dim boolBeep As Boolean = False
-            Dim nbutton As Integer = 0
-            Dim dlgResponse As Integer = 64
+            Dim nbutton As Integer = MB_OK
+            Dim dlgResponse As Integer = MB_ICONINFORMATION
             DALNELIOBox(strText, strCaption, nbutton, dlgResponse, boolBeep, 0)
             eventArgs.Cancel = True
             Exit Sub
@@ -377,7 +377,7 @@ ErrHandler:
         If bEditingUnderlyingText Then
             strText = String.Format(GetMsg(10128), Environment.NewLine)
             Dim title As String = "0"
-            Dim dlgResponse As Integer = 64
+            Dim dlgResponse As Integer = MB_ICONINFORMATION
 
             DALNELIOBox(strText, title, dlgResponse, -1, False, 0)
             eventArgs.Cancel = True

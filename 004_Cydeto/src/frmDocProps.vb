@@ -323,9 +323,9 @@ ErrHandler:
                 nStringID = 10177   'warning message here
                 szPrompt = GetMsg(nStringID)
                 szTitle = ""
-                ' The value 1 requests OK and Cancel buttons, and DALNELIOBox returns 1 for OK.
-                iMessage = 1  'vbOKCancel
-                IconType = 48 'vbExclamation
+                ' DALNELIOBox returns 1 for OK.
+                iMessage = tagArgs1.MB_OKCANCEL
+                IconType = MB_ICONEXCLAMATION
                 If DALNELIOBox(szPrompt, szTitle, iMessage, IconType, False, Me.Handle.ToInt32) <> 1 Then ' if cancel, return functioon is false
                     Exit Function
                 End If
@@ -333,8 +333,8 @@ ErrHandler:
                 nStringID = 10178 ' warning message here
                 szTitle = GetMsg(nStringID)
                 szPrompt = ""
-                iMessage = 1  'vbOKCancel
-                IconType = 48 'vbExclamation
+                iMessage = tagArgs1.MB_OKCANCEL
+                IconType = MB_ICONEXCLAMATION
                 If DALNELIOBox(szTitle, szPrompt, iMessage, IconType, False, Me.Handle.ToInt32) <> 1 Then ' if cancel, return functioon is false
                     Exit Function
                 End If
@@ -342,8 +342,8 @@ ErrHandler:
                 nStringID = 10179 'warning message here
                 szPrompt = GetMsg(nStringID)
                 szTitle = ""
-                iMessage = 1  'vbOKCancel
-                IconType = 48 'vbExclamation
+                iMessage = tagArgs1.MB_OKCANCEL
+                IconType = MB_ICONEXCLAMATION
                 If DALNELIOBox(szPrompt, szTitle, iMessage, IconType, False, Me.Handle.ToInt32) <> 1 Then ' if cancel, return functioon is false
                     Exit Function
                 End If
@@ -395,8 +395,8 @@ ErrHandler:
                         nStringID = 4464 ' Input password is different from file password
                         szPrompt = GetMsg(nStringID)
                         szTitle = ""
-                        iMessage = 0 ' defaults to OK
-                        IconType = 48 ' vbExclamation
+                        iMessage = MB_OK ' defaults to OK
+                        IconType = MB_ICONEXCLAMATION
                         Call DALNELIOBox(szPrompt, szTitle, iMessage, IconType, False, Me.Handle.ToInt32)
                         frmOpenFilePassword.ClearFilePassword()
                     Else
@@ -905,10 +905,10 @@ ErrHandler:
             msg = GetMsg(nMsgNum)
             nMsgNum = 1023 ' ok
             caption = GetMsg(nMsgNum)
-            ' The value 4 requests Yes and No buttons. DALNELIOBox returns 7 for No, and only that
-            ' result keeps the dialog open without saving. Any other answer continues to the save.
-            Dim Style As Integer = 4       'MB_YESNO 
-            Dim IconType As Integer = 32   'vbQuestion
+            ' DALNELIOBox returns 7 for No, and only that result keeps the dialog open without
+            ' saving. Any other answer continues to the save.
+            Dim Style As Integer = MB_YESNO
+            Dim IconType As Integer = MB_ICONQUESTION
             Dim holdFormForFocus As Boolean = False ' we want to actually show the form here
             Dim nUserChoice As Integer = DALNELIOBox(msg, caption, Style, IconType, holdFormForFocus, Me.Handle.ToInt32)
             ' DALNELIOBox returns 7 for "No"

@@ -104,8 +104,8 @@ Friend Class frmExtractText
 		If boolIncludePrimary = False And boolIncludeSecondary = False Then
 			strMessage = LocaleModule.GetMsg(4600)
 			strExtraSpeech = ""
-			intButtons = 0
-			intMsgType = 16
+			intButtons = MB_OK
+			intMsgType = MB_ICONERROR
 			bSilent = False
 			ttsModule.DALNELIOBox(strMessage, strExtraSpeech, intButtons, intMsgType, bSilent, Me.Handle.ToInt32)
 		Else
@@ -139,15 +139,15 @@ Friend Class frmExtractText
 				If boolIncludePrimary = True And boolIncludeSecondary = True Then
 					strMessage = Online.InsertAtWildCard(LocaleModule.GetMsg(4603), captureModule.Document(CInt(fileModule.ActiveDocumentTag())).Text)
 					strExtraSpeech = ""
-					intButtons = 0
-					intMsgType = 16
+					intButtons = MB_OK
+					intMsgType = MB_ICONERROR
 					bSilent = False
 					ttsModule.DALNELIOBox(strMessage, strExtraSpeech, intButtons, intMsgType, bSilent, Me.Handle.ToInt32)
 				ElseIf boolIncludePrimary = True Then 
 					strMessage = Online.InsertAtWildCard(LocaleModule.GetMsg(4601), captureModule.Document(CInt(fileModule.ActiveDocumentTag())).Text)
 					strExtraSpeech = ""
-					intButtons = 0
-					intMsgType = 16
+					intButtons = MB_OK
+					intMsgType = MB_ICONERROR
 					bSilent = False
 					ttsModule.DALNELIOBox(strMessage, strExtraSpeech, intButtons, intMsgType, bSilent, Me.Handle.ToInt32)
 				Else
@@ -155,8 +155,8 @@ Friend Class frmExtractText
 					' out neither.
 					strMessage = Online.InsertAtWildCard(LocaleModule.GetMsg(4602), captureModule.Document(CInt(fileModule.ActiveDocumentTag())).Text)
 					strExtraSpeech = ""
-					intButtons = 0
-					intMsgType = 16
+					intButtons = MB_OK
+					intMsgType = MB_ICONERROR
 					bSilent = False
 					ttsModule.DALNELIOBox(strMessage, strExtraSpeech, intButtons, intMsgType, bSilent, Me.Handle.ToInt32)
 				End If

@@ -57,7 +57,7 @@ Public Class frmFileJoinColumnNotes
             strMsg = GetMsg(4687) '"Enter a name for the new file."
 
             strTitle = ""
-            intStyle = 0 'MsgBoxStyle.OKOnly
+            intStyle = MB_OK
             boolHelp = False
 
             DALNELIOBox(strMsg, strTitle, intStyle, MB_ICONINFORMATION, boolHelp, Me.Handle.ToInt32)
@@ -71,7 +71,7 @@ Public Class frmFileJoinColumnNotes
             strMsg = String.Format(GetMsg(10192), strJoinToFileName, System.Environment.NewLine)
 
             strTitle = ""
-            intStyle = 4 'MsgBoxStyle.YesNo
+            intStyle = MB_YESNO
             boolHelp = False
 
             ' Only a return of 7 stops the join; any other answer goes ahead.

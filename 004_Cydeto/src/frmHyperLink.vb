@@ -247,9 +247,9 @@ L0:
                         Else
                             mycmd = GetMsg(9304)                  ' "Target Bookmark was not found in document"
                             oName = ""
-                            index = 0
+                            index = MB_OK
                             ' Options is reused here as the flags argument of DALNELIOBox.
-                            Options = 64
+                            Options = MB_ICONINFORMATION
                             DALNELIOBox(mycmd, oName, index, Options, Nothing, Me.Handle.ToInt32)
                         End If
                     Case "%"                             'it is a file name.  Open the file
@@ -288,8 +288,8 @@ L0:
                                     oName = ""
                                     ' Position is ByVal, so reusing it and iBKarrayindex as
                                     ' DALNELIOBox arguments does not reach the caller.
-                                    Position = 0
-                                    iBKarrayindex = 64
+                                    Position = MB_OK
+                                    iBKarrayindex = MB_ICONINFORMATION
                                     DALNELIOBox(mycmd, oName, Position, iBKarrayindex, Nothing, Me.Handle.ToInt32)
                                 End If
                             Case "#"   'a # is prepended to any hyperlink that is found in the document without user-define title
@@ -361,7 +361,7 @@ L0:
             ' A file that does not exist only produces a message.
             Mycmd = GetMsg(9307)
             oName = ""
-            Options = 64
+            Options = MB_ICONINFORMATION
             Myio = False
             DALNELIOBox(Mycmd, oName, MB_OK, Options, Myio, Me.Handle.ToInt32)
         End If

@@ -59,7 +59,7 @@ Friend Class frmInvisibleControls
         If boolJoinOpen Then
             msgText = "You cannot join encrypted files."
             msgTitle = "NADANADA"
-            msgOption1 = 0
+            msgOption1 = MB_OK
             msgOption2 = -1
             msgFlag = False
             DALNELIOBox(msgText, msgTitle, msgOption1, msgOption2, msgFlag, frmFileJoin.Handle.ToInt32)
@@ -299,8 +299,8 @@ tmrMarathonMode_Error:
         If ProductControlModule.IsReadStation Then
             tmpMsg = GetMsg(10110)
             captitle = ""
-            msgOption1 = 0
-            msgOption2 = 64
+            msgOption1 = MB_OK
+            msgOption2 = MB_ICONINFORMATION
             msgFlag = False
             DALNELIOBox(tmpMsg, captitle, msgOption1, msgOption2, msgFlag, 0)
         Else
@@ -308,8 +308,8 @@ tmrMarathonMode_Error:
             If bEditingUnderlyingText Then
                 tmpMsg = GetMsg(10111)
                 captitle = ""
-                msgOption2 = 0
-                msgOption1 = 64
+                msgOption2 = MB_OK
+                msgOption1 = MB_ICONINFORMATION
                 msgFlag = False
                 DALNELIOBox(tmpMsg, captitle, msgOption2, msgOption1, msgFlag, 0)
             Else

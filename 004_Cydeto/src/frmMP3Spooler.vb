@@ -64,7 +64,7 @@ Friend Class frmMP3Spooler
 
         sMsg = LocaleModule.GetMsg(6524) '"Deleting all completed jobs."
         sTitle = LocaleModule.GetMsg(6539) '"Confirm delete"
-        nFlags = 4
+        nFlags = MB_YESNO
         bSilent = False
         nReturn = ttsModule.DALNELIOBox(sMsg, sTitle, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
@@ -77,7 +77,7 @@ Friend Class frmMP3Spooler
         If Not TimedFileDelete(sCompletedFileName) Then
             sTitle = LocaleModule.GetMsg(6545) '"File Delete Failed"
             sMsg = "" '"Delete completed job failed."
-            nFlags = 0
+            nFlags = MB_OK
             ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         Else
             RefreshDisplay()
@@ -107,7 +107,7 @@ EventErr:
 
         sTitle = LocaleModule.GetMsg(6525) '"Delete Complete Job"
         sMsg = LocaleModule.GetMsg(6540) '"Deleting selected completed job."
-        nFlags = 4
+        nFlags = MB_YESNO
         bSilent = False
         nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
         ' Returning here leaves all four row buttons disabled until a row is clicked again. It
@@ -160,7 +160,7 @@ EventErr:
 
         sTitle = LocaleModule.GetMsg(6526) '"Delete Pending Job"
         sMsg = LocaleModule.GetMsg(6541) '"Deleting selected pending job."
-        nFlags = 4
+        nFlags = MB_YESNO
         bSilent = False
         nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
@@ -191,7 +191,7 @@ EventErr:
         If Not TimedFileDelete(sPhysicalPath) Then
             sTitle = LocaleModule.GetMsg(6545) '"File Delete Failed"
             sMsg = "" '"Delete completed job failed."
-            nFlags = 0
+            nFlags = MB_OK
             ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
         Else
             RefreshDisplay()
@@ -222,7 +222,7 @@ EventErr:
             Dim bSilent As Boolean
             sTitle = LocaleModule.GetMsg(6545) '"File Delete Failed"
             sMsg = "" '"Delete completed job failed."
-            nFlags = 0
+            nFlags = MB_OK
             nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONINFORMATION, bSilent, Me.Handle.ToInt32)
         End If
 
@@ -265,7 +265,7 @@ EventErr:
 
         sTitle = LocaleModule.GetMsg(6528) '"Move Pending Job to Top"
         sMsg = LocaleModule.GetMsg(6543) '"Moving selected pending job to top."
-        nFlags = 4
+        nFlags = MB_YESNO
         bSilent = False
         nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
@@ -312,7 +312,7 @@ EventErr:
 
         sTitle = LocaleModule.GetMsg(6527) '"Move Pending Job to Bottom"
         sMsg = LocaleModule.GetMsg(6542) '"Moving selected pending job to bottom."
-        nFlags = 4
+        nFlags = MB_YESNO
         bSilent = False
         nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
@@ -364,7 +364,7 @@ EventErr:
             Dim bSilent As Boolean
             sTitle = LocaleModule.GetMsg(6545) '"File Delete Failed"
             sMsg = "" '"Delete completed job failed."
-            nFlags = 0
+            nFlags = MB_OK
             nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONINFORMATION, bSilent, Me.Handle.ToInt32)
         End If
 

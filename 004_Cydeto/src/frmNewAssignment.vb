@@ -346,8 +346,8 @@ Public Class frmNewAssignment
             'Speak Out Title cannot be null
             Dim strSysMsg As String = LocaleModule.GetMsg(9918)
             Dim strHintMessage As String = ""
-            Dim iframeX As Integer = 0
-            Dim iframeY As Integer = 48
+            Dim iframeX As Integer = MB_OK
+            Dim iframeY As Integer = MB_ICONEXCLAMATION
 
             ttsModule.DALNELIOBox(strSysMsg, strHintMessage, iframeX, iframeY, False, 0)
             Exit Sub
@@ -377,8 +377,8 @@ Public Class frmNewAssignment
                 'Speak Out Expected Response Type cannot be null
                 Dim strSysMsg As String = LocaleModule.GetMsg(9922)
                 Dim strHintMessage As String = ""
-                Dim iframeX As Integer = 0
-                Dim iframeY As Integer = 48
+                Dim iframeX As Integer = MB_OK
+                Dim iframeY As Integer = MB_ICONEXCLAMATION
 
                 ttsModule.DALNELIOBox(strSysMsg, strHintMessage, iframeX, iframeY, False, 0)
                 Exit Sub
@@ -397,8 +397,8 @@ Public Class frmNewAssignment
                         'speak out msg
                         Dim strSysMsg As String = LocaleModule.GetMsg(9917)
                         Dim strHintMessage As String = ""
-                        Dim iframeX As Integer = 0
-                        Dim iframeY As Integer = 48
+                        Dim iframeX As Integer = MB_OK
+                        Dim iframeY As Integer = MB_ICONEXCLAMATION
 
                         ttsModule.DALNELIOBox(strSysMsg, strHintMessage, iframeX, iframeY, False, 0)
 
@@ -411,8 +411,8 @@ Public Class frmNewAssignment
                         'speak out msg
                         Dim strSysMsg As String = LocaleModule.GetMsg(9917)
                         Dim strHintMessage As String = ""
-                        Dim iframeX As Integer = 0
-                        Dim iframeY As Integer = 48
+                        Dim iframeX As Integer = MB_OK
+                        Dim iframeY As Integer = MB_ICONEXCLAMATION
 
                         ttsModule.DALNELIOBox(strSysMsg, strHintMessage, iframeX, iframeY, False, 0)
 
@@ -427,8 +427,8 @@ Public Class frmNewAssignment
                         'speak out msg
                         Dim strSysMsg As String = LocaleModule.GetMsg(9921)
                         Dim strHintMessage As String = ""
-                        Dim iframeX As Integer = 0
-                        Dim iframeY As Integer = 48
+                        Dim iframeX As Integer = MB_OK
+                        Dim iframeY As Integer = MB_ICONEXCLAMATION
 
                         ttsModule.DALNELIOBox(strSysMsg, strHintMessage, iframeX, iframeY, False, 0)
 
@@ -469,8 +469,8 @@ Public Class frmNewAssignment
                         'speak out msg
                         Dim strSysMsg As String = LocaleModule.GetMsg(9917)
                         Dim strHintMessage As String = ""
-                        Dim iframeX As Integer = 0
-                        Dim iframeY As Integer = 48
+                        Dim iframeX As Integer = MB_OK
+                        Dim iframeY As Integer = MB_ICONEXCLAMATION
 
                         ttsModule.DALNELIOBox(strSysMsg, strHintMessage, iframeX, iframeY, False, 0)
                         Exit Sub

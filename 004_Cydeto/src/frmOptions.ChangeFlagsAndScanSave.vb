@@ -351,8 +351,8 @@ Partial Friend Class frmOptions
                         Dim iType As Integer
                         strMsg = String.Format(GetMsg(10103), AppName)
                         sTitle = ""
-                        iHelp = 0
-                        iType = 64
+                        iHelp = MB_OK
+                        iType = MB_ICONINFORMATION
                         bSpeak = False
                         ' Show a warning message if autorotate is enabled.
                         DALNELIOBox(strMsg, sTitle, iHelp, iType, bSpeak, Me.Handle.ToInt32)

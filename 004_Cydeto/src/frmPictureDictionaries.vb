@@ -78,7 +78,7 @@ Friend Class frmPictureDictionaries
 		If driveBad Then
 			sTemp = GetMsg(7559) & strDrive & GetMsg(7552) &  uipictDicts(j).Name & GetMsg(7550)
 			defaultText = "NADANADA"
-			txtStop = 0
+			txtStop = MB_OK
 			txtSrc = -1
 			DALNELIOBox(sTemp, defaultText, txtStop, txtSrc, False, 0)
 		End If 
@@ -86,7 +86,7 @@ Friend Class frmPictureDictionaries
 		Exit Sub 
 		
 ErrorHandler: 
-		txtSrc = 0
+		txtSrc = MB_OK
 		txtStop = -1
 		defaultText = GetMsg(7572) & uipictDicts(j).rootPath & GetMsg(7551)
 		sTemp = "NADANADA"

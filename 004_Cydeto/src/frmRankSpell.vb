@@ -107,8 +107,8 @@ Private Sub SetReplace()
         strMsgString = strMsgString & GetMsg(7827)
         strMsgString = InsertAtWildCard(strMsgString, strCurrentItem)
         sTitle = ""
-        lType = 4
-        lButtons = 32
+        lType = MB_YESNO
+        lButtons = MB_ICONQUESTION
         bCentered = False
         lRetValue = DALNELIOBox(strMsgString, sTitle, lType, lButtons, bCentered, 0)
         

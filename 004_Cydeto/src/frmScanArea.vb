@@ -43,8 +43,8 @@ Friend Class frmScanArea
         If Not IsNumeric(txtHeight.Text) Then
             m_Message = GetMsg(8113) 'enter valid number
             m_Title = ""
-            lDefault = 0
-            lStyle = 16
+            lDefault = MB_OK
+            lStyle = MB_ICONERROR
             blnCancel = False
             DALNELIOBox(m_Message, m_Title, lDefault, lStyle, blnCancel, Me.Handle.ToInt32())
             txtHeight.Focus()
@@ -54,8 +54,8 @@ Friend Class frmScanArea
         ElseIf Not IsNumeric(txtWidth.Text) Then
             m_Message = GetMsg(8113) 'enter valid number string
             m_Title = ""
-            lStyle = 16
-            lDefault = 0
+            lStyle = MB_ICONERROR
+            lDefault = MB_OK
             blnCancel = False
 
             DALNELIOBox(m_Message, m_Title, lDefault, lStyle, blnCancel, Me.Handle.ToInt32())
@@ -232,8 +232,8 @@ ErrorHandler:
 
         m_Message = GetMsg(8114) & MaxValue
         m_Title = ""
-        lDefault = 0
-        lStyle = 16
+        lDefault = MB_OK
+        lStyle = MB_ICONERROR
         blnCancel = False
 
 

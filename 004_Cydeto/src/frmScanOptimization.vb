@@ -77,7 +77,7 @@ ErrHandler:
         If chkEngine.CheckState = 1 And AnyImageDocsOpen() Then
             Msg1 = GetMsg(8144)
             Msg2 = ""
-            i = 0 : j = 64 : Cancel_Renamed = 0
+            i = MB_OK : j = MB_ICONINFORMATION : Cancel_Renamed = 0
             DALNELIOBox(Msg1, Msg2, i, j, Cancel_Renamed, Me.Handle.ToInt32)
             chkEngine.CheckState = 0
             chkEngine.Focus()
@@ -94,7 +94,7 @@ ErrHandler:
         ' selected there is nothing to scan.
         If bBrightDone And bDTDone And bDespeckleDone Then
             Msg2 = GetMsg(8145)  'You have not selected any options to optimize.
-            Msg1 = "" : j = 0 : i = 64 : Cancel_Renamed = 0
+            Msg1 = "" : j = MB_OK : i = MB_ICONINFORMATION : Cancel_Renamed = 0
             DALNELIOBox(Msg2, Msg1, j, i, Cancel_Renamed, Me.Handle.ToInt32) 'Coded box; shouldn't be translated!
             Exit Sub
         End If
@@ -122,8 +122,8 @@ ErrHandler:
 
         Msg2 = GetMsg(8140) & nScansRemaining & GetMsg(8133)  'You are about to scan the page around  times. Is this OK?
         Msg1 = ""
-        i = 1
-        j = 64
+        i = tagArgs1.MB_OKCANCEL
+        j = MB_ICONINFORMATION
         Cancel_Renamed = 0
         ' A return of 2 leaves before the engine, the document or any scanner setting is changed.
         If DALNELIOBox(Msg2, Msg1, i, j, Cancel_Renamed, Me.Handle.ToInt32) = 2 Then Exit Sub
@@ -141,8 +141,8 @@ ErrHandler:
         If OptDocTag < 1 Then
             Msg2 = GetMsg(8143)  'Can't open the file to store scan data.
             Msg1 = ""
-            j = 0
-            i = 64
+            j = MB_OK
+            i = MB_ICONINFORMATION
             Cancel_Renamed = 0
             DALNELIOBox(Msg2, Msg1, j, i, Cancel_Renamed, Me.Handle.ToInt32) 'Coded box; shouldn't be translated!
             If Not bEngineDone Then SwitchOCREngine((nSaveEngine), True)

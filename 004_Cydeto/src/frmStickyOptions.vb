@@ -921,8 +921,8 @@ ErrHandler:
 			errMsg = GetMsg(8252) 'RenameLimitHead.TXT'WarningMsg_0.TXT
 			Dim errMsgTitle As String = GetMsg(8245)
 
-			Dim errID As Integer = 4
-			Dim help As Integer = 32
+			Dim errID As Integer = MB_YESNO
+			Dim help As Integer = MB_ICONQUESTION
 			Dim DoHelp As Boolean = False
 			Select Case DALNELIOBox(errMsg, errMsgTitle, errID, help, DoHelp, Me.Handle.ToInt32())
 

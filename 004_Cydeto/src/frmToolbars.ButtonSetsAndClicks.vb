@@ -396,8 +396,8 @@ ErrorHandler:
         ' loaded.
         Title = GetMsg(8400) & arrTxtToolbarName(nTBID).Text & GetMsg(8383)
         msg = ""
-        x = 0
-        y = 16
+        x = MB_OK
+        y = MB_ICONERROR
         z = False
 
         DALNELIOBox(Title, msg, x, y, z, Me.Handle.ToInt32)
@@ -431,8 +431,8 @@ ErrorHandler:
         If UCase(sSetName) = GetMsg(8401) Then
             Title = GetMsg(8375)
             msg = ""
-            x = 0
-            y = 64
+            x = MB_OK
+            y = MB_ICONINFORMATION
             z = False
             DALNELIOBox(Title, msg, x, y, z, Me.Handle.ToInt32)
             Exit Sub

@@ -481,8 +481,8 @@ Err_:
             If InStr(arrTxtToolbarName(Z).Text, ";", CompareMethod.Text) > 0 Then
                 Msg = GetMsg(8463)
                 Caption = GetMsg(8440)
-                Icon = 0
-                Buttons = 64
+                Icon = MB_OK
+                Buttons = MB_ICONINFORMATION
 
                 UseWordWrap = False
                 DALNELIOBox(Msg, Caption, Icon, Buttons, UseWordWrap, Me.Handle.ToInt32)

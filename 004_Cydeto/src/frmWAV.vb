@@ -330,8 +330,8 @@ ErrHandler:
         If MMControl1.Length > 0 Then
             DlgTitle = GetMsg(8657)
             DispBuffer = ""
-            MyType = 4
-            MyDefault = 64
+            MyType = MB_YESNO
+            MyDefault = MB_ICONINFORMATION
             Select Case DALNELIOBox(DlgTitle, DispBuffer, MyType, MyDefault, False, Me.Handle.ToInt32())
                 Case MsgBoxResult.No
                     Exit Sub
@@ -362,8 +362,8 @@ ErrHandler:
                 If .Length > gSoundMaxLength * UnitMultiplier Then
                     DlgTitle = GetMsg(8665) & .FileName & GetMsg(8651) & gSoundMaxLength & GetMsg(8650)
                     DispBuffer = ""
-                    MyType = 4
-                    MyDefault = 32
+                    MyType = MB_YESNO
+                    MyDefault = MB_ICONQUESTION
                     Select Case DALNELIOBox(DlgTitle, DispBuffer, MyType, MyDefault, False, Me.Handle.ToInt32())
                         Case MsgBoxResult.No
                             OpenWorkingFile()

@@ -1328,7 +1328,7 @@ HandleError:
 			
 			Message = GetMsg(9182)
 			SourceString = ""
-			IntegerSource = 0
+			IntegerSource = MB_OK
 			msgflg = MsgBoxStyle.Information
 			blnJunk = False
 			DALNELIOBox(Message, SourceString, IntegerSource, msgflg, blnJunk)
