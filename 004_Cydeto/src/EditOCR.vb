@@ -46,7 +46,7 @@ Module EditOCR
         Dim nFlags As Integer
 
         ' The prompt is shown only when the zone is not edited, the warning is on and no edit is
-        ' already running. A result of 7 unchecks the feature and leaves before anything is
+        ' already running. Answering No unchecks the feature and leaves before anything is
         ' changed.
         If ZoneEditor.GetFileZoneEditedFlag(nWorkingDoc) = False Then
             If bZoneEditorWarningDisabled = False And bEditingUnderlyingText = False Then
@@ -54,7 +54,7 @@ Module EditOCR
                 sMsg = GetMsg(1352)
                 nStyle = MB_YESNO
                 nFlags = MB_ICONQUESTION
-                If DALNELIOBox(tMsg, sMsg, nStyle, nFlags, False, 0) = 7 Then
+                If DALNELIOBox(tMsg, sMsg, nStyle, nFlags, False, 0) = IDNO Then
                     StateModule.CheckFeature(ButtonFeature.EditUnderlyingText, False)
                     Exit Sub
                 End If
@@ -368,13 +368,13 @@ ErrHandler:
             nFlags = MB_ICONQUESTION
             'If user hits cancel exit the function right away and do not go to manual read.
             nResult = DALNELIOBox(EditMsg, sMsg, nStyle, nFlags, False, Document(nWorkingDoc).Handle.ToInt32)
-            ' A result of 2 keeps edit mode and checks the feature again. A result of 7 leaves
+            ' Cancel keeps edit mode and checks the feature again. No leaves
             ' without calling SaveChanges; any other result saves.
-            If nResult = 2 Then
+            If nResult = IDCANCEL Then
                 StateModule.CheckFeature(ButtonFeature.EditUnderlyingText, True)
                 Exit Sub
             End If
-            If nResult = 7 Then
+            If nResult = IDNO Then
                 ShowEditOCRTools(False)
                 bEditingUnderlyingText = False
                 EditingUnderlyingTextDocTag = -1

@@ -524,8 +524,8 @@ ErrHandler:
 
             msgRet = DALNELIOBox(myStr, title, image, hlPoint, bSpeak, 0)
 
-            ' A return of 1 is the confirming answer, the same test ApplyChange uses.
-            If msgRet <> 1 Then Exit Sub
+            ' OK is the confirming answer, the same test ApplyChange uses.
+            If msgRet <> tagArgs1.IDOK Then Exit Sub
 
             TrashHFEditorInfo(HFDoc) 'remove all the other stuff....
             HFsModified = True
@@ -1139,9 +1139,9 @@ ErrHandler:
         Dim StandardReturn As Short
 
         StandardReturn = DALNELIOBox(msg, title, image, hlPoint, bSpeak, 0)
-        ' Only the confirming answer, 1, applies the change. Any other answer shows the declined
+        ' Only the confirming answer, OK, applies the change. Any other answer shows the declined
         ' message.
-        ApplyChange = (StandardReturn = 1)
+        ApplyChange = (StandardReturn = tagArgs1.IDOK)
         Dim strMsg As String
         If Not ApplyChange Then strMsg = GetMsg(8787) : UpdateStatusDisplay(strMsg)
     End Function

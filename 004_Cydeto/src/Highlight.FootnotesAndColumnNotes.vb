@@ -233,9 +233,9 @@ errh:
                     Dim checkboxEnabled As Boolean = False
                     ret = DALNELIOBox(caption, msg, button, prompt, checkboxEnabled, 0)
                 End If
-                ' Only a return of 6 goes on to delete; any other answer leaves the note
+                ' Only Yes goes on to delete; any other answer leaves the note
                 ' untouched.
-                If ret <> 6 Then Exit Sub
+                If ret <> IDYES Then Exit Sub
             End If
             ExitImageAnimationModes(ActiveTag)
             CheckNoteStatus(ActiveTag)

@@ -59,9 +59,9 @@ Partial Module Highlight
         End With
         If HighlightCount > 1 Then
             Dim Response As Short = ttsModule.DALNELIOBox(LocaleModule.GetMsg(8802), LocaleModule.GetMsg(8803), MB_YESNO, -1, False, 0)
-            ' Any response other than 6 cancels the removal and returns False with no highlight
+            ' Any response other than Yes cancels the removal and returns False with no highlight
             ' changed.
-            If Response <> 6 Then
+            If Response <> IDYES Then
                 RemoveImageHighlights = False
                 Exit Function
             End If

@@ -189,7 +189,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
         End If
 
         If Document(Index).bZoneEdited Or Highlight.PageHasHiddenNotes(Index) Then
@@ -198,7 +198,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
             ' Cleared only after the user agrees to continue.
             Document(Index).bZoneEdited = False
         End If
@@ -221,7 +221,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
 
         End If
 
@@ -231,7 +231,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
         End If
 
         If Highlight.PageHasLangTags(Index) Then
@@ -240,7 +240,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
         End If
 
         If frmBookmarks.PageHasBookmarks(Index) Then
@@ -249,7 +249,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
         End If
 
         '  Return False if OK
@@ -297,7 +297,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
 
         End If
 
@@ -307,7 +307,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
         End If
 
         If Highlight.PageHasLangTags(Index) Then
@@ -316,7 +316,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
         End If
 
         If frmBookmarks.PageHasBookmarks(Index) Then
@@ -325,7 +325,7 @@ Partial Module OCR
             sIcon = MB_YESNO
             iButtons = MB_ICONQUESTION
             bHelp = False
-            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> 6 Then Exit Function
+            If DALNELIOBox(sPrompt, sMboxTitle, sIcon, iButtons, bHelp, 0) <> IDYES Then Exit Function
         End If
 
         '  Return False if OK

@@ -1043,11 +1043,11 @@ ERR_LABEL:
             msg = GetMsg(msgNum) & Word & GetMsg(2150)
             msgNum = 2155
             msgTitle = GetMsg(msgNum)
-            ' An answer of 6 keeps the word. Any other answer puts it on the skip list so that it
-            ' is not asked again in this build, and an answer of 2 also stops the whole training
+            ' Yes keeps the word. Any other answer puts it on the skip list so that it
+            ' is not asked again in this build, and Cancel also stops the whole training
             ' run.
             answer = DALNELIOBox(msg, msgTitle, tagArgs1.MB_YESNOCANCEL, MB_ICONQUESTION, False, parenthWnd)
-            If answer = 6 Then
+            If answer = IDYES Then
 
                 If gWPAddToSpellDict Then
                     AddWordToDictionaryOnly(Word)
@@ -1056,7 +1056,7 @@ ERR_LABEL:
             Else
                 AddWordToSkipList(Word)
                 WPIsWordCorrect = False
-                If answer = 2 Then
+                If answer = IDCANCEL Then
                     WPBuildInterrupt = True
                 End If
             End If

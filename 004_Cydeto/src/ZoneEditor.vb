@@ -309,7 +309,7 @@ e_Error:
             sngDefaultButton = -1
             bVB6LikeDialog = False
             msgRet = DALNELIOBox(sngMessStr, sngTitleStr, sngButtonType, sngDefaultButton, bVB6LikeDialog, 0)
-            If msgRet = 1 Then 'ok
+            If msgRet = tagArgs1.IDOK Then 'ok
                 Call ZonesInit()
             End If
 
@@ -1481,7 +1481,7 @@ e_Exit:
         sngDefaultButton = -1
         bVB6LikeDialog = False
         msgRet = DALNELIOBox(sngMessStr, sngTitleStr, sngButtonType, sngDefaultButton, bVB6LikeDialog, 0)
-        If msgRet <> 1 Then Exit Sub 'ok
+        If msgRet <> tagArgs1.IDOK Then Exit Sub 'ok
 
         For i = 1 To ZoneCount
             SetModifiedFlagForZone(i)

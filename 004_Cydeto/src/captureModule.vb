@@ -343,11 +343,11 @@ ErrHandler:
             varModule.gSkipCloseWarning = False
             Exit Function
         End If
-        ' Answering 6 goes on to the save prompt below. Any other answer cancels the close.
+        ' Answering Yes goes on to the save prompt below. Any other answer cancels the close.
         If RecognitionPending(DocIndex) And Not bSuspendRecognition Then
             StrMsg = GetMsg(1138)
             resp = DALNELIOBox(StrMsg, "", MB_YESNO, -1, False)
-            If resp = 6 Then
+            If resp = IDYES Then
                 ' do nothing, we let them do a save then
             Else
                 UnloadForm = True
@@ -399,13 +399,13 @@ ErrHandler:
             End If
             Document(DocIndex).CacheHSN(False)
             Select Case resp
-                Case 2 ' Cancel
+                Case IDCANCEL ' Cancel
                     ' On a forced exit, cancel cannot stop the unload, and gAppUnloading stays set
                     ' instead.
                     UnloadForm = Not IsForcedExit()
                     gAppUnloading = IsForcedExit()
                     GoTo ExitUnload
-                Case 6  ' yes
+                Case IDYES  ' yes
                 Case Else
                     GoTo ExitUnload
             End Select
@@ -537,7 +537,7 @@ ErrHandler:
 
         If bDuplexMode Then
             If Not imgCapAct.ADFReady Then
-                If DALNELIOBox(GetMsg(1135), GetMsg(1137), tagArgs1.MB_OKCANCEL, MB_ICONINFORMATION, False) = 2 Then
+                If DALNELIOBox(GetMsg(1135), GetMsg(1137), tagArgs1.MB_OKCANCEL, MB_ICONINFORMATION, False) = IDCANCEL Then
                     ActivePointers()
                     Exit Sub
                 End If

@@ -414,12 +414,11 @@ DoZoneEditorGotoPage:
                     GoTo KeepGoing
                 End If
                 TempString = GetMsg(1469) & PageNumber & GetMsg(1367) & DALNELIOPageNumber & GetMsg(1371) & PageNumber & GetMsg(1365)
-                ' The answer is 2 for Cancel and 6 for Yes.
                 MsgRet = DALNELIOBox(TempString, GetMsg(1426) & PageNumber, tagArgs1.MB_YESNOCANCEL, MB_ICONERROR, False, 0)   '*** 4.12.2021  round 5 bug list #20  #Bug 028655
                 ' Cancel stays on the failed page. Yes removes it and then goes to the fallback
                 ' page. No goes to the fallback page and keeps the failed one.
-                If MsgRet <> 2 Then
-                    If MsgRet = 6 Then
+                If MsgRet <> IDCANCEL Then
+                    If MsgRet = IDYES Then
                         'UPGRADE_WARNING: Couldn't resolve default property of object .CurrentSection.Pages. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         cp = .CurrentSection.Pages
                         cp.Remove(PageNumber)

@@ -229,7 +229,7 @@ PROC_ERR:
                             Else
                                 Msg = System.String.Format(GetMsg(10102), FileName)
                                 MsgRet = DALNELIOBox(Msg, GetMsg(1429), MB_YESNO, MB_ICONQUESTION, False, 0)
-                                If MsgRet = 6 Then
+                                If MsgRet = IDYES Then
                                     On Error Resume Next
                                     .Activate()
                                     On Error GoTo PROC_ERR

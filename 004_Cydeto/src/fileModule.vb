@@ -273,13 +273,13 @@ Bye:
                 s1 = GetMsg(r)
                 r = 1415 'Unload Dictionary
                 s2 = GetMsg(r)
-                ' The third argument is the button set and the fourth the icon, and a return of 6
-                ' means Yes. The same values recur in every prompt below.
+                ' The third argument is the button set and the fourth the icon. The same values
+                ' recur in every prompt below.
                 i = MB_YESNO
                 iLstIndex = MB_ICONQUESTION
                 Response = False
 
-                If DALNELIOBox(s1, s2, i, iLstIndex, Response, 0) = 6 Then
+                If DALNELIOBox(s1, s2, i, iLstIndex, Response, 0) = IDYES Then
                     'yes, unload those windows
                     CloseAllWindows(True)
                     AllowAnotherDoc = True
@@ -583,7 +583,7 @@ Bye:
             Response = False
 
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -607,7 +607,7 @@ Bye:
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -631,7 +631,7 @@ Bye:
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
 
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -654,7 +654,7 @@ Bye:
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -678,7 +678,7 @@ Bye:
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -715,7 +715,7 @@ Bye:
             iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -745,7 +745,7 @@ Bye:
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -773,7 +773,7 @@ Bye:
             Response = False
 
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -800,7 +800,7 @@ Bye:
             iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -829,7 +829,7 @@ Bye:
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
         End If
@@ -864,7 +864,7 @@ Bye:
             iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Return True
             End If
         End If
@@ -888,7 +888,7 @@ Bye:
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Return True
             End If
         End If
@@ -921,7 +921,7 @@ Bye:
             iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Return True
             End If
         End If
@@ -942,7 +942,7 @@ Bye:
             iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Return True
             End If
         End If
@@ -963,7 +963,7 @@ Bye:
             iLstIndex = MB_ICONQUESTION
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Return True
             End If
         End If
@@ -997,7 +997,7 @@ Bye:
             Response = False
             resp = DALNELIOBox(s1, s2, i, iLstIndex, Response, 0)
 
-            If resp <> 6 Then
+            If resp <> IDYES Then
                 Exit Function
             End If
 

@@ -33,8 +33,8 @@ LocalError:
         Dim sPath As String
 
         If Me.CompletedJobsExist Then
-            ' A result of 7 leaves the completed path unchanged.
-            If DALNELIOBox(GetMsg(1916), GetMsg(1911), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
+            ' Answering No leaves the completed path unchanged.
+            If DALNELIOBox(GetMsg(1916), GetMsg(1911), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = IDNO Then
                 Exit Sub
             End If
         End If
@@ -70,12 +70,12 @@ LocalError:
         ' A current job takes precedence, so the pending-jobs warning is shown only when no
         ' current job is found.
         If CurrentJobExists() Then
-            If DALNELIOBox(GetMsg(1918), GetMsg(1912), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
+            If DALNELIOBox(GetMsg(1918), GetMsg(1912), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = IDNO Then
                 Exit Sub
             End If
         Else
             If PendingJobsExist() Then
-                If DALNELIOBox(GetMsg(1917), GetMsg(1912), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
+                If DALNELIOBox(GetMsg(1917), GetMsg(1912), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = IDNO Then
                     Exit Sub
                 End If
             End If
@@ -121,7 +121,7 @@ LocalError:
         ' Option Compare Text makes this comparison case-insensitive, so "C:\Audio\" and
         ' "c:\audio\" count as unchanged and skip the prompt.
         If sPendingPath <> lblPendingPath.Text Or sCompletedPath <> lblCompletedPath.Text Then
-            If DALNELIOBox(GetMsg(1908), GetMsg(1023), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
+            If DALNELIOBox(GetMsg(1908), GetMsg(1023), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = IDNO Then
                 Exit Sub
             End If
         End If

@@ -130,17 +130,17 @@ Public Class frmButtonSetName
                 If boolToWrite And blnFileExists Then
                     strMsg2 = GetMsg(2074) & cbxNames.Text & "'?"
                     strMsg1 = GetMsg(10166)
-                    ' A result of 7 keeps the dialog open instead of overwriting.
+                    ' Answering No keeps the dialog open instead of overwriting.
                     If DALNELIOBox(strMsg2, strMsg1, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32()) =
-                        7 Then
+                        IDNO Then
                         SwitchToCombo()
                         Return
                     End If
                 End If
 
-                ' AndAlso shows this prompt only in load mode. A result of 2 keeps the dialog
+                ' AndAlso shows this prompt only in load mode. Cancel keeps the dialog
                 ' open.
-                Dim boolNoToDelete As Boolean = (Not boolToWrite) AndAlso DALNELIOBox(String.Format(GetMsg(10357), cbxNames.Text), "NADANADA", tagArgs1.MB_OKCANCEL, -1, False, 0) = 2
+                Dim boolNoToDelete As Boolean = (Not boolToWrite) AndAlso DALNELIOBox(String.Format(GetMsg(10357), cbxNames.Text), "NADANADA", tagArgs1.MB_OKCANCEL, -1, False, 0) = IDCANCEL
                 If boolNoToDelete Then
                     SwitchToCombo()
                 Else

@@ -323,10 +323,9 @@ ErrHandler:
                 nStringID = 10177   'warning message here
                 szPrompt = GetMsg(nStringID)
                 szTitle = ""
-                ' DALNELIOBox returns 1 for OK.
                 iMessage = tagArgs1.MB_OKCANCEL
                 IconType = MB_ICONEXCLAMATION
-                If DALNELIOBox(szPrompt, szTitle, iMessage, IconType, False, Me.Handle.ToInt32) <> 1 Then ' if cancel, return functioon is false
+                If DALNELIOBox(szPrompt, szTitle, iMessage, IconType, False, Me.Handle.ToInt32) <> tagArgs1.IDOK Then ' if cancel, return functioon is false
                     Exit Function
                 End If
             ElseIf chkNoCopy.CheckState <> chkNoCopyStartValue Then
@@ -335,7 +334,7 @@ ErrHandler:
                 szPrompt = ""
                 iMessage = tagArgs1.MB_OKCANCEL
                 IconType = MB_ICONEXCLAMATION
-                If DALNELIOBox(szTitle, szPrompt, iMessage, IconType, False, Me.Handle.ToInt32) <> 1 Then ' if cancel, return functioon is false
+                If DALNELIOBox(szTitle, szPrompt, iMessage, IconType, False, Me.Handle.ToInt32) <> tagArgs1.IDOK Then ' if cancel, return functioon is false
                     Exit Function
                 End If
             ElseIf chkNoPrint.CheckState <> chkNoPrintStartValue Then
@@ -344,7 +343,7 @@ ErrHandler:
                 szTitle = ""
                 iMessage = tagArgs1.MB_OKCANCEL
                 IconType = MB_ICONEXCLAMATION
-                If DALNELIOBox(szPrompt, szTitle, iMessage, IconType, False, Me.Handle.ToInt32) <> 1 Then ' if cancel, return functioon is false
+                If DALNELIOBox(szPrompt, szTitle, iMessage, IconType, False, Me.Handle.ToInt32) <> tagArgs1.IDOK Then ' if cancel, return functioon is false
                     Exit Function
                 End If
             End If
@@ -905,15 +904,15 @@ ErrHandler:
             msg = GetMsg(nMsgNum)
             nMsgNum = 1023 ' ok
             caption = GetMsg(nMsgNum)
-            ' DALNELIOBox returns 7 for No, and only that result keeps the dialog open without
-            ' saving. Any other answer continues to the save.
+            ' Only No keeps the dialog open without saving. Any other answer continues to the
+            ' save.
             Dim Style As Integer = MB_YESNO
             Dim IconType As Integer = MB_ICONQUESTION
             Dim holdFormForFocus As Boolean = False ' we want to actually show the form here
             Dim nUserChoice As Integer = DALNELIOBox(msg, caption, Style, IconType, holdFormForFocus, Me.Handle.ToInt32)
             ' DALNELIOBox returns 7 for "No"
             Select Case nUserChoice
-                Case 7
+                Case IDNO
                     Exit Sub
             End Select
         End If

@@ -870,13 +870,13 @@ Public Class frmEditViewAssignment
             If count > 0 Then
                 retDlg = ttsModule.DALNELIOBox(LocaleModule.GetMsg(9812), "", tagArgs1.MB_OKCANCEL, MB_ICONQUESTION, False, 0)
             Else
-                retDlg = 1
+                retDlg = tagArgs1.IDOK
             End If
         End If
 
-        ' In the active mode only a confirm result of 1 proceeds. In the future mode removal
+        ' In the active mode only a confirm result of OK proceeds. In the future mode removal
         ' always proceeds. In the old mode retDlg stays 0, so nothing is removed.
-        If retDlg = 1 Or Me.taskType = 1 Then
+        If retDlg = tagArgs1.IDOK Or Me.taskType = 1 Then
             ' The selection is walked from its last entry back so the entries still to visit are
             ' not shifted by each removal.
             For i = Me.DGVStudentInfo.SelectedRows.Count - 1 To 0 Step -1

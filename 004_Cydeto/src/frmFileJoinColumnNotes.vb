@@ -74,8 +74,8 @@ Public Class frmFileJoinColumnNotes
             intStyle = MB_YESNO
             boolHelp = False
 
-            ' Only a return of 7 stops the join; any other answer goes ahead.
-            If (DALNELIOBox(strMsg, strTitle, intStyle, MB_ICONQUESTION, boolHelp, Me.Handle.ToInt32)) = 7 Then
+            ' Only No stops the join; any other answer goes ahead.
+            If (DALNELIOBox(strMsg, strTitle, intStyle, MB_ICONQUESTION, boolHelp, Me.Handle.ToInt32)) = IDNO Then
                 Exit Sub
             End If
         End If

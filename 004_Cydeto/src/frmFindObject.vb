@@ -659,7 +659,7 @@ WayBack:
         'Confirm cancel if necessary
         System.Windows.Forms.Application.DoEvents()
         If SearchReplaceInterrupted = 1 Then
-            If DALNELIOBox(GetMsg(4705), "", MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 6 Then
+            If DALNELIOBox(GetMsg(4705), "", MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = IDYES Then
                 SearchReplaceInterrupted = 2
             Else
                 SearchReplaceInterrupted = 0

@@ -177,7 +177,7 @@ PageManager1_Error:
                         answer = DALNELIOBox(GetMsg(2402), GetMsg(1137), tagArgs1.MB_OKCANCEL, MB_ICONINFORMATION, False, 0)
                     End If
 
-                    If answer = 2 Then
+                    If answer = IDCANCEL Then
                         bADFUsed = False
                         gUseADFDouble = False
                         gDoubleSidedPassNumber = 1
@@ -619,7 +619,7 @@ tmrMarathonMode_Error:
 
                     If GetImageControlVisible(Document(tag).ImageControl) Then
                         tmp = DALNELIOBox(GetMsg(5836), Nothing, MB_YESNO, MB_ICONQUESTION, False, 0)
-                        If tmp = 6 Then ans = True
+                        If tmp = IDYES Then ans = True
                     End If
                 End If
             End If

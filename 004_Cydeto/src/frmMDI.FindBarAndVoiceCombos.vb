@@ -744,9 +744,9 @@ ErrorHandler: ' Then ignore
                 Dim nResponse As Short
                 ' confirm that we want to replace it.
                 nResponse = ttsModule.DALNELIOBox(LocaleModule.GetMsg(5731), "", tagArgs1.MB_OKCANCEL, -1, False, 0)
-                ' A response of 1 confirms replacing the draft and marks the document dirty. Any
+                ' OK confirms replacing the draft and marks the document dirty. Any
                 ' other response cancels.
-                If nResponse = 1 Then
+                If nResponse = tagArgs1.IDOK Then
                     Document(nDocTag).MarkDirty()
                 Else
                     Exit Function
@@ -790,8 +790,8 @@ ErrorHandler: ' Then ignore
         ElseIf Document(ActiveDocumentTag()).DraftPresent() Then
             ' we have a draft present. Confirm that we want to replace it.
             msg = LocaleModule.GetMsg(5731)
-            ' Any response other than 1 cancels before the template opens.
-            If ttsModule.DALNELIOBox(msg, "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> 1 Then
+            ' Any response other than OK cancels before the template opens.
+            If ttsModule.DALNELIOBox(msg, "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> tagArgs1.IDOK Then
                 Exit Sub
             End If
         End If

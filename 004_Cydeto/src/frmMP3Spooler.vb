@@ -68,8 +68,8 @@ Friend Class frmMP3Spooler
         bSilent = False
         nReturn = ttsModule.DALNELIOBox(sMsg, sTitle, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
-        ' Only a return of 7 cancels. Any other value goes ahead.
-        If nReturn = 7 Then Exit Sub
+        ' Only No cancels. Any other value goes ahead.
+        If nReturn = IDNO Then Exit Sub
 
         WaitPointers()
         ' Removes the whole completed control file. The display is refreshed only when the delete
@@ -112,7 +112,7 @@ EventErr:
         nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
         ' Returning here leaves all four row buttons disabled until a row is clicked again. It
         ' also skips WaitPointers, so no ActivePointers is needed.
-        If nReturn = 7 Then Exit Sub
+        If nReturn = IDNO Then Exit Sub
 
         WaitPointers()
         'Format item to be deleted correctly
@@ -165,7 +165,7 @@ EventErr:
         nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
         ' Returning here leaves the row buttons disabled until a row is clicked again.
-        If nReturn = 7 Then Exit Sub
+        If nReturn = IDNO Then Exit Sub
         WaitPointers()
 
         'convert the pending disk file into an array of file names
@@ -270,7 +270,7 @@ EventErr:
         nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
         ' Returning here leaves the row buttons disabled until a row is clicked again.
-        If nReturn = 7 Then Exit Sub
+        If nReturn = IDNO Then Exit Sub
         WaitPointers()
 
         'Convert the pending disk file into an array of file names
@@ -317,7 +317,7 @@ EventErr:
         nReturn = ttsModule.DALNELIOBox(sTitle, sMsg, nFlags, MB_ICONQUESTION, bSilent, Me.Handle.ToInt32)
 
         ' Returning here leaves the row buttons disabled until a row is clicked again.
-        If nReturn = 7 Then Exit Sub
+        If nReturn = IDNO Then Exit Sub
         WaitPointers()
 
         'Convert the pending disk file into an array of file names

@@ -81,8 +81,8 @@ Partial Friend Class frmOptions
     End Sub
 
     Private Sub _resetAllKeyMappingsButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _resetAllKeyMappingButton.Click
-        ' Only result 6 resets everything; any other answer leaves every setting as it was.
-        If DALNELIOBox(GetMsg(10696), String.Empty, MB_YESNO, MB_ICONEXCLAMATION, False, 0) = 6 Then
+        ' Only Yes resets everything; any other answer leaves every setting as it was.
+        If DALNELIOBox(GetMsg(10696), String.Empty, MB_YESNO, MB_ICONEXCLAMATION, False, 0) = IDYES Then
             For Each setting As modHotKeyConfiguration.HotKeySetting In _keyMappingSettings
                 setting.ResetToDefault()
             Next

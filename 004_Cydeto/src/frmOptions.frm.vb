@@ -435,12 +435,12 @@ eTrap:
 		
 		'Check for Same Text and Background Color
 		If bTextTabInitDone Then
-			' This check only runs once the text tab has been initialized. Answering 2 at the
+			' This check only runs once the text tab has been initialized. Answering Cancel at the
 			' prompt returns before WaitOptionsPointers and before any tab flag is cleared, so
 			' nothing is saved and a later Apply checks the same changes again.
 			If (tempTextColor = tempBackColor) Then
                 Response = DALNELIOBox(GetMsg(7267) & GetMsg(7283), "", tagArgs1.MB_OKCANCEL, MB_ICONEXCLAMATION, False, Me.Handle.ToInt32())
-                If Response = 2 Then
+                If Response = IDCANCEL Then
                     optionsSaveDeclined = True
                     Exit Sub
                 End If

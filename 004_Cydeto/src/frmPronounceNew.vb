@@ -103,14 +103,14 @@ Friend Class frmPronounceNew
 		If Len(txtPron.Text) > 0 Then
 			strPronounce = txtPron.Text
 		Else
-			' A blank pronunciation is stored as one space and needs confirmation; a reply of 7
+			' A blank pronunciation is stored as one space and needs confirmation; answering No
 			' cancels the save.
 			strPronounce = " "
 		End If
 		If Len(Trim(strPronounce)) <= 0 Then
 			Dim intAnswer As Short
 			intAnswer = DALNELIOBox(GetMsg(7770), GetMsg(7769), MB_YESNO, MB_ICONINFORMATION, False, Me.Handle.ToInt32)
-			If intAnswer = 7 Then
+			If intAnswer = IDNO Then
 				Exit Sub
 			End If
 		End If

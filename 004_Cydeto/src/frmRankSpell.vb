@@ -98,7 +98,7 @@ Private Sub SetReplace()
 	If lvMisspellings.SelectedItems.Count = 0 Then Exit Sub
 	
     ' An empty replacement is not stored as a correction. The word is reset to do nothing, and
-    ' only a dialog result of 7 also clears its Action and Change To columns.
+    ' only a dialog answer of No also clears its Action and Change To columns.
     If Len(TextReplace.Text) = 0 Then
         strCurrentItem = lvMisspellings.SelectedItems(0).Text
         
@@ -112,7 +112,7 @@ Private Sub SetReplace()
         bCentered = False
         lRetValue = DALNELIOBox(strMsgString, sTitle, lType, lButtons, bCentered, 0)
         
-        If lRetValue = 7 Then
+        If lRetValue = IDNO Then
             lvMisspellings.SelectedItems(0).SubItems(2).Text = ""
             lvMisspellings.SelectedItems(0).SubItems(3).Text = ""
         End If

@@ -125,8 +125,8 @@ ErrHandler:
         i = tagArgs1.MB_OKCANCEL
         j = MB_ICONINFORMATION
         Cancel_Renamed = 0
-        ' A return of 2 leaves before the engine, the document or any scanner setting is changed.
-        If DALNELIOBox(Msg2, Msg1, i, j, Cancel_Renamed, Me.Handle.ToInt32) = 2 Then Exit Sub
+        ' Cancel leaves before the engine, the document or any scanner setting is changed.
+        If DALNELIOBox(Msg2, Msg1, i, j, Cancel_Renamed, Me.Handle.ToInt32) = IDCANCEL Then Exit Sub
 
         If Not bEngineDone Then
             If ExperVisionIsAvailable() Then

@@ -668,8 +668,8 @@ Public Class frmTeacherAssignmentList
     msg = LocaleModule.GetMsg(&H25FCS)
     nsignal = ttsModule.DALNELIOBox(msg, "", tagArgs1.MB_OKCANCEL, MB_ICONEXCLAMATION, False, 0)
 
-    ' Only a return of 1 from the prompt goes on to delete.
-    If nsignal = 1 Then
+    ' Only OK at the prompt goes on to delete.
+    If nsignal = tagArgs1.IDOK Then
       If currentPage = 0 Then
         aInfoList = New List(Of String)
         selectedOldItem = Nothing

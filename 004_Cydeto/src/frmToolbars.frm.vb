@@ -162,8 +162,8 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         strMessage0 = String.Format(GetMsg(10121), arrTxtToolbarName(nIndex).Text)
         strMessage1 = String.Format(GetMsg(10122), arrTxtToolbarName(nIndex).Text)
-        ' A result of 7 cancels the clear and leaves the toolbar unchanged.
-        If DALNELIOBox(strMessage0, strMessage1, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then Exit Sub
+        ' Answering No cancels the clear and leaves the toolbar unchanged.
+        If DALNELIOBox(strMessage0, strMessage1, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = IDNO Then Exit Sub
 
         ChangePointers(Cursors.WaitCursor)
 
@@ -206,8 +206,8 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         strMessage0 = String.Format(GetMsg(10120), arrTxtToolbarName(nIndex).Text)
         strMessage1 = String.Format(GetMsg(10123), arrTxtToolbarName(nIndex).Text)
-        ' A result of 7 keeps the current buttons.
-        If DALNELIOBox(strMessage0, strMessage1, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then Exit Sub
+        ' Answering No keeps the current buttons.
+        If DALNELIOBox(strMessage0, strMessage1, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = IDNO Then Exit Sub
 
         ChangePointers(Cursors.WaitCursor)
         ClearSelectedButton()
@@ -457,8 +457,8 @@ ErrorHandler:
         End If
         strMessage0 = String.Format(GetMsg(10108), comboView.Text)
         strMessage1 = String.Format(GetMsg(10109), comboView.Text)
-        ' A result of 7 leaves the current set in place.
-        If DALNELIOBox(strMessage0, strMessage1, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = 7 Then
+        ' Answering No leaves the current set in place.
+        If DALNELIOBox(strMessage0, strMessage1, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32) = IDNO Then
             ' On refusal the previous choice is put back with the flag set, so the revert does not
             ' prompt again.
             bInitializingView = True

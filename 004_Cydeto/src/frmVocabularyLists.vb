@@ -155,7 +155,7 @@ ErrorHandler:
 				fCopy = True
 			Else
                 Dim response As Short = DALNELIOBox(GetMsg(8583) & nameFromPath(fName) & GetMsg(8560), GetMsg(8580), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32)
-                If response = 7 Or response = 2 Then
+                If response = IDNO Or response = IDCANCEL Then
                     'no or cancel
                     fCopy = False
                 Else
@@ -556,7 +556,7 @@ errHandler:
                 ' We have selected an item for which we can delete.
 
                 response = DALNELIOBox(GetMsg(8561) & uiVocabularyLists(idx).strName & """?", GetMsg(8579), MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32)
-                If response = 7 Or response = 2 Then
+                If response = IDNO Or response = IDCANCEL Then
                     'no or cancel
                     Exit Sub
                 End If

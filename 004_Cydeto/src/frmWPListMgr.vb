@@ -185,9 +185,9 @@ L0:
         Dim ret As Short
         Dim success As Boolean
         ret = DALNELIOBox(warnStr1, warnStr2, MB_YESNO, MB_ICONQUESTION, False, Me.Handle.ToInt32)
-        ' A return of 7 or 2 abandons the load before any state is touched, and the dialog stays
+        ' No or Cancel abandons the load before any state is touched, and the dialog stays
         ' as it was.
-        If ret = 7 Or ret = 2 Then
+        If ret = IDNO Or ret = IDCANCEL Then
             Exit Sub
         End If
         ' Loading a file replaces the whole word list, so pending deletions from the old list are

@@ -266,8 +266,8 @@ Friend Class frmZoneProps
         ElseIf chkOverride.Checked Then ' Override
             If Len(tbAltText.Text) = 0 Then
                 Dim sMsg As String = GetMsg(8773)
-                ' Only a return value of 1 continues with empty replacement text.
-                If DALNELIOBox(sMsg, "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> 1 Then Return False
+                ' Only OK continues with empty replacement text.
+                If DALNELIOBox(sMsg, "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> tagArgs1.IDOK Then Return False
             End If
             ZoneTypeChange(ZoneSelect, Z_OVERRIDE)
             ZoneTextChange(zNum, tbAltText.Text)

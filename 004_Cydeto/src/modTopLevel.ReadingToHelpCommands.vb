@@ -383,7 +383,7 @@ Partial Module modTopLevel
     Public Sub DoFromOutline()
         Dim doc As frmChildDoc = ActiveDoc()
         If doc Is Nothing OrElse Not doc.showingOutline Then Exit Sub
-        If doc.DraftPresent() AndAlso DALNELIOBox(GetMsg(5731), "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> 1 Then Exit Sub
+        If doc.DraftPresent() AndAlso DALNELIOBox(GetMsg(5731), "", tagArgs1.MB_OKCANCEL, -1, False, 0) <> tagArgs1.IDOK Then Exit Sub
         Dim outlineText As String = doc.TextBox3.Text
         doc.HideOutline()
         doc.TextBox1.Text = outlineText

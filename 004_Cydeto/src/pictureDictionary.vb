@@ -594,7 +594,7 @@ L0:
             logUserEvent(LogCode.PictureDictionary.SearchFailed, strWord, "")
             If nPictDicts = 0 Then
                 result = DALNELIOBox(LocaleModule.GetMsg(8990), "", MB_YESNO, MB_ICONQUESTION, False, 0)
-                If result = 6 Then
+                If result = IDYES Then
                     frmPictureDictionaries.ShowDialog()
                 End If
             Else

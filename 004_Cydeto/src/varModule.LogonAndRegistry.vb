@@ -343,14 +343,14 @@ errorHandler:
             Return False
         End If
 
-        ' A 25-character name becomes its first 20 characters, trimmed. A reply of 7 refuses this,
+        ' A 25-character name becomes its first 20 characters, trimmed. Answering No refuses this,
         ' and any other reply accepts the shorter name.
         If Len(NewUserName) > 20 Then
             tempname = Trim(Left(NewUserName, 20))
             msg = GetMsg(9281) & CStr(20) & GetMsg(9262)
             msg = msg & GetMsg(9283) & tempname & "'?"
             Reply = DALNELIOBox(msg, GetMsg(9285), MB_YESNO, MB_ICONQUESTION, False, 0)
-            If Reply = 7 Then
+            If Reply = IDNO Then
                 Return False
             Else
                 NewUserName = tempname
@@ -359,12 +359,12 @@ errorHandler:
         End If
         If gTraditionalPaths Then
             msg = GetMsg(9289) & NewUserName & GetMsg(9264)
-            ' Only a reply of 6 counts as agreement to create the user.
-            Return (DALNELIOBox(msg, GetMsg(9284), MB_YESNO, MB_ICONQUESTION, False, 0) = 6)
+            ' Only Yes counts as agreement to create the user.
+            Return (DALNELIOBox(msg, GetMsg(9284), MB_YESNO, MB_ICONQUESTION, False, 0) = IDYES)
         Else
             Assert(NewUserName <> gWindowsUserName, "AskIfAddNewUser: adding Windows user name")
             msg = String.Format(GetMsg(10211), NewUserName, Environment.NewLine, gDocParentPath, Environment.NewLine, gWindowsUserName, Environment.NewLine)
-            Return (DALNELIOBox(msg, GetMsg(9284), MB_YESNO, MB_ICONQUESTION, False, 0) = 6)
+            Return (DALNELIOBox(msg, GetMsg(9284), MB_YESNO, MB_ICONQUESTION, False, 0) = IDYES)
         End If
     End Function
     Public Function GetWindowsUserName() As String

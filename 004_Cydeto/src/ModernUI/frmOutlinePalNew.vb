@@ -745,9 +745,9 @@ Partial Public Class frmOutlinePalNew
                     'Issue 1842 - changing msg from delete to collapse
                     dr = DALNELIOBox(LocaleModule.GetMsg(7503), LocaleModule.GetMsg(7512), MB_YESNO, MB_ICONQUESTION, False, 0) ' "WARNING.  All child notes and topics will also be collapsed.  Are you sure?"
 
-                    ' Only a return of 6 from the message box counts as confirmation; any other
+                    ' Only Yes from the message box counts as confirmation; any other
                     ' value cancels the delete.
-                    If dr = 6 Then
+                    If dr = IDYES Then
                         ret = True
                     Else
                         ret = False
