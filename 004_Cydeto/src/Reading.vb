@@ -454,8 +454,8 @@ Module Reading
     Public Sub ReadingMouseUp(ByVal Button As Short, ByVal SelLength As Integer)
         If Not mouseDownPending Then Exit Sub
         mouseDownPending = False
-        If Button = 2 Then RightButtonPopUp() ' the right button's menu
-        If Button <> 1 Or gInHighlightMode Then Exit Sub
+        If Button = vbOldSchoolRightButton Then RightButtonPopUp() ' the right button's menu
+        If Button <> vbOldSchoolLeftButton Or gInHighlightMode Then Exit Sub
         If readingAtMouseDown Or gInstantReading Then
             readingAtMouseDown = False
             StartReading(False)

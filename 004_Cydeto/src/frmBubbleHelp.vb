@@ -1557,7 +1557,7 @@ Partial Friend Class frmBubbleHelp
 			Exit Sub
 		End If
 
-		If KeyCode <> 18 And (Shift And 4) > 0 And bblNote.questFlag = 5 Then
+		If KeyCode <> 18 And (Shift And vbOldSchoolAltMask) > 0 And bblNote.questFlag = 5 Then
 			'  If this is a match question, check for ALT-key combos for lhs and rhs Objects
 			currChar = Asc(LCase(Chr(KeyCode)))
 			' Alt+letter first looks for a left caption with that accelerator; the right column is

@@ -526,8 +526,8 @@ ErrorHandler:
     Private Sub EditOCRTextBox_MouseUpEvent(ByVal eventSender As Object, ByVal eventArgs As AxATX45Lib._DATX45Events_MouseUpEvent) Handles EditOCRTextBox.MouseUpEvent
         On Error GoTo CodeError
 
-        ' Only button value 1 is passed on.
-        If eventArgs.button = 1 Then
+        ' Only the left button is passed on.
+        If eventArgs.button = vbOldSchoolLeftButton Then
             Handle_EditOCRTextBox_MouseUp(False)
         End If
 

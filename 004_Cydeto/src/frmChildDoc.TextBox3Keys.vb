@@ -263,7 +263,7 @@ Implements ModernUI.IChildDocument
             ' Shift+Right collapses to the selection end and tests the next two characters. If
             ' extending would cross into the next topic or note, the key is dropped. Either way
             ' the original selection is restored afterwards.
-            If eventArgs.keyCode = Keys.Right And eventArgs.shift = 1 Then
+            If eventArgs.keyCode = Keys.Right And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                 SL = tb3.SelLength
                 SS = tb3.SelStart
                 tb3.SelLength = 0
@@ -279,7 +279,7 @@ Implements ModernUI.IChildDocument
             End If
             ' Shift+Down from the topic's last paragraph is clamped to the end of that paragraph.
             ' Otherwise the selection is put back and the key proceeds.
-            If eventArgs.keyCode = Keys.Down And eventArgs.shift = 1 Then
+            If eventArgs.keyCode = Keys.Down And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                 SS = tb3.SelStart
                 SL = tb3.SelLength
                 tb3.SelLength = 0
@@ -298,7 +298,7 @@ Implements ModernUI.IChildDocument
             End If
             ' Shift+Up on the topic's first paragraph is replaced by a selection that runs from
             ' the prefix end to the old selection end, so the selection stops at the topic start.
-            If eventArgs.keyCode = Keys.Up And eventArgs.shift = 1 Then
+            If eventArgs.keyCode = Keys.Up And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                 If tb3.CurPar = node.ParNumber Then
                     SL = tb3.SelLength
                     tb3.SelLength = 0
@@ -318,7 +318,7 @@ Implements ModernUI.IChildDocument
             ' example, a caret at y 1200 with a height of 3000 tests y 4200. If that point is past
             ' the topic's last paragraph, the selection is clamped to the end of that paragraph.
             ' XYToCur returns the paragraph in py here.
-            If eventArgs.keyCode = Keys.PageDown And eventArgs.shift = 1 Then
+            If eventArgs.keyCode = Keys.PageDown And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                 tb3.CurToXY(tb3.CurPar, tb3.CurChar, x, y)
                 py1 = y + tb3.Height
                 tb3.XYToCur(x, py1, py, pch)
@@ -332,7 +332,7 @@ Implements ModernUI.IChildDocument
             ' Shift+PageUp tests one box height higher, never above 0. If that point is above the
             ' topic's first paragraph, the selection is pinned to the prefix end. The paragraph
             ' comes back in px1.
-            If eventArgs.keyCode = Keys.PageUp And eventArgs.shift = 1 Then
+            If eventArgs.keyCode = Keys.PageUp And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                 tb3.CurToXY(tb3.CurPar, tb3.CurChar, px, py)
                 If py > tb3.Height Then
                     py1 = py - tb3.Height
@@ -367,7 +367,7 @@ Implements ModernUI.IChildDocument
                         End If
                     End If
                 End If
-                If eventArgs.keyCode = Keys.Right And eventArgs.shift = 1 Then
+                If eventArgs.keyCode = Keys.Right And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                     SL = tb3.SelLength
                     SS = tb3.SelStart
                     tb3.SelLength = 0
@@ -381,7 +381,7 @@ Implements ModernUI.IChildDocument
                     tb3.SelStart = SS
                     tb3.SelLength = SL
                 End If
-                If eventArgs.keyCode = Keys.Down And eventArgs.shift = 1 Then
+                If eventArgs.keyCode = Keys.Down And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                     SS = tb3.SelStart
                     SL = tb3.SelLength
                     tb3.SelLength = 0
@@ -398,7 +398,7 @@ Implements ModernUI.IChildDocument
                         tb3.SelLength = SL
                     End If
                 End If
-                If eventArgs.keyCode = Keys.Up And eventArgs.shift = 1 Then
+                If eventArgs.keyCode = Keys.Up And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                     If tb3.CurPar = node.Note.ParNumber Then
                         SL = tb3.SelLength
                         tb3.SelLength = 0
@@ -414,7 +414,7 @@ Implements ModernUI.IChildDocument
                 End If
                 Dim x As Integer, y As Integer, py As Integer, px As Integer
                 Dim py1 As Integer, px1 As Integer, pch As Integer
-                If eventArgs.keyCode = Keys.PageDown And eventArgs.shift = 1 Then
+                If eventArgs.keyCode = Keys.PageDown And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                     tb3.CurToXY(tb3.CurPar, tb3.CurChar, x, y)
                     py1 = y + tb3.Height
                     tb3.XYToCur(x, py1, py, pch)
@@ -425,7 +425,7 @@ Implements ModernUI.IChildDocument
                         tb3.SelToChar = 30000
                     End If
                 End If
-                If eventArgs.keyCode = Keys.PageUp And eventArgs.shift = 1 Then
+                If eventArgs.keyCode = Keys.PageUp And eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                     tb3.CurToXY(tb3.CurPar, tb3.CurChar, px, py)
                     If py > tb3.Height Then
                         py1 = py - tb3.Height
@@ -490,7 +490,7 @@ Implements ModernUI.IChildDocument
                 gCheckCursorinOutline = True
                 ' Shift must equal exactly 1 here and in the guards above. Any other modifier
                 ' combination skips them.
-                If eventArgs.shift = 1 Then
+                If eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                     gShiftDown = True
                     gOutlinePrevPar = tb3.CurPar
                     gOutlinePrevChar = tb3.CurChar
@@ -500,7 +500,7 @@ Implements ModernUI.IChildDocument
             Case Keys.Left, Keys.Right
                 gCheckCursorinOutline = True
                 SL = tb3.SelLength
-                If eventArgs.shift = 1 Then
+                If eventArgs.shift = varModule.vbOldSchoolShiftMask Then
                     gShiftDown = True
                     gOutlinePrevPar = tb3.CurPar
                     gOutlinePrevChar = tb3.CurChar

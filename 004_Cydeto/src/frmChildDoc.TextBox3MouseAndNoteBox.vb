@@ -452,7 +452,7 @@ Partial Friend Class frmChildDoc
             ' restored afterwards.
             Me.noteTextBox.WriteProtect = ATX45Lib.enumWriteProtect.ATX_REMOVE_SELECTION_BREAKS_WRITE_PROTECT
 
-            If eventArgs.shift = 1 And eventArgs.keyCode = vbKeyTab Then 'on shift-tab go to the previous cell.
+            If eventArgs.shift = vbOldSchoolShiftMask And eventArgs.keyCode = vbKeyTab Then 'on shift-tab go to the previous cell.
                 ' Clearing keyCode as well as shift keeps the forward Tab branch below from also
                 ' running on the same key.
                 eventArgs.shift = 0
