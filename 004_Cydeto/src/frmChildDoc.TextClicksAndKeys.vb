@@ -308,9 +308,8 @@ ErrHnd:
                 If OnlineRefLink(OnlineLinkNum) <> "" Then
                     If OnlineRefIsExternal(OnlineLinkNum) Then
                         Dim shellReturn As Int32
-                        ' A value of 1 asks Windows to show the opened target normally. History is
-                        ' added and the page is read only after the launch succeeds.
-                        shellReturn = ShellExecute(0, "", OnlineRefLink(OnlineLinkNum), "", "", 1)
+                        ' History is added and the page is read only after the launch succeeds.
+                        shellReturn = ShellExecute(0, "", OnlineRefLink(OnlineLinkNum), "", "", AppWinStyle.NormalFocus)
                         If shellReturn <= 32 Then '32 or less indicates an error.
                             Dim strMsg As String
                             strMsg = GetMsg(1249)
