@@ -2099,9 +2099,9 @@ ErrorHandler:
             .SynonymDatabase = GetSynonymFileForLang(nLangID)
         End With
 
-        ' Both sides reset to English (9) before the code ranges are mapped.
-        gDictLanguageFrom = 9 'English
-        gDictLanguageTo = 9
+        ' Both sides reset to English before the code ranges are mapped.
+        gDictLanguageFrom = LANG_ENGLISH
+        gDictLanguageTo = LANG_ENGLISH
         boolFromLang = False
         langCode = -1
 
@@ -2133,7 +2133,7 @@ ErrorHandler:
                 gDictLanguageTo = LANG_DUTCH
             Case 52
                 gDictLanguageFrom = LANG_DUTCH
-                gDictLanguageTo = 9
+                gDictLanguageTo = LANG_ENGLISH
             Case 53
                 gDictLanguageFrom = LANG_DUTCH
                 gDictLanguageTo = LANG_FRENCH
@@ -2141,7 +2141,7 @@ ErrorHandler:
                 gDictLanguageFrom = LANG_DUTCH
                 gDictLanguageTo = LANG_GERMAN
             Case 55
-                gDictLanguageFrom = 9
+                gDictLanguageFrom = LANG_ENGLISH
                 gDictLanguageTo = LANG_DUTCH
             Case 56
                 gDictLanguageFrom = LANG_FRENCH
@@ -2157,7 +2157,7 @@ ErrorHandler:
                 gDictLanguageTo = LANG_GERMAN
             Case 60
                 gDictLanguageFrom = LANG_FRENCH
-                gDictLanguageTo = 9
+                gDictLanguageTo = LANG_ENGLISH
             Case 61
                 gDictLanguageFrom = LANG_FRENCH
                 gDictLanguageTo = LANG_ITALIAN
@@ -2168,7 +2168,7 @@ ErrorHandler:
                 gDictLanguageFrom = LANG_GERMAN
                 gDictLanguageTo = LANG_FRENCH
             Case 64
-                gDictLanguageFrom = 9
+                gDictLanguageFrom = LANG_ENGLISH
                 gDictLanguageTo = LANG_FRENCH
             Case 65
                 gDictLanguageFrom = LANG_ITALIAN
@@ -2181,9 +2181,9 @@ ErrorHandler:
                 gDictLanguageTo = LANG_GERMAN
             Case 68
                 gDictLanguageFrom = LANG_GERMAN
-                gDictLanguageTo = 9
+                gDictLanguageTo = LANG_ENGLISH
             Case 69
-                gDictLanguageFrom = 9
+                gDictLanguageFrom = LANG_ENGLISH
                 gDictLanguageTo = LANG_GERMAN
             Case 70
                 gDictLanguageFrom = LANG_GERMAN

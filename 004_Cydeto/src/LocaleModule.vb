@@ -123,7 +123,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         SubLanguageIsAmericanEnglish = False
-        If GetPrimaryLanguageFromLangID(nLangID) = 9 Then
+        If GetPrimaryLanguageFromLangID(nLangID) = LANG_ENGLISH Then
             ' The sublanguage sits above bit 10. For example, 1033 (&H409) has primary language
             ' 1033 And 1023 = 9 and sublanguage 1033 / 1024 rounded to 1.
             Dim languageResult as Integer = RightShift(nLangID, 10)

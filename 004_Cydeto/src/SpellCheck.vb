@@ -183,14 +183,14 @@ Partial Module SpellCheck
         ' LoadSpellCheckSettings stores an enum value. These eight values are swapped for fixed
         ' full ids before being kept in SpellCheckLangInitialized, which SamePrimaryLanguage later
         ' compares.
-        If nSpellCheckLanguage = 9 Then nSpellCheckLanguage = 1033
-        If nSpellCheckLanguage = 12 Then nSpellCheckLanguage = 1036
-        If nSpellCheckLanguage = 19 Then nSpellCheckLanguage = 1043
-        If nSpellCheckLanguage = 16 Then nSpellCheckLanguage = 1040
-        If nSpellCheckLanguage = 7 Then nSpellCheckLanguage = 1031
-        If nSpellCheckLanguage = 10 Then nSpellCheckLanguage = 1034
-        If nSpellCheckLanguage = 22 Then nSpellCheckLanguage = 1046
-        If nSpellCheckLanguage = 29 Then nSpellCheckLanguage = 1053
+        If nSpellCheckLanguage = LANG_ENGLISH Then nSpellCheckLanguage = 1033
+        If nSpellCheckLanguage = LANG_FRENCH Then nSpellCheckLanguage = 1036
+        If nSpellCheckLanguage = LANG_DUTCH Then nSpellCheckLanguage = 1043
+        If nSpellCheckLanguage = LANG_ITALIAN Then nSpellCheckLanguage = 1040
+        If nSpellCheckLanguage = LANG_GERMAN Then nSpellCheckLanguage = 1031
+        If nSpellCheckLanguage = LANG_SPANISH Then nSpellCheckLanguage = 1034
+        If nSpellCheckLanguage = LANG_PORTUGUESE Then nSpellCheckLanguage = 1046
+        If nSpellCheckLanguage = LANG_SWEDISH Then nSpellCheckLanguage = 1053
 
 
         SpellCheckLangInitialized = nSpellCheckLanguage

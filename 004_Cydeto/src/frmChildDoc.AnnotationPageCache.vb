@@ -223,9 +223,9 @@ ErrHandler:
                     If length < 0 Then length = -length
                     SetLangTagLengthTemp(num, length)
                     SetLangTagLanguageTemp(num, .Color)
-                    ' A language value below 1 is replaced by 9.
+                    ' A language value below 1 is replaced by English.
                     If GetLangTagLanguageTemp(num) < 1 Then
-                        SetLangTagLanguageTemp(num, 9)
+                        SetLangTagLanguageTemp(num, LANG_ENGLISH)
                     End If
                 Else
                     If length > 0 Then
@@ -393,7 +393,7 @@ ErrHandler:
                     SetLangTagLength(num, length)
                     SetLangTagLanguage(num, .Color)
                     If GetLangTagLanguage(num) < 1 Then
-                        SetLangTagLanguage(num, 9)
+                        SetLangTagLanguage(num, LANG_ENGLISH)
                     End If
                 Else
                     If length > 0 Then

@@ -506,7 +506,7 @@ ERR_CLEANUP:
         ' the rest.
         On Error Resume Next
         ' Widens both read mode combos from 99 to 112 (99 + 13) for this language only.
-        If gUILanguage = 19 Then
+        If gUILanguage = LANG_DUTCH Then
             'Fix Bug 8869: translated labels too long
             Dim Offset As Integer = 13
 
@@ -517,7 +517,7 @@ ERR_CLEANUP:
 
         ' For these two languages the dictionary features and their separator follow
         ' bAHDAvailable. For other languages they are left as they are.
-        If gUILanguage = 19 Or gUILanguage = 12 Then
+        If gUILanguage = LANG_DUTCH Or gUILanguage = LANG_FRENCH Then
             ShowFeature(ButtonFeature.GetSyllables, bAHDAvailable)
             ShowFeature(ButtonFeature.GetSyllablesRMB, bAHDAvailable)
             ShowFeature(ButtonFeature.SelectDictionary, bAHDAvailable)

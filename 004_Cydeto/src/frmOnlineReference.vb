@@ -459,12 +459,12 @@ ErrHandler:
         strObjSiteName = objSite.Name
         iFirstLanguage = 0
         iSecondLanguage = 0
-        If strObjSiteName = "Wikipedia (Français)" Then iSecondLanguage = 12
-        If strObjSiteName = "Wikipedia (Español)" Then iSecondLanguage = 10
+        If strObjSiteName = "Wikipedia (Français)" Then iSecondLanguage = LANG_FRENCH
+        If strObjSiteName = "Wikipedia (Español)" Then iSecondLanguage = LANG_SPANISH
         ' The first language goes to bold text and the second to plain text. Italic text always
-        ' gets 10 inside FixBoldLanguage.
-        If strObjSiteName = "Word Reference (Spanish to English)" Then iFirstLanguage = 10 : iSecondLanguage = 9
-        If strObjSiteName = "Word Reference (Inglés al Español)" Then iFirstLanguage = 9 : iSecondLanguage = 10
+        ' gets Spanish.
+        If strObjSiteName = "Word Reference (Spanish to English)" Then iFirstLanguage = LANG_SPANISH : iSecondLanguage = LANG_ENGLISH
+        If strObjSiteName = "Word Reference (Inglés al Español)" Then iFirstLanguage = LANG_ENGLISH : iSecondLanguage = LANG_SPANISH
             ' With only a second language, the whole document gets one tag. With both, tagging
             ' follows the bold and italic runs. Sites not listed here keep the tag 0 set in
             ' ShowDocument.
@@ -477,7 +477,7 @@ ErrHandler:
                         .ContainsComplexText = True
                     End With
                 Else
-                    FixBoldLanguage(DocTag, iFirstLanguage, iSecondLanguage, 10)
+                    FixBoldLanguage(DocTag, iFirstLanguage, iSecondLanguage, LANG_SPANISH)
                 End If
             End If
 

@@ -81,7 +81,7 @@ Friend Class frmSyllables
 		Me.KeyCheckBox.CheckState = (KeyShown)
 		SetupKey()
 		' Same language value as in SpeakSyllables. FormClosed switches back to gReadingLanguage.
-		SwitchSpeakerLanguage(1022, False)
+		SwitchSpeakerLanguage(LANG_ENGLISH_SYLL, False)
 		bPhoneticSpeech = True
 		' The empty branches are the engines SpeakSyllables has a branch for, and this list must
 		' match it. Any other engine disables Pronounce and makes SpeakSyllables return silently.
@@ -195,7 +195,7 @@ L1:
 		DictNum = gDictInUse '  save the dictionary that's currently in use
 
 		If gDictInUse <> 0 Then
-			SelectDictionary(0, 9)
+			SelectDictionary(0, LANG_ENGLISH)
 		End If
 
 		Me.txtWordFirst.Text = strWord
@@ -339,7 +339,7 @@ L1:
 		If Not bPhoneticSpeech Then Exit Sub
 
 		If HMPhonemes <> "" Then
-			SwitchSpeakerLanguage(1022, False)
+			SwitchSpeakerLanguage(LANG_ENGLISH_SYLL, False)
 			If TTSIsFlexTalk Then
 				strTTSPhonemes = HMtoCecilBet(HMPhonemes)
 				strTTSPhonemes = InsertCecilbetPhonemeBreaks(strTTSPhonemes)

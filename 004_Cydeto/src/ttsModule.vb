@@ -159,10 +159,10 @@ HandleError:
 		
 		Dim bEnglishVariation As Boolean
 		bEnglishVariation = False
-		' For 1022, only English-language voices that pass SupportsPhonemes are considered.
-		If nLangID = 1022 Then
+		' For LANG_ENGLISH_SYLL, only English-language voices that pass SupportsPhonemes are considered.
+		If nLangID = LANG_ENGLISH_SYLL Then
 			bEnglishVariation = True
-			nLangID = 9
+			nLangID = LANG_ENGLISH
 		End If
 		
 		nReturnValue = 0
@@ -1261,20 +1261,20 @@ HandleError:
 		' Each primary language collapses to one ID, so the saved value and the comparison below
 		' do not depend on the regional variant passed in.
 		If LangIsEnglish(nLangID) Then
-			newLang = 9
+			newLang = LANG_ENGLISH
 		Else
 			Select Case GetPrimaryLangFromID(nLangID)
-				Case 12
+				Case LANG_FRENCH
 					newLang = 1036 'France
-				Case 7
+				Case LANG_GERMAN
 					newLang = 1031 'Germany
-				Case 16
+				Case LANG_ITALIAN
 					newLang = 1040 'Italy
-				Case 19
+				Case LANG_DUTCH
 					newLang = 1043 'Netherlands
-				Case 10
+				Case LANG_SPANISH
 					newLang = 1034 'Spain
-				Case 29
+				Case LANG_SWEDISH
 					newLang = 1053 'Sweden
 				Case Else
 					newLang = nLangID
@@ -1356,33 +1356,33 @@ HandleError:
 	
 	
 	''' <summary>
-	''' Unknown names return 9, the same as "british".
+	''' Unknown names return LANG_ENGLISH, the same as "british".
 	''' </summary>
 	Public Function LanguageNumber(ByRef sLangName As String) As Short
 		
 		Select Case LCase(sLangName)
 			Case "spanish"
-				LanguageNumber = 10
+				LanguageNumber = LANG_SPANISH
 			Case "german"
-				LanguageNumber = 7
+				LanguageNumber = LANG_GERMAN
 			Case "french"
-				LanguageNumber = 12
+				LanguageNumber = LANG_FRENCH
 			Case "italian"
-				LanguageNumber = 16
+				LanguageNumber = LANG_ITALIAN
 			Case "dutch"
-				LanguageNumber = 19
+				LanguageNumber = LANG_DUTCH
 			Case "british"
-				LanguageNumber = 9
+				LanguageNumber = LANG_ENGLISH
 			Case "finnish"
-				LanguageNumber = 11
+				LanguageNumber = LANG_FINNISH
 			Case "portuguese"
-				LanguageNumber = 22
+				LanguageNumber = LANG_PORTUGUESE
 			Case "swedish"
-				LanguageNumber = 29
+				LanguageNumber = LANG_SWEDISH
 			Case "norwegian"
-				LanguageNumber = 20
+				LanguageNumber = LANG_NORWEGIAN
 			Case Else
-                LanguageNumber = 9
+                LanguageNumber = LANG_ENGLISH
         End Select
 
     End Function

@@ -332,23 +332,23 @@ ST_Enable_Dict_Menus:
         ' dictionary is kept only when SomeVoiceAvailable passes for the same number that
         ' DictIsFor uses for that language.
         If Name Like "*french*" Then
-            If Not SomeVoiceAvailable(12) Then Exit Function
+            If Not SomeVoiceAvailable(LANG_FRENCH) Then Exit Function
         End If
 
         If Name Like "*german*" Then
-            If Not SomeVoiceAvailable(7) Then Exit Function
+            If Not SomeVoiceAvailable(LANG_GERMAN) Then Exit Function
         End If
 
         If Name Like "*dutch*" Then
-            If Not SomeVoiceAvailable(19) Then Exit Function
+            If Not SomeVoiceAvailable(LANG_DUTCH) Then Exit Function
         End If
 
         If Name Like "*italian*" Then
-            If Not SomeVoiceAvailable(16) Then Exit Function
+            If Not SomeVoiceAvailable(LANG_ITALIAN) Then Exit Function
         End If
 
         If Name Like "*spanish*" Then
-            If Not SomeVoiceAvailable(10) Then Exit Function
+            If Not SomeVoiceAvailable(LANG_SPANISH) Then Exit Function
         End If
 
         If Name Like "*Roget Thesaurus*" Then Exit Function
@@ -413,8 +413,8 @@ ST_Enable_Dict_Menus:
         ' this language.
         Select Case GetPrimaryLangFromID(nLangID)
             ' A listed number returns True at once through Exit Function. Any other number,
-            ' languages 8 and 11 and any unlisted language fall through to False.
-            Case 9
+            ' Greek (8), Finnish and any unlisted language fall through to False.
+            Case LANG_ENGLISH
                 If (0 <= n And n <= 9) Then Exit Function 'Larousse, AHD, Webster's
                 If (15 <= n And n <= 19) Then Exit Function 'W&B, Xtra
                 If (25 <= n And n <= 29) Then Exit Function 'Webster's, Merriam
@@ -425,22 +425,22 @@ ST_Enable_Dict_Menus:
                 If n = 64 Then Exit Function 'Encarta Encyclopedia
                 If n = 69 Then Exit Function 'Worldbook
 
-            Case 19
+            Case LANG_DUTCH
                 If (30 <= n And n <= 32) Then Exit Function 'Hutchinson's, Longman, Chambers
                 If (50 <= n And n <= 54) Then Exit Function 'Webster's, BBC
 
-            Case 12
+            Case LANG_FRENCH
                 If (10 <= n And n <= 14) Then Exit Function 'Robert's,CollinD CollinP, BescheMot
                 If n = 56 Then Exit Function 'Webster's
                 If (58 <= n And n <= 62) Then Exit Function 'Larousse, PointVirgule, PetitRobert, Robert & Collins, Soleil
                 If n = 71 Then Exit Function
 
-            Case 10
+            Case LANG_SPANISH
                 If (20 <= n And n <= 24) Then Exit Function 'Merriam, Pocket Soleil, CollinD,Collin P, Webster's
                 If n = 66 Then Exit Function 'Webster's
                 If n = 73 Then Exit Function
 
-            Case 7
+            Case LANG_GERMAN
                 If (36 <= n And n <= 38) Then Exit Function 'Collins, Webster's, Duden
                 If n = 57 Then Exit Function 'Webster's
                 If n = 63 Then Exit Function 'Webster's
@@ -448,14 +448,14 @@ ST_Enable_Dict_Menus:
                 If n = 70 Then Exit Function
                 If n = 72 Then Exit Function
 
-            Case 16
+            Case LANG_ITALIAN
                 If (42 <= n And n <= 44) Then Exit Function 'Italian Soleil, Devoto, Zing
                 If n = 65 Then Exit Function 'Italian Soleil
 
             Case 8
                 ' no dicts for this language
 
-            Case 11
+            Case LANG_FINNISH
                 ' no dicts for this language
 
         End Select
