@@ -587,7 +587,7 @@ ErrHandler:
         ' Middle to 4.
         Dim Button As Short = eventArgs.Button \ &H100000
 
-        Call SetCursor(0)
+        Call SetCursor(OLDVBDEFAULT)
 
         Exit Sub
 

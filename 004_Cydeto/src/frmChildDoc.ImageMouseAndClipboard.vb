@@ -73,13 +73,13 @@ Partial Friend Class frmChildDoc
         AY = T - Y
         BY = Y - B
 
-        SelectImageMousePointer = 1 'CURSOR_ARROW */
+        SelectImageMousePointer = OLDVBARROW 'CURSOR_ARROW */
 
         ' The inequalities are strict, so a point exactly on an edge is not inside and falls
         ' through to the 20-pixel band test below.
         If AX < 0 And BX < 0 And AY < 0 And BY < 0 Then
             'mouse is inside the selection
-            SelectImageMousePointer = 15 'CURSOR_SFCURS */
+            SelectImageMousePointer = OLDVBSIZEALL 'CURSOR_SFCURS */
             AnimAX = True
             AnimAY = True
             AnimBX = True
@@ -101,23 +101,24 @@ Partial Friend Class frmChildDoc
                         AnimAY = (AY >= 0)
                         AnimBY = (BY >= 0)
                         'Assign mouse pointer cursor
-                        If AnimAX Or AnimBX Then SelectImageMousePointer = 9 'CURSOR_SIZEWEP */
+                        If AnimAX Or AnimBX Then SelectImageMousePointer = OLDVBSIZEWE 'CURSOR_SIZEWEP */
                         If AnimAY Or AnimBY Then
                             'CURSOR_SIZENS '*/
-                            If SelectImageMousePointer = 9 Then
+                            If SelectImageMousePointer = OLDVBSIZEWE Then
 
                                 'CURSOR_SIZENWSE */
                                 'CURSOR_SIZENESW */
                                 If AnimBX = AnimAY Then
                                     ' Equal AnimBX and AnimAY means a top-right or bottom-left
-                                    ' corner and gets 6. A top-left or bottom-right corner gets 8.
-                                    ' The bottom-left example above gives 6.
-                                    SelectImageMousePointer = 6
+                                    ' corner and gets the NE-SW pointer. A top-left or bottom-right
+                                    ' corner gets the NW-SE one. The bottom-left example above gives
+                                    ' NE-SW.
+                                    SelectImageMousePointer = OLDVBSIZENESW
                                 Else
-                                    SelectImageMousePointer = 8
+                                    SelectImageMousePointer = OLDVBSIZENWSE
                                 End If
                             Else
-                                SelectImageMousePointer = 7
+                                SelectImageMousePointer = OLDVBSIZENS
                             End If
                         End If
                     End If
@@ -125,7 +126,7 @@ Partial Friend Class frmChildDoc
             End If
         End If
 
-        If SelectImageMousePointer <> 1 Then
+        If SelectImageMousePointer <> OLDVBARROW Then
             ' Copies the normalized rectangle back into the points, making A the top-left and B
             ' the bottom-right corner. The Anim flags set above assume this when MouseMove adds
             ' its deltas.
@@ -244,7 +245,7 @@ Partial Friend Class frmChildDoc
                         ' The arrow means the click was more than 20 pixels outside the selection.
                         ' Selection mode ends and the click falls through to a normal drag
                         ' selection.
-                        If SelectImageMousePointer = 1 Then
+                        If SelectImageMousePointer = OLDVBARROW Then
                             ZoneAdjustFinish()
                             HFAdjustFinish()
                             ExitImageAnimationModes(Me.Tag)

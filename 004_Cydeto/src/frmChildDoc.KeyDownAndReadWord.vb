@@ -93,27 +93,27 @@ ErrHnd:
         If TextBox2 IsNot Nothing Then SetTextBoxBackColor(TextBox2, gBackColor)
     End Sub
 
-    ''' <summary>Sets the mouse pointer shape now (VB6 MousePointer numbers: 0 default, 1 arrow, 2 cross, 3 I-beam, 11 hourglass, 99 hand).</summary>
+    ''' <summary>Sets the mouse pointer shape now from a VB6 MousePointer number (Imaging's OLDVB constants; OLDVBCUSTOM gives the hand).</summary>
     Private Sub SetCursor(ByVal nPointer As Integer)
         Cursor.Current = CursorFromPointer(nPointer)
     End Sub
 
     Friend Shared Function CursorFromPointer(ByVal nPointer As Integer) As Cursor
         Select Case nPointer
-            Case 1 : Return Cursors.Arrow
-            Case 2 : Return Cursors.Cross
-            Case 3 : Return Cursors.IBeam
-            Case 5 : Return Cursors.SizeAll
-            Case 6 : Return Cursors.SizeNESW
-            Case 7 : Return Cursors.SizeNS
-            Case 8 : Return Cursors.SizeNWSE
-            Case 9 : Return Cursors.SizeWE
-            Case 10 : Return Cursors.UpArrow
-            Case 11 : Return Cursors.WaitCursor
-            Case 12 : Return Cursors.No
-            Case 13 : Return Cursors.AppStarting
-            Case 14 : Return Cursors.Help
-            Case 99 : Return Cursors.Hand
+            Case OLDVBARROW : Return Cursors.Arrow
+            Case OLDVBCROSSHAIR : Return Cursors.Cross
+            Case OLDVBIBEAM : Return Cursors.IBeam
+            Case OLDVBSIZEPOINTER : Return Cursors.SizeAll
+            Case OLDVBSIZENESW : Return Cursors.SizeNESW
+            Case OLDVBSIZENS : Return Cursors.SizeNS
+            Case OLDVBSIZENWSE : Return Cursors.SizeNWSE
+            Case OLDVBSIZEWE : Return Cursors.SizeWE
+            Case OLDVBUPARROW : Return Cursors.UpArrow
+            Case OLDVBHOURGLASS : Return Cursors.WaitCursor
+            Case OLDVBNODROP : Return Cursors.No
+            Case OLDVBARROWHOURGLASS : Return Cursors.AppStarting
+            Case OLDVBARROWQUESTION : Return Cursors.Help
+            Case OLDVBCUSTOM : Return Cursors.Hand
             Case Else : Return Cursors.Default
         End Select
     End Function
