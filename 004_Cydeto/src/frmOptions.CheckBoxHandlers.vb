@@ -7,9 +7,9 @@ Partial Friend Class frmOptions
 
 	Private Sub chkBold_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkBold.Enter
 
-		' CheckState <> 0 treats both Checked and Indeterminate as on, since only Unchecked is 0.
+		' Testing CheckState against Unchecked treats both Checked and Indeterminate as on.
 		' Entering only reads and speaks; no change flag is set.
-		tempFontBold = (chkBold.CheckState <> 0)
+		tempFontBold = (chkBold.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
 		If tempFontBold Then
 			OptSpeakButton(LocaleModule.GetMsg(7004))
@@ -31,7 +31,7 @@ Partial Friend Class frmOptions
         ' each.
         TextTabChanged = True
         TextUnderlineChanged = True
-        tempFontUnderline = (chkUnderline.CheckState <> 0)
+        tempFontUnderline = (chkUnderline.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempFontUnderline Then
             OptSpeakButton(LocaleModule.GetMsg(7255))
@@ -55,7 +55,7 @@ err_handler:
 		' statement.
 		On Error GoTo err_handler
 		
-        tempFontUnderline = (chkUnderline.CheckState <> 0)
+        tempFontUnderline = (chkUnderline.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempFontUnderline Then
             OptSpeakButton(LocaleModule.GetMsg(7255))
@@ -76,7 +76,7 @@ err_handler:
 
         ImageTabChanged = True 'Changes
         BoxHighlightsChanged = True 'AutoDo
-        tempBoxImage = (chkBoxImage.CheckState <> 0)
+        tempBoxImage = (chkBoxImage.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         ' SetImageColorsBoxed gets the new state at once, before the change is saved.
         SetImageColorsBoxed(tempBoxImage)
         If tempBoxImage Then
@@ -90,7 +90,7 @@ err_handler:
 		
         ' Entering refreshes the pending value and speaks the current state but sets no change
         ' flag, so focus alone never marks a setting for saving.
-        tempBoxImage = (chkBoxImage.CheckState <> 0)
+        tempBoxImage = (chkBoxImage.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         If tempBoxImage Then
             OptSpeakButton(LocaleModule.GetMsg(7007))
         Else
@@ -162,7 +162,7 @@ err_handler:
 
         ' The pending value is set before the flags here, and after them in some other handlers.
         ' Both orders give the same result because nothing is read in between.
-        tempDragDropEnabled = (chkDragDrop.CheckState <> 0)
+        tempDragDropEnabled = (chkDragDrop.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         GeneralTabChanged = True
         DragDropEnabledChanged = True
 
@@ -175,7 +175,7 @@ err_handler:
 
     Private Sub chkDragDrop_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkDragDrop.Enter
 
-        tempDragDropEnabled = (chkDragDrop.CheckState <> 0)
+        tempDragDropEnabled = (chkDragDrop.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempDragDropEnabled Then
             OptSpeakButton(LocaleModule.GetMsg(7058))
@@ -188,7 +188,7 @@ err_handler:
 
         If DefaultingValues Then Exit Sub
 
-        tempColNoteOpened = (chkColNoteOpen.CheckState <> 0)
+        tempColNoteOpened = (chkColNoteOpen.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         GeneralTabChanged = True
         ColNoteOpenedChanged = True
 
@@ -206,7 +206,7 @@ err_handler:
 	''' </summary>
 	Private Sub chkColumnNote_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkColNoteOpen.Enter
 
-        tempColNoteOpened = (chkColNoteOpen.CheckState <> 0)
+        tempColNoteOpened = (chkColNoteOpen.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         If tempColNoteOpened Then
             OptSpeakButton(LocaleModule.GetMsg(7022))
         Else
@@ -221,7 +221,7 @@ err_handler:
         ImageTabChanged = True
         LineBreaksChanged = True
 
-        tempLineBreaks = (chkLineBreaks.CheckState <> 0)
+        tempLineBreaks = (chkLineBreaks.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempLineBreaks Then
             OptSpeakButton(LocaleModule.GetMsg(7024))
@@ -232,7 +232,7 @@ err_handler:
 
 	Private Sub chkLineBreaks_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkLineBreaks.Enter
 
-        tempLineBreaks = (chkLineBreaks.CheckState <> 0)
+        tempLineBreaks = (chkLineBreaks.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempLineBreaks Then
             OptSpeakButton(LocaleModule.GetMsg(7024))
@@ -243,7 +243,7 @@ err_handler:
 
 	Private Sub chkSavedPageZoomOverride_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSavedPageZoomOverride.Enter
 
-        tempSavedPageZoomOverride = (chkSavedPageZoomOverride.CheckState <> 0)
+        tempSavedPageZoomOverride = (chkSavedPageZoomOverride.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         If tempSavedPageZoomOverride Then
             OptSpeakButton(LocaleModule.GetMsg(7446))
         Else
@@ -260,7 +260,7 @@ err_handler:
         ' counts as a change.
         ImageTabChanged = True
         SavedPageZoomOverrideChanged = True
-        tempSavedPageZoomOverride = (chkSavedPageZoomOverride.CheckState <> 0)
+        tempSavedPageZoomOverride = (chkSavedPageZoomOverride.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempSavedPageZoomOverride Then
             OptSpeakButton(LocaleModule.GetMsg(7446))
@@ -279,7 +279,7 @@ err_handler:
         ScanningTabChanged = True
         ColumnsChanged = True
 
-        tempColumns = (chkColumns.CheckState <> 0)
+        tempColumns = (chkColumns.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempColumns Then
             OptSpeakButton(LocaleModule.GetMsg(7179))
@@ -290,7 +290,7 @@ err_handler:
 
 	Private Sub chkColumns_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkColumns.Enter
 
-        tempColumns = (chkColumns.CheckState <> 0)
+        tempColumns = (chkColumns.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempColumns Then
             OptSpeakButton(LocaleModule.GetMsg(7179))
@@ -303,7 +303,7 @@ err_handler:
 
         If DefaultingValues Then Exit Sub
 
-        tempDespeckle = (chkDespeckle.CheckState <> 0)
+        tempDespeckle = (chkDespeckle.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         ScanningTabChanged = True
         DespeckleChanged = True
 
@@ -318,7 +318,7 @@ err_handler:
 
         If DefaultingValues Then Exit Sub
 
-        tempDeskew = (chkDeskew.CheckState <> 0)
+        tempDeskew = (chkDeskew.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         ScanningTabChanged = True
         DeskewChanged = True
 
@@ -331,7 +331,7 @@ err_handler:
 
 	Private Sub chkDespeckle_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkDespeckle.Enter
 
-        tempDespeckle = (chkDespeckle.CheckState <> 0)
+        tempDespeckle = (chkDespeckle.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempDespeckle Then
             OptSpeakButton(LocaleModule.GetMsg(7046))
@@ -342,7 +342,7 @@ err_handler:
 
 	Private Sub chkDeskew_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkDeskew.Enter
 
-        tempDeskew = (chkDeskew.CheckState <> 0)
+        tempDeskew = (chkDeskew.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempDeskew Then
             OptSpeakButton(LocaleModule.GetMsg(7041))
@@ -361,7 +361,7 @@ err_handler:
         ScanningTabChanged = True
         DisplayNewScanChanged = True
 
-        tempDisplayNewScan = (chkDisplayNewScans.CheckState <> 0)
+        tempDisplayNewScan = (chkDisplayNewScans.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         'Turning this off is not allowed in two-page mode
         If tempDisplayNewScan = False Then
@@ -392,7 +392,7 @@ err_handler:
 
 	Private Sub chkDisplayNewScans_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkDisplayNewScans.Enter
 
-        tempDisplayNewScan = (chkDisplayNewScans.CheckState <> 0)
+        tempDisplayNewScan = (chkDisplayNewScans.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempDisplayNewScan Then
             OptSpeakButton(LocaleModule.GetMsg(7049))
@@ -405,7 +405,7 @@ err_handler:
 
         If DefaultingValues Then Exit Sub
 
-        tempHighlightSpokenWord = (chkHighlightSpokenWord.CheckState <> 0)
+        tempHighlightSpokenWord = (chkHighlightSpokenWord.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         ReadingTabChanged = True
         HighlightSpokenWordChanged = True
@@ -419,7 +419,7 @@ err_handler:
 
 	Private Sub chkHighlightSpokenWord_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkHighlightSpokenWord.Enter
 
-        tempHighlightSpokenWord = (chkHighlightSpokenWord.CheckState <> 0)
+        tempHighlightSpokenWord = (chkHighlightSpokenWord.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempHighlightSpokenWord Then
             OptSpeakButton(LocaleModule.GetMsg(7093))
@@ -432,7 +432,7 @@ err_handler:
 
 		' This runs before the DefaultingValues check so the scroll-by list follows the box even
 		' while defaults are being loaded.
-		comboScrollBy.Enabled = (chkImageScrolling.CheckState <> 0)
+		comboScrollBy.Enabled = (chkImageScrolling.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
 		If (DefaultingValues) Then Exit Sub
 
@@ -442,7 +442,7 @@ err_handler:
 		
 		' The box means scrolling is on, but the stored setting is the opposite. A checked box
 		' gives tempDisableImageScrolling = False.
-		tempDisableImageScrolling = Not (chkImageScrolling.CheckState <> 0)
+		tempDisableImageScrolling = Not (chkImageScrolling.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 		
 		' Message 6984 goes with scrolling disabled, which means the box is cleared.
 		If (tempDisableImageScrolling) Then
@@ -455,7 +455,7 @@ err_handler:
 	Private Sub chkImageScrolling_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkImageScrolling.Enter
 		
         ' Same inversion as in the change handler; keep the two in step.
-        tempDisableImageScrolling = Not (chkImageScrolling.CheckState <> 0)
+        tempDisableImageScrolling = Not (chkImageScrolling.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempDisableImageScrolling Then
             OptSpeakButton(LocaleModule.GetMsg(6984))
@@ -470,7 +470,7 @@ err_handler:
         TextTabChanged = True
         TextItalicChanged = True
 
-        tempFontItalic = (chkItalic.CheckState <> 0)
+        tempFontItalic = (chkItalic.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempFontItalic Then
             OptSpeakButton(LocaleModule.GetMsg(7109))
@@ -484,7 +484,7 @@ err_handler:
 
 	Private Sub chkItalic_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkItalic.Enter
 
-        tempFontItalic = (chkItalic.CheckState <> 0)
+        tempFontItalic = (chkItalic.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempFontItalic Then
             OptSpeakButton(LocaleModule.GetMsg(7109))
@@ -497,7 +497,7 @@ err_handler:
 
         If DefaultingValues Then Exit Sub
 
-        tempLargeMessageBoxes = (chkLargeMessageBoxes.CheckState <> 0)
+        tempLargeMessageBoxes = (chkLargeMessageBoxes.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         GeneralTabChanged = True
         LargeMessageBoxesChanged = True
@@ -511,7 +511,7 @@ err_handler:
 
 	Private Sub chklargemessageboxes_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkLargeMessageBoxes.Enter
 
-        tempLargeMessageBoxes = (chkLargeMessageBoxes.CheckState <> 0)
+        tempLargeMessageBoxes = (chkLargeMessageBoxes.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempLargeMessageBoxes Then
             OptSpeakButton(LocaleModule.GetMsg(7115))
@@ -529,7 +529,7 @@ err_handler:
         MagnifierTabChanged = True
         MagImageChanged = True
 
-        tempMagnifyImage = (chkMagImage.CheckState <> 0)
+        tempMagnifyImage = (chkMagImage.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         ' While the magnifier shows the image, its text colour, background colour and font
         ' controls are disabled. Clearing the box enables them again.
@@ -548,7 +548,7 @@ err_handler:
 
 	Private Sub chkMagImage_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkMagImage.Enter
 
-        tempMagnifyImage = (chkMagImage.CheckState <> 0)
+        tempMagnifyImage = (chkMagImage.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempMagnifyImage Then
             OptSpeakButton(LocaleModule.GetMsg(7209))
@@ -567,7 +567,7 @@ err_handler:
         ' from the Enter handler's pair only if both are edited apart, so keep them the same.
         PauseAtBookmarksChanged = True
 
-        tempPauseAtBookmarks = (chkPauseAtBookmarks.CheckState <> 0)
+        tempPauseAtBookmarks = (chkPauseAtBookmarks.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempPauseAtBookmarks Then
             OptSpeakButton(LocaleModule.GetMsg(7157))
@@ -584,7 +584,7 @@ err_handler:
         ReadingTabChanged = True
         PauseAtEmptyNotesChanged = True
 
-        tempPauseAtEmptyNotes = (chkPauseAtEmptyNotes.CheckState <> 0)
+        tempPauseAtEmptyNotes = (chkPauseAtEmptyNotes.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempPauseAtEmptyNotes Then
             OptSpeakButton(LocaleModule.GetMsg(7159))
@@ -595,7 +595,7 @@ err_handler:
 
 	Private Sub chkPauseAtBookmarks_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkPauseAtBookmarks.Enter
 
-        tempPauseAtBookmarks = (chkPauseAtBookmarks.CheckState <> 0)
+        tempPauseAtBookmarks = (chkPauseAtBookmarks.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempPauseAtBookmarks Then
             OptSpeakButton(LocaleModule.GetMsg(7157))
@@ -606,7 +606,7 @@ err_handler:
 
 	Private Sub chkPauseAtEmptyNotes_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkPauseAtEmptyNotes.Enter
 
-        tempPauseAtEmptyNotes = (chkPauseAtEmptyNotes.CheckState <> 0)
+        tempPauseAtEmptyNotes = (chkPauseAtEmptyNotes.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempPauseAtEmptyNotes Then
             OptSpeakButton(LocaleModule.GetMsg(7159))
@@ -621,7 +621,7 @@ err_handler:
 
         ' The pending value is stored before the flags. Message 6992 is spoken when the box is
         ' checked and 7050 when cleared.
-        tempReadFootnoteWhenOpened = (chkReadNoteWhenOpened.CheckState <> 0)
+        tempReadFootnoteWhenOpened = (chkReadNoteWhenOpened.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         ReadingTabChanged = True 'Changes
         ReadFootnoteWhenOpenedChanged = True 'AutoDo
@@ -635,7 +635,7 @@ err_handler:
 
 	Private Sub chkReadNoteWhenOpened_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkReadNoteWhenOpened.Enter
 
-        tempReadFootnoteWhenOpened = (chkReadNoteWhenOpened.CheckState <> 0)
+        tempReadFootnoteWhenOpened = (chkReadNoteWhenOpened.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempReadFootnoteWhenOpened Then
             OptSpeakButton(LocaleModule.GetMsg(6992))
@@ -646,7 +646,7 @@ err_handler:
 
 	Private Sub chkReadVoiceNotes_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkReadVoiceNotes.Enter
 
-        tempReadVoiceNotes = (chkReadVoiceNotes.CheckState <> 0)
+        tempReadVoiceNotes = (chkReadVoiceNotes.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempReadVoiceNotes Then
             OptSpeakButton(LocaleModule.GetMsg(6993))
@@ -659,7 +659,7 @@ err_handler:
 
         If DefaultingValues Then Exit Sub
 
-        tempReadVoiceNotes = (chkReadVoiceNotes.CheckState <> 0)
+        tempReadVoiceNotes = (chkReadVoiceNotes.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         ReadingTabChanged = True 'Changes
         ReadVoiceNotesChanged = True 'AutoDo
@@ -676,7 +676,7 @@ err_handler:
         If DefaultingValues Then Exit Sub
 
         ' The ruler setting is saved through the general tab.
-        tempRuler = (chkRuler.CheckState <> 0)
+        tempRuler = (chkRuler.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         GeneralTabChanged = True
         RulerChanged = True
 
@@ -689,7 +689,7 @@ err_handler:
 
 	Private Sub chkRuler_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkRuler.Enter
 
-        tempRuler = (chkRuler.CheckState <> 0)
+        tempRuler = (chkRuler.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempRuler Then
             OptSpeakButton(LocaleModule.GetMsg(7213))
@@ -704,7 +704,7 @@ err_handler:
         ScanningTabChanged = True
         SaveBrightnessChanged = True
 
-        tempSaveBrightness = (chkSaveBrite.CheckState <> 0)
+        tempSaveBrightness = (chkSaveBrite.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempSaveBrightness Then
             OptSpeakButton(LocaleModule.GetMsg(7009))
@@ -715,7 +715,7 @@ err_handler:
 
 	Private Sub chkSaveBrite_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSaveBrite.Enter
 
-        tempSaveBrightness = (chkSaveBrite.CheckState <> 0)
+        tempSaveBrightness = (chkSaveBrite.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempSaveBrightness Then
             OptSpeakButton(LocaleModule.GetMsg(7009))
@@ -732,7 +732,7 @@ err_handler:
         ReadingTabChanged = True
         SilentWhenMinimizedChanged = True
 
-        tempSilentWhenMinimized = (chkSilentWhenMinimized.CheckState <> 0)
+        tempSilentWhenMinimized = (chkSilentWhenMinimized.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempSilentWhenMinimized Then
             OptSpeakButton(LocaleModule.GetMsg(7218))
@@ -743,7 +743,7 @@ err_handler:
 
 	Private Sub chkSilentWhenMinimized_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSilentWhenMinimized.Enter
 
-        tempSilentWhenMinimized = (chkSilentWhenMinimized.CheckState <> 0)
+        tempSilentWhenMinimized = (chkSilentWhenMinimized.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempSilentWhenMinimized Then
             OptSpeakButton(LocaleModule.GetMsg(7218))
@@ -756,7 +756,7 @@ err_handler:
 
         If DefaultingValues Then Exit Sub
 
-        tempSpeakTypedCharacters = (chkSpeakAllCharacters.CheckState <> 0)
+        tempSpeakTypedCharacters = (chkSpeakAllCharacters.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         GeneralTabChanged = True
         SpeakTypedCharactersChanged = True
 
@@ -769,7 +769,7 @@ err_handler:
 
 	Private Sub chkSpeakAllCharacters_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSpeakAllCharacters.Enter
 
-        tempSpeakTypedCharacters = (chkSpeakAllCharacters.CheckState <> 0)
+        tempSpeakTypedCharacters = (chkSpeakAllCharacters.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempSpeakTypedCharacters Then
             OptSpeakButton(LocaleModule.GetMsg(7234))
@@ -783,7 +783,7 @@ err_handler:
         If DefaultingValues Then Exit Sub
 
         ' The pending value must be set before gSpeakButtons copies it below.
-        tempSpeakButtons = (chkSpeakButtons.CheckState <> 0)
+        tempSpeakButtons = (chkSpeakButtons.CheckState <> System.Windows.Forms.CheckState.Unchecked)
         GeneralTabChanged = True
         SpeakButtonsChanged = True
 
@@ -801,7 +801,7 @@ err_handler:
 
 	Private Sub chkSpeakButtons_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSpeakButtons.Enter
 
-        tempSpeakButtons = (chkSpeakButtons.CheckState <> 0)
+        tempSpeakButtons = (chkSpeakButtons.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempSpeakButtons Then
             OptSpeakButton(LocaleModule.GetMsg(7227))
@@ -814,7 +814,7 @@ err_handler:
         If DefaultingValues Then Exit Sub
 
         ' The pending value must be set before gSpeakMessages copies it below.
-        tempSpeakMessages = (chkSpeakMessages.CheckState <> 0)
+        tempSpeakMessages = (chkSpeakMessages.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         ' As with gSpeakButtons, the global changes now, ahead of any save.
         gSpeakMessages = tempSpeakMessages
@@ -830,7 +830,7 @@ err_handler:
 
 	Private Sub chkSpeakMessages_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSpeakMessages.Enter
 
-        tempSpeakMessages = (chkSpeakMessages.CheckState <> 0)
+        tempSpeakMessages = (chkSpeakMessages.CheckState <> System.Windows.Forms.CheckState.Unchecked)
 
         If tempSpeakMessages Then
             OptSpeakButton(LocaleModule.GetMsg(7230))

@@ -189,15 +189,15 @@ ErrHandler:
         If DefaultingValues Then Exit Sub
         Dim chk As CheckBox = CType(eventSender, CheckBox)
         If chk Is chkSkipHF Then
-            tempSkipHF = (chk.CheckState <> 0)
+            tempSkipHF = (chk.CheckState <> System.Windows.Forms.CheckState.Unchecked)
             SkipHFChanged = True
             ReadingTabChanged = True
         ElseIf chk Is autoReadingRestartEnabledCheckBox Then
-            tempAutoReadingRestartEnabled = (chk.CheckState <> 0)
+            tempAutoReadingRestartEnabled = (chk.CheckState <> System.Windows.Forms.CheckState.Unchecked)
             autoReadingRestartEnabledChanged = True
             ReadingTabChanged = True
         Else
-            tempAutoUpdate = (chk.CheckState <> 0)
+            tempAutoUpdate = (chk.CheckState <> System.Windows.Forms.CheckState.Unchecked)
             AutoUpdateChanged = True
             GeneralTabChanged = True
         End If
@@ -209,33 +209,33 @@ ErrHandler:
         ' nothing is compared or written.
         If Not bWordPredictionTabInitDone Then Exit Sub
         If WordPredictionTabChanged Then
-            ' Only CheckState 1 (Checked) counts as on, so an indeterminate box saves as False.
+            ' Only Checked counts as on, so an indeterminate box saves as False.
             ' Each setting is written only when it differs from its global.
-            bUpdateToggle = (chkWPTrainOnTyping.CheckState = 1)
+            bUpdateToggle = (chkWPTrainOnTyping.CheckState = System.Windows.Forms.CheckState.Checked)
             If bUpdateToggle <> gWPTrainOnTyping Then
                 gWPTrainOnTyping = bUpdateToggle
                 SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\StudySkills", "WPTrainOnTyping", CStr(gWPTrainOnTyping))
             End If
 
-            bUpdateToggle = (chkWPDictAuto.CheckState = 1)
+            bUpdateToggle = (chkWPDictAuto.CheckState = System.Windows.Forms.CheckState.Checked)
             If bUpdateToggle <> gWPAutoDict Then
                 gWPAutoDict = bUpdateToggle
                 SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\StudySkills", "WPAutoDictionary", CStr(gWPAutoDict))
             End If
 
-            bUpdateToggle = (chkWPAskSpell.CheckState = 1)
+            bUpdateToggle = (chkWPAskSpell.CheckState = System.Windows.Forms.CheckState.Checked)
             If bUpdateToggle <> gWPAskSpell Then
                 gWPAskSpell = bUpdateToggle
                 SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\StudySkills", "WPTrainAskMisspelled", CStr(gWPAskSpell))
             End If
 
-            bUpdateToggle = (chkWPAddToSpell.CheckState = 1)
+            bUpdateToggle = (chkWPAddToSpell.CheckState = System.Windows.Forms.CheckState.Checked)
             If bUpdateToggle <> gWPAddToSpellDict Then
                 gWPAddToSpellDict = bUpdateToggle
                 SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\StudySkills", "WPTrainAddToSpellingDictionary", CStr(gWPAddToSpellDict))
             End If
 
-            bUpdateToggle = (chkWPPhoneticSpelling.CheckState = 1)
+            bUpdateToggle = (chkWPPhoneticSpelling.CheckState = System.Windows.Forms.CheckState.Checked)
             If bUpdateToggle <> gWPPhoneticSpelling Then
                 gWPPhoneticSpelling = bUpdateToggle
                 SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\StudySkills", "WPPhoneticSpelling", CStr(gWPPhoneticSpelling))

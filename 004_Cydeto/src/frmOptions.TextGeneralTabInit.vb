@@ -128,7 +128,7 @@ Partial Friend Class frmOptions
 
         ' Double-click reading has no temp value or flag. The checkbox is compared directly with
         ' the global, and nothing is saved when they match.
-        If ((chkReadDoubleClick.CheckState <> 0) = gReadDoubleClick) Then
+        If ((chkReadDoubleClick.CheckState <> System.Windows.Forms.CheckState.Unchecked) = gReadDoubleClick) Then
             GoTo ExitSaveReadTabChanges
         End If
         ' Toggling is the same as copying the checkbox state, because the test above only lets

@@ -155,7 +155,7 @@ UserBreak:
 
         ' Any state but Unchecked, Indeterminate included, counts as case sensitive; WholeWord
         ' needs Checked.
-        CaseSensitive = chkCase.CheckState <> 0
+        CaseSensitive = chkCase.CheckState <> System.Windows.Forms.CheckState.Unchecked
 	End Sub
 	
 	Private Sub chkWholeWord_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkWholeWord.CheckStateChanged

@@ -74,21 +74,21 @@ ErrHandler:
 
         'ExperVision's ReadPage() doesn't seem to like the OCR text whenever ExperVision OCR
         'is the active engine and FTR correction of an image document is in progress.
-        If chkEngine.CheckState = 1 And AnyImageDocsOpen() Then
+        If chkEngine.CheckState = System.Windows.Forms.CheckState.Checked And AnyImageDocsOpen() Then
             Msg1 = GetMsg(8144)
             Msg2 = ""
             i = MB_OK : j = MB_ICONINFORMATION : Cancel_Renamed = 0
             DALNELIOBox(Msg1, Msg2, i, j, Cancel_Renamed, Me.Handle.ToInt32)
-            chkEngine.CheckState = 0
+            chkEngine.CheckState = System.Windows.Forms.CheckState.Unchecked
             chkEngine.Focus()
             Exit Sub
         End If
 
 
-        bBrightDone = chkBright.CheckState <> 1
-        bDTDone = chkDT.CheckState <> 1
-        bDespeckleDone = chkDespeckle.CheckState <> 1
-        bEngineDone = chkEngine.CheckState <> 1
+        bBrightDone = chkBright.CheckState <> System.Windows.Forms.CheckState.Checked
+        bDTDone = chkDT.CheckState <> System.Windows.Forms.CheckState.Checked
+        bDespeckleDone = chkDespeckle.CheckState <> System.Windows.Forms.CheckState.Checked
+        bEngineDone = chkEngine.CheckState <> System.Windows.Forms.CheckState.Checked
 
         ' Engine testing alone is rejected. It only repeats the other selected tests, so with none
         ' selected there is nothing to scan.
@@ -594,7 +594,7 @@ ErrHandler:
         ' the start.
         If bEngineDone Then
             Dim nBestEngine As Short
-            If chkEngine.CheckState = 1 Then
+            If chkEngine.CheckState = System.Windows.Forms.CheckState.Checked Then
                 nBestEngine = FindBestEngine()
             Else
                 nBestEngine = nTestingEngineNum
@@ -609,17 +609,17 @@ ErrHandler:
 
             ' Only the stages that were checked filled the per-engine arrays, so only those
             ' settings are reapplied.
-            If chkBright.CheckState = 1 Then
+            If chkBright.CheckState = System.Windows.Forms.CheckState.Checked Then
                 gBrightness = nSaveEngineBestBright(nBestEngine)
                 imgCapAct.Brightness = gBrightness
                 If gSaveBrightness Then SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Scan", "ScanBrightness", CStr(gBrightness))
             End If
 
-            If chkDT.CheckState = 1 Then
+            If chkDT.CheckState = System.Windows.Forms.CheckState.Checked Then
                 SetBlockThreshold((bSaveEngineBestDT(nBestEngine)))
             End If
 
-            If chkDespeckle.CheckState = 1 Then
+            If chkDespeckle.CheckState = System.Windows.Forms.CheckState.Checked Then
                 gDespeckle = CBool(bSaveEngineBestDespeckle(nBestEngine))
                 SaveToPrefFile("SOFTWARE\DALNELIO\Welnemex 3000\Scan", "Despeckle", CStr(gDespeckle))
             End If
@@ -862,9 +862,9 @@ ErrHandler:
 
         ' Re-arms every checked stage for the new engine and restarts brightness at 20. Scores
         ' recorded for earlier engines stay in the per-engine arrays.
-        bBrightDone = chkBright.CheckState <> 1
-        bDTDone = chkDT.CheckState <> 1
-        bDespeckleDone = chkDespeckle.CheckState <> 1
+        bBrightDone = chkBright.CheckState <> System.Windows.Forms.CheckState.Checked
+        bDTDone = chkDT.CheckState <> System.Windows.Forms.CheckState.Checked
+        bDespeckleDone = chkDespeckle.CheckState <> System.Windows.Forms.CheckState.Checked
         If Not bDTDone Then SetBlockThreshold(bSaveDT)
         If Not bDespeckleDone Then gDespeckle = bSaveDespeckle
 
