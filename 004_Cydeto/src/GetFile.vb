@@ -188,7 +188,7 @@ ExitPoint:
                 .InitialDirectory = gNetUniLibRestrictedPath
                 .bSaveInFolder = gNetUniLibRestrictedPath.Length
                 .FileName = StripExtension(IO.Path.GetFileName(FileName))
-                .bSaveFile = (DialogType = 1)
+                .bSaveFile = (DialogType = eDIALOG_TYPES.kSAVE_DLG)
                 .UserName = KWSUserName
                 .bSuperUser = False
                 .bStudent = KWSIsStudent
@@ -223,7 +223,7 @@ ExitPoint:
 
         'make sure that attempts to save into the wrong folder
         ' are redirected, if necessary
-        If (DialogType = 1) And (StartPath <> gDocPath) Then
+        If (DialogType = eDIALOG_TYPES.kSAVE_DLG) And (StartPath <> gDocPath) Then
             Dim iAttr As Integer
             iAttr = GetAttr(StartPath)
             If (iAttr And FileAttribute.ReadOnly) Then
@@ -250,7 +250,7 @@ ExitPoint:
 
         If FileName <> "" Then
             SplitPath(FileName, strPath, strFile)
-            If DialogType = 1 Then
+            If DialogType = eDIALOG_TYPES.kSAVE_DLG Then
                 ' The folder of FileName replaces the remembered folder only when the caller gave
                 ' no StartPath, and only if it exists, is writable and does not contain the text
                 ' of message 1435.
@@ -282,7 +282,7 @@ ExitPoint:
         ' Any other DialogType shows no dialog, so flag stays False and the preloaded name is
         ' returned.
         Select Case DialogType
-            Case 1
+            Case eDIALOG_TYPES.kSAVE_DLG
                 DialogPreloadState.IsAllowMultiSelect = False
                 DialogPreloadState.IsOverwritePrompt = True
                 DialogPreloadState.IsFileMustExist = False
@@ -290,7 +290,7 @@ ExitPoint:
                 gFileDialogOpen = True
                 flag = ShowCommonDialog(1)
                 gFileDialogOpen = False
-            Case 0
+            Case eDIALOG_TYPES.kOPEN_DLG
                 DialogPreloadState.IsAllowMultiSelect = False
                 DialogPreloadState.IsOverwritePrompt = False
                 DialogPreloadState.IsFileMustExist = True

@@ -77,7 +77,7 @@ SearchError:
         Dim strFilter As String = Path.GetExtension(strZIPFldr) + "\"
         Dim numFiles As Short
 
-        strFiles = GetSortedFilesFromZipFile(strZIPFldr + "\", 1, strFilter)
+        strFiles = GetSortedFilesFromZipFile(strZIPFldr + "\", OnlineBooksConstants.SortType.srtByAlphaNum, strFilter)
         ' File lists are used 1-based, so an upper bound of 0 means no entries. Only a single
         ' subfolder is searched; zero or several are not.
         If UBound(strFiles) = 0 Then
@@ -85,7 +85,7 @@ SearchError:
             Dim strDirs As String() = GetSortedFoldersFromZipFile(strZIPFldr + "\", strFilter)
             If UBound(strDirs) = 1 Then
                 strResult = "\" + strDirs(1)
-                strFiles = GetSortedFilesFromZipFile(strZIPFldr + strResult + "\", 1, strFilter)
+                strFiles = GetSortedFilesFromZipFile(strZIPFldr + strResult + "\", OnlineBooksConstants.SortType.srtByAlphaNum, strFilter)
             End If
         End If
 
@@ -268,7 +268,7 @@ ConvertError:
             DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
         Else
             filterstr = FileFilterList()
-            strFile = GetFile.FileDialog(0, filterstr, 0, "", strLibPath)
+            strFile = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, filterstr, 0, "", strLibPath)
 
             If strFile <> "" Then
                 If Not IsSupportedFileType(strFile) Then
@@ -682,7 +682,7 @@ ErrorHandler:
                 DALNELIOBox(msg, "", MB_OK, vbInformation, False, 0)
             Else
                 strFilter = SupportedFilesStr() & "RTF File (*.RTF)|*.rtf|"
-                strFile = GetFile.FileDialog(0, strFilter, 0, "", strTemplatePath)
+                strFile = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, strFilter, 0, "", strTemplatePath)
 
 
                 If strFile <> "" Then
@@ -752,7 +752,7 @@ ErrorHandler:
             Else
                 strFilter = SupportedFilesStr() & "KES File (*.KES)|*.kes|"
 
-                strFile = GetFile.FileDialog(0, strFilter, 0, "", strTemplatePath)
+                strFile = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, strFilter, 0, "", strTemplatePath)
 
                 If strFile <> "" Then
                     If Not IsSupportedFileType(strFile) Then

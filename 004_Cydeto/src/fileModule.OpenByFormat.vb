@@ -44,7 +44,7 @@ Partial Module fileModule
 
         'Show dialog and get file name to open, find index
         filTer = SupportedFilesStr() & "KES File (*.KES)|*.kes|"
-        temP = GetFile.FileDialog(0, filTer, 0, "", TemplatesPath)
+        temP = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, filTer, 0, "", TemplatesPath)
 
         If temP = "" Then GoTo EndIt
 

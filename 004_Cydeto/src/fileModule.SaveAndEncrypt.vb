@@ -159,7 +159,7 @@ PROC_ERR:
                 FilterString = FileFilterList()
             End If
 
-            OPENFILENAME = FileDialog(0, FilterString, 1, "", "")
+            OPENFILENAME = FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, FilterString, 1, "", "")
             If OPENFILENAME = "" Then
                 Exit Function
             End If

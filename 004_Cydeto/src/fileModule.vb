@@ -1100,7 +1100,7 @@ Bye:
         ' separator.
         FileTypes = SupportedFilesStr() & " (*.RTF; *.TXT; *.DOC; *.DOCX)|*.rtf;*.txt;*.doc;*.docx|"
 
-        Filename = GetFile.FileDialog(0, FileTypes, 0, "", "")
+        Filename = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, FileTypes, 0, "", "")
 
         ' Nothing is opened when no file name comes back.
         If Filename = "" Then

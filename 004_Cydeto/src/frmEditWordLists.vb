@@ -55,7 +55,7 @@ ErrHandler:
         Dim i As Integer = CInt(CType(sender, System.Windows.Forms.Button).Tag)
         Dim keepPath As String = gOpenFilePath
         Dim startDir As String = If(txtPaths(i).Text <> "", System.IO.Path.GetDirectoryName(txtPaths(i).Text), gUserAppDataDir)
-        Dim chosen As String = FileDialog(0, GetMsg(8586), 1, "", startDir)
+        Dim chosen As String = FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, GetMsg(8586), 1, "", startDir)
         ' The file dialog moves gOpenFilePath; the word lists leave it as it was.
         gOpenFilePath = keepPath
         If chosen <> "" Then txtPaths(i).Text = chosen

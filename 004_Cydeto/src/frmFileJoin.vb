@@ -29,7 +29,7 @@ Partial Friend Class frmFileJoin
 		Else
 			strToPattern = "*.KES;*.TXT|*.kes;*.txt|"
 		End If
-		strFromFilePath = FileDialog(0, strToPattern, 0, "", gDocPath)
+		strFromFilePath = FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, strToPattern, 0, "", gDocPath)
 		If strFromFilePath = "" Then Exit Sub
 		' Only the file name is shown, and the full path stays in strFromFilePath.
 		SplitPath(strFromFilePath, strDirName, strJoinFromFileName)
@@ -44,7 +44,7 @@ Partial Friend Class frmFileJoin
 		Else
 			strToPattern = "*.KES;*.TXT|*.kes;*.txt|"
 		End If
-		strToFilePath = FileDialog(0, strToPattern, 0, "", gDocPath)
+		strToFilePath = FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, strToPattern, 0, "", gDocPath)
 		If strToFilePath = "" Then Exit Sub
 		SplitPath(strToFilePath, strDirName, strJoinToFileName)
 		txtFileTo.Text = strJoinToFileName

@@ -23,7 +23,7 @@ Public Class frmFileJoinColumnNotes
         'Navigate to the file to be joined to
 
         strToPattern = "*.K3C|*.k3c|"
-        strToFilePath = GetFile.FileDialog(0, strToPattern, 0, "", (gDocPath))
+        strToFilePath = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, strToPattern, 0, "", (gDocPath))
         ' A cancelled browse leaves any earlier choice and the text box unchanged.
         If strToFilePath = "" Then Exit Sub
 

@@ -34,7 +34,7 @@ Friend Class frmImport
         ' The dialog is hidden before the file picker and is closed on every path that follows.
         Me.Hide()
         On Error GoTo Exit_cmdImportOK_Click
-        ImportFile = GetFile.FileDialog(0, "", 0, "", "")
+        ImportFile = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, "", 0, "", "")
         ' An empty name means no file was chosen; the dialog just closes.
         If Len(ImportFile) = 0 Then
             GoTo Exit_cmdImportOK_Click

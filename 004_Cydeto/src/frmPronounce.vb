@@ -578,7 +578,7 @@ ErrorHandler:
 
 
         On Error GoTo ErrorHandler
-        strFileLoad = GetFile.FileDialog(0, "*.TXT|*.txt|", 0, "", "")
+        strFileLoad = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, "*.TXT|*.txt|", 0, "", "")
         If strFileLoad = "" Then Exit Sub
 
         sf = FreeFile()
@@ -700,7 +700,7 @@ ErrorHandler:
         Dim i As Integer
 
         On Error GoTo ErrorHandler
-        strFileSave = GetFile.FileDialog(1, "*.TXT|*.txt|", 0, "", "")
+        strFileSave = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kSAVE_DLG, "*.TXT|*.txt|", 0, "", "")
         If strFileSave = "" Then Exit Sub
         fHandle = FreeFile()
         cntr = 0

@@ -117,7 +117,7 @@ Friend Class frmVocabularyLists
         ' is used.
         For idx = 0 To nuiLists - 1
             If uiVocabularyLists(idx).strName = listName Then
-                fName = GetFile.FileDialog(1, GetMsg(8584), 0, uiVocabularyLists(idx).strName, gDocPath)
+                fName = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kSAVE_DLG, GetMsg(8584), 0, uiVocabularyLists(idx).strName, gDocPath)
                 Exit For
 
             End If
@@ -142,7 +142,7 @@ ErrorHandler:
 	Private Sub ImportButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ImportButton.Click
 		On Error GoTo ErrorHandler
 		
-		Dim fName As String = GetFile.FileDialog(0, GetMsg(8584), 0, "", gDocPath)
+		Dim fName As String = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, GetMsg(8584), 0, "", gDocPath)
 		Dim newName As String
 		Dim fCopy As Boolean
 		

@@ -222,7 +222,7 @@ Friend Class frmVocabularyWizard
                         ' gOpenFilePath is saved and put back, so the save dialog leaves it as it
                         ' was.
                         filename = gOpenFilePath
-                        NewFileName = FileDialog(1, strFileDlgFilter, False, listName, gUserAppDataDir)
+                        NewFileName = FileDialog(GetFile.eDIALOG_TYPES.kSAVE_DLG, strFileDlgFilter, False, listName, gUserAppDataDir)
                         gOpenFilePath = filename
                         If Len(NewFileName) <> 0 Then
                             If IsWebLicProduct() Then
@@ -259,7 +259,7 @@ Friend Class frmVocabularyWizard
         ElseIf currentStep = 3 Then
             Me.Hide()
             filename = gOpenFilePath
-            NewFileName = FileDialog(1, strFileDlgFilter, False, listName, gUserAppDataDir)
+            NewFileName = FileDialog(GetFile.eDIALOG_TYPES.kSAVE_DLG, strFileDlgFilter, False, listName, gUserAppDataDir)
             gOpenFilePath = filename
             ' An empty file name reshows step 3 with both lists intact.
             If Len(NewFileName) <> 0 Then

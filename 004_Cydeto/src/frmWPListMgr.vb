@@ -171,7 +171,7 @@ L0:
     Private Sub ImportButton_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles ImportButton.Click
         On Error GoTo L0
         Dim wpFname As String
-        wpFname = FileDialog(0, GetMsg(8724), 0, "", gDocPath)
+        wpFname = FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, GetMsg(8724), 0, "", gDocPath)
         If wpFname <> "" Then
             loadWPListFromFile(wpFname, GetMsg(8715), GetMsg(8719))
         End If

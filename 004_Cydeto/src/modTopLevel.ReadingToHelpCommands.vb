@@ -645,7 +645,7 @@ Partial Module modTopLevel
     Public Sub DoInsertPic()
         Dim doc As frmChildDoc = ActiveDoc()
         If doc Is Nothing OrElse Not doc.IsDisplayingText() OrElse Not doc.IsEditable() Then Exit Sub
-        Dim strFile As String = GetFile.FileDialog(0, "Pictures (*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff)|*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff|", 0, "", gDocPath)
+        Dim strFile As String = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, "Pictures (*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff)|*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff|", 0, "", gDocPath)
         If strFile = "" Then Exit Sub
         doc.TextBox.OleObject = "atxpic:" & strFile
         ' The picture is selected, so Picture Properties acts on it.
@@ -999,7 +999,7 @@ Partial Module modTopLevel
 
     ''' <summary>Image Reader: a picture (screen capture or file) is recognized and read in a new document.</summary>
     Public Sub LaunchImageReader()
-        Dim strFile As String = GetFile.FileDialog(0, "Pictures (*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff)|*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff|", 0, "", gDocPath)
+        Dim strFile As String = GetFile.FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, "Pictures (*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff)|*.bmp;*.jpg;*.jpeg;*.gif;*.png;*.tif;*.tiff|", 0, "", gDocPath)
         If strFile <> "" Then PostImageReaderText(strFile)
     End Sub
 

@@ -40,7 +40,7 @@ Public Class O3Bridge
         gOpeningBibliographyNotes = False
         Dim strFile As String = ""
         ' The dialog starts in startDirectory.
-        strFile = FileDialog(0, String.Empty, 0, "", startDirectory)
+        strFile = FileDialog(GetFile.eDIALOG_TYPES.kOPEN_DLG, String.Empty, 0, "", startDirectory)
         ' open the dialog and get back a file
         If strFile IsNot String.Empty Then
             ' open the files
@@ -206,10 +206,10 @@ Public Class O3Bridge
         DoFileJoin(False)
     End Sub
     Sub OpenWithWordPad() Implements IO3Bridge.OpenWithWordPad
-        OpenWithEditor(0)
+        OpenWithEditor(enumEditor.WordPad)
     End Sub
     Sub OpenWithWord() Implements IO3Bridge.OpenWithWord
-        OpenWithEditor(1)
+        OpenWithEditor(enumEditor.MSWord)
     End Sub
     Sub MailAsText() Implements IO3Bridge.MailAsText
         ' Mail, print, properties and audio-file commands do nothing when no document is active.
