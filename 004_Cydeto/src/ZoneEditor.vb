@@ -196,21 +196,21 @@ e_Exit:
         Call CheckNewZones()
 
         'If zones were modified, put up a warning dialog and ask for confirmation:
-        Dim sngMessStr As String
-        Dim sngTitleStr As String
-        Dim sngButtonType As Integer
-        Dim sngDefaultButton As Integer
+        Dim strMessage As String
+        Dim strTitle As String
+        Dim nButtonType As Integer
+        Dim nMsgType As Integer
         Dim bVB6LikeDialog As Boolean
         ' CheckNewZones above has already folded ZonesNewModified into the OCR or note flag, so
         ' new zones are covered here without testing that flag.
         If (ZoneDoc > 0) And ((ZonesOCRModified) Or (ZonesNoteModified) Or (ZonesSilenceModified) = True) Then
             If bZoneEditorWarningDisabled = False Then
-                sngMessStr = GetMsg(2183)
-                sngTitleStr = "" 'new
-                sngButtonType = vbYesNoCancel
-                sngDefaultButton = -1
+                strMessage = GetMsg(2183)
+                strTitle = "" 'new
+                nButtonType = vbYesNoCancel
+                nMsgType = -1
                 bVB6LikeDialog = False
-                ZoneEditorOff = CType(DALNELIOBox(sngMessStr, sngTitleStr, sngButtonType, sngDefaultButton, bVB6LikeDialog, 0), MsgBoxResult)
+                ZoneEditorOff = CType(DALNELIOBox(strMessage, strTitle, nButtonType, nMsgType, bVB6LikeDialog, 0), MsgBoxResult)
                 If ZoneEditorOff = vbCancel Then
                     Exit Function
                 End If
@@ -241,14 +241,14 @@ e_Exit:
                     Dim bRescan As Boolean
 
                     If fRescanAsk = True Then
-                        sngTitleStr = GetMsg(2184)
-                        sngMessStr = ""
-                        sngButtonType = vbYesNo
-                        sngDefaultButton = -1
+                        strTitle = GetMsg(2184)
+                        strMessage = ""
+                        nButtonType = vbYesNo
+                        nMsgType = -1
                         bVB6LikeDialog = False
 
                         ' bRescan is set when the answer to this question is No.
-                        bRescan = DALNELIOBox(sngTitleStr, sngMessStr, sngButtonType, sngDefaultButton, bVB6LikeDialog, 0) = MsgBoxResult.No
+                        bRescan = DALNELIOBox(strTitle, strMessage, nButtonType, nMsgType, bVB6LikeDialog, 0) = MsgBoxResult.No
                     Else
                         bRescan = False
                     End If
@@ -293,22 +293,22 @@ e_Error:
     ''' </summary>
     Public Sub ZoneResetPage()
 
-        Dim sngMessStr As String
-        Dim sngTitleStr As String
+        Dim strMessage As String
+        Dim strTitle As String
 
-        Dim sngTagValue As Short
-        Dim sngButtonType As Integer
-        Dim sngDefaultButton As Integer
+        Dim nMsgID As Short
+        Dim nButtonType As Integer
+        Dim nMsgType As Integer
         Dim bVB6LikeDialog As Boolean
 
         If (ZoneDoc > 0) And ((ZonesOCRModified) Or (ZonesNoteModified) Or (ZonesNewModified) Or (ZonesSilenceModified) = True) Then
-            sngTagValue = 2182
-            sngMessStr = GetMsg(sngTagValue)
-            sngTitleStr = ""
-            sngButtonType = tagArgs1.MB_OKCANCEL
-            sngDefaultButton = -1
+            nMsgID = 2182
+            strMessage = GetMsg(nMsgID)
+            strTitle = ""
+            nButtonType = tagArgs1.MB_OKCANCEL
+            nMsgType = -1
             bVB6LikeDialog = False
-            msgRet = DALNELIOBox(sngMessStr, sngTitleStr, sngButtonType, sngDefaultButton, bVB6LikeDialog, 0)
+            msgRet = DALNELIOBox(strMessage, strTitle, nButtonType, nMsgType, bVB6LikeDialog, 0)
             If msgRet = tagArgs1.IDOK Then 'ok
                 Call ZonesInit()
             End If
@@ -1470,17 +1470,17 @@ e_Exit:
     Public Sub ZoneDeleteAll()
         Dim i As Short
 
-        Dim sngMessStr As String
-        Dim sngTitleStr As String
-        Dim sngButtonType As Integer
-        Dim sngDefaultButton As Integer
+        Dim strMessage As String
+        Dim strTitle As String
+        Dim nButtonType As Integer
+        Dim nMsgType As Integer
         Dim bVB6LikeDialog As Boolean
-        sngMessStr = GetMsg(2181)
-        sngTitleStr = ""
-        sngButtonType = tagArgs1.MB_OKCANCEL
-        sngDefaultButton = -1
+        strMessage = GetMsg(2181)
+        strTitle = ""
+        nButtonType = tagArgs1.MB_OKCANCEL
+        nMsgType = -1
         bVB6LikeDialog = False
-        msgRet = DALNELIOBox(sngMessStr, sngTitleStr, sngButtonType, sngDefaultButton, bVB6LikeDialog, 0)
+        msgRet = DALNELIOBox(strMessage, strTitle, nButtonType, nMsgType, bVB6LikeDialog, 0)
         If msgRet <> tagArgs1.IDOK Then Exit Sub 'ok
 
         For i = 1 To ZoneCount

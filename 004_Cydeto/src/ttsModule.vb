@@ -41,7 +41,7 @@ Module ttsModule
 	Private strSrPronounceMfgProdName As String    ' tts.Manufacturer & " " & tts.ProductName
 	Private intPronounceLang As Short
 	Private boolSrPronounceLocalEnabled As Boolean
-	Private boolSrPronounceLocalFile As String
+	Private strSrPronounceLocalFile As String
 	Public SpeechStopEventReceived As Boolean
 	Private WarnedLangID As Short
 	Private bCurrentVoiceCanEncodeMP3 As Boolean
@@ -1659,9 +1659,9 @@ HandleError: 'Error Handling
 		f = Document(DocTag)
 		LocalFile = f.LocalPronFile
 		If Len(LocalFile) = 0 Then Exit Sub
-		' boolSrPronounceLocalFile holds the path last loaded. The same path reuses the loaded
+		' strSrPronounceLocalFile holds the path last loaded. The same path reuses the loaded
 		' list without reading the file again.
-		If boolSrPronounceLocalFile = LocalFile Then
+		If strSrPronounceLocalFile = LocalFile Then
 			boolSrPronounceLocalEnabled = True
 			Exit Sub
 		End If
@@ -1678,7 +1678,7 @@ HandleError: 'Error Handling
 		
 		boolSrPronounceLocalEnabled = True
 		
-		boolSrPronounceLocalFile = LocalFile
+		strSrPronounceLocalFile = LocalFile
 		Exit Sub
 HandleError: 'Error Handler
 		Assert(False, "InitSrPronounceLocal")

@@ -782,7 +782,7 @@ Partial Friend Module varModule
     Public Const gScrollDefault As Short = 0 ' page scroll
 
     Public Const gTTSspeakerDefault As Short = 1
-    Public Const strTTSspeakerDefault As Short = 1
+    Public Const nTTSspeakerDefault As Short = 1
     Public Const bSkipHFDefault As Boolean = True   ' skip headers and footers when reading
     Public Const strTTSReadUnitDefault As String = "Sentence"
     Public Const strTTSReadModeDefault As String = "Continuous"

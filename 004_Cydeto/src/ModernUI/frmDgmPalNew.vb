@@ -244,7 +244,7 @@ Public Class frmDgmPalNew
     Private Sub frmDgmPal_Move(sender As Object, e As System.EventArgs) Handles Me.Move
         Dim objRect As Rectangle = New Rectangle(0, 0, 0, 0)
         Dim objPoint As Point
-        Dim intScreen As Screen
+        Dim objScreen As Screen
 
         ' First clamp keeps the whole window inside the union of all working areas. For example,
         ' with two 1920-wide screens side by side, Right is 3840, so a 200-wide palette at X 3800
@@ -270,19 +270,19 @@ Public Class frmDgmPalNew
 
         ' The union can cover gaps between screens of different sizes, so a top-left corner that
         ' lies in no screen is then moved onto the nearest one, far enough for the whole window.
-        intScreen = Screen.FromPoint(objPoint)
+        objScreen = Screen.FromPoint(objPoint)
 
         With objPoint
-            If .X > intScreen.Bounds.Right Then
-                .X = intScreen.Bounds.Right - Me.Width
-            ElseIf .X < intScreen.Bounds.Left Then
-                .X = intScreen.Bounds.Left
+            If .X > objScreen.Bounds.Right Then
+                .X = objScreen.Bounds.Right - Me.Width
+            ElseIf .X < objScreen.Bounds.Left Then
+                .X = objScreen.Bounds.Left
             End If
 
-            If .Y < intScreen.Bounds.Top Then
-                .Y = intScreen.Bounds.Top
-            ElseIf .Y > intScreen.Bounds.Bottom Then
-                .Y = intScreen.Bounds.Bottom - Me.Height
+            If .Y < objScreen.Bounds.Top Then
+                .Y = objScreen.Bounds.Top
+            ElseIf .Y > objScreen.Bounds.Bottom Then
+                .Y = objScreen.Bounds.Bottom - Me.Height
             End If
         End With
 
