@@ -820,7 +820,7 @@ Module BibliographyNoteModule
                 CheckEEState(activeTag)
                 EnableStudySkills(False)
                 EnablePageMenus(False)
-                KWSLogDataPoint(527, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.BIBLIOGRAPHYTOOLINVOKED, "")
             End If
 
         Catch ex As Exception

@@ -44,7 +44,7 @@ Module ColumnnoteFiles
 
         Dim doc As frmChildDoc = captureModule.Document(ActiveTag)
 
-        KWSLogDataPoint(477, "")
+        KWSLogDataPoint(Datapoints.ActionIndex.SAVECOLUMNNOTES, "")
 
         ' strULPath wins whenever it is non-empty; noteFileName is used only as the fallback.
         Dim noteFileName As String = IIf(String.IsNullOrEmpty(doc.strULPath), doc.noteFileName, doc.strULPath)
@@ -105,7 +105,7 @@ Module ColumnnoteFiles
             haveChanged = Not captureModule.Document(ActiveTag).ColumnNoteIsDirty()
 
             If haveChanged Then
-                KWSLogDataPoint(477, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.SAVECOLUMNNOTES, "")
             End If
         End If
 
@@ -201,7 +201,7 @@ Module ColumnnoteFiles
         doc = Nothing
 
         If SaveColumnNoteFileAs Then
-            KWSLogDataPoint(477, "")
+            KWSLogDataPoint(Datapoints.ActionIndex.SAVECOLUMNNOTES, "")
         End If
     End Function
 

@@ -376,14 +376,14 @@ errHandler:
             .getColumnNote()
             If .ColumnNoteIsDirty Then
                 If SaveColumnNoteFileChoices(ActiveTag, ChoicesNum) Then
-                    KWSLogDataPoint(476, "")
+                    KWSLogDataPoint(Datapoints.ActionIndex.CLOSECOLUMNNOTES, "")
 
                     CloseColumnNote(ActiveTag)
                 Else
                     CloseColumnNoteWindow = False
                 End If
             Else
-                KWSLogDataPoint(476, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.CLOSECOLUMNNOTES, "")
 
                 CloseColumnNote(ActiveTag)
             End If
@@ -643,10 +643,10 @@ GeneralErrorHandler:
         End If
         If frmNotePicker.ShowDialog = DialogResult.OK Then
             If Document(ActiveTag).blankTablePicked Then  ' create a new file
-                KWSLogDataPoint(474, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.NEWCOLUMNNOTES, "")
                 CreateColumnNote(ActiveTag)
             Else
-                KWSLogDataPoint(475, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.OPENCOLUMNNOTES, "")
                 If Not OpenColumnnoteFile(ActiveTag, GetMsg(8834), False, callFromButton) Then ' if they press cancel while in open file dialog
                     returnPick = False
                     GoTo endOfFunction

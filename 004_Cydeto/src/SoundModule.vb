@@ -353,7 +353,7 @@ ErrHandler:
 		'Just as a preventitive measure call the stop reading command if we are reading
 		On Error GoTo ErrHandler
 		
-		KWSLogDataPoint(461, "")
+		KWSLogDataPoint(Datapoints.ActionIndex.PLAYVOICENOTE, "")
 		
 		StopIfReading()
 		

@@ -1391,7 +1391,7 @@ errorhandler:
 
             Document(DestTag).TextBox.SelLength = 0
             Document(DestTag).TextBox.SelStart = 0
-            KWSLogDataPoint(410, Document(DestTag).GetMyCaptionName()) 'extract text
+            KWSLogDataPoint(Datapoints.ActionIndex.EXTRACTTEXT, Document(DestTag).GetMyCaptionName()) 'extract text
             Document(DestTag).MarkVeryDirty()
 
             Call ResetReadingString(True)

@@ -301,7 +301,7 @@ Partial Module fileModule
                             .notedata = New ColumnnoteFiles.ColumnNoteData
                         End If
                         .notedata.readFile(strExt)
-                        KWSLogDataPoint(475, "")
+                        KWSLogDataPoint(Datapoints.ActionIndex.OPENCOLUMNNOTES, "")
 
                         CreateColumnnote(nChildDocIndex)
 
@@ -749,7 +749,7 @@ ProcessOpenedFile:
         logUserEvent(300, Document(nChildDocIndex).GetMyCaptionName, "")
         If TipWindow = False Then
             If Not bDoNotLogOpenFile Then
-                KWSLogDataPoint(400, strExt)
+                KWSLogDataPoint(Datapoints.ActionIndex.FILEOPENED, strExt)
             End If
         End If
         CheckForLocalPronFiles(nChildDocIndex, strExt)

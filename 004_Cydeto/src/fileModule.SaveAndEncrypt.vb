@@ -454,7 +454,7 @@ SaveFileDone:
         If Not bSaveAs Then
             Call NetworkModule.LogServerEvent(302, Document(Index).GetMyFileName())
             Call UserLog.logUserEvent(302, Document(Index).GetMyCaptionName(), "")
-            Call KWSLogDataPoint(401, Document(Index).GetMyCaptionName())
+            Call KWSLogDataPoint(Datapoints.ActionIndex.FILESAVED, Document(Index).GetMyCaptionName())
         End If
         Call ClearStatusDisplay()
 

@@ -539,7 +539,7 @@ ErrorHandler:
         sCaption = Document(gReadDocTag).GetMyCaptionName()
         ' The data point is logged only for a non-empty caption.
         If sCaption.Length > 0 Then
-            KWSLogDataPoint(414, Document(gReadDocTag).GetMyCaptionName())
+            KWSLogDataPoint(Datapoints.ActionIndex.DOCUMENTCONTEXTCHANGED, Document(gReadDocTag).GetMyCaptionName())
         End If
 
         Exit Sub

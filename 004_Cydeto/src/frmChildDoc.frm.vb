@@ -77,10 +77,10 @@ Partial Friend Class frmChildDoc
 
 		If IsDictionaryWindow Then
 			LogServerEvent(303, GetMyCaptionName)
-			KWSLogDataPoint(407, GetMyCaptionName)
+			KWSLogDataPoint(Datapoints.ActionIndex.FILECLOSED, GetMyCaptionName)
 		Else
 			LogServerEvent(303, GetMyFileName)
-			KWSLogDataPoint(407, GetMyFileName)
+			KWSLogDataPoint(Datapoints.ActionIndex.FILECLOSED, GetMyFileName)
 		End If
 
 		If gInHighlightMode Then

@@ -251,7 +251,7 @@ LocalError:
         frmAudioSpoolerStatus.Show()
 
         'log data point for generating MP3s.
-        KWSLogDataPoint(413, txtOutFileName.Text)
+        KWSLogDataPoint(Datapoints.ActionIndex.AUDIOFILECREATED, txtOutFileName.Text)
 
         'close this dialog box don't hide it
         Close()

@@ -172,7 +172,7 @@ Partial Public Class frmExtractToColNote
 			' The flag is set only while the extraction runs and is cleared before the status
 			' display is cleared.
 			bLockStatusText = True
-			KWSLogDataPoint(408, "")
+			KWSLogDataPoint(Datapoints.ActionIndex.EXTRACTTOCOLUMNNOTES, "")
 			nRetVal = ExtractHighlightsToColNotes()
 			bLockStatusText = False
 			ClearStatusDisplay()

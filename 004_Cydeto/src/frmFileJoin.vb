@@ -84,7 +84,7 @@ Partial Friend Class frmFileJoin
 			JoinTextFiles(strFromFilePath, strToFilePath)
 		End If
 		' "§" separates the two file names in the logged value.
-		KWSLogDataPoint(405, txtFileTo.Text & "§" & txtFileFrom.Text)
+		KWSLogDataPoint(Datapoints.ActionIndex.FILEMERGED, txtFileTo.Text & "§" & txtFileFrom.Text)
 		ActivePointers()
 		Me.Close()
 	End Sub

@@ -223,7 +223,7 @@ L0:
                 End If
                 ' No matching mark: return False without opening anything.
                 If Not found Then Exit Function
-                KWSLogDataPoint(460, Options)
+                KWSLogDataPoint(Datapoints.ActionIndex.FOLLOWHYPERLINK, Options)
 
                 Select Case Options.Chars(0)
                     Case "*"
@@ -650,7 +650,7 @@ L0:
         Else
             CreateHyperLink(description, destination, linktype)
         End If
-        KWSLogDataPoint(459, destination)
+        KWSLogDataPoint(Datapoints.ActionIndex.CREATEHYPERLINK, destination)
         hyperLinkEditing = False
         ' The dialog closes whether or not the link was created.
         Me.Close()

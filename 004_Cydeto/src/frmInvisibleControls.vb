@@ -317,7 +317,7 @@ tmrMarathonMode_Error:
                     Exit Sub
                 End If
                 ' Not when read only - KSW2-21
-                KWSLogDataPoint(480, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.VIRTUALPRINTERREQUESTRECEIVED, "")
                 OpenFile(eventArgs.fileName, True, "", False, bTempDelete, False, False, False, False, "")
             End If
         End If

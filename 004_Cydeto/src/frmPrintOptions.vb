@@ -208,7 +208,7 @@ PrintError:
 OkExit:
 				'-Increment statistics.
 
-				KWSLogDataPoint(412, "")
+				KWSLogDataPoint(Datapoints.ActionIndex.FILEPRINTED, "")
 		End Select
 	End Sub
 	

@@ -393,7 +393,7 @@ ErrHandler:
     End Sub
     Private Sub GoToButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles GoToButton.Click
 
-        KWSLogDataPoint(463, "")
+        KWSLogDataPoint(Datapoints.ActionIndex.FOLLOWBOOKMARK, "")
 
         Dim tmp As Boolean = True
         GoToCommon(tmp)
@@ -476,7 +476,7 @@ ErrHandler:
             bAdded = CreateBookmark(strName)
             If bAdded Then
                 'Call Log Bookmark Added DataPoints
-                KWSLogDataPoint(462, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.CREATEBOOKMARK, "")
                 Me.Close()
             End If
 
