@@ -509,7 +509,7 @@ ErrorHandler:
                 DALNELIOBox(msg, "", MB_OK, vbInformation, False, hWnd)
                 UserLog.logUserEvent(g_USEREVENT.DICTIONARY_SYNONYM_ENTRY_NOT_FOUND, strWord, searchString)
                 Call LogServerEvent(g_USEREVENT.DICTIONARY_SYNONYM_ENTRY_NOT_FOUND, """" & strWord & GetMsg(6103))
-                KWSLogDataPoint(424, strWord)
+                KWSLogDataPoint(Datapoints.ActionIndex.SYNONYMNOTFOUND, strWord)
                 Exit Sub
             End If
         Else
@@ -542,7 +542,7 @@ ErrorHandler:
                 DALNELIOBox(msg, "", MB_OK, vbInformation, False, hWnd)
                 UserLog.logUserEvent(g_USEREVENT.DICTIONARY_WORD_ENTRY_NOT_FOUND, strWord, CurrentDictionaryName())
                 Call LogServerEvent(g_USEREVENT.DICTIONARY_WORD_ENTRY_NOT_FOUND, """" & strWord & GetMsg(6102) & CurrentDictionaryName() & ".")
-                KWSLogDataPoint(421, strWord)
+                KWSLogDataPoint(Datapoints.ActionIndex.DEFINITIONNOTFOUND, strWord)
                 Exit Sub
             End If
         End If
@@ -560,11 +560,11 @@ ErrorHandler:
         If (gSynonyms = True) Then
             UserLog.logUserEvent(g_USEREVENT.DICTIONARY_SYNONYM_WORD_LOOKUP, strWord, "")
             Call LogServerEvent(g_USEREVENT.DICTIONARY_SYNONYM_WORD_LOOKUP, strWord)
-            KWSLogDataPoint(423, strWord)
+            KWSLogDataPoint(Datapoints.ActionIndex.GETSYNONYMS, strWord)
         Else
             UserLog.logUserEvent(g_USEREVENT.DICTIONARY_DEFINITIONS_WORD_LOOKUP, strWord, CurrentDictionaryName())
             Call LogServerEvent(g_USEREVENT.DICTIONARY_DEFINITIONS_WORD_LOOKUP, strWord)
-            KWSLogDataPoint(420, strWord)
+            KWSLogDataPoint(Datapoints.ActionIndex.LOOKUPDEFINITION, strWord)
         End If
 
 
@@ -707,11 +707,11 @@ ErrorHandler:
                     .TextBox.Text = GetMsg(6119) & strNewLine & GetMsg(6123) & strWord & "'."
                     UserLog.logUserEvent(g_USEREVENT.DICTIONARY_SYNONYM_ENTRY_NOT_FOUND, strWord, CurrentDictionaryName())
                     Call LogServerEvent(g_USEREVENT.DICTIONARY_SYNONYM_ENTRY_NOT_FOUND, """" & strWord & GetMsg(6101))
-                    KWSLogDataPoint(424, strWord)
+                    KWSLogDataPoint(Datapoints.ActionIndex.SYNONYMNOTFOUND, strWord)
                 Else
                     UserLog.logUserEvent(g_USEREVENT.DICTIONARY_SYNONYM_WORD_LOOKUP, strWord, "")
                     Call LogServerEvent(g_USEREVENT.DICTIONARY_SYNONYM_WORD_LOOKUP, strWord)
-                    KWSLogDataPoint(423, strWord)
+                    KWSLogDataPoint(Datapoints.ActionIndex.GETSYNONYMS, strWord)
                 End If
             Else
                 .Text = GetMsg(6108) & strWord & "'" & GetMsg(6132) & CurrentDictionaryName()
@@ -725,11 +725,11 @@ ErrorHandler:
                     .TextBox.Text = GetMsg(6119) & strNewLine & GetMsg(6124) & strWord & GetMsg(6104) & CurrentDictionaryName() & "."
                     UserLog.logUserEvent(g_USEREVENT.DICTIONARY_WORD_ENTRY_NOT_FOUND, strWord, CurrentDictionaryName())
                     Call LogServerEvent(g_USEREVENT.DICTIONARY_WORD_ENTRY_NOT_FOUND, """" & strWord & GetMsg(6102) & CurrentDictionaryName() & ".")
-                    KWSLogDataPoint(421, strWord)
+                    KWSLogDataPoint(Datapoints.ActionIndex.DEFINITIONNOTFOUND, strWord)
                 Else
                     UserLog.logUserEvent(g_USEREVENT.DICTIONARY_DEFINITIONS_WORD_LOOKUP, strWord, CurrentDictionaryName())
                     Call LogServerEvent(g_USEREVENT.DICTIONARY_DEFINITIONS_WORD_LOOKUP, strWord)
-                    KWSLogDataPoint(420, strWord)
+                    KWSLogDataPoint(Datapoints.ActionIndex.LOOKUPDEFINITION, strWord)
                 End If
 
             End If
@@ -829,7 +829,7 @@ ErrorHandler:
             definition = GetMsg(6114) & word & GetMsg(6104) & CurrentDictionaryName() & "."
             UserLog.logUserEvent(g_USEREVENT.DICTIONARY_WORD_ENTRY_NOT_FOUND, word, CurrentDictionaryName())
             Call LogServerEvent(g_USEREVENT.DICTIONARY_WORD_ENTRY_NOT_FOUND, """" & word & GetMsg(6102) & CurrentDictionaryName() & ".")
-            KWSLogDataPoint(421, word)
+            KWSLogDataPoint(Datapoints.ActionIndex.DEFINITIONNOTFOUND, word)
             Return False
         ElseIf errcode > 0 Then
             definition = "LookupWordForReadTheWeb: " & strRtfOut
@@ -2084,7 +2084,7 @@ ErrorHandler:
         gDictPath = DictFile(EngIndex)
         gDictName = DictName(EngIndex)
 
-        KWSLogDataPoint(482, gDictName)
+        KWSLogDataPoint(Datapoints.ActionIndex.SELECTEDDICTIONARY, gDictName)
 
         ' Option Compare Text makes Like ignore case, so ".EXE" also marks an external
         ' dictionary.
@@ -2321,7 +2321,7 @@ ErrorHandler:
 
         UserLog.logUserEvent(g_USEREVENT.ENCARTA_WORD_LOOKUP, strWord, "")
         Call LogServerEvent(g_USEREVENT.ENCARTA_WORD_LOOKUP, strWord)
-        KWSLogDataPoint(422, strWord)
+        KWSLogDataPoint(Datapoints.ActionIndex.LOOKUPINENCARTA, strWord)
 
         Exit Sub
 ErrorHandler:

@@ -106,7 +106,7 @@ ERR_LABEL:
             'wp is on
             UserLog.logUserEvent(312, "", "")
             LogServerEvent(312, "")
-            KWSLogDataPoint(513, GetMsg(8347))
+            KWSLogDataPoint(Datapoints.ActionIndex.WORDPREDICTIONENABLED, GetMsg(8347))
 
             lMsgNum = -1
             ' -1 is passed to SpellCheckInit, as in RMBTrain, before prediction starts.
@@ -120,7 +120,7 @@ ERR_LABEL:
             'wp off
             UserLog.logUserEvent(313, "", "")
             LogServerEvent(313, "")
-            KWSLogDataPoint(513, GetMsg(8326))
+            KWSLogDataPoint(Datapoints.ActionIndex.WORDPREDICTIONENABLED, GetMsg(8326))
 
             _wordPredictionUI.Clear()
             HideWordPredictionSuggestionControl()
@@ -816,7 +816,7 @@ ERR_LABEL:
         If b Then
             UserLog.logUserEvent(337, args.SelectedWord, "")
             LogServerEvent(337, args.SelectedWord)
-            KWSLogDataPoint(514, args.SelectedWord)
+            KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDPREDICTION, args.SelectedWord)
         End If
     End Sub
     Private Sub _wordPredictionUI_HandleReturnToOwner(ByVal sender As Object, ByVal args As System.EventArgs) Handles _wordPredictionUI.OnReturnToOwner
@@ -850,7 +850,7 @@ ERR_LABEL:
             If (selection.Length > 0) Then
                 UserLog.logUserEvent(338, selection, listToPresent)
                 LogServerEvent(338, GetMsg(8692) & listToPresent & GetMsg(8690) & selection)
-                KWSLogDataPoint(515, listToPresent & "§" & selection)
+                KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDLIST, listToPresent & "§" & selection)
 
                 WPReplace(GetLikelyITB(), selection)
 

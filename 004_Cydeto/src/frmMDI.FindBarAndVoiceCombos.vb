@@ -163,7 +163,7 @@ ErrorHandler: ' Then ignore
         oldReadUnit = gReadingUnit
         gReadingUnit = GetReadingUnitFromTranslatedString(comboReadBy.Text)
         LogServerEvent(CommandEnum.ChangeReadBy, comboReadBy.Text)
-        KWSLogDataPoint(518, comboReadBy.Text)
+        KWSLogDataPoint(Datapoints.ActionIndex.READUNITCHANGED, comboReadBy.Text)
         ' The preference file stores the untranslated unit name, so it still reads correctly after
         ' the interface language changes.
         newSelector = GetUntranslatedStringFromReadingUnit(gReadingUnit)

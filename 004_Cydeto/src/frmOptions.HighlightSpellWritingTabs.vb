@@ -357,10 +357,10 @@ ErrorHandler:
 
             'Log it and start or stop AutoSpell
             If gAutoSpell = True Then
-                KWSLogDataPoint(465, GetMsg(8347))
+                KWSLogDataPoint(Datapoints.ActionIndex.AUTOMATICSPELLCHECK, GetMsg(8347))
                 autoSpellStartAutoSpell()
             Else
-                KWSLogDataPoint(465, GetMsg(8326))
+                KWSLogDataPoint(Datapoints.ActionIndex.AUTOMATICSPELLCHECK, GetMsg(8326))
                 autoSpellStopAutoSpell()
             End If
 

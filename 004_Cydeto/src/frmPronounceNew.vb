@@ -172,7 +172,7 @@ Friend Class frmPronounceNew
 		' This dialog closes before the full editor opens; the word is passed through gPronWord.
 		gPronWord = txtWord.Text
 		Me.Close()
-		KWSLogDataPoint(473, "")
+		KWSLogDataPoint(Datapoints.ActionIndex.PRONUNCIATIONSDIALOGINVOKED, "")
 		frmPronounce.ShowDialog()
 	End Sub
 	

@@ -174,7 +174,7 @@ Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs 
 	Me.Cursor = System.Windows.Forms.Cursors.Default
 	bSuppressReport = True
 	bRankSpellCancel = True
-	KWSLogDataPoint(470, "")
+	KWSLogDataPoint(Datapoints.ActionIndex.RANKEDSPELLINGCLOSED, "")
 	Me.Close()
 	UpdateStatusDisplay(GetMsg(7816))
 End Sub
@@ -216,7 +216,7 @@ Private Sub DoneButton_Click(ByVal eventSender As System.Object, ByVal eventArgs
 	bSuppressReport = True
     ' Done applies the pending actions and then empties the accumulator.
     kSpellCheckAccumulator.Clear()
-    KWSLogDataPoint(470, "")
+    KWSLogDataPoint(Datapoints.ActionIndex.RANKEDSPELLINGCLOSED, "")
 	Me.Close()
 	ClearStatusDisplay()
 End Sub
@@ -763,7 +763,7 @@ Private Function ApplyAllChanges() As Boolean
             ' when it is rebuilt.
             If .msAction = msAct.msaCorrect Then
                 AddWordToChangeAllList(.strBadWord, .strGoodWord, .lngLang)
-                KWSLogDataPoint(472, .strBadWord & "§" & .strGoodWord)
+                KWSLogDataPoint(Datapoints.ActionIndex.RANKEDSPELLINGREPLACEDALL, .strBadWord & "§" & .strGoodWord)
                 bAppliedCorrections = True
                 sBadWord = .strBadWord
                 sGoodWord = .strGoodWord

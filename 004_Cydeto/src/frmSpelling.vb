@@ -103,7 +103,7 @@ Friend Class frmSpelling
         TTSFinishSpeaking()
 
         LogServerEvent(310, Spchstr)
-        KWSLogDataPoint(426, Spchstr)
+        KWSLogDataPoint(Datapoints.ActionIndex.SPELLWORD, Spchstr)
 
         'log it
         If Spchstr = LastWord Then

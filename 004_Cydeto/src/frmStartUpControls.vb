@@ -156,7 +156,7 @@ ErrHandler:
             End If
         End If
 
-        KWSLogDataPoint(417, dispatchedAt)
+        KWSLogDataPoint(Datapoints.ActionIndex.READINGSTARTEDFROM, dispatchedAt)
 
         ' The log entries above are written even when reading is disabled.
         If gTTReadingEnabled Then StartReadingCommand()

@@ -115,7 +115,7 @@ Friend Class frmSyllables
 
 		If strWord <> "" Then
 			LogServerEvent(309, strWord)
-			KWSLogDataPoint(425, strWord)
+			KWSLogDataPoint(Datapoints.ActionIndex.HEARSYLLABLESFORWORD, strWord)
 		End If
 
 		' Strip punctuation

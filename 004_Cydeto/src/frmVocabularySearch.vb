@@ -354,7 +354,7 @@ L0:
                     If srcTextBox.SelText <> dlgEntries(currWord).Word Then
                         UserLog.logUserEvent(336, VLlistName & GetMsg(8603) & srcTextBox.SelText & GetMsg(8596) & dlgEntries(currWord).Word, "")
                         NetworkModule.LogServerEvent(336, VLlistName & GetMsg(8603) & srcTextBox.SelText & GetMsg(8596) & dlgEntries(currWord).Word)
-                        KWSLogDataPoint(516, VLlistName & "§" & srcTextBox.SelText & "§" & dlgEntries(currWord).Word)
+                        KWSLogDataPoint(Datapoints.ActionIndex.WORDREPLACEDFROMWORDLIST, VLlistName & "§" & srcTextBox.SelText & "§" & dlgEntries(currWord).Word)
                         srcTextBox.SelText = dlgEntries(currWord).Word
                         Document(ActiveDocumentTag()).MarkDirty()
                     End If

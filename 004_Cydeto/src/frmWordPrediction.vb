@@ -710,7 +710,7 @@ ErrorHandler:
 		If VB.Len(arrWordBox(Index).Text) Then
 			LogUserEvent(337, arrWordBox(Index).Text, "")
 			LogServerEvent(337, arrWordBox(Index).Text)
-            KWSLogDataPoint(514, arrWordBox(Index).Text)
+            KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDPREDICTION, arrWordBox(Index).Text)
             WPModule.WPReplace(GetLikelyITB(), arrWordBox(Index).Text)
 			' In picture mode focus goes back to the document after inserting.
 			If Document(ActiveDocumentTag).IsDisplayingPicture Then
@@ -761,14 +761,14 @@ ErrorHandler:
             If Len(strNewEntry) > 0 Then
                 LogUserEvent(338, strNewEntry, strPopupListName)
                 LogServerEvent(338, GetMsg(8692) & strPopupListName & GetMsg(8690) & strNewEntry)
-                KWSLogDataPoint(515, strPopupListName & "§" & strNewEntry)
+                KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDLIST, strPopupListName & "§" & strNewEntry)
                 WPModule.WPReplace(GetLikelyITB(), strNewEntry)
             End If
         Else 'No vocabulary list entry here
             If Len(arrWordBox(Index).Text) Then
                 LogUserEvent(337, arrWordBox(Index).Text, "")
                 LogServerEvent(337, arrWordBox(Index).Text)
-                KWSLogDataPoint(514, arrWordBox(Index).Text)
+                KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDPREDICTION, arrWordBox(Index).Text)
                 WPModule.WPReplace(GetLikelyITB(), arrWordBox(Index).Text)
             End If
         End If
@@ -899,7 +899,7 @@ ErrorHandler:
 		If VB.Len(arrWordBox(Index).Text) Then
 			LogUserEvent(337, arrWordBox(Index).Text, "")
 			LogServerEvent(337, arrWordBox(Index).Text)
-            KWSLogDataPoint(514, arrWordBox(Index).Text)
+            KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDPREDICTION, arrWordBox(Index).Text)
             WPModule.WPReplace(GetLikelyITB(), arrWordBox(Index).Text)
 		End If
 		

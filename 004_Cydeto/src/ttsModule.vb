@@ -120,7 +120,7 @@ HandleError:
 		gSilentReading = gReallySilentReading
 		Call StopIfReading()
 		Call SetSilentReadingMode()
-		Call KWSLogDataPoint(443, CStr(gSilentReading))
+		Call KWSLogDataPoint(Datapoints.ActionIndex.READSILENTLY, CStr(gSilentReading))
 	End Sub
 	
 	''' <summary>
@@ -721,7 +721,7 @@ HandleError:
 			LogServerEvent(314, CStr(newSpeed))
 		End If
 		
-		Call KWSLogDataPoint(416, newSpeed.ToString)
+		Call KWSLogDataPoint(Datapoints.ActionIndex.READINGSPEEDCHANGED, newSpeed.ToString)
 		
 		If Not ReadingVoice Is Nothing Then
 			With ReadingVoice

@@ -580,7 +580,7 @@ L0:
             Try
                 mSpeechEngine.Start()
                 AddHandler mSpeechEngine.SpeechRecognized, AddressOf InsertSpeechText
-                KWSLogDataPoint(528, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.SPEECHTOTEXTINVOKED, "")
             Catch ex As Exception
                 SetSpeechToText(False)
                 DALNELIOBox(GetMsg(10651), String.Empty, MB_OK, MB_ICONEXCLAMATION, False, 0)
@@ -1490,7 +1490,7 @@ L0:
         Dim strReadmode As String = GetUntranslatedStringFromReadingMode(gReadingMode)
         LogServerEvent(315, strReadmode)
 
-        If WebLic.IsWebLicProduct() Then KWSLogDataPoint(517, strReadmode)
+        If WebLic.IsWebLicProduct() Then KWSLogDataPoint(Datapoints.ActionIndex.READMODECHANGED, strReadmode)
 
         If gReadingMode = READMODE.ENUMREADSelfPaced Then
             CheckFeature(ButtonFeature.ReadModeSelfPaced, True)
@@ -1689,7 +1689,7 @@ L0:
             HighlightDisplayForm.ShowMagnifier()
             CheckFeature(ButtonFeature.MagnifySpokenWord, True)
         End If
-        KWSLogDataPoint(445, CStr(bMagnifierLoaded))
+        KWSLogDataPoint(Datapoints.ActionIndex.MAGNIFYSPOKENWORD, CStr(bMagnifierLoaded))
     End Sub
 
     ''' <summary>
