@@ -381,7 +381,7 @@ ErrHandler:
                 StateModule.CheckFeature(ButtonFeature.EditUnderlyingText, False)
                 HighlightImageMatch(nWorkingDoc, CShort(Document(nWorkingDoc).gSelectStartWord), 0)
                 Document(nWorkingDoc).TextBox = Document(nWorkingDoc).TextBox1
-                KWSLogDataPoint(439, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.EDITUNDERLYINGTEXTCANCELED, "")
                 Exit Sub
             End If
         End If
@@ -396,7 +396,7 @@ ErrHandler:
 
         HighlightImageMatch(nWorkingDoc, CShort(Document(nWorkingDoc).gSelectStartWord), 0)
         Document(nWorkingDoc).TextBox = Document(nWorkingDoc).TextBox1
-        KWSLogDataPoint(440, "")
+        KWSLogDataPoint(Datapoints.ActionIndex.EDITUNDERLYINGTEXTCHANGESSAVED, "")
         RestoreImageHSNB(nWorkingDoc)
         VirInvalidate()
         ActivePointers()

@@ -65,7 +65,7 @@ Module HFEditor
 
         gDisableImageControlKeystroke = True
 
-        KWSLogDataPoint(435, "")
+        KWSLogDataPoint(Datapoints.ActionIndex.HEADERFOOTEREDITORINVOKED, "")
 
         Exit Function
 ErrHandler:
@@ -88,7 +88,7 @@ ErrHandler:
         ' Only the current page is saved, and only when an area changed. Group changes are written
         ' to the file when they are made.
         If HFDoc > 0 And HFsModified Then
-            KWSLogDataPoint(437, "")
+            KWSLogDataPoint(Datapoints.ActionIndex.HEADERFOOTEREDITORCHANGESSAVED, "")
             SetHFEditorUICheck(False) 'make sure 'click=remove' works.
 
             HFUpdate()

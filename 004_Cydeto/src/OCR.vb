@@ -138,7 +138,7 @@ Partial Module OCR
             strRTW = " -RTW-"
         End If
         strError = "Assertion failed: " & msg & strError & strRTW
-        KWSLogDataPoint(&H1FE, strError)
+        KWSLogDataPoint(Datapoints.ActionIndex.ASSERTION, strError)
         ForceLogtime(strError)
         ' Err has been cleared by On Error Resume Next, so this test only sees errors raised by
         ' the logging calls just above.

@@ -151,7 +151,7 @@ Module ZoneEditor
         ' Image-control keystrokes stay off until ZoneEditorCleanup.
         gDisableImageControlKeystroke = True
 
-        KWSLogDataPoint(432, "")
+        KWSLogDataPoint(Datapoints.ActionIndex.ZONEEDITORINVOKED, "")
         Exit Function
 
 e_Exit:
@@ -217,7 +217,7 @@ e_Exit:
                 If ZoneEditorOff = vbNo Then
                     GoTo e_Exit
                 End If
-                KWSLogDataPoint(434, "")
+                KWSLogDataPoint(Datapoints.ActionIndex.ZONEEDITORCHANGESSAVED, "")
             End If
             ' When only silence changed, writing the page tags is enough and no OCR or note update
             ' is done.

@@ -130,7 +130,7 @@ Partial Module fileModule
         End With
 
         NetworkModule.LogServerEvent(304, FileName)
-        KWSLogDataPoint(427, FileName)
+        KWSLogDataPoint(Datapoints.ActionIndex.PAGESCANNED, FileName)
 
         ' Cleared before deleting so that if SafeKill raises an error, the handler below does not
         ' delete the file again.

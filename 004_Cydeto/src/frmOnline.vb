@@ -312,7 +312,7 @@ Exit_OrangeTab:
         If (boolDownloadedExe) Then
             'If Orange Tab failed with downloaded exe file, display a fetch done message and continue
             strErrMsg = InsertAtWildCard(GetMsg(6744), bookInfo.Title)
-            KWSLogDataPoint(491, bookInfo.Title)
+            KWSLogDataPoint(Datapoints.ActionIndex.UPDATEDOWNLOADED, bookInfo.Title)
             If Not boolStartNextFetch Then
                 If errorCode = 0 Then strErrMsg = strErrMsg & GetMsg(6741) 'Append "Continue loading"
             End If
@@ -320,9 +320,9 @@ Exit_OrangeTab:
             If errorCode = 0 Then
                 strErrMsg = InsertAtWildCard(GetMsg(6742), bookInfo.Title)
                 If (gOnlSearchType = Viewer.ONL_SEARCH_TYPE.ONL_SRCH_PUBLIC) Then
-                    KWSLogDataPoint(488, bookInfo.BookSite.SiteName) 'Magazines A-Z (public/mag book fetched)
+                    KWSLogDataPoint(Datapoints.ActionIndex.BOOKDOWNLOADED, bookInfo.BookSite.SiteName) 'Magazines A-Z (public/mag book fetched)
                 ElseIf (gOnlSearchType = Viewer.ONL_SEARCH_TYPE.ONL_SRCH_MAG) Then
-                    KWSLogDataPoint(493, bookInfo.BookSite.SiteName) 'Magazines by State
+                    KWSLogDataPoint(Datapoints.ActionIndex.MAGAZINEDOWNLOADED, bookInfo.BookSite.SiteName) 'Magazines by State
                 End If
             Else
                 strErrMsg = InsertAtWildCard(InsertAtWildCard(GetMsg(6743), bookInfo.Title), errorMsg)

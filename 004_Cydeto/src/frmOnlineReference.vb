@@ -62,7 +62,7 @@ ErrHandler:
         bLoginCancelled = False
 
         ' The site and topic are logged as one value joined by "§".
-        KWSLogDataPoint(489, comboSite.Text & "§" & VB.Trim(txtTopic.Text))
+        KWSLogDataPoint(Datapoints.ActionIndex.ONLINEREFERENCELOOKUP, comboSite.Text & "§" & VB.Trim(txtTopic.Text))
 
         OnlineReference.ReferenceSites.Item(GetSelectedSiteNum()).SearchForEntry(VB.Trim(txtTopic.Text))
 

@@ -159,7 +159,7 @@ Public Class frmOpenMultiDocAssignment
         If cmdGo.Text = GetMsg(5855) Then           '&Create Document
             gKWSAssignment.Status = KWSClasses.KWSAssignmentStatusType.Completed
             KWSSaveAssignment(gKWSAssignment)
-            KWSLogDataPoint(506, "")
+            KWSLogDataPoint(Datapoints.ActionIndex.ASSIGNMENTCOMPLETED, "")
             frmAssignmentPal.CloseOutAssignment()
             ' After the assignment is marked completed and closed out, the dialog returns Cancel
             ' rather than OK, so no document is opened.

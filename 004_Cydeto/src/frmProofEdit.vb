@@ -23,7 +23,7 @@ Partial Friend Class frmProofEdit
 	
 	Private Sub cmdProofEditOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdProofEditOK.Click
 		
-        KWSLogDataPoint(441, "")
+        KWSLogDataPoint(Datapoints.ActionIndex.UNDERLYINGWORDCHANGED, "")
 		' Spaces are normalised before hiding, so the caller reads the cleaned text from
 		' txtProofEditWith, not the raw input.
 		txtProofEditWith.Text = OCR.FixOCRSpaces(txtProofEditWith.Text)

@@ -187,7 +187,7 @@ ErrHandler:
             imgCapAct.Brightness = gBrightness
         End If
 
-        KWSLogDataPoint(428, "")
+        KWSLogDataPoint(Datapoints.ActionIndex.OPTIMIZESCANNING, "")
 
         NewScanCommand(-1, -1)
 

@@ -466,7 +466,7 @@ ErrorHandler:
             bInitializingView = False
             Exit Sub
         End If
-        KWSLogDataPoint(484, comboView.Text)
+        KWSLogDataPoint(Datapoints.ActionIndex.TOOLBARSETAPPLIED, comboView.Text)
         ChangePointers(Cursors.WaitCursor)
         ' LastViewIndex changes only once the user accepts, so a later refusal returns to the last
         ' set actually loaded.
