@@ -10,12 +10,12 @@ Partial Friend Class frmMDI
 
     Private Sub mnuHighlightCircleBlue_Click(sender As Object, e As EventArgs) Handles mnuHighlightCircleBlue.Click
         Dim oMenu As ToolStripMenuItem = sender
-        HighlightCommonCode(oMenu.Checked, oMenu.Text, 9, Highlight.HighlightType.Ellipse, "")
+        HighlightCommonCode(oMenu.Checked, oMenu.Text, Highlight.Colors.Blue, Highlight.HighlightType.Ellipse, "")
     End Sub
 
     Private Sub mnuHighlightCircleRed_Click(sender As Object, e As EventArgs) Handles mnuHighlightCircleRed.Click
         Dim oMenu As ToolStripMenuItem = sender
-        HighlightCommonCode(oMenu.Checked, oMenu.Text, 12, Highlight.HighlightType.Ellipse, "")
+        HighlightCommonCode(oMenu.Checked, oMenu.Text, Highlight.Colors.Red, Highlight.HighlightType.Ellipse, "")
     End Sub
     Private Sub mnuForgetPageView_Click(sender As Object, e As EventArgs) Handles mnuForgetPageView.Click
         RemoveMenuGhost()

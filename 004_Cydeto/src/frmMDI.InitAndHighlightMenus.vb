@@ -219,37 +219,37 @@ ErrSection:
         ' Only the remove item supplies a caption, taken from message 5182. Every colour handler
         ' passes an empty string, and each passes its own number (10, 11, 13, 14, 17, 19, here
         ' 15).
-        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, 15, Highlight.HighlightType.Highlight, temp_menu_caption)
+        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, Highlight.Colors.ReverseColors, Highlight.HighlightType.Highlight, temp_menu_caption)
     End Sub
     Private Sub mnuHighlightCyan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHighlightCyan.Click
         Dim mymenuitem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
 
         ' The item's current Checked value and caption are passed as they are, so the common code
         ' sees the state before any change it makes.
-        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, 11, Highlight.HighlightType.Highlight, "")
+        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, Highlight.Colors.Cyan, Highlight.HighlightType.Highlight, "")
     End Sub
     Private Sub mnuHighlightGreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHighlightGreen.Click
         Dim mymenuitem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
 
-        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, 10, Highlight.HighlightType.Highlight, "")
+        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, Highlight.Colors.Green, Highlight.HighlightType.Highlight, "")
     End Sub
     Private Sub mnuHighlightMagenta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHighlightMagenta.Click
         Dim mymenuitem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
 
-        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, 13, Highlight.HighlightType.Highlight, "")
+        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, Highlight.Colors.Magenta, Highlight.HighlightType.Highlight, "")
     End Sub
     Private Sub mnuHighlightYellow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHighlightYellow.Click
         Dim mymenuitem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
 
-        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, 14, Highlight.HighlightType.Highlight, "")
+        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, Highlight.Colors.Yellow, Highlight.HighlightType.Highlight, "")
     End Sub
     Private Sub mnuHighlightColorX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHighlightColorX.Click
         Dim mymenuitem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
-        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, 17, Highlight.HighlightType.Highlight, "")
+        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, Highlight.Colors.Peach, Highlight.HighlightType.Highlight, "")
     End Sub
     Private Sub mnuHighlightColorY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHighlightColorY.Click
         Dim mymenuitem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
-        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, 19, Highlight.HighlightType.Highlight, "")
+        Call HighlightCommonCode(mymenuitem.Checked, mymenuitem.Text, Highlight.Colors.Gray, Highlight.HighlightType.Highlight, "")
     End Sub
 
 End Class
