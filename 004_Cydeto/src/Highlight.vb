@@ -592,18 +592,18 @@ ErrHandler:
             Return HighlighterFeature.None
         ElseIf type = HighlightType.Highlight Then
             Select Case colorCode
-                Case 15 : Return HighlighterFeature.Erasor
-                Case 14 : Return HighlighterFeature.Yellow
-                Case 10 : Return HighlighterFeature.Green
-                Case 11 : Return HighlighterFeature.Blue
-                Case 13 : Return HighlighterFeature.Pink
-                Case 17 : Return HighlighterFeature.Orange
-                Case 19 : Return HighlighterFeature.Gray
+                Case Colors.ReverseColors : Return HighlighterFeature.Erasor
+                Case Colors.Yellow : Return HighlighterFeature.Yellow
+                Case Colors.Green : Return HighlighterFeature.Green
+                Case Colors.Cyan : Return HighlighterFeature.Blue
+                Case Colors.Magenta : Return HighlighterFeature.Pink
+                Case Colors.Peach : Return HighlighterFeature.Orange
+                Case Colors.Gray : Return HighlighterFeature.Gray
             End Select
         ElseIf type = HighlightType.Ellipse Then
             Select Case colorCode
-                Case 12 : Return HighlighterFeature.RedCircle
-                Case 9 : Return HighlighterFeature.BlueCircle
+                Case Colors.Red : Return HighlighterFeature.RedCircle
+                Case Colors.Blue : Return HighlighterFeature.BlueCircle
             End Select
         ElseIf type = HighlightType.CrossOut Then
             Return HighlighterFeature.CrossOut
@@ -635,7 +635,7 @@ ErrHandler:
 			gHighlightType = type
             ' Color code 15 is the eraser, matching HighlighterFeature.Erasor in
             ' GetHighlighterFeature.
-            ToggleCustomMousePointer(DocTag, ColorCode = 15, type)
+            ToggleCustomMousePointer(DocTag, ColorCode = Colors.ReverseColors, type)
 			DoHighlight(DocTag, gHighlightColor, type, False)
 			HighlightPointers(DocTag)
         End If

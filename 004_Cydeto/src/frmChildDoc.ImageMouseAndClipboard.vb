@@ -557,7 +557,7 @@ LocalHandler:
             nColor = gCaretColor
         End If
 
-        If gInHighlightMode And gHighlightColor <> 15 And gSelectLength > 0 Then
+        If gInHighlightMode And gHighlightColor <> Highlight.Colors.ReverseColors And gSelectLength > 0 Then
             nColor = gHighlightColor
             If gHighlightType = Highlight.HighlightType.Ellipse Then
                 nStyle = 13
