@@ -373,7 +373,7 @@ ErrHnd:
                                 With TextBox
                                     .HTag = 0 'clear the h-tag**
                                     .FontColor = ColorTranslator.FromOle(GetColor(gTextColor))
-                                    .FontUnder = ATX45API.MAKE_UNDERLINE(0, 0, 9) '9 is normal **
+                                    .FontUnder = ATX45API.MAKE_UNDERLINE(0, 0, TextUnderlineConstants.TX_BLACK) '9 is normal **
                                 End With
                                 RemoveSuperScript(Me.Tag) 'remove the superscript
                                 MarkExtraDirty()
@@ -484,7 +484,7 @@ ErrHnd:
                             With TextBox
                                 .HTag = 0
                                 .FontColor = ColorTranslator.FromOle(GetColor(gTextColor))
-                                .FontUnder = ATX45API.MAKE_UNDERLINE(0, 0, 9)
+                                .FontUnder = ATX45API.MAKE_UNDERLINE(0, 0, TextUnderlineConstants.TX_BLACK)
                             End With
                             RemoveSuperScript(Me.Tag)
                             MarkExtraDirty()
