@@ -59,7 +59,7 @@ Namespace WritingTests
             Dim doc = NewDraft("The cat sat.")
             doc.TextBox.SelStart = 4
             doc.TextBox.SelLength = 3
-            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", Highlight.Colors.Yellow, Highlight.HighlightType.Highlight)
             doc.TextBox.SelStart = 4
             doc.TextBox.SelLength = 3
             Assert.Equal(ColorTranslator.FromOle(viewerModule.GetColor(14)).ToArgb(), doc.TextBox.FontBackColor.ToArgb())
@@ -128,7 +128,7 @@ Namespace WritingTests
         <Fact>
         Public Sub PenColoursTheBareWordDoubleClicked()
             Dim doc = NewDraft("They reached the summit." & vbCrLf & "From there")
-            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", Highlight.Colors.Yellow, Highlight.HighlightType.Highlight)
             Try
                 DoubleClick(doc, 19)
                 Assert.True(ClickTimerDone(doc))
@@ -139,7 +139,7 @@ Namespace WritingTests
                 SelectWord(doc, ".")
                 Assert.NotEqual(yellow, doc.TextBox.FontBackColor.ToArgb())
             Finally
-                ProgramState.Bridge.HighlightCommonCode(True, "&Yellow", 14, Highlight.HighlightType.Highlight)
+                ProgramState.Bridge.HighlightCommonCode(True, "&Yellow", Highlight.Colors.Yellow, Highlight.HighlightType.Highlight)
             End Try
         End Sub
 
@@ -179,7 +179,7 @@ Namespace WritingTests
         Public Sub ExtractCopiesTheHighlightedWordsToANewDocument()
             Dim doc = NewDraft("The cat sat on the mat.")
             SelectWord(doc, "mat")
-            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", Highlight.Colors.Yellow, Highlight.HighlightType.Highlight)
             ProgramState.WhenShown(Of frmExtract)(Sub(f) f.OKButton.PerformClick())
             Dim extract = DirectCast(ProgramState.Bridge.ExtractNotesAndHighlights(), frmChildDoc)
             Assert.NotSame(doc, extract)
@@ -191,7 +191,7 @@ Namespace WritingTests
         Public Sub NoteSnippetsShowTheColumnNotesOfAFile()
             Dim doc = NewDraft("Roots take up water.")
             SelectWord(doc, "Roots")
-            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", 14, Highlight.HighlightType.Highlight)
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", Highlight.Colors.Yellow, Highlight.HighlightType.Highlight)
             ' File > Extract > Highlights to Column Notes, then the notes saved under a name.
             ProgramState.WhenShown(Of frmExtractToColNote)(Sub(f)
                                                               ProgramState.WhenShown(Of frmNotePicker)(Sub(p) p.cmdOK.PerformClick()) ' a blank table
