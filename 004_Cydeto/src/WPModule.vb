@@ -104,8 +104,8 @@ ERR_LABEL:
 
         If gWordPredictionMode Then
             'wp is on
-            UserLog.logUserEvent(312, "", "")
-            LogServerEvent(312, "")
+            UserLog.logUserEvent(MSG_ID_PREDICTIONENABLED, "", "")
+            LogServerEvent(MSG_ID_PREDICTIONENABLED, "")
             KWSLogDataPoint(Datapoints.ActionIndex.WORDPREDICTIONENABLED, GetMsg(8347))
 
             lMsgNum = -1
@@ -118,8 +118,8 @@ ERR_LABEL:
             Document(ActiveDocumentTag()).Activate()
         Else
             'wp off
-            UserLog.logUserEvent(313, "", "")
-            LogServerEvent(313, "")
+            UserLog.logUserEvent(MSG_ID_PREDICTIONDISABLED, "", "")
+            LogServerEvent(MSG_ID_PREDICTIONDISABLED, "")
             KWSLogDataPoint(Datapoints.ActionIndex.WORDPREDICTIONENABLED, GetMsg(8326))
 
             _wordPredictionUI.Clear()
@@ -814,8 +814,8 @@ ERR_LABEL:
 
         Dim b As Boolean = WPReplace(GetLikelyITB(), args.SelectedWord)
         If b Then
-            UserLog.logUserEvent(337, args.SelectedWord, "")
-            LogServerEvent(337, args.SelectedWord)
+            UserLog.logUserEvent(MSG_ID_INSERTFROMWORDPREDICTION, args.SelectedWord, "")
+            LogServerEvent(MSG_ID_INSERTFROMWORDPREDICTION, args.SelectedWord)
             KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDPREDICTION, args.SelectedWord)
         End If
     End Sub
@@ -848,8 +848,8 @@ ERR_LABEL:
             ' chosen.
             Dim selection As String = frmVocabularySearch.wordChoiceDlg(args.SelectedWord, listToPresent, _wordPredictionUI.Top, 22, _wordPredictionUI.Left)
             If (selection.Length > 0) Then
-                UserLog.logUserEvent(338, selection, listToPresent)
-                LogServerEvent(338, GetMsg(8692) & listToPresent & GetMsg(8690) & selection)
+                UserLog.logUserEvent(MSG_ID_INSERTFROMVOCABULARYLIST, selection, listToPresent)
+                LogServerEvent(MSG_ID_INSERTFROMVOCABULARYLIST, GetMsg(8692) & listToPresent & GetMsg(8690) & selection)
                 KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDLIST, listToPresent & "§" & selection)
 
                 WPReplace(GetLikelyITB(), selection)

@@ -129,7 +129,7 @@ Partial Module fileModule
 
         End With
 
-        NetworkModule.LogServerEvent(304, FileName)
+        NetworkModule.LogServerEvent(MSG_ID_SCANPAGE, FileName)
         KWSLogDataPoint(Datapoints.ActionIndex.PAGESCANNED, FileName)
 
         ' Cleared before deleting so that if SafeKill raises an error, the handler below does not

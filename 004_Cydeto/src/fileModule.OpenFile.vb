@@ -745,8 +745,8 @@ ProcessOpenedFile:
         End If
         OpenFile = nPrecRead
         StartTimelock()
-        LogServerEvent(300, strExt)
-        logUserEvent(300, Document(nChildDocIndex).GetMyCaptionName, "")
+        LogServerEvent(MSG_ID_OPENFILE, strExt)
+        logUserEvent(MSG_ID_OPENFILE, Document(nChildDocIndex).GetMyCaptionName, "")
         If TipWindow = False Then
             If Not bDoNotLogOpenFile Then
                 KWSLogDataPoint(Datapoints.ActionIndex.FILEOPENED, strExt)

@@ -452,8 +452,8 @@ SaveFileDone:
             .MarkClean()
         End With
         If Not bSaveAs Then
-            Call NetworkModule.LogServerEvent(302, Document(Index).GetMyFileName())
-            Call UserLog.logUserEvent(302, Document(Index).GetMyCaptionName(), "")
+            Call NetworkModule.LogServerEvent(MSG_ID_SAVEFILE, Document(Index).GetMyFileName())
+            Call UserLog.logUserEvent(MSG_ID_SAVEFILE, Document(Index).GetMyCaptionName(), "")
             Call KWSLogDataPoint(Datapoints.ActionIndex.FILESAVED, Document(Index).GetMyCaptionName())
         End If
         Call ClearStatusDisplay()

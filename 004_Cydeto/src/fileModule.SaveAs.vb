@@ -209,8 +209,8 @@ Partial Module fileModule
                     .ColumnNoteUndo.ClearUndo()
                     .tableLookIsDirty = False
 
-                    Call logUserEvent(325, CaptionName & " -> " & FileName, "")
-                    LogServerEvent(325, CaptionName & " -> " & FileName)
+                    Call logUserEvent(MSG_ID_SAVEASFILE, CaptionName & " -> " & FileName, "")
+                    LogServerEvent(MSG_ID_SAVEASFILE, CaptionName & " -> " & FileName)
                     KWSLogDataPoint(403, FileName)
 
                     captureModule.Document(Index).Invalidate()
@@ -259,8 +259,8 @@ Partial Module fileModule
                 Call AddLoadedFileInfo(New FileSystemLoadedFileInfo(FileName))
             End If
 
-            Call logUserEvent(325, CaptionName & " -> " & FileName, "")
-            LogServerEvent(325, CaptionName & " -> " & FileName)
+            Call logUserEvent(MSG_ID_SAVEASFILE, CaptionName & " -> " & FileName, "")
+            LogServerEvent(MSG_ID_SAVEASFILE, CaptionName & " -> " & FileName)
             KWSLogDataPoint(403, FileName)
 
             ' A document whose underlying text is being edited stays dirty even after a save.

@@ -795,7 +795,7 @@ Err_Renamed:
 		If Not gReadDoubleClick Then Exit Sub
 		strWord = rtb.SelectedText
 		If Len(strWord) = 0 Then Exit Sub
-		logUserEvent(343, strWord, "")
+		logUserEvent(MSG_ID_READONEWORD, strWord, "")
 		TTSshutup()
 		TTSFinishSpeaking()
 		If gSilentReading Then ChangeVolume(gVolume)

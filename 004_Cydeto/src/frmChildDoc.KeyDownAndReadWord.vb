@@ -66,7 +66,7 @@ ErrHnd:
         End If
         strWord = Trim(RemoveHyphen(strWord))
         If Len(strWord) = 0 Then Exit Sub
-        logUserEvent(343, strWord, "")
+        logUserEvent(MSG_ID_READONEWORD, strWord, "")
         TTSshutup()
         TTSFinishSpeaking()
         If gSilentReading Then ChangeVolume(gVolume)

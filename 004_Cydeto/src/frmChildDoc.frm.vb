@@ -76,10 +76,10 @@ Partial Friend Class frmChildDoc
 		gCreatingNoteType = 0
 
 		If IsDictionaryWindow Then
-			LogServerEvent(303, GetMyCaptionName)
+			LogServerEvent(MSG_ID_CLOSEFILE, GetMyCaptionName)
 			KWSLogDataPoint(Datapoints.ActionIndex.FILECLOSED, GetMyCaptionName)
 		Else
-			LogServerEvent(303, GetMyFileName)
+			LogServerEvent(MSG_ID_CLOSEFILE, GetMyFileName)
 			KWSLogDataPoint(Datapoints.ActionIndex.FILECLOSED, GetMyFileName)
 		End If
 

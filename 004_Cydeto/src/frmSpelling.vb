@@ -102,7 +102,7 @@ Friend Class frmSpelling
         TTSshutup()
         TTSFinishSpeaking()
 
-        LogServerEvent(310, Spchstr)
+        LogServerEvent(MSG_ID_SPELLWORD, Spchstr)
         KWSLogDataPoint(Datapoints.ActionIndex.SPELLWORD, Spchstr)
 
         'log it
@@ -110,7 +110,7 @@ Friend Class frmSpelling
             'we just did this. Don't log it twice.
         Else
             LastWord = Spchstr
-            logUserEvent(310, Spchstr, "")
+            logUserEvent(MSG_ID_SPELLWORD, Spchstr, "")
         End If
 
         SwitchSpeakerLanguage(gReadingLanguage, False)

@@ -129,8 +129,8 @@ ErrHandler:
         ' for text.
         docTag = ActiveDocumentTag()
 
-        UserLog.logUserEvent(305, Document(docTag).GetMyCaptionName, "")
-        LogServerEvent(305, Document(docTag).GetMyCaptionName)
+        UserLog.logUserEvent(MSG_ID_STARTREAD, Document(docTag).GetMyCaptionName, "")
+        LogServerEvent(MSG_ID_STARTREAD, Document(docTag).GetMyCaptionName)
 
         If (gSelectedFootnoteID > 0) Then
             dispatchedAt = GetMsg(HIGHLIGHTED_NOTE) & NoteIndexOfID(docTag, gSelectedFootnoteID).ToString

@@ -114,7 +114,7 @@ Friend Class frmSyllables
 		End If
 
 		If strWord <> "" Then
-			LogServerEvent(309, strWord)
+			LogServerEvent(MSG_ID_SYLLABLES, strWord)
 			KWSLogDataPoint(Datapoints.ActionIndex.HEARSYLLABLESFORWORD, strWord)
 		End If
 
@@ -215,7 +215,7 @@ L1:
 		' Not found: the message is formatted with a selection long enough to cover it. The empty
 		' ATXText makes SpeakSyllables speak the not-found message, and Next is disabled.
 		If NPronunciations = 0 Then
-			UserLog.logUserEvent(342, strWord, "")
+			UserLog.logUserEvent(MSG_ID_SYLLABLENOTFOUND, strWord, "")
 			With Me.ATXPhonetics
 				.Text = GetMsg(9083) ' word not found
 				.SelStart = 0
@@ -228,7 +228,7 @@ L1:
 			SpeakSyllables(ATXText)
 			Me.CmdNext.Enabled = False
 		Else
-			UserLog.logUserEvent(341, strWord, "")
+			UserLog.logUserEvent(MSG_ID_SYLLABLELOOKUP, strWord, "")
 
 			DefnLoaded = True
 

@@ -352,8 +352,8 @@ L0:
                     ' text. Nothing is logged or replaced when the selection already equals the
                     ' chosen word.
                     If srcTextBox.SelText <> dlgEntries(currWord).Word Then
-                        UserLog.logUserEvent(336, VLlistName & GetMsg(8603) & srcTextBox.SelText & GetMsg(8596) & dlgEntries(currWord).Word, "")
-                        NetworkModule.LogServerEvent(336, VLlistName & GetMsg(8603) & srcTextBox.SelText & GetMsg(8596) & dlgEntries(currWord).Word)
+                        UserLog.logUserEvent(MSG_ID_REPLACEVOCABULARY, VLlistName & GetMsg(8603) & srcTextBox.SelText & GetMsg(8596) & dlgEntries(currWord).Word, "")
+                        NetworkModule.LogServerEvent(MSG_ID_REPLACEVOCABULARY, VLlistName & GetMsg(8603) & srcTextBox.SelText & GetMsg(8596) & dlgEntries(currWord).Word)
                         KWSLogDataPoint(Datapoints.ActionIndex.WORDREPLACEDFROMWORDLIST, VLlistName & "§" & srcTextBox.SelText & "§" & dlgEntries(currWord).Word)
                         srcTextBox.SelText = dlgEntries(currWord).Word
                         Document(ActiveDocumentTag()).MarkDirty()

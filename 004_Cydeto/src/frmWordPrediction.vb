@@ -709,7 +709,7 @@ ErrorHandler:
 		' Empty rows insert nothing.
 		If VB.Len(arrWordBox(Index).Text) Then
 			LogUserEvent(337, arrWordBox(Index).Text, "")
-			LogServerEvent(337, arrWordBox(Index).Text)
+			LogServerEvent(MSG_ID_INSERTFROMWORDPREDICTION, arrWordBox(Index).Text)
             KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDPREDICTION, arrWordBox(Index).Text)
             WPModule.WPReplace(GetLikelyITB(), arrWordBox(Index).Text)
 			' In picture mode focus goes back to the document after inserting.
@@ -760,14 +760,14 @@ ErrorHandler:
             ' An empty result means nothing was chosen, and nothing is inserted.
             If Len(strNewEntry) > 0 Then
                 LogUserEvent(338, strNewEntry, strPopupListName)
-                LogServerEvent(338, GetMsg(8692) & strPopupListName & GetMsg(8690) & strNewEntry)
+                LogServerEvent(MSG_ID_INSERTFROMVOCABULARYLIST, GetMsg(8692) & strPopupListName & GetMsg(8690) & strNewEntry)
                 KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDLIST, strPopupListName & "§" & strNewEntry)
                 WPModule.WPReplace(GetLikelyITB(), strNewEntry)
             End If
         Else 'No vocabulary list entry here
             If Len(arrWordBox(Index).Text) Then
                 LogUserEvent(337, arrWordBox(Index).Text, "")
-                LogServerEvent(337, arrWordBox(Index).Text)
+                LogServerEvent(MSG_ID_INSERTFROMWORDPREDICTION, arrWordBox(Index).Text)
                 KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDPREDICTION, arrWordBox(Index).Text)
                 WPModule.WPReplace(GetLikelyITB(), arrWordBox(Index).Text)
             End If
@@ -898,7 +898,7 @@ ErrorHandler:
 		
 		If VB.Len(arrWordBox(Index).Text) Then
 			LogUserEvent(337, arrWordBox(Index).Text, "")
-			LogServerEvent(337, arrWordBox(Index).Text)
+			LogServerEvent(MSG_ID_INSERTFROMWORDPREDICTION, arrWordBox(Index).Text)
             KWSLogDataPoint(Datapoints.ActionIndex.WORDINSERTEDFROMWORDPREDICTION, arrWordBox(Index).Text)
             WPModule.WPReplace(GetLikelyITB(), arrWordBox(Index).Text)
 		End If

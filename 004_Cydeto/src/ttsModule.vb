@@ -718,7 +718,7 @@ HandleError:
 	Public Sub ChangeSpeed(ByVal newSpeed As Short, Optional ByVal LogEvent As Boolean = True)
 		
 		If LogEvent Then
-			LogServerEvent(314, CStr(newSpeed))
+			LogServerEvent(MSG_ID_WPMCHANGED, CStr(newSpeed))
 		End If
 		
 		Call KWSLogDataPoint(Datapoints.ActionIndex.READINGSPEEDCHANGED, newSpeed.ToString)

@@ -1488,7 +1488,7 @@ L0:
         gReadBack = False
         gReadBackAfter = False
         Dim strReadmode As String = GetUntranslatedStringFromReadingMode(gReadingMode)
-        LogServerEvent(315, strReadmode)
+        LogServerEvent(MSG_ID_READMODECHANGED, strReadmode)
 
         If WebLic.IsWebLicProduct() Then KWSLogDataPoint(Datapoints.ActionIndex.READMODECHANGED, strReadmode)
 
