@@ -634,7 +634,12 @@ End Function
 Public Sub LoadConceptMap()
     Dim mapFile As String
     Dim stream As System.IO.FileStream
-    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+    ' Only the types a concept map is saved as are read from the file.
+    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter With {.Binder = New KnownTypesBinder(
+        GetType(BrainStormer.ConceptMap), GetType(List(Of BrainStormer.ConceptNode)), GetType(BrainStormer.ConceptNode),
+        GetType(BrainStormer.ConceptNote), GetType(List(Of BrainStormer.ConceptLink)), GetType(BrainStormer.ConceptLink),
+        GetType(BrainStormer.NodeShape), GetType(System.Drawing.Font), GetType(System.Drawing.FontStyle), GetType(System.Drawing.GraphicsUnit),
+        GetType(System.Drawing.Color), GetType(System.Drawing.Point), GetType(System.Drawing.Size))}
     Dim isV3 As Boolean = False
 
     On Error GoTo Warn

@@ -46,6 +46,25 @@ Namespace WritingTests
             Assert.True(doc.showingOutline)
         End Sub
 
+        ''' <summary>Diagram data in a file that holds a class other than the concept map's own is not made: the draft gets a new map.</summary>
+        <Fact>
+        Public Sub DiagramDataOfAnotherClassIsNotRead()
+            Dim doc = NewDraft("Plants need light.")
+            Dim dat = Path.GetTempFileName()
+            Using s = File.Create(dat)
+                Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(s, New OtherMap())
+            End Using
+            doc.DALNELIOFile.SetDiagram(dat, True)
+            doc.LoadConceptMap()
+            modTopLevel.DoBrainstormViewClick()
+            Assert.IsType(Of BrainStormer.ConceptMap)(doc.Diagram.conceptMap)
+        End Sub
+
+        <Serializable>
+        Private Class OtherMap
+            Inherits BrainStormer.ConceptMap
+        End Class
+
         <Fact>
         Public Sub CentreAlignmentAppliesToTheParagraph()
             Dim doc = NewDraft("A title")
