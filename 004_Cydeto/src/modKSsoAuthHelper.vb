@@ -95,7 +95,7 @@ Module modKSsoAuthHelper
 				pipeServer.EndWaitForConnection(connectResult)
 
 				If (pipeServer.CanRead) Then
-					Dim messageFormatter As System.Runtime.Serialization.IFormatter = New BinaryFormatter()
+					Dim messageFormatter As System.Runtime.Serialization.IFormatter = New BinaryFormatter() With {.Binder = New KnownTypesBinder(GetType(KWSClasses.KWSSsoAuthorizationMessage))}
 
 
 					ssoMessage = TryCast(messageFormatter.Deserialize(pipeServer), KWSClasses.KWSSsoAuthorizationMessage)
