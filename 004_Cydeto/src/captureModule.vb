@@ -788,7 +788,7 @@ NewDocumentCreated:
             With imgCapTIO
                 .SCLPreferred = False
                 .TryABiSee = False
-
+                On Error Resume Next
                 While True
                     Err.Clear()
                     nSources = .SourceCount
