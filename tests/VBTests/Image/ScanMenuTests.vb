@@ -336,6 +336,20 @@ Namespace ImageTests
             Assert.True(ZoneEditor.ZoneDoc <= 0)
         End Sub
 
+        <Fact>
+        Public Sub ScanSavedAsTextWhenTheSaveIsDeclinedStaysUnsaved()
+            Dim doc = Scan()
+            Dim file = ProgramState.UserFile("page.txt")
+            varModule.CommandNoMsgBox = True ' No to "This untitled document contains pictures... save it now?"
+            Try
+                Assert.Equal(2, fileModule.SaveFileAs(doc.Tag, file, True))
+            Finally
+                varModule.CommandNoMsgBox = False
+            End Try
+            Assert.False(IO.File.Exists(file))
+            Assert.True(doc.IsDirty())
+        End Sub
+
     End Class
 
 End Namespace
