@@ -282,6 +282,18 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub TextNoteKeepsTheWidthStoredInItsSecondSizeField()
+            Dim doc = Scan()
+            ' A text note on the page as a file may hold it: some value first, its width of 240 second.
+            With doc.CurrentPage.Highlights.Add()
+                .TagType = 0 : .Start = 1 : .Length = -1 : .HeightWidth = 100 : .HeightWidth2 = 240
+            End With
+            doc.UncacheHSN()
+            Assert.Equal(3S, doc.GetNoteType(1))
+            Assert.Equal(240, doc.GetNoteHeightWidth(1))
+        End Sub
+
+        <Fact>
         Public Sub VoiceNoteRecordedIsKeptOnThePage()
             ' Record, Stop, then OK.
             VoiceNoteIsKept(Sub(f)
