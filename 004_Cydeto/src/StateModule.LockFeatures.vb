@@ -448,7 +448,6 @@ Partial Module StateModule
         End If
         EnableFeature(ButtonFeature.CustomizeToolbarsAndRightMouseMenu, FeatureLocks.gTTCustTBEnabled)
         EnableFeature(ButtonFeature.UsageLog, FeatureLocks.gTTUsageLogAccess)
-        EnableFeature(ButtonFeature.UsageLog, FeatureLocks.gTTFileEncryptionEnabled)
         ' One local drive flag controls three commands: opening from the computer, saving to it
         ' and Save As.
         EnableFeature(ButtonFeature.OpenFromComputer, FeatureLocks.gTTLocalDriveEnabled)

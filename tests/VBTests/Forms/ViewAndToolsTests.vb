@@ -85,6 +85,17 @@ Namespace Forms
             Assert.True(FeatureLocks.gTTDictEnabled)
         End Sub
 
+        <Fact>
+        Public Sub LockedFileEncryptionLeavesTheUsageLogOpen()
+            Dim mf = ProgramState.MainWindow()
+            LockFeature(FeatureLocks.Feature.FileEncryption, False)
+            Try
+                Assert.True(mf.MenuBar.Tools.UsageLog.Enabled)
+            Finally
+                LockFeature(FeatureLocks.Feature.FileEncryption, True)
+            End Try
+        End Sub
+
         ''' <summary>File > Change User, naming the user in the sign-in dialog.</summary>
         Private Shared Sub ChangeUserTo(name As String)
             ProgramState.WhenShown(Of frmUserName)(Sub(f)
