@@ -59,6 +59,22 @@ Namespace Forms
                 ModernToolbarSet.LoadToolbarSetFromName(mf, ModernToolbarSet.DefaultToolbarSetName)
             End Try
         End Sub
+
+        ''' <summary>A Double-Sided tool put on a toolbar while double-sided scanning is on shows it pressed.</summary>
+        <Fact>
+        Public Sub DoubleSidedToolAddedShowsDoubleSidedScanningOn()
+            Dim mf = ProgramState.MainWindow()
+            Dim toolbar = mf.LeftReadToolbar
+            ProgramState.Bridge.ToggleDoubleSided() ' Scan > Double-Sided
+            Try
+                toolbar.Init(New List(Of modToolButtons.ToolbarButtonType) From {modToolButtons.ToolbarButtonType.DoubleSided})
+                Call New O3Ramp().HookupLeftToolbarButtons(toolbar) ' as a toolbar set loaded hooks up its tools
+                Xunit.Assert.True(toolbar.GetImageButton(modToolButtons.ToolbarButtonType.DoubleSided).Checked)
+            Finally
+                If OCR.GetDuplexMode() Then ProgramState.Bridge.ToggleDoubleSided()
+                ModernToolbarSet.LoadToolbarSetFromName(mf, ModernToolbarSet.DefaultToolbarSetName)
+            End Try
+        End Sub
     End Class
 
 End Namespace
