@@ -186,6 +186,8 @@ Partial Module Highlight
             extractHighlightsArgs.extractTextNotes = False
 
             extractHighlightsArgs.destinationBox = .TextBoxPrint
+            ' Highlights are written to ExtractHighlightDestTextBox, so that is the print box too.
+            ExtractHighlightDestTextBox = .TextBoxPrint
 
             ExtractAnything(extractHighlightsArgs)
 

@@ -281,6 +281,35 @@ Namespace ImageTests
             Assert.True(doc.boolDirty)
         End Sub
 
+        ''' <summary>Highlights word (its number on the page) as the yellow highlighter does, which is then put down.</summary>
+        Private Shared Sub HighlightWord(doc As frmChildDoc, word As Integer)
+            doc.gSelectStartWord = word
+            doc.gSelectLength = 1
+            ProgramState.Bridge.HighlightCommonCode(False, "&Yellow", Highlight.Colors.Yellow, Highlight.HighlightType.Highlight)
+            ProgramState.Bridge.HighlightCommonCode(True, "&Yellow", Highlight.Colors.Yellow, Highlight.HighlightType.Highlight)
+        End Sub
+
+        ''' <summary>What File > Print sends to the printer for the highlighted text of pages first to last, read as
+        ''' printing begins; there is no printer here, so it stops there.</summary>
+        Private Shared Function PrintedHighlights(doc As frmChildDoc, first As Integer, last As Integer) As String
+            Dim printed As String = Nothing
+            Using job As New Drawing.Printing.PrintDocument()
+                AddHandler job.BeginPrint, Sub(s, e)
+                                               printed = doc.TextBoxPrint.Text
+                                               e.Cancel = True
+                                           End Sub
+                Highlight.PrintHighlights(doc.Tag, False, first, last, 1S, False, job)
+            End Using
+            Return printed
+        End Function
+
+        <Fact>
+        Public Sub PrintingTheHighlightedTextPrintsTheHighlightedWords()
+            Dim doc = Scan()
+            HighlightWord(doc, 2)
+            Assert.Contains("WORLD", PrintedHighlights(doc, 1, 1))
+        End Sub
+
         <Fact>
         Public Sub TextNoteKeepsTheWidthStoredInItsSecondSizeField()
             Dim doc = Scan()
