@@ -184,6 +184,12 @@ Partial Module Highlight
             extractHighlightsArgs.extractFootNotes = False
             extractHighlightsArgs.extractStickyNotes = False
             extractHighlightsArgs.extractTextNotes = False
+            ' Only pages FirstPage to LastPage, counted in stored pages. A text file counts its page
+            ' breaks instead (as GetMaxPages does), which extraction does not split: all of it prints.
+            If .FormFileIsDALNELIOFile Or Not .IsDisplayingText Then
+                extractHighlightsArgs.firstPage = FirstPage
+                extractHighlightsArgs.lastPage = LastPage
+            End If
 
             extractHighlightsArgs.destinationBox = .TextBoxPrint
             ' Highlights are written to ExtractHighlightDestTextBox, so that is the print box too.

@@ -2094,8 +2094,9 @@ errorhandler:
         Dim notePos, bmPos, hlPos As Integer
         Dim pageCount As Integer = CInt(Document(args.sourceTag).CurrentSection.Pages.Count)
         Dim pageNum As Integer
+        If args.lastPage > 0 AndAlso args.lastPage < pageCount Then pageCount = args.lastPage
 
-        For pageNum = 1 To pageCount
+        For pageNum = Math.Max(args.firstPage, 1) To pageCount
             notePos = GetNextNotePosForPage(args.extractNotes, args.sourceTag, isImageDoc, pageNum, -1, args.extractBubbleNotes, args.extractFootNotes, args.extractStickyNotes, args.extractTextNotes)
             bmPos = GetNextBMPosForPage(args.extractBookmarks, args.sourceTag, isImageDoc, pageNum, -1, bmIdx)
             hlPos = GetNextHLPosForPage(args.extractHighlights, args.sourceTag, isImageDoc, pageNum, -1, -1)
@@ -2781,6 +2782,9 @@ errorhandler:
         Public extractFootNotes As Boolean
         Public extractStickyNotes As Boolean
         Public extractTextNotes As Boolean
+        ' Pages extracted when arranged by page; 0 leaves that end at the document's first or last page.
+        Public firstPage As Integer
+        Public lastPage As Integer
     End Structure
 
     ''' <summary>

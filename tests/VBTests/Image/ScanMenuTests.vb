@@ -323,6 +323,18 @@ Namespace ImageTests
         End Sub
 
         <Fact>
+        Public Sub PrintingTheHighlightsOfOnePageLeavesOutTheOtherPages()
+            Dim doc = Scan(2)
+            fileModule.GoToPage(doc.Tag, 1)
+            HighlightWord(doc, 4) ' "machine" on page 1
+            fileModule.GoToPage(doc.Tag, 2)
+            HighlightWord(doc, 2) ' "WORLD" on page 2
+            Dim printed = PrintedHighlights(doc, 2, 2)
+            Assert.Contains("WORLD", printed)
+            Assert.DoesNotContain("machine", printed)
+        End Sub
+
+        <Fact>
         Public Sub VoiceNoteRecordedIsKeptOnThePage()
             ' Record, Stop, then OK.
             VoiceNoteIsKept(Sub(f)
