@@ -375,7 +375,6 @@ ErrHandler:
 		On Error GoTo ErrHandler
 		
 		NextSoundPosInImage = - 1
-        Pos = OCR.OCRIndexFromVirIndex(Pos)
 		
 		Dim i As Short
         Dim TempPos As Integer
@@ -411,7 +410,6 @@ ErrHandler:
 		On Error GoTo ErrHandler
 		
 		PrevSoundPosInImage = - 1
-        Pos = OCR.OCRIndexFromVirIndex(Pos)
 		
 		Dim TempChild As frmChildDoc
 		Dim TempPos As Integer

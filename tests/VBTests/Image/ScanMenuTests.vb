@@ -334,6 +334,41 @@ Namespace ImageTests
             Assert.DoesNotContain("machine", printed)
         End Sub
 
+        ''' <summary>Find > Voice Note goes on to the next voice note after the caret also when a note's
+        ''' words are read before the page's own words.</summary>
+        <Fact>
+        Public Sub FindVoiceNoteGoesForwardPastTheWordsOfANoteReadFirst()
+            Dim doc = Scan()
+            For Each word In {2, 4} ' a voice note recorded at "WORLD", then one at "machine"
+                ProgramState.Bridge.AddVoiceNote()
+                ProgramState.WhenShown(Of frmWAV)(Sub(f)
+                                                      f.cmdRecord.PerformClick()
+                                                      ProgramState.Pump(Function() False, 300)
+                                                      f.cmdRecord.PerformClick()
+                                                      f.cmdOK.PerformClick()
+                                                  End Sub)
+                doc.gSelectStartWord = word
+                Highlight.AddSoundAnnotation(doc.Tag, True, 0, 0)
+            Next
+            ' A sticky note, read before the page's text (Note Options), with two words typed in it.
+            doc.sDocStickyAnnReadingOrder = "Before Primary Text"
+            ProgramState.Bridge.AddStickyNote()
+            Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 200, 30)
+            doc.SetNoteAnnotationText(1, "green apples")
+            OCR.VirInvalidate()
+            OCR.VirValidate(Nothing, doc.Tag)
+            Assert.Equal("green apples HELLO WORLD Reading machine", Words(doc))
+            doc.gSelectStartWord = 4 ' the caret on "WORLD"
+            ProgramState.WhenShown(Of frmFindObject)(Sub(f)
+                                                         f._Option1_2.Checked = True ' Voice note
+                                                         f.FindButton.PerformClick()
+                                                         f.Close()
+                                                     End Sub)
+            ProgramState.Bridge.FindObject()
+            Assert.True(ProgramState.Pump(Function() Not Application.OpenForms.OfType(Of frmFindObject)().Any()))
+            Assert.Equal(doc.GetSoundIdent(2), varModule.gSelectedSound)
+        End Sub
+
         <Fact>
         Public Sub VoiceNoteRecordedIsKeptOnThePage()
             ' Record, Stop, then OK.
