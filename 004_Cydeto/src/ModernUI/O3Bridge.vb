@@ -148,14 +148,14 @@ Public Class O3Bridge
     End Function
     ''' <summary>
     ''' Silent reading is toggled only when the requested state differs from the current one. When
-    ''' it already matches, bAudible is stored in gReallySilentReading. For example, asking for
-    ''' audible reading while it is already audible sets gReallySilentReading to True.
+    ''' it already matches, the request is stored in gReallySilentReading. For example, asking for
+    ''' audible reading while it is already audible sets gReallySilentReading to False.
     ''' </summary>
     Sub SetReadingAudible(bAudible As Boolean) Implements IO3Bridge.SetReadingAudible
         If bAudible <> IsReadingAudible() Then
             ToggleSilentReading()
         Else
-            gReallySilentReading = bAudible
+            gReallySilentReading = Not bAudible
         End If
     End Sub
     Public Sub CloseDoc() Implements IO3Bridge.CloseDoc

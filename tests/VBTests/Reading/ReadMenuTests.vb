@@ -42,6 +42,18 @@ Namespace ReadingTests
             Assert.Equal(19, doc.TextBox.SelStart)
         End Sub
 
+        ''' <summary>Asking for audible reading while it is audible leaves Read > Silent Reading able to silence it.</summary>
+        <Fact>
+        Public Sub SilentReadingSilencesAfterAudibleReadingWasAskedForAgain()
+            ProgramState.MainWindow()
+            ProgramState.Bridge.SetReadingAudible(True)
+            ProgramState.Bridge.SetReadingAudible(True)
+            ttsModule.ToggleSilentReading() ' Read > Silent Reading
+            Assert.False(ProgramState.Bridge.IsReadingAudible())
+            ttsModule.ToggleSilentReading()
+            Assert.True(ProgramState.Bridge.IsReadingAudible())
+        End Sub
+
         <Fact>
         Public Sub PauseHoldsTheWordAndResumeGoesOnFromIt()
             Dim doc = OpenText("One two three four five six seven.")
