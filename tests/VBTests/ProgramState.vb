@@ -105,7 +105,7 @@ Public Module ProgramState
             For i = 1 To Math.Min(captureModule.Document.Length, captureModule.DocState.Length) - 1
                 Dim d = captureModule.Document(i)
                 If d Is Nothing OrElse d.IsDisposed OrElse captureModule.DocState(i).Deleted Then Continue For
-                d.boolDirty = False
+                d.MarkClean()
                 d.Close()
             Next
         End If
