@@ -794,8 +794,10 @@ Partial Public Class frmOutlinePalNew
 
                 UpdateOutline()
 
-                .CurPar = note.ParNumber
-                .CurChar = CShort(note.PrefixLength)
+                If note IsNot Nothing Then
+                    .CurPar = note.ParNumber
+                    .CurChar = CShort(note.PrefixLength)
+                End If
 
             End If
 

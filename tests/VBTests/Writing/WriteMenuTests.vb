@@ -611,6 +611,17 @@ Namespace WritingTests
             modTopLevel.DoReviewChecklistClick()
             Assert.False(doc.IsSubDocument)
         End Sub
+
+        ''' <summary>Delete on the empty line below the last topic of a new outline removes nothing.</summary>
+        <Fact>
+        Public Sub OutlineDeleteOnTheEmptyLineBelowTheTopicsKeepsThem()
+            ProgramState.MainWindow()
+            Dim pal = DirectCast(ProgramState.Bridge.CreateBlankOutline(), frmChildDoc).outlinePalNew
+            pal.DoTopicClick()
+            pal.OutLineTextBox.CurPar = pal.OutLineTextBox.numParagraphs - 1
+            pal.DoDeleteClick()
+            Assert.Equal(2, pal.conMap.Nodes.Count)
+        End Sub
     End Class
 
 End Namespace
