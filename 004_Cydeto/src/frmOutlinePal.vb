@@ -414,7 +414,7 @@ Public Class frmOutlinePal
             If Not node.Note Is Nothing Then
                 node.Note.Visible = Not node.Note.Visible
                 UpdateOutline()
-                If node.Note.Visible Then
+                If Not node.Note.Visible Then
                     OutLineTextBox.CurPar = curPar
                     OutLineTextBox.CurChar = curChar
                 Else

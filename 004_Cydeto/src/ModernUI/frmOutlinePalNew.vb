@@ -642,8 +642,8 @@ Partial Public Class frmOutlinePalNew
 
                 UpdateOutline()
 
-                If (ccNode.Note.Visible) Then
-                    ' When the note is shown again, the cursor returns to where it was before the
+                If (Not ccNode.Note.Visible) Then
+                    ' When the note is hidden, the cursor returns to where it was before the
                     ' click.
                     OutLineTextBox.CurPar = cPar
                     OutLineTextBox.CurChar = CShort([cChar])

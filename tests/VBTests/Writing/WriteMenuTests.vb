@@ -622,6 +622,23 @@ Namespace WritingTests
             pal.DoDeleteClick()
             Assert.Equal(2, pal.conMap.Nodes.Count)
         End Sub
+
+        ''' <summary>Note on a topic whose note is shown hides it and leaves the caret on the topic; pressed
+        ''' again, it shows the note with the caret in it. Both outline palettes.</summary>
+        <Fact>
+        Public Sub OutlineNoteHidesTheNoteFromItsTopicAndShowsItWithTheCaretInside()
+            ProgramState.MainWindow()
+            Dim outline = DirectCast(ProgramState.Bridge.CreateBlankOutline(), frmChildDoc).outlinePalNew
+            outline.DoNoteClick() ' the topic's new note, below it
+            Dim older As New frmOutlinePal With {.conMap = outline.conMap, .OutLineTextBox = outline.OutLineTextBox, .outlineCMUndo = outline.outlineCMUndo}
+            For Each pal In New Object() {outline, older}
+                pal.OutLineTextBox.CurPar = 0
+                pal.DoNoteClick()
+                Assert.Equal(0, CInt(pal.OutLineTextBox.CurPar))
+                pal.DoNoteClick()
+                Assert.Equal(1, CInt(pal.OutLineTextBox.CurPar))
+            Next
+        End Sub
     End Class
 
 End Namespace
