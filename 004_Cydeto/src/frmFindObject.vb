@@ -131,6 +131,7 @@ Friend Class frmFindObject
                     '.CurrentPage will be nothing if there are no more unverified
                     gReplaceDialogSearching = False
                     SearchReplaceInterrupted = 0
+                    FindButton.Enabled = True
                     Exit Sub
                 End If
                 nCurPage = .CurrentPage.PageNumber

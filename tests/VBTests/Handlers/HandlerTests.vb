@@ -124,6 +124,21 @@ Namespace Handlers
             End Using
         End Sub
 
+        ''' <summary>Find Object: when the search is left with no current page, Find is on again
+        ''' for the next search.</summary>
+        <Fact>
+        Public Sub FindObjectFindsAgainAfterTheSearchIsLeftWithNoPage()
+            doc.CurrentSection = New AxFILESYSTEMLib.AxPageManager().CreateNewFile().RootSection
+            doc.CurrentPage = doc.CurrentSection.Pages.Add
+            Using dlg As New frmFindObject()
+                dlg.Show()
+                ' The page goes while the search lets other work run.
+                dlg.BeginInvoke(Sub() doc.CurrentPage = Nothing)
+                dlg.FindButton.PerformClick()
+                Xunit.Assert.True(dlg.FindButton.Enabled)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
