@@ -120,11 +120,10 @@ EventErr:
         ' The list holds file names without folders (see ParseFileName). The pending and completed
         ' folder paths are put back in front of them to rebuild the stored line that DeleteEntry
         ' has to match.
-        sEntry = sEntry & lvCompleted.FocusedItem.SubItems.Item(0).Text & "|"
-        sEntry = sEntry & sPendingPath
         sEntry = sEntry & lvCompleted.FocusedItem.SubItems.Item(1).Text & "|"
-        sEntry = sEntry & sCompletedPath
+        sEntry = sEntry & sPendingPath
         sEntry = sEntry & lvCompleted.FocusedItem.SubItems.Item(2).Text & "|"
+        sEntry = sEntry & sCompletedPath
         sEntry = sEntry & lvCompleted.FocusedItem.SubItems.Item(3).Text & "|"
         sEntry = sEntry & lvCompleted.FocusedItem.SubItems.Item(4).Text
         If lvCompleted.FocusedItem.SubItems.Item(5).Text <> "" Then

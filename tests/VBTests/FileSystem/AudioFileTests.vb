@@ -62,6 +62,34 @@ Namespace EnginesTests
             End Try
         End Sub
 
+        ''' <summary>Audio Monitor > Advanced: Clear on a completed job takes its line out of the completed jobs.</summary>
+        <Fact>
+        Public Sub ClearingACompletedJobTakesItOffTheList()
+            ProgramState.Started()
+            Dim dir = Path.Combine(Path.GetTempPath(), "spool" & Guid.NewGuid().ToString("N"))
+            Dim pending = Path.Combine(dir, "pending") & "\", done = Path.Combine(dir, "done") & "\"
+            Directory.CreateDirectory(Path.Combine(dir, "done"))
+            File.WriteAllText(Path.Combine(dir, "done", "CompletedJobs.kms"), "12/17/2026|10:01:00|" & pending & "story1.kmd|" & done & "story.mp3|12/17/2026|10:01:05" & vbCrLf)
+            Using k = Registry.LocalMachine.CreateSubKey(PathsKey)
+                k.SetValue("PendingFilePath", pending)
+                k.SetValue("CompletedFilePath", done)
+            End Using
+            Try
+                Using f As New Cydeto.frmMP3Spooler()
+                    f.Show()
+                    f.lvCompleted.Items(0).Focused = True
+                    f.cmdDelCompleted.Enabled = True ' as a click on the row leaves it
+                    f.cmdDelCompleted.PerformClick()
+                End Using
+                Assert.Equal("", File.ReadAllText(Path.Combine(dir, "done", "CompletedJobs.kms")).Trim())
+            Finally
+                Using k = Registry.LocalMachine.CreateSubKey(PathsKey)
+                    For Each v In {"PendingFilePath", "CompletedFilePath"} : k.DeleteValue(v, False) : Next
+                End Using
+                Directory.Delete(dir, True)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
