@@ -3,7 +3,7 @@ Public Class frmOpenMultiDocAssignment
     Dim curSize As Size
     Dim TaskQM As String
     Dim ResponseDocID As String
-    Dim ResponseDocIndex As Integer
+    Dim ResponseDocIndex As Integer = -1
     Dim AssignmentTask As KWSClasses.KWSTask
 
     Private Function GetNewResponseDocumentLBI() As KWSClasses.KWSDocInfo
@@ -85,6 +85,7 @@ Public Class frmOpenMultiDocAssignment
                     '--------------------------------------------------------------------------------
                     '   Make up a doc info with an empty doc ID for response doc
                     KWSDIDocs(iLastDoc) = GetNewResponseDocumentLBI()
+                    ResponseDocID = KWSDIDocs(iLastDoc).DocumentID
                 End If
             End If
 

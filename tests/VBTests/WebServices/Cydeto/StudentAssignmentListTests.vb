@@ -54,5 +54,34 @@ Namespace WebServices
                 End Try
             End Using
         End Sub
+
+        ''' <summary>The first document picked for a task that expects no typed response is not taken for
+        ''' the response document.</summary>
+        <Fact>
+        Public Sub FirstDocumentOfATaskWithoutATypedResponseIsNotTheResponseDocument()
+            Using s As New StandInServer()
+                Dim ids = {Guid.NewGuid().ToString(), Guid.NewGuid().ToString()}
+                Assert.True(s.Client.SaveDocument(New KWSDocInfo With {.DocumentID = ids(0), .Title = "Map"}) AndAlso
+                            s.Client.SaveDocument(New KWSDocInfo With {.DocumentID = ids(1), .Title = "Poem"}))
+                Dim task As New KWSTask With {.TaskID = Guid.NewGuid().ToString(), .AuthorID = DataStore.DemoTeacherId, .Title = "Match",
+                    .DocumentIDs = ids, .ExpectedResponseType = KWSTaskTypeExpectedResponseType.KWSAnswerList}
+                Assert.True(s.Client.SaveTask(task))
+                Dim saved = modKWS.KWSA
+                modKWS.KWSA = s.Client
+                varModule.gKWSAssignment = New KWSAssignment With {.TaskID = task.TaskID}
+                Try
+                    Using f As New frmOpenMultiDocAssignment()
+                        f.Show()
+                        Application.DoEvents() ' the rows are drawn
+                        f.lbDocuments.SelectedIndex = 0
+                        f.cmdGo.PerformClick()
+                        Assert.False(varModule.gKWSANewResponseDoc)
+                    End Using
+                Finally
+                    modKWS.KWSA = saved
+                    varModule.gKWSAssignment = Nothing
+                End Try
+            End Using
+        End Sub
     End Class
 End Namespace
