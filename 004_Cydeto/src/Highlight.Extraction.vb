@@ -192,8 +192,6 @@ Partial Module Highlight
             End If
 
             extractHighlightsArgs.destinationBox = .TextBoxPrint
-            ' Highlights are written to ExtractHighlightDestTextBox, so that is the print box too.
-            ExtractHighlightDestTextBox = .TextBoxPrint
 
             ExtractAnything(extractHighlightsArgs)
 

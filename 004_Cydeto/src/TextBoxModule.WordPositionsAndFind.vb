@@ -275,6 +275,8 @@ ErrorHandler:
         src.CacheHSN(True)
         ExtractHLPrologue(args.sourceTag)
         Dim bPassedBox As Boolean = args.destinationBox IsNot Nothing
+        ' Highlights are written to ExtractHighlightDestTextBox, so a box passed in is that box too.
+        If bPassedBox Then Highlight.ExtractHighlightDestTextBox = args.destinationBox
         Dim isImageDoc As Boolean = GetImageControlVisible(src.ImageControl)
 
         WaitPointers()
