@@ -1425,6 +1425,7 @@ namespace DALNELIO.CLTSAccessor
                         m_ErrorID = "CLTFSGTFLERR";
                         m_ErrorMsg = string.Format("Not allowed to download file {0}", bwo.SourceName);
                         i_eventArg.Result = -1;
+                        File.Delete(tmpFile);
                         return;
                     }
 

@@ -68,6 +68,16 @@ namespace DALNELIO.Tests
         }
 
         [Fact]
+        public void UL20_GetFileNotAllowedFailsAndLeavesNoTempFile()
+        {
+            var ul = UL2(UniLibFixture.Student);
+            string[] before = Directory.GetFiles(Path.GetTempPath());
+            Assert.False(ul.GetFile(@"\Nobody\x.txt", Path.Combine(lib.Root, "x.txt")));
+            Assert.Equal(new[] { "CLTFSGTFLERR", @"Not allowed to download file \Nobody\x.txt" }, Error(ul));
+            Assert.Equal(before, Directory.GetFiles(Path.GetTempPath()));
+        }
+
+        [Fact]
         public void UL10_ListsUploadsAndDownloads()
         {
             var ul = new CLTSAccessor.CLTSAccessor(true, "district7", null, "bucket1");
