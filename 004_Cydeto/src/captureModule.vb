@@ -56,12 +56,12 @@ Module captureModule
 
 
     Private Declare Function PostMessage Lib "User32" Alias "PostMessageA" ( _
-        ByVal hWnd As Long, ByVal wMsg As Long, _
-        ByVal wParam As Long, ByVal lParam As Long) As Long
+        ByVal hWnd As IntPtr, ByVal wMsg As Integer, _
+        ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Boolean
 
     Private Declare Function SendMessage Lib "User32" Alias "SendMessageA" ( _
-        ByVal hWnd As Long, ByVal wMsg As Long, _
-        ByVal wParam As Long, ByVal lParam As Long) As Long
+        ByVal hWnd As IntPtr, ByVal wMsg As Integer, _
+        ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
 
 
     Public Sub CancelScanCommand()
@@ -1130,9 +1130,9 @@ ErrHandler:
     ''' </summary>
     Private Sub SendOrPost(ByVal wMsg As Long, ByVal wParam As Long, ByVal boolWait As Boolean)
         If boolWait Then
-            SendMessage(gMDIParent.Handle.ToInt64, wMsg, wParam, 0)
+            SendMessage(gMDIParent.Handle, wMsg, New IntPtr(wParam), IntPtr.Zero)
         Else
-            PostMessage(gMDIParent.Handle.ToInt64, wMsg, wParam, 0)
+            PostMessage(gMDIParent.Handle, wMsg, New IntPtr(wParam), IntPtr.Zero)
         End If
     End Sub
 
