@@ -455,9 +455,11 @@ SaveAsDAISYFile_Error:
         With captureModule.Document(Index)
             ' Ask the user if they want to save to one page or to the end.
             If .CurrentSection.Pages.count > 1 Then
-                ' Any answer other than Yes quietly skips writing the text picture.
+                ' Any answer other than Yes skips writing the text picture, and the save is reported
+                ' as declined.
                 varModule.msgRet = DALNELIOBox(GetMsg(1406), "", MsgBoxStyle.YesNo, MsgBoxStyle.Exclamation, False, 0)
                 If varModule.msgRet <> MsgBoxResult.Yes Then
+                    bTextSaveDeclined = True
                     Exit Sub
                 End If
             End If

@@ -438,6 +438,20 @@ Namespace ImageTests
             Assert.True(doc.IsDirty())
         End Sub
 
+        <Fact>
+        Public Sub TwoPageScanSavedAsTextPictureWhenTheSaveIsDeclinedStaysUnsaved()
+            Dim doc = Scan(2)
+            Dim file = ProgramState.UserFile("page.tif")
+            varModule.CommandNoMsgBox = True ' No to "This document has more than one page... continue?"
+            Try
+                Assert.Equal(2, fileModule.SaveFileAs(doc.Tag, file, True))
+            Finally
+                varModule.CommandNoMsgBox = False
+            End Try
+            Assert.False(IO.File.Exists(file))
+            Assert.True(doc.IsDirty())
+        End Sub
+
     End Class
 
 End Namespace
