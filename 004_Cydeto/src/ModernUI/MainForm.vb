@@ -646,8 +646,8 @@ Namespace ModernUI
             Dim currentGroup As FOCUSGROUP = FOCUSGROUP.fg_childdoc
             Dim current As Control = ActiveControl
 
-            ' Try to determine the parent that has focus.
-            While True
+            ' Try to determine the parent that has focus. With no active control there is none.
+            While current IsNot Nothing
                 ' Check for frmChildDoc.
                 If TypeOf current Is frmChildDoc Then
                     currentGroup = FOCUSGROUP.fg_childdoc

@@ -56,6 +56,16 @@ Namespace Forms
             End Try
         End Sub
 
+        ''' <summary>The focus-group key works with no control active in the main window (it threw before).</summary>
+        <Fact>
+        Public Sub FocusGroupKeyWorksWithNoActiveControl()
+            ProgramState.Started()
+            Using form As New MainForm()
+                Xunit.Assert.Null(form.ActiveControl)
+                form.ChangeFocusGroup()
+            End Using
+        End Sub
+
         ''' <summary>RMBVisible is read with the customise list's meanings: 6 Look Up Word, 7 Synonyms, 52 Bookmarks.</summary>
         <Fact>
         Public Sub RightButtonMenuShowsWhatTheCustomiseListTurnsOn()
