@@ -95,7 +95,7 @@ PROC_ERR:
 		lblAboutVersion.Text = gVersionString & " " & GetMsg(1605) & " " & My.Application.Info.Version.Build 'V12.31
 		' The end year comes from the clock, so the range never needs editing; for example 1997
 		' becomes "1997-2025" in 2025.
-		lblAbout2.Text = String.Format(GetMsg(10152), gCopyright, Date.Now.Year.ToString) 'Copyright © {0}-{1}  All rights reserved
+		lblAbout2.Text = String.Format(GetMsg(10152), gCopyright, Date.Now.Year.ToString) 'Copyright {0} 1997-{1}. All rights reserved.
 		lblUserName.Text = String.Format(GetMsg(10153), gUserName) 'You are logged on as  {0}
 
 		If WebLic.IsWebLicProduct() AndAlso gUserName.Length > 0 Then
