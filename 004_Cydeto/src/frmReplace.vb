@@ -183,8 +183,8 @@ UserBreak:
 		ReplacingAll = False
 		StartSearch()
 		EnableReplace(FindNext(DocTag))
-		' In Find mode Replace stays enabled, because clicking it switches the dialog to the
-		' Replace layout.
+		' In Find mode Replace stays enabled on an editable document, because clicking it
+		' switches the dialog to the Replace layout.
 		If Not gReplaceDialog Then EnableReplace(True) ' Just a find dialog
 		saveReplaceEnabled = cmdReplace.Enabled
 		EndSearch()
@@ -777,7 +777,7 @@ ErrorHandler:
 	End Sub
 
 	Private Sub EnableReplace(ByVal bEnabled As Boolean)
-		If not bEnabled Then
+		If bEnabled Then
             if not Document(ActiveDocumentTag()).IsEditable() then bEnabled = false
             If Not gTTUnderlyingTextEditingEnabled And Not SRInText() Then bEnabled = False
         end if
@@ -785,7 +785,7 @@ ErrorHandler:
 		cmdReplace.Enabled = bEnabled
 	End Sub
 	Private Sub EnableReplaceAll(ByVal bEnabled As Boolean)
-		If not bEnabled Then
+		If bEnabled Then
             if not Document(ActiveDocumentTag()).IsEditable() then bEnabled = false
             If Not gTTUnderlyingTextEditingEnabled And Not SRInText() Then bEnabled = False
         end if

@@ -73,6 +73,32 @@ Namespace Handlers
             doc.Hide()
         End Sub
 
+        ''' <summary>Replace stays off while the text to find and the replacement are typed for a
+        ''' document that cannot be edited.</summary>
+        <Fact>
+        Public Sub ReplaceStaysOffForADocumentThatCannotBeEdited()
+            doc.bStillSettingUp = True
+            doc.Show()
+            doc.TextBox1.Show()
+            doc.TextBox = doc.TextBox1
+            doc.DocEditingEnabled = False
+            doc.TextBox1.Text = "cat hat"
+            varModule.gReplaceDialog = True
+            varModule.gSearchString = ""
+
+            Using dlg As New frmReplace()
+                dlg.Show()
+                Pump()
+                dlg.txtSearch.Text = "cat"
+                dlg.txtReplace.Text = "dog"
+                Pump()
+                Xunit.Assert.False(dlg.cmdReplace.Enabled)
+                Xunit.Assert.False(dlg.cmdReplaceAll.Enabled)
+                dlg.Close()
+            End Using
+            doc.Hide()
+        End Sub
+
         ''' <summary>New Assignment: the teacher unselects the only student chosen; the class box is
         ''' cleared and disabled.</summary>
         <Fact>
