@@ -174,7 +174,7 @@ L0:
 		NextImageMatch = matchAt
 	End Function
 
-	Private Sub CheckMultipleMatches(ByVal DocTag As Short, ByVal FoundAt As Integer, ByRef SearchString As String)
+	Private Sub CheckMultipleMatches(ByVal DocTag As Short, ByVal FoundAt As Integer, ByVal SearchString As String)
 		
 		Dim space_Renamed As Integer
 		Dim special As Integer
@@ -187,7 +187,7 @@ L0:
 			special = InStr(FoundAt, FullPageStr, Chr(160), CompareMethod.Text)
 			' Words joined by a no-break space count as one word; only an ordinary space adds one
 			' to toWord.
-			If special < space_Renamed Then
+			If special > 0 And special < space_Renamed Then
 				space_Renamed = special + 1
 			Else
 				toWord = toWord + 1
@@ -197,8 +197,7 @@ L0:
 			Do While Asc(Mid(FullPageStr, FoundAt, 1)) <= 32
 				FoundAt = FoundAt + 1
 			Loop 
-			' SearchString is ByRef, so each pass also drops the first word from the caller's
-			' string; when the loop ends, the caller is left holding only the last word.
+			' Each pass drops the first word from this copy of the search string.
 			SearchString = Right(SearchString, Len(SearchString) - InStr(SearchString, " "))
 			Do While SearchString Like " *"
 				SearchString = Right(SearchString, Len(SearchString) - 1)

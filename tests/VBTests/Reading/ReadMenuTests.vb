@@ -117,6 +117,40 @@ Namespace ReadingTests
             ProgramState.Bridge.StopReading()
         End Sub
 
+        ''' <summary>Opens a picture page of one line of words and returns its window once the words are recognized.</summary>
+        Private Shared Function OpenPicture(line As String) As frmChildDoc
+            ProgramState.MainWindow()
+            Dim png = ProgramState.UserFile(Guid.NewGuid().ToString("N") & ".png")
+            Using bmp As New Drawing.Bitmap(2550, 3300), g = Drawing.Graphics.FromImage(bmp), f As New Drawing.Font(Drawing.FontFamily.GenericSansSerif, 60, Drawing.GraphicsUnit.Pixel)
+                g.Clear(Drawing.Color.White)
+                g.DrawString(line, f, Drawing.Brushes.Black, 150, 150)
+                bmp.SetResolution(300, 300)
+                bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            Dim doc = DirectCast(ProgramState.Bridge.OpenAnyFile(png), frmChildDoc)
+            Assert.True(ProgramState.Pump(Function() OCR.nVWords = line.Split(" "c).Length, 60000))
+            Selection.SetImageSelection(doc.Tag, 1, 0)
+            Return doc
+        End Function
+
+        ''' <summary>Find Next of three words on a picture page selects the three words.</summary>
+        <Fact>
+        Public Sub FindingWordsOnAPicturePageSelectsThemAll()
+            Dim doc = OpenPicture("The top line of words")
+            Assert.True(modTopLevel.DoFindNext("top line of")) ' the find bar's Find Next
+            Assert.Equal(2, doc.gSelectStartWord)
+            Assert.Equal(3, doc.gSelectLength)
+        End Sub
+
+        ''' <summary>A search of words on a picture page leaves the caller's text searched for as it was.</summary>
+        <Fact>
+        Public Sub FindingWordsOnAPicturePageKeepsTheTextSearchedFor()
+            Dim doc = OpenPicture("The top line of words")
+            Dim text = "top line"
+            Assert.True(search.FindNextImage(doc.Tag, text, False, False, True))
+            Assert.Equal("top line", text)
+        End Sub
+
         Private Shared Function BackAt(doc As frmChildDoc, pos As Integer) As Integer
             doc.TextBox.SelStart = pos : doc.TextBox.SelLength = 1
             Return Drawing.ColorTranslator.ToOle(doc.TextBox.FontBackColor)
