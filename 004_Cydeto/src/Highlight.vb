@@ -229,9 +229,9 @@ ErrHandler:
                 If TempType <> NOTETYPE_FOOTNOTE And TempType <> NOTETYPE_INVIS _
                                 Then
                     TempPos = VirGetFirstWordOfNote(DocTag, TempNote, True)
-                    ' Footnotes must lie strictly before StartPos, while an unattached note whose
-                    ' first word is at StartPos still counts.
-                    If TempPos <= StartPos Then
+                    ' Notes must lie strictly before StartPos, so the note whose first word is at
+                    ' StartPos is not found again.
+                    If TempPos < StartPos Then
                         If PrevNotePosInImage = -1 Or _
                                 TempPos > PrevNotePosInImage Then
                             PrevNotePosInImage = TempPos

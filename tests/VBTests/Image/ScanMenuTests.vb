@@ -369,6 +369,23 @@ Namespace ImageTests
             Assert.Equal(doc.GetSoundIdent(2), varModule.gSelectedSound)
         End Sub
 
+        ''' <summary>Shift+Tab from the first word of a note read before the page's words finds no note before
+        ''' the caret, rather than the same note again.</summary>
+        <Fact>
+        Public Sub PreviousNoteFromTheFirstWordOfANoteIsNotThatNote()
+            Dim doc = Scan()
+            doc.sDocStickyAnnReadingOrder = "Before Primary Text"
+            ProgramState.Bridge.AddStickyNote()
+            Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 200, 30)
+            doc.SetNoteAnnotationText(1, "green apples")
+            OCR.VirInvalidate()
+            OCR.VirValidate(Nothing, doc.Tag)
+            Assert.Equal("green apples HELLO WORLD Reading machine", Words(doc))
+            Dim noteID As Short
+            Assert.Equal(1, Highlight.PrevNotePosInImage(doc.Tag, 3, noteID)) ' from "HELLO", the note
+            Assert.Equal(-1, Highlight.PrevNotePosInImage(doc.Tag, 1, noteID)) ' from "green", none
+        End Sub
+
         <Fact>
         Public Sub VoiceNoteRecordedIsKeptOnThePage()
             ' Record, Stop, then OK.
