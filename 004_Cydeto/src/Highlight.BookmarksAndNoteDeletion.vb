@@ -464,21 +464,24 @@ LocalError:
 
 			' The margin is one eighth of the visible height in image units. A note is scrolled to
 			' sit that far from the edge.
-			TopThird = ((ScaledImageHeight(.ImageControl)) / currentZoom) / 8
+			TopThird = GetViewportHeight(.ImageControl) / gZoomFactor / 8
 
+			' WinOffset is the first image row (below, column) in view: the scroll position over the zoom.
+			WinOffset = GetImageControlYScroll(.ImageControl) / gZoomFactor
 			If NoteTop < WinOffset Then
-				' Scroll values are negative offsets in screen units: top 400, margin 100 and zoom
-				' 0.25 give -(300) * 0.25 = -75.
-				ImgControlScrollToY((ActiveTag), .ImageControl, -(NoteTop - TopThird) * currentZoom)
-			ElseIf NoteBottom > (WinOffset - DPIAdjustedVScrollVal + CInt((ScaledImageHeight(.ImageControl)) / currentZoom)) Then
-				CenterAdj = -((NoteBottom + TopThird) * currentZoom - (ScaledImageHeight(.ImageControl)))
+				' Scroll positions are image pixels times the zoom: top 400, margin 100 and zoom
+				' 0.25 give (300) * 0.25 = 75.
+				ImgControlScrollToY((ActiveTag), .ImageControl, (NoteTop - TopThird) * gZoomFactor)
+			ElseIf NoteBottom > (WinOffset - DPIAdjustedVScrollVal + CInt(GetViewportHeight(.ImageControl) / gZoomFactor)) Then
+				CenterAdj = (NoteBottom + TopThird) * gZoomFactor - GetViewportHeight(.ImageControl)
 				ImgControlScrollToY((ActiveTag), .ImageControl, CenterAdj)
 			End If
 
+			WinOffset = GetImageControlXScroll(.ImageControl) / gZoomFactor
 			If NoteLeft < WinOffset Then
-				ImgControlScrollToX((ActiveTag), .ImageControl, -(NoteLeft - TopThird) * currentZoom)
-			ElseIf NoteRight > (WinOffset - DPIAdjustedHScrollVal + CInt((ScaledImageWidth(.ImageControl)) / currentZoom)) Then
-				ImgControlScrollToX((ActiveTag), .ImageControl, -((NoteRight + TopThird) * currentZoom - (ScaledImageWidth(.ImageControl))))
+				ImgControlScrollToX((ActiveTag), .ImageControl, (NoteLeft - TopThird) * gZoomFactor)
+			ElseIf NoteRight > (WinOffset - DPIAdjustedHScrollVal + CInt(GetViewportWidth(.ImageControl) / gZoomFactor)) Then
+				ImgControlScrollToX((ActiveTag), .ImageControl, (NoteRight + TopThird) * gZoomFactor - GetViewportWidth(.ImageControl))
 			End If
 
 

@@ -386,6 +386,21 @@ Namespace ImageTests
             Assert.Equal(-1, Highlight.PrevNotePosInImage(doc.Tag, 1, noteID)) ' from "green", none
         End Sub
 
+        ''' <summary>Opening a sticky note above the view, the page zoomed and scrolled to its bottom, scrolls up to it.</summary>
+        <Fact>
+        Public Sub OpeningAStickyNoteAboveTheViewScrollsUpToIt()
+            Dim doc = Scan()
+            ProgramState.Bridge.AddStickyNote()
+            Highlight.ContinueCreateStickyOrTextOrVoiceNote(doc.Tag, 200, 30)
+            doc.SetNoteAnnotationText(1, "green apples")
+            Imaging.ImgControlSetZoom(doc.Tag, 8)
+            Imaging.SetImageControlYScroll(doc.ImageControl, Imaging.ScaledImageHeight(doc.ImageControl))
+            Dim before = doc.ImageControl.VerticalScrollPos
+            Assert.True(before > 30 * doc.ImageControl.DisplayScale) ' the note lies above the view
+            Highlight.OpenFootnote(doc.Tag, doc.GetNoteIdent(1), -1)
+            Assert.True(doc.ImageControl.VerticalScrollPos <= 30 * doc.ImageControl.DisplayScale, doc.ImageControl.VerticalScrollPos & " of " & before)
+        End Sub
+
         <Fact>
         Public Sub VoiceNoteRecordedIsKeptOnThePage()
             ' Record, Stop, then OK.
