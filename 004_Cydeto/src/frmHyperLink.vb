@@ -7,8 +7,8 @@ Public Class frmHyperLink
     Private linktype As hyperlink_type = hyperlink_type.website
     Dim targetBookMark As FILESYSTEMLib.BOOKMARK
     ''' <summary>
-    ''' True only after Browse returns OK from frmLocateInternalLink. It is cleared once an internal
-    ''' destination is written, so each new internal link needs a fresh pick.
+    ''' True only after Browse returns OK from frmLocateInternalLink. It is cleared when the dialog
+    ''' loads and once an internal destination is written, so each new internal link needs a fresh pick.
     ''' </summary>
     Dim targetBKReady As Boolean = False
     ''' <summary>
@@ -513,7 +513,10 @@ L0:
             Case hyperlink_type.website
                 curhyperLink.Destination = "*" + Destination      'Save URL, email address, file name or bookmark ID
             Case hyperlink_type.internal
-                curhyperLink.Destination = "!" & targetBKPosition.ToString & ":" & targetBKPage.ToString   'Save URL, email address, file name or bookmark ID
+                ' Without a new pick from Browse the link keeps its target.
+                If targetBKReady Then
+                    curhyperLink.Destination = "!" & targetBKPosition.ToString & ":" & targetBKPage.ToString   'Save URL, email address, file name or bookmark ID
+                End If
                 targetBKReady = False
             Case hyperlink_type.other
                 curhyperLink.Destination = "%" + Destination      'Save URL, email address, file name or bookmark ID
@@ -548,6 +551,7 @@ L0:
         If CDocTag < 1 Then Exit Sub
         cmdDelete.Enabled = False
         hyperLinkEditing = False
+        targetBKReady = False
 
         CurrentDoc = Document(CDocTag)
         If CurrentDoc.IsEditable Then

@@ -288,6 +288,45 @@ Namespace WritingTests
             Assert.Equal(0, doc.TextBox.HTag)
         End Sub
 
+        ''' <summary>Edit > Bookmarks... on word: a bookmark of that name, Add, OK.</summary>
+        Private Shared Sub AddBookmark(doc As frmChildDoc, word As String)
+            SelectWord(doc, word)
+            ProgramState.WhenShown(Of frmBookmarks)(Sub(f)
+                                                       f.Bookmark.Text = word
+                                                       f.cmdAdd.PerformClick()
+                                                       f.OKButton.PerformClick()
+                                                   End Sub)
+            ProgramState.Bridge.HandleBookmarks()
+        End Sub
+
+        ''' <summary>Two places linked to, then Modify on the first link without Select...: it keeps
+        ''' its target, not the place picked last.</summary>
+        <Fact>
+        Public Sub ModifyingAnInternalLinkWithoutSelectKeepsItsTarget()
+            Dim doc = NewDraft("Alpha begins. Read beta, then gamma or delta.")
+            AddBookmark(doc, "Alpha")
+            AddBookmark(doc, "beta")
+            For Each link In {"gamma", "delta"}
+                SelectWord(doc, link)
+                ProgramState.WhenShown(Of frmHyperLink)(Sub(f)
+                                                           f.rbLinkInternal.Checked = True
+                                                           ProgramState.WhenShown(Of frmLocateInternalLink)(Sub(p)
+                                                                                                               p.tvwBookMarks.SelectedNode = p.tvwBookMarks.Nodes(If(link = "gamma", 0, 1))
+                                                                                                               p.cmdOK.PerformClick()
+                                                                                                           End Sub)
+                                                           f.cmdBrowse.PerformClick()
+                                                           f.cmdAdd.PerformClick()
+                                                       End Sub)
+                ProgramState.Bridge.AddEditHyperLink()
+            Next
+            Dim gamma = doc.DALNELIOFile.Marks("linksource").Item(1)
+            Dim target = gamma.Destination
+            SelectWord(doc, "gamma")
+            ProgramState.WhenShown(Of frmHyperLink)(Sub(f) f.cmdAdd.PerformClick())
+            ProgramState.Bridge.AddEditHyperLink()
+            Assert.Equal(target, gamma.Destination)
+        End Sub
+
         <Fact>
         Public Sub BookmarkIsAddedWithItsName()
             Dim doc = NewDraft("Chapter one begins here.")
