@@ -22,7 +22,8 @@ Public Class frmHyperLink
     ''' </summary>
     Dim hyperLinkEditing As Boolean = False
     ''' <summary>
-    ''' Set in Load when the selection sits on an existing link. Delete and Cancel clear it again.
+    ''' Set in Load when the selection sits on an existing link, and cleared there otherwise. Delete and
+    ''' Cancel clear it again.
     ''' </summary>
     Dim curhyperLink As FILESYSTEMLib.BOOKMARK = Nothing
     ''' <summary>
@@ -551,6 +552,7 @@ L0:
         If CDocTag < 1 Then Exit Sub
         cmdDelete.Enabled = False
         hyperLinkEditing = False
+        curhyperLink = Nothing
         targetBKReady = False
 
         CurrentDoc = Document(CDocTag)

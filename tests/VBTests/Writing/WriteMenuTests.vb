@@ -288,6 +288,21 @@ Namespace WritingTests
             Assert.Equal(0, doc.TextBox.HTag)
         End Sub
 
+        ''' <summary>The dialog on a link, Modify with nothing changed, then the dialog on a plain word:
+        ''' it adds a new link there, and the first link keeps its own target.</summary>
+        <Fact>
+        Public Sub AfterModifyingALinkTheDialogOnAPlainWordAddsANewOne()
+            Dim doc = NewDraft("Read the news today.")
+            AddWebLink(doc, "news", "http://news.example.org/")
+            SelectWord(doc, "news")
+            ProgramState.WhenShown(Of frmHyperLink)(Sub(f) f.cmdAdd.PerformClick())
+            ProgramState.Bridge.AddEditHyperLink()
+            AddWebLink(doc, "today", "http://today.example.org/")
+            Dim links = doc.DALNELIOFile.Marks("linksource")
+            Assert.Equal(2, links.Count)
+            Assert.Equal("*http://news.example.org/", links.Item(1).Destination)
+        End Sub
+
         ''' <summary>Edit > Bookmarks... on word: a bookmark of that name, Add, OK.</summary>
         Private Shared Sub AddBookmark(doc As frmChildDoc, word As String)
             SelectWord(doc, word)
