@@ -509,8 +509,10 @@ Public Class frmOutlinePal
                         node.Note = Nothing
                     End If
                     UpdateOutline()
-                    .CurPar = node.ParNumber
-                    .CurChar = node.PrefixLength
+                    If Not node Is Nothing Then
+                        .CurPar = node.ParNumber
+                        .CurChar = node.PrefixLength
+                    End If
                 End If
             End With
         End If

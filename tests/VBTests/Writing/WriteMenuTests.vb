@@ -677,6 +677,19 @@ Namespace WritingTests
             Assert.Equal(2, pal.conMap.Nodes.Count)
         End Sub
 
+        ''' <summary>Delete on the empty line below the last topic, in the older outline palette too:
+        ''' nothing is removed.</summary>
+        <Fact>
+        Public Sub OlderOutlineDeleteOnTheEmptyLineBelowTheTopicsKeepsThem()
+            ProgramState.MainWindow()
+            Dim outline = DirectCast(ProgramState.Bridge.CreateBlankOutline(), frmChildDoc).outlinePalNew
+            outline.DoTopicClick()
+            Dim older As New frmOutlinePal With {.conMap = outline.conMap, .OutLineTextBox = outline.OutLineTextBox, .outlineCMUndo = outline.outlineCMUndo}
+            older.OutLineTextBox.CurPar = older.OutLineTextBox.numParagraphs - 1
+            older.DoDeleteClick()
+            Assert.Equal(2, older.conMap.Nodes.Count)
+        End Sub
+
         ''' <summary>Note on a topic whose note is shown hides it and leaves the caret on the topic; pressed
         ''' again, it shows the note with the caret in it. Both outline palettes.</summary>
         <Fact>
