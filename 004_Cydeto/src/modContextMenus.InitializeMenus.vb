@@ -249,8 +249,6 @@ Partial Module modContextMenus
         ' 50 ms is about 20 ticks a second. Setting Interval does not start the timer, and the
         ' timer is not attached to cmsAnn.
         tmrAnnPopup.Interval = 50
-        ' mnuCutPopup, mnuCopyPopup and mnuPastePopup are added again to cmsBubbleNoteEdit at 548,
-        ' which takes them out of cmsGeneral.
         mnuCutPopup.Image = My.Resources.Resources.Cut
         mnuCutPopup.Name = "mnuCutPopup"
         mnuCutPopup.Size = New Size(275, 22)
@@ -596,14 +594,12 @@ Partial Module modContextMenus
         cmsBubbleNoteEdit.SuspendLayout()
         cmsBubbleNoteEdit.Name = "cmsBubbleNoteEdit"
         cmsBubbleNoteEdit.Size = New Size(61, 4)
-        ' A ToolStripItem has only one owner. Adding these three to this strip removes them from
-        ' cmsGeneral, so after this line cmsGeneral's Items no longer hold Cut, Copy or Paste. The
-        ' items are the same objects, not copies, so their text, images and sizes are those set
-        ' for the general menu.
-        cmsBubbleNoteEdit.Items.AddRange(New ToolStripItem() {mnuCutPopup, mnuCopyPopup, mnuPastePopup})
+        ' A ToolStripItem has only one owner, so this strip gets items of its own, with the general
+        ' menu's text, images and handlers; cmsGeneral keeps its Cut, Copy and Paste.
+        cmsBubbleNoteEdit.Items.AddRange(New ToolStripItem() {New ToolStripMenuItem(mnuCutPopup.Text, mnuCutPopup.Image, AddressOf mnuCutPopup_Click), New ToolStripMenuItem(mnuCopyPopup.Text, mnuCopyPopup.Image, AddressOf mnuCopyPopup_Click), New ToolStripMenuItem(mnuPastePopup.Text, mnuPastePopup.Image, AddressOf mnuPastePopup_Click)})
         cmsBubbleNoteEdit.ResumeLayout(False)
-        ' These calls come after every AddRange, including the move at 548, so each strip is
-        ' passed with the items it finally owns. cmsCorrections is not passed.
+        ' These calls come after every AddRange, so each strip is passed with the items it finally
+        ' owns. cmsCorrections is not passed.
         WireUpMenuItems(cmsDiagram)
         WireUpMenuItems(cmsAnn)
         WireUpMenuItems(cmsGeneral)

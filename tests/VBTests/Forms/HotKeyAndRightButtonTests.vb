@@ -111,6 +111,16 @@ Namespace Forms
             End Try
         End Sub
 
+        ''' <summary>The right-button menu holds its Cut, Copy and Paste; the bubble-note strip has items of its own.</summary>
+        <Fact>
+        Public Sub RightButtonMenuHoldsCutCopyAndPaste()
+            ProgramState.Started()
+            If modContextMenus.cmsGeneral Is Nothing Then modContextMenus.InitializeContextMenus()
+            For Each item In {modContextMenus.mnuCutPopup, modContextMenus.mnuCopyPopup, modContextMenus.mnuPastePopup}
+                Xunit.Assert.Same(modContextMenus.cmsGeneral, item.Owner)
+            Next
+        End Sub
+
         ''' <summary>OK in the customise list keeps a first item (Cut) that was turned off turned off.</summary>
         <Fact>
         Public Sub CustomiseListOKKeepsTheFirstItemOff()
