@@ -426,7 +426,6 @@ LocalError:
 		Dim DPIAdjustedHScrollVal As Short
 		Dim DPIAdjustedVScrollVal As Short
 		Dim ImageDPIfactor As Double
-		Dim currentZoom As Double
 		Dim width As Integer
 		Dim Height As Integer
 		Dim DeltaX As Integer
@@ -458,8 +457,6 @@ LocalError:
 			DPIAdjustedHScrollVal = (GetSystemMetrics(SM_CYHSCROLL) + 16) * ImageDPIfactor
 			DPIAdjustedVScrollVal = (GetSystemMetrics(SM_CXVSCROLL) + 4) * ImageDPIfactor
 
-			' Zoom is taken relative to 75 DPI, so zoom factor 1 on a 300 DPI image gives 0.25.
-			currentZoom = gZoomFactor * 75 / GetImageDPI(.ImageControl)
 			SRDPIfactor = GetImageDPI(.ImageControl) / 75 '75 is default screen resolution
 
 			' The margin is one eighth of the visible height in image units. A note is scrolled to
