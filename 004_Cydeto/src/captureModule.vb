@@ -1206,12 +1206,15 @@ ErrHandler:
 
         ' Wait for COM to settle
         On Error Resume Next
-        ' Unlike the waits in InitScanner, this loop has no time limit. It repeats until
-        ' SourceCount stops raising an error.
+        ' It repeats until SourceCount stops raising an error, for at most nScannerTimeout
+        ' seconds as in InitScanner (its default of 30 before SetScannerDefaults has run); then no
+        ' TWAIN source is listed.
+        Dim tStart As Integer = Environment.TickCount
         While True
             Err.Clear()
             nSources = imgCapTIO.SourceCount
             If Err.Number = 0 Then Exit While
+            If Environment.TickCount - tStart > If(nScannerTimeout > 0, nScannerTimeout, 30) * 1000 Then Exit While
             System.Windows.Forms.Application.DoEvents()
         End While
         On Error GoTo 0
