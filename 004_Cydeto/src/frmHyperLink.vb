@@ -403,6 +403,7 @@ L0:
                 length = CurrentDoc.gSelectLength
                 ' An empty selection still anchors one character.
                 If length = 0 Then length = 1
+                If (type = hyperlink_type.internal) And (Not targetBKReady) Then Exit Function
                 If AnnotationAtPosition(selstart, CDocTag) Then Exit Function
                 ' The mark stores the OCR index, not the on-screen index.
                 selstart = OCRIndexFromVirIndex(selstart)

@@ -118,7 +118,7 @@ Namespace ReadingTests
         End Sub
 
         ''' <summary>Opens a picture page of one line of words and returns its window once the words are recognized.</summary>
-        Private Shared Function OpenPicture(line As String) As frmChildDoc
+        Friend Shared Function OpenPicture(line As String) As frmChildDoc
             ProgramState.MainWindow()
             Dim png = ProgramState.UserFile(Guid.NewGuid().ToString("N") & ".png")
             Using bmp As New Drawing.Bitmap(2550, 3300), g = Drawing.Graphics.FromImage(bmp), f As New Drawing.Font(Drawing.FontFamily.GenericSansSerif, 60, Drawing.GraphicsUnit.Pixel)

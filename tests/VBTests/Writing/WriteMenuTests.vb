@@ -342,6 +342,21 @@ Namespace WritingTests
             Assert.Equal(target, gamma.Destination)
         End Sub
 
+        ''' <summary>An internal link on a word of a picture page, Add without Select...: no link is
+        ''' stored, as in text.</summary>
+        <Fact>
+        Public Sub InternalLinkOnAPictureWithoutSelectIsNotAdded()
+            Dim doc = ReadingTests.ReadMenuTests.OpenPicture("Read the news today")
+            doc.gSelectStartWord = 3
+            doc.gSelectLength = 1
+            ProgramState.WhenShown(Of frmHyperLink)(Sub(f)
+                                                       f.rbLinkInternal.Checked = True
+                                                       f.cmdAdd.PerformClick()
+                                                   End Sub)
+            ProgramState.Bridge.AddEditHyperLink()
+            Assert.Equal(0, doc.DALNELIOFile.Marks("linksource").Count)
+        End Sub
+
         <Fact>
         Public Sub BookmarkIsAddedWithItsName()
             Dim doc = NewDraft("Chapter one begins here.")
