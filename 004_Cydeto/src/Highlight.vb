@@ -968,8 +968,8 @@ ErrHandler:
                 End If
             Next
 
-            If .GetNumHighlights > 0 Then
-                If Start = .GetHighlightStart(Index) And Length = .GetHighlightLength(Index) And color = .GetHighlightColor(Index) And .GetHighlightType(Index) = HighlightType.Ellipse Then
+            If Index > 1 Then
+                If Start = .GetHighlightStart(Index - 1) And Length = .GetHighlightLength(Index - 1) And color = .GetHighlightColor(Index - 1) And .GetHighlightType(Index - 1) = HighlightType.Ellipse Then
                     ' Ignore. Trying to add the same highlight twice.
                     Exit Sub
                 End If

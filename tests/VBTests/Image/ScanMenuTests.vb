@@ -310,6 +310,19 @@ Namespace ImageTests
             Assert.Contains("WORLD", PrintedHighlights(doc, 1, 1))
         End Sub
 
+        ''' <summary>The blue circle put on the same word twice is kept once.</summary>
+        <Fact>
+        Public Sub CirclingTheSameWordTwiceKeepsOneCircle()
+            Dim doc = Scan()
+            For i = 1 To 2
+                doc.gSelectStartWord = 2
+                doc.gSelectLength = 1
+                ProgramState.Bridge.HighlightCommonCode(False, "&Blue", Highlight.Colors.Blue, Highlight.HighlightType.Ellipse)
+                ProgramState.Bridge.HighlightCommonCode(True, "&Blue", Highlight.Colors.Blue, Highlight.HighlightType.Ellipse)
+            Next
+            Assert.Equal(1, doc.GetNumHighlights())
+        End Sub
+
         <Fact>
         Public Sub TextNoteKeepsTheWidthStoredInItsSecondSizeField()
             Dim doc = Scan()
