@@ -49,13 +49,17 @@ Module search
 					' Only ASCII letters count as word characters, so digits, punctuation or
 					' accented letters beside a hit still allow a whole-word match.
 					If matchAt < 2 Then
-						myChar = Asc(Mid(FullPageStr, matchAt + Len(SearchFor), 1))
-						If (myChar >= 65 And myChar <= 90) Or (myChar >= 97 And myChar <= 122) Then bAcceptHit = False
+						If matchAt + Len(SearchFor) <= Len(FullPageStr) Then
+							myChar = Asc(Mid(FullPageStr, matchAt + Len(SearchFor), 1))
+							If (myChar >= 65 And myChar <= 90) Or (myChar >= 97 And myChar <= 122) Then bAcceptHit = False
+						End If
 					Else
 						myChar = Asc(Mid(FullPageStr, matchAt - 1, 1))
 						If (myChar >= 65 And myChar <= 90) Or (myChar >= 97 And myChar <= 122) Then bAcceptHit = False
-						myChar = Asc(Mid(FullPageStr, matchAt + Len(SearchFor), 1))
-						If (myChar >= 65 And myChar <= 90) Or (myChar >= 97 And myChar <= 122) Then bAcceptHit = False
+						If matchAt + Len(SearchFor) <= Len(FullPageStr) Then
+							myChar = Asc(Mid(FullPageStr, matchAt + Len(SearchFor), 1))
+							If (myChar >= 65 And myChar <= 90) Or (myChar >= 97 And myChar <= 122) Then bAcceptHit = False
+						End If
 					End If
 					
 					If bAcceptHit Then

@@ -151,6 +151,14 @@ Namespace ReadingTests
             Assert.Equal("top line", text)
         End Sub
 
+        ''' <summary>A whole-word search finds the last word of a picture page and selects it.</summary>
+        <Fact>
+        Public Sub FindingTheLastWordOfAPicturePageAsAWholeWordSelectsIt()
+            Dim doc = OpenPicture("The top line of words")
+            Assert.True(search.FindNextImage(doc.Tag, "words", False, True, True))
+            Assert.Equal(5, doc.gSelectStartWord)
+        End Sub
+
         Private Shared Function BackAt(doc As frmChildDoc, pos As Integer) As Integer
             doc.TextBox.SelStart = pos : doc.TextBox.SelLength = 1
             Return Drawing.ColorTranslator.ToOle(doc.TextBox.FontBackColor)
