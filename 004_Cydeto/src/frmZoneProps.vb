@@ -209,9 +209,9 @@ Friend Class frmZoneProps
     End Sub
 
     ''' <summary>
-    ''' The type comes from the first checked box among primary, secondary and override, otherwise
-    ''' graphic. Returns False on an unparsable reading order, a failed renumber, or when the user
-    ''' declines empty override text.
+    ''' The type comes from the first checked box among primary, secondary, override and graphic;
+    ''' with none checked the zone keeps its type. Returns False on an unparsable reading order, a
+    ''' failed renumber, or when the user declines empty override text.
     ''' </summary>
     Private Function CommitChanges(ByVal zNum As Short, ByRef newZoneNumber As Short, Optional ByRef znList As List(Of Short) = Nothing, Optional ByRef znList2 As List(Of Short) = Nothing) As Boolean
         ' this function adapted from OKButton_Click, so we can reuse some code here.
@@ -224,10 +224,10 @@ Friend Class frmZoneProps
 
         Dim zType As Short 'zone type
         Dim iReadOrder As Short 'zone number sought
-        ' An Indeterminate box still reads as Checked, so with mixed types in a multiple selection
-        ' the first type present among primary, secondary and override is applied to every zone.
-        If chkPrimary.Checked Or chkSecondary.Checked Then ' if adding zone to reading order
-            If chkPrimary.Checked Then
+        ' An Indeterminate box (a type only some of the selected zones have) reads as Checked, so
+        ' CheckState is tested: only a box the user checked changes the type.
+        If chkPrimary.CheckState = CheckState.Checked Or chkSecondary.CheckState = CheckState.Checked Then ' if adding zone to reading order
+            If chkPrimary.CheckState = CheckState.Checked Then
                 zType = 1 'primary
             ElseIf chkSecondary.Checked Then
                 zType = 2 'secondary
@@ -237,7 +237,7 @@ Friend Class frmZoneProps
             'What is the zone number in the edit box? 
             ' (intended to be next number - might be invalid?)
             If bMultipleZones Then
-                If chkSecondary.Checked Then
+                If chkSecondary.CheckState = CheckState.Checked Then
                     iReadOrder = LastMinorZone()
                 Else
                     iReadOrder = LastMajorZone()
@@ -263,7 +263,7 @@ Friend Class frmZoneProps
                     Return False
                 End If
             End If
-        ElseIf chkOverride.Checked Then ' Override
+        ElseIf chkOverride.CheckState = CheckState.Checked Then ' Override
             If Len(tbAltText.Text) = 0 Then
                 Dim sMsg As String = GetMsg(8773)
                 ' Only OK continues with empty replacement text.
@@ -271,7 +271,7 @@ Friend Class frmZoneProps
             End If
             ZoneTypeChange(ZoneSelect, Z_OVERRIDE)
             ZoneTextChange(zNum, tbAltText.Text)
-        Else ' Graphic Zone
+        ElseIf chkGraphic.CheckState = CheckState.Checked Then ' Graphic Zone
             ZoneTypeChange(zNum, Z_GRAPHIC)
         End If
         Return True

@@ -469,6 +469,25 @@ Namespace ImageTests
             Assert.True(ZoneEditor.ZoneDoc <= 0)
         End Sub
 
+        ''' <summary>OK in the properties of two zones of different types, with no box changed, leaves each zone its type.</summary>
+        <Fact>
+        Public Sub ZonePropertiesOKOnZonesOfMixedTypesKeepsTheirTypes()
+            Scan()
+            Assert.True(ProgramState.Bridge.ToggleZoneEditor(True))
+            Try
+                ZoneEditor.ZoneTypeChange(2, ZoneEditor.Z_GRAPHIC)
+                ' the two zones selected (a click and a ctrl-click), then a click on one of them
+                ZoneEditor.ZoneSelect = 0
+                ZoneEditor.selectedZones.AddRange({1S, 2S})
+                ProgramState.WhenShown(Of frmZoneProps)(Sub(f) f.cmdOK.PerformClick())
+                ZoneEditor.DoZoneProps()
+                Assert.Equal({1S, ZoneEditor.Z_GRAPHIC}, {ZoneEditor.ZoneType(1), ZoneEditor.ZoneType(2)})
+            Finally
+                ZoneEditor.selectedZones.Clear()
+                ProgramState.Bridge.ToggleZoneEditor(False)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub ScanSavedAsTextWhenTheSaveIsDeclinedStaysUnsaved()
             Dim doc = Scan()
