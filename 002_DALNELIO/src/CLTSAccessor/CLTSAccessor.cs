@@ -208,13 +208,15 @@ namespace DALNELIO.CLTSAccessor
         {
             if (m_UniLib10Client != null)
             {
-                m_UniLib10Client.Close();
+                if (m_UniLib10Client.State == CommunicationState.Faulted) m_UniLib10Client.Abort();
+                else m_UniLib10Client.Close();
                 m_UniLib10Client = null;
             }
 
             if (m_UniLib20Client != null)
             {
-                m_UniLib20Client.Close();
+                if (m_UniLib20Client.State == CommunicationState.Faulted) m_UniLib20Client.Abort();
+                else m_UniLib20Client.Close();
                 m_UniLib20Client = null;
             }
         }
