@@ -1040,13 +1040,13 @@ Partial Public Class BibliographyFormatter
             End If
 
             '/ So set the new layout to the primary layout specifier and step through the possibles
-            Dim newLayout As String = collectionSpecifier(0)
+            Dim newLayout As String = collectionSpecifier(0).Replace("#", "0")
             ' A positional spec that lands on index 0 replaces the first-item layout, and its '#'
             ' becomes the literal 0.
             If specialPositions.ContainsKey(0) Then newLayout = specialPositions(0).Replace("#", "0")
 
-            '/ If there's only one layout specifier left, then it just repeats, so don't bother running the loop
-            If collectionSpecifier.Count > 1 Then
+            '/ If there's only one item, there is nothing to repeat, so don't bother running the loop
+            If collectionItemCount > 1 Then
                 '/ This item (collection item offset = 0) is special, and has no closure other than comma / other punctuation.
                 For idx As Int32 = 1 To collectionItemCount - 1
                     '/ The delimeter to be used as a connector between elements
@@ -1062,8 +1062,8 @@ Partial Public Class BibliographyFormatter
 
                     End If
 
-                    '/ Next, get the next layout format specifier
-                    Dim layoutSpec As String = collectionSpecifier(1)
+                    '/ Next, get the next layout format specifier (a single layout specifier just repeats)
+                    Dim layoutSpec As String = collectionSpecifier(If(collectionSpecifier.Count > 1, 1, 0))
 
                     '/ Do we have any ES() spec? If so, before we add this element to the collection,
                     '  we may need to nullify the delimSpec with the dst spec element.

@@ -473,6 +473,23 @@ Namespace WritingTests
             Assert.True(File.Exists(notes))
         End Sub
 
+        ''' <summary>A format file whose authors layout is a single spec ('{#}') repeats it for every author.</summary>
+        <Fact>
+        Public Sub BibliographyWithAOneSpecAuthorsLayoutListsEveryAuthor()
+            NewDraft("")
+            Dim mla = Path.Combine(varModule.GetAllUserAppDataK3000(), "BibliographyFormats", "MLA8.xml")
+            Dim shipped = File.ReadAllText(mla)
+            File.WriteAllText(mla, shipped.Replace("{0}~{#}~[, |, and ]", "{#}~[, |, and ]"))
+            Try
+                ProgramState.WhenFileDialogShown(ProgramState.UserFile("authors.k3b", "<?xml version=""1.0""?><Entries><Entry><FormatType>MLA8</FormatType><Authors><Author><FirstName>Ann</FirstName><LastName>Lee</LastName></Author><Author><FirstName>Bea</FirstName><LastName>Kim</LastName></Author></Authors><Containers><Container><ContainerNumber>0</ContainerNumber><ResourceTitle>Growing Plants</ResourceTitle><ResourceType>BOOK</ResourceType></Container></Containers></Entry></Entries>"))
+                ProgramState.Bridge.OpenExistingBibliographyNotes()
+                ProgramState.Bridge.GenerateBibliography()
+                Assert.Contains("Lee, Ann, and Bea Kim", captureModule.Document(fileModule.ActiveDocumentTag()).TextBox.Text)
+            Finally
+                File.WriteAllText(mla, shipped)
+            End Try
+        End Sub
+
         ''' <summary>Save As of unchanged bibliography notes writes the new file.</summary>
         <Fact>
         Public Sub BibliographyNotesSaveAsWritesTheNewFileWithNoChange()
